@@ -20,7 +20,7 @@ Public NotInheritable Class ChoiceForm
     <System.Diagnostics.DebuggerNonUserCode()> _
     Public Sub New()
         InitializeComponent()
-        MdiParent = AppHost.GetMainForm()
+        MdiParent = AppHost.GetInstance()
         If defaultInstance Is Nothing Then
             If creatingInstance Then
                 ' Set only while GetInstance is constructing, so the GetInstance calls made during
@@ -136,7 +136,7 @@ err_order:
         Dim index As Integer = 0L
 
         '*** DEFINE THE MDI PARENT OF THE PRINT FORM
-        MdiParent = AppHost.GetMainForm()
+        MdiParent = AppHost.GetInstance()
         Me.MdiParent.Text = StringTable.GetString(1771118764)
         ChoiceForm.GetInstance().Text = String.Empty
         ReportBuilder.LineBreak = StringTable.GetString(1771174187)

@@ -13,6 +13,89 @@ Partial Public Module ConfigFileLoader
     Public ReportPath As String
     Public DefaultFolder As String
     Public ReferenceFile As String
+    ' The shared item loop counter: every module's item loops run on it, and LoadDataFile reads
+    ' item numbers into it.
+    Public Index As Integer
+    Public StartYear As Integer
+    Public GroupIndex As Integer
+    Public SectionFound As Integer
+    Public LoadedFlag As Integer
+    ' Prefix of the statement file names, as ResolveStatementFile builds them.
+    Public yt As String = StringTable.GetString(1771140260)
+    Public LogFilePath As String
+    Public LogSuffix As String
+    Public zr As String
+    Public StatusText As String
+    Public SessionName As String
+    Public CurrentRow As Integer
+    Public CurrentColumn As Integer
+    Public CurrentLine As Integer
+    Public LastCellAddress As String
+    Public ReportIndex As Integer
+    Public CurrentBook As Object
+    Public ColumnLimit As Integer
+    Public RowLimit As Integer
+    Public SheetIndex As Integer
+    Public SheetCounter As Integer
+    Public StartIndex As Integer
+    Public ZoomPercent As Integer
+    Public FillColor As Integer
+    Public PatternColor As Integer
+    Public FillPattern As Integer
+    Public PatternBackColor As Integer
+    Public PatternForeColor As Integer
+    Public PatternIndex As Integer
+    Public StartTime As Date
+    Public EndTime As Date
+    Public Elapsed As TimeSpan
+    Public ElapsedText As String
+    Public BalanceTotal As Double
+    Public AbortFlag As Integer
+    Public PathWarning As Integer
+    Public PendingFlag As Integer
+    Public CalculatorOpened As Integer
+    Public ConfigLoaded As Integer
+    Public ViewInitialized As Integer
+    Public AlternateTitle As Boolean
+    Public SelectionFlag As Integer
+    Public SaveIndicator As Integer
+    Public ReturnFlag As Integer
+    Public ShutdownFlag As Integer
+    Public IsTestServer As Boolean
+    Public HelpHandle As IntPtr
+    Public KeepFolder As Boolean
+    Public RunState As Integer
+    Public SessionActive As Boolean
+    Public FolderMode As Integer
+    Public UseDefaultFolder As Integer
+    Public RestoreMode As Integer
+    Public RestoreEnabled As Boolean
+    Public ResumeMode As Integer
+    Public ResumeEnabled As Boolean
+    Public SecurityLevel As Integer
+    Public SecurityFlag As Boolean
+    Public StatusCode As Integer
+    Public IsReady As Integer
+    Public ErrorFlag2 As Integer
+    Public ErrorCode As Integer
+    Public ErrorActive As Boolean
+    Public ErrorNumber As Integer
+    Public ErrorHandled As Boolean
+    Public ErrorResume As Boolean
+    Public ResumeFlag As Boolean
+    Public ResumeOnError As Boolean
+    Public ErrorMode As Integer
+    Public QuietMode As Integer
+    Public ShowErrors As Integer
+    Public SkipErrors As Integer
+    Public ErrorLine As Integer
+    Public ErrorState As Boolean
+    Public LastError As Integer
+    Public IgnoreErrors As Boolean
+    Public RetryFlag As Boolean
+    Public LastErrorCode As Integer
+    Public LastErrorState As Boolean
+    Public CancelRequested As Integer
 
     Public Sub WriteReportFile()
         Dim vGas As String
@@ -163,10 +246,10 @@ WriteReportFile_Error:
         End If
 
         ReportBuilder.FileCounter = 0
-        LoadSettings2()
+        LoadSettings()
 
         ReportBuilder.LineBreak = StringTable.GetString(1771174187)
-        ' Errors before this line, in the log write or in LoadSettings2, propagate to the caller.
+        ' Errors before this line, in the log write or in LoadSettings, propagate to the caller.
         On Error GoTo ScanFolder_Error
         Cursor.Current = Cursors.WaitCursor
         Dim MaxStringLen, MaxI As Integer

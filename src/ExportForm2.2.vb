@@ -48,7 +48,7 @@ Partial Public NotInheritable Class ExportForm2
                 dlg.Document = WbkPrtDoc
                 If IntPtr.Size > 4 Then dlg.UseEXDialog = True ' On 64-bit machines use extended dialog
                 WbkPrtDoc.DocumentName = gbcCodeTemplateIds + DocNameText
-                If dlg.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                If dlg.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                     WbkPrtDoc.Print()
                 End If
             End Using

@@ -77,7 +77,7 @@ Partial Public NotInheritable Class ExportForm2
         ' The lock is held while the dialog is open and is released on both the cancel path and
         ' the confirmed path.
         Spreadsheet.GetLock()
-        If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Dim activeBook As IWorkbook = Spreadsheet.ActiveWorkbook
             sheets = activeBook.Worksheets
             ' Worksheets are 0-based while sheetIndex counts from 1. The loop leaves the last
@@ -186,7 +186,7 @@ UnexpectedError:
         OpenFileDialog1.InitialDirectory = ReportBuilder.BasePath
         OpenFileDialog1.Filter = StringTable.GetString(1771074574)
         ' Cancelling leaves the source path, the text box and the report file unchanged.
-        If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
             Exit Sub
         End If
         GetTextBox14().Text = OpenFileDialog1.FileName
@@ -366,7 +366,7 @@ UnexpectedError:
         End If
         OpenFileDialog1.InitialDirectory = ReportBuilder.BasePath
         OpenFileDialog1.Filter = StringTable.GetString(1771074574)
-        If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             GetTextBox14().Text = OpenFileDialog1.FileName
             ReportBuilder.SourceFilePath = OpenFileDialog1.FileName
             ConfigFileLoader.WriteReportFile()
@@ -383,7 +383,7 @@ UnexpectedError:
         End If
         OpenFileDialog1.InitialDirectory = ReportBuilder.BasePath
         OpenFileDialog1.Filter = StringTable.GetString(1771074574)
-        If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             GetTextBox14().Text = OpenFileDialog1.FileName
             ReportBuilder.SourceFilePath = OpenFileDialog1.FileName
             ConfigFileLoader.WriteReportFile()

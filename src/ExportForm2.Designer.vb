@@ -84,7 +84,7 @@ Partial Public NotInheritable Class ExportForm2
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        MdiParent = AppHost.GetMainForm()
+        MdiParent = AppHost.GetInstance()
         If _activeInstance Is Nothing Then
             If _creatingInstance Then
                 _activeInstance = Me

@@ -62,4 +62,14 @@ Partial NotInheritable Class ExportForm3
     Public WithEvents PreviewGroup As System.Windows.Forms.GroupBox
     Friend WithEvents AdvancedCheck As System.Windows.Forms.CheckBox
     Friend WithEvents EnabledCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents GetUser As System.Windows.Forms.TextBox
+    Friend WithEvents Txtl11Cityo As System.Windows.Forms.TextBox
+    Friend WithEvents Txtl10Stateo As System.Windows.Forms.TextBox
+    Friend WithEvents Txtl7Addresstwoo As System.Windows.Forms.TextBox
+    Friend WithEvents GetComment As System.Windows.Forms.TextBox
+    Friend WithEvents GetSize As System.Windows.Forms.TextBox
+    Friend WithEvents GetTime As System.Windows.Forms.TextBox
+    Friend WithEvents Txtl16Extrafiveo As System.Windows.Forms.TextBox
+    Friend WithEvents GetSave As System.Windows.Forms.Button
+    Friend WithEvents ReportKindCheck As System.Windows.Forms.CheckBox
 End Class

@@ -16,7 +16,7 @@ Partial Public NotInheritable Class ExportForm3
     Private _okButton As Button
     Private _cancelButton As Button
     Private _printOptionsGroup As GroupBox
-    Private _printGridlinesCheck As CheckBox
+    Private WithEvents _printGridlinesCheck As CheckBox
     Private _printTitlesCheck As CheckBox
     Private _printLabel As Label
     Private _printFooterCheck As CheckBox
@@ -59,15 +59,15 @@ Partial Public NotInheritable Class ExportForm3
     Private _advancedGroup As GroupBox
     Private _advancedCheck1 As CheckBox
     Private _advancedCheck2 As CheckBox
-    Private _advancedCheck3 As CheckBox
-    Private _advancedCheck4 As CheckBox
+    Private WithEvents _advancedCheck3 As CheckBox
+    Private WithEvents _advancedCheck4 As CheckBox
     Private _advancedLabel As Label
     Private _browseButton As Button
-    Private _exitMenuItem As ToolStripMenuItem
+    Private WithEvents _exitMenuItem As ToolStripMenuItem
     Private _pathTextBox As TextBox
     Private _pathLabel As Label
     Private _pathCheck As CheckBox
-    Private _notifyCheck As CheckBox
+    Private WithEvents _notifyCheck As CheckBox
     Private _optionCheck2 As CheckBox
     Private _optionCheck3 As CheckBox
     Private _hiddenCheck As CheckBox
@@ -80,13 +80,13 @@ Partial Public NotInheritable Class ExportForm3
     Private _domainTextBox As TextBox
     Private _extensionTextBox As TextBox
     Private _excludeTextBox As TextBox
-    Private _nameTextBox As TextBox
+    Private WithEvents _nameTextBox As TextBox
     Private _sheetTextBox10 As TextBox
     Private _sheetTextBox12 As TextBox
-    Private _dateTextBox As TextBox
+    Private WithEvents _dateTextBox As TextBox
     Private _sheetTextBox14 As TextBox
     Private _checkOneCheck As CheckBox
-    Private _checkTwoCheck As CheckBox
+    Private WithEvents _checkTwoCheck As CheckBox
     Private _checkThreeCheck As CheckBox
     Private _enableFilterCheck As CheckBox
     Private _enableSearchCheck As CheckBox
@@ -95,11 +95,11 @@ Partial Public NotInheritable Class ExportForm3
     Private _exportLabel As Label
     Private _deleteCheck As CheckBox
     Private _archiveCheck As CheckBox
-    Private _compressCheck As CheckBox
-    Private _exportTextBox As TextBox
-    Private _exportCheck5 As CheckBox
+    Private WithEvents _compressCheck As CheckBox
+    Private WithEvents _exportTextBox As TextBox
+    Private WithEvents _exportCheck5 As CheckBox
     Private _directoryEntry As System.DirectoryServices.DirectoryEntry
-    Private _refreshButton As Button
+    Private WithEvents _refreshButton As Button
     Private _fileWatcher As IO.FileSystemWatcher
     Private _firstDataSource As PrintableWorkbookView
     Private _secondDataSource As PrintableWorkbookView
@@ -112,9 +112,9 @@ Partial Public NotInheritable Class ExportForm3
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        ' The form is made a child of the window returned by AppHost.aje as soon as its controls
+        ' The form is made a child of the window returned by AppHost.GetInstance() as soon as its controls
         ' exist, before FormLoad runs.
-        MdiParent = AppHost.aje()
+        MdiParent = AppHost.GetInstance()
         If _defaultInstance Is Nothing Then
             ' When GetInstance is building the form, the constructor registers it as the shared
             ' instance itself. This is why GetInstance's assignment and this one point at the same

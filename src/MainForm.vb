@@ -20,7 +20,7 @@ Public NotInheritable Class MainForm
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        MdiParent = AppHost.MdiMainForm()
+        MdiParent = AppHost.GetInstance()
         ' Only a form built by GetInstance, or one whose type declares the entry point, registers
         ' itself. Any exception in the entry point check leaves ModInstance unset.
         If ModInstance Is Nothing Then
@@ -166,7 +166,7 @@ LAT01:
         ' Close disposes this non-modal form, so GetInstance builds a new one later even without
         ' SetInstance.
         GetInstance().Close()
-        AppHost.MdiMainForm().ShowMainWindow()
+        AppHost.GetInstance().ShowMainWindow()
     End Sub
 
     Private Sub ReturnButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ReturnButton.Click
@@ -190,7 +190,7 @@ LAT01:
         B = 0
         A1 = 0
         Dim d As Integer = 0
-        MdiParent = AppHost.MdiMainForm()
+        MdiParent = AppHost.GetInstance()
         H = String.Empty
         ReDim F(11)
         ' Reading past the end of the buffer raises an error that jumps to LAT01, so ExpandNodes

@@ -49,7 +49,7 @@ Partial Public NotInheritable Class MainForm11
     Public Sub New()
         Me.InitializeComponent()
 
-        Me.MdiParent = AppHost.GetParentForm()
+        Me.MdiParent = AppHost.GetInstance()
         ' Only the first form to be built claims the shared slot: one made through GetInstance, or
         ' the form that is the program's entry point.
         If (MainForm11.instance Is Nothing) Then

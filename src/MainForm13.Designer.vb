@@ -507,7 +507,7 @@ Partial Class MainForm13
         Me.ViewHost.ZoomLevel = 0
         Me.ViewHost.Location = New System.Drawing.Point(0, 184)
         Me.ViewHost.Margin = New System.Windows.Forms.Padding(2)
-        Me.ViewHost.ColumnLimit(1)
+        Me.ViewHost.ColumnLimit = 1
         Me.ViewHost.RowLimit(1)
         Me.ViewHost.WorkbookModified(False)
         Me.ViewHost.DefaultAlignment(ViewMode.Normal)

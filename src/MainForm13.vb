@@ -19,7 +19,7 @@ Partial Public NotInheritable Class MainForm13
         MyBase.New()
         'This call is required by the Windows Form Designer.
         InitializeComponent()
-        Me.MdiParent = AppHost.Instance
+        Me.MdiParent = AppHost.GetInstance()
         ' Defensively initialize Instance if constructor is called by 
         ' InitializeComponent or some other method.
         If MainForm13.pCq Is Nothing Then
@@ -153,7 +153,7 @@ ErrorCatch:
         Me.Close()
         ' Clearing the shared instance makes the next GetInstance call build a new form.
         SetInstance(Nothing)
-        AppHost.Instance.FSClose()
+        AppHost.GetInstance().RefreshMenus()
 
     End Sub
 

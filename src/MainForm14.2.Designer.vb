@@ -315,7 +315,7 @@ Partial Public Class MainForm14
         Me.store.ZoomLevel = 0
         Me.store.Location = New System.Drawing.Point(0, 52)
         Me.store.Margin = New System.Windows.Forms.Padding(2)
-        Me.store.ColumnLimit(1)
+        Me.store.ColumnLimit = 1
         Me.store.RowLimit(1)
         Me.store.WorkbookModified(False)
         Me.store.DefaultAlignment(ViewMode.Normal)

@@ -190,7 +190,7 @@ Partial Public NotInheritable Class MainForm14
         ' The form closes before its instance is cleared and before the host is told.
         Me.Close()
         SetInstance(Nothing)
-        AppHost.GetInstance().OnMainFormClosed()
+        AppHost.GetInstance().RefreshMenus()
     End Sub
 
     Private Sub OnIdle(sender As Object, e As EventArgs)
@@ -215,7 +215,7 @@ Partial Public NotInheritable Class MainForm14
             MessageBox.Show(StringTable.GetString(1771297931), String.Empty, MessageBoxButtons.OK)
             Exit Sub
         End If
-        GetInstance().grdFV.UnsupportedMode(False)
+        GetInstance().grdFV.UnsupportedMode = False
         Me.UndoItem.Checked = False
         Me.EditMenu.Checked = True
     End Sub
@@ -265,7 +265,7 @@ Partial Public NotInheritable Class MainForm14
             If ReportBuilder.Activities(R) > 0 Then
                 ReportBuilder.ActivitySubTotals(R) = ReportBuilder.ActivitySubTotals(R) + ReportBuilder.Activities(R)
                 ReportBuilder.PrincipalSubTotals(R) = ReportBuilder.PrincipalSubTotals(R) + ReportBuilder.PrincipalBalances(R)
-                ReportBuilder.AmountSubTotals(R) = ReportBuilder.AmountSubTotals(R) + ReportBuilder.Amounts(R)
+                ReportBuilder.Weights(R) = ReportBuilder.Weights(R) + ReportBuilder.Amounts(R)
             End If
         Next R
     End Sub

@@ -39,8 +39,8 @@ Partial Public NotInheritable Class MainForm14
         Dim pageSetup As SpreadsheetGear.IPageSetup
         Dim addressColumn As Long
 
-        FormInitializer2.Apply(Me)
-        Me.MdiParent = AppHost.GetMainForm()
+        _navigator.RecordControlLayout(Me)
+        Me.MdiParent = AppHost.GetInstance()
         ReportBuilder.StatusFlag = 0
         ' Any runtime error below jumps to L0, which restores CurrentIndex and sets ErrorFlag;
         ' ReportReady is then never set.
@@ -71,30 +71,30 @@ Partial Public NotInheritable Class MainForm14
         firstLine = 0
         ' ReDim without Preserve discards earlier contents, so every run starts these arrays at
         ' zero, sized 0 to the narrowed CurrentIndex.
-        ReDim ReportBuilder.Received(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Issued(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.BalanceTotals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.RateTotals(ReportBuilder.CurrentIndex)
         ReDim totals(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Used(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Scrapped(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.DenominatorTotals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.ActivityTotals(ReportBuilder.CurrentIndex)
         ReDim averages(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Returned(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.PrincipalTotals(ReportBuilder.CurrentIndex)
         ReDim highs(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.OnHand(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.AmountTotals(ReportBuilder.CurrentIndex)
         ReDim lows(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Ordered(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Adjusted(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Reserved(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Transferred(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Inspected(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Rejected(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.FeeTotals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.Balance2Totals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.PaymentTotals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.InterestTotals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.EndingTotals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.DeferredTotals(ReportBuilder.CurrentIndex)
         ReDim ReportBuilder.Approved(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Pending(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.RangeBounds(ReportBuilder.CurrentIndex, 1)
-        ReDim ReportBuilder.LimitBounds(ReportBuilder.CurrentIndex, 1)
-        ReDim ReportBuilder.UnitCosts(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.UnitPrices(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.ResultTotals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.DisposalTotals(ReportBuilder.CurrentIndex, 1)
+        ReDim ReportBuilder.CombinedTotals(ReportBuilder.CurrentIndex, 1)
+        ReDim ReportBuilder.ActivitySubTotals(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.PrincipalSubTotals(ReportBuilder.CurrentIndex)
         ReDim ReportBuilder.Weights(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Ordered(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.FeeTotals(ReportBuilder.CurrentIndex)
         ReDim lows(ReportBuilder.CurrentIndex)
         If ReportBuilder.ItemCount = 1 Then
             GetFileMenu.Visible = False

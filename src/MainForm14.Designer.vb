@@ -8,36 +8,27 @@ Partial NotInheritable Class MainForm14
     'Required by the Windows Form Designer
     Private _components As System.ComponentModel.IContainer
 
-    Friend WithEvents _openButton As System.Windows.Forms.Button
-    Friend WithEvents _saveButton As System.Windows.Forms.Button
-    Friend WithEvents _closeButton As System.Windows.Forms.Button
+    Friend WithEvents OpenButton As System.Windows.Forms.Button
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend WithEvents CloseButton As System.Windows.Forms.Button
     Friend WithEvents _mainMenu As System.Windows.Forms.MenuStrip
-    Friend WithEvents _fileMenu As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _newItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _openItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _saveItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _printItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _exitItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _editMenu As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _undoItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _cutItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _copyItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _pasteItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _deleteItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _viewMenu As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _zoomInItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _zoomOutItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _toolsMenu As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _optionsItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _pageCounter As System.Windows.Forms.NumericUpDown
-    Friend WithEvents _saveDialog As System.Windows.Forms.SaveFileDialog
-    Private WithEvents _store As PrintableWorkbookView
-    Private WithEvents _addressBox As System.Windows.Forms.TextBox
-    Private WithEvents _formulaBar As SpreadsheetGear.Windows.Forms.FormulaBar
-    Private WithEvents _resizer As LarcomAndYoung.Windows.Forms.ReSize
-    Private WithEvents _findMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Private WithEvents _aboutItem As System.Windows.Forms.ToolStripMenuItem
-    Private WithEvents _actionButton As System.Windows.Forms.Button
+    Friend WithEvents FileMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NewItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SaveItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EFD五单列ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UndoItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CutItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopyItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PasteItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ViewMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GK12结算ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZoomOutItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionsItem As System.Windows.Forms.ToolStripMenuItem
 
     Private _navigator As New ControlLayoutRecorder
     Private _disposed As Boolean = False
@@ -45,7 +36,7 @@ Partial NotInheritable Class MainForm14
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Sub New()
         InitializeComponent()
-        MdiParent = AppHost.GetMainForm()
+        MdiParent = AppHost.GetInstance()
         If _defaultInstance Is Nothing Or _isCreatingDefault Then
             If _isCreatingDefault Then
                 _defaultInstance = Me
@@ -59,9 +50,9 @@ Partial NotInheritable Class MainForm14
             End If
         End If
         If Not Me.DesignMode Then
-            _store.GetLock()
+            store.GetLock()
             GenerateReport(Nothing, Nothing)
-            _store.ReleaseLock()
+            store.ReleaseLock()
         End If
     End Sub
 

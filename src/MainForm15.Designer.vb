@@ -205,7 +205,7 @@ Partial Class MainForm15
         Viewer.ZoomLevel = 0
         Viewer.Location = New System.Drawing.Point(0, 52)
         Viewer.Margin = New System.Windows.Forms.Padding(2)
-        Viewer.ColumnLimit(103)
+        Viewer.ColumnLimit = 103
         Viewer.RowLimit(20)
         Viewer.WorkbookModified(False)
         Viewer.DefaultAlignment(ViewMode.Normal)

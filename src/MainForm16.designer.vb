@@ -981,8 +981,8 @@ Partial Public NotInheritable Class MainForm16
         Me.WorkbookView1.UnsupportedFlagSetting(false)
         Me.WorkbookView1.BackgroundCalculation = false
         Me.WorkbookView1.SetUserData(Nothing)
-        Me.WorkbookView1.UnsupportedMode(false)
-        Me.WorkbookView1.DefaultEnabled(true)
+        Me.WorkbookView1.UnsupportedMode = false
+        Me.WorkbookView1.DefaultEnabled = true
         Me.WorkbookView1.SetFontBold(false)
         Me.WorkbookView1.SetFontName("")
         Me.WorkbookView1.SetFontSize(12)
@@ -992,9 +992,9 @@ Partial Public NotInheritable Class MainForm16
         Me.WorkbookView1.PrintRepeatRows(0)
         Me.WorkbookView1.NoOpCount(0)
         Me.WorkbookView1.NoOpCount2(30)
-        Me.WorkbookView1.ZoomLevel(0)
+        Me.WorkbookView1.ZoomLevel = 0
         Me.WorkbookView1.Location = New System.Drawing.Point(0, 320)
-        Me.WorkbookView1.ColumnLimit(1)
+        Me.WorkbookView1.ColumnLimit = 1
         Me.WorkbookView1.RowLimit(1)
         Me.WorkbookView1.WorkbookModified(false)
         Me.WorkbookView1.DefaultAlignment(ViewMode.Normal)
@@ -1008,8 +1008,8 @@ Partial Public NotInheritable Class MainForm16
         Me.WorkbookView1.FitToWidth(false)
         Me.WorkbookView1.UnsupportedPrintTitles(String.Empty)
         Me.WorkbookView1.UnsupportedState(false)
-        Me.WorkbookView1.GridlineWidth(0)
-        Me.WorkbookView1.PrintCopies(0)
+        Me.WorkbookView1.GridlineWidth = 0
+        Me.WorkbookView1.PrintCopies = 0
         Me.WorkbookView1.UnsupportedOption(0)
         Me.WorkbookView1.PageSpacing(0)
         Me.WorkbookView1.SetPrintReady(false)
@@ -1019,7 +1019,7 @@ Partial Public NotInheritable Class MainForm16
         Me.WorkbookView1.NoOpLabel(String.Empty)
         Me.WorkbookView1.NoOpText(String.Empty)
         Me.WorkbookView1.UnsupportedSetting(0)
-        Me.WorkbookView1.NoOpIndex(0)
+        Me.WorkbookView1.NoOpIndex = 0
         Me.WorkbookView1.WorkbookSetState = resources.GetString("WorkbookView1.WorkbookSetState")
         '
         'ThemedControl1

@@ -42,7 +42,7 @@ Public NotInheritable Class MainForm17
 
         'Add any initialization after the InitializeComponent() call
 
-        Me.MdiParent = CType(AppHost.GetMainWindow(), Form)
+        Me.MdiParent = CType(AppHost.GetInstance(), Form)
 
         ' Sets the default instance on the first construction if it hasn't been set already.
         If uos1gCBINSTANCE Is Nothing Then
@@ -147,7 +147,7 @@ Public NotInheritable Class MainForm17
         ROW_COUNT = 0
         ENTRY_INDEX = 0
 
-        Me.MdiParent = CType(AppHost.GetMainWindow(), Form)
+        Me.MdiParent = CType(AppHost.GetInstance(), Form)
 
         ' Any failure below jumps to APPPREPERR, which only sets ErrorFlag. The sheet is left part
         ' filled and SheetReady stays 0.

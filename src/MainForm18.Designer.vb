@@ -259,7 +259,7 @@ Partial Class MainForm18
         Me.WSGearShtW.ZoomLevel = 0
         Me.WSGearShtW.Location = New System.Drawing.Point(0, 46)
         Me.WSGearShtW.Margin = New System.Windows.Forms.Padding(2)
-        Me.WSGearShtW.ColumnLimit(1)
+        Me.WSGearShtW.ColumnLimit = 1
         Me.WSGearShtW.RowLimit(1)
         Me.WSGearShtW.WorkbookModified(False)
         Me.WSGearShtW.DefaultAlignment(ViewMode.Normal)

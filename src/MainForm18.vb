@@ -13,7 +13,7 @@ Partial Public NotInheritable Class MainForm18
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        Me.MdiParent = AppHost.getDefInstance()
+        Me.MdiParent = AppHost.GetInstance()
         ' Only a form built by getDefInstance, or the entry-point form, becomes the default
         ' instance. Any other New leaves DefInstance unchanged.
         If DefInstance Is Nothing Then
@@ -168,7 +168,7 @@ ErrorHandler:
     ''' Returns to the main screen without reading the sheets back into ReportBuilder.
     ''' </summary>
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOwnV.Click
-        Call AppHost.getDefInstance().cmdReturnToForm1_Click()
+        Call AppHost.GetInstance().ShowMainWindow()
 
     End Sub
 
@@ -217,7 +217,7 @@ ErrorHandler:
         Dim sUsedRng As String
 
         ' Also set here because this routine is public and can run apart from the constructor.
-        Me.MdiParent = AppHost.getDefInstance()
+        Me.MdiParent = AppHost.GetInstance()
         On Error GoTo ErrorHandler
         layoutRecorder.RecordControlLayout(Me)
         Me.MdiParent.Text = StringTable.GetString(1771057275)
@@ -313,7 +313,7 @@ ErrorHandler:
             WSGearShtW.ActiveSheetIndex = 1
             WSGearShtW.FrozenRows = 1
             WSGearShtW.HeadingsVisible = False
-            WSGearShtW.ColumnLimit(4)
+            WSGearShtW.ColumnLimit = 4
             WSGearShtW.SetColumnWidthPixels(1, 1, 11000, False)
             WSGearShtW.SetColumnWidthPixels(2, 2, 1800, False)
             WSGearShtW.SetColumnWidthPixels(3, 3, 300, False)
@@ -347,7 +347,7 @@ ErrorHandler:
             WSGearShtW.SetFormattedCell(1, 4, StringTable.GetString(1771058054))
             ' RowLimit(13) is the header plus the 12 flag rows filled below.
             WSGearShtW.RowLimit(13)
-            WSGearShtW.ColumnLimit(4)
+            WSGearShtW.ColumnLimit = 4
             WSGearShtW.SelectRange(1, 1, 1, 4)
             WSGearShtW.SetFontBold(True)
             WSGearShtW.ApplyAlignment(HAlign.Center, False, VAlign.Center, 0)
@@ -364,7 +364,7 @@ ErrorHandler:
             WSGearShtW.SetColumnWidthPixels(2, 2, 1800, False)
             WSGearShtW.SetFormattedCell(1, 1, StringTable.GetString(1771058123))
             WSGearShtW.SetFormattedCell(1, 2, StringTable.GetString(1771058057))
-            WSGearShtW.ColumnLimit(2)
+            WSGearShtW.ColumnLimit = 2
 
             WSGearShtW.SetFormattedCell(2, 1, StringTable.GetString(1771146319))
             WSGearShtW.SetFormattedCell(3, 1, StringTable.GetString(1771058129))
@@ -417,7 +417,7 @@ ErrorHandler:
             WSGearShtW.SetFormattedCell(15, 1, StringTable.GetString(1771048511))
             WSGearShtW.SetFormattedCell(16, 1, StringTable.GetString(1771048464))
             WSGearShtW.RowLimit(16)
-            WSGearShtW.ColumnLimit(2)
+            WSGearShtW.ColumnLimit = 2
             WSGearShtW.SelectRange(1, 1, 1, 2)
             WSGearShtW.SetFontBold(True)
             WSGearShtW.ApplyAlignment(HAlign.Center, False, VAlign.Bottom, 0)

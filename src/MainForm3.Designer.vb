@@ -204,8 +204,8 @@ Partial Class MainForm3
         Me.SheetView.UnsupportedFlagSetting(False)
         Me.SheetView.BackgroundCalculation = False
         Me.SheetView.SetUserData(Nothing)
-        Me.SheetView.UnsupportedMode(False)
-        Me.SheetView.DefaultEnabled(True)
+        Me.SheetView.UnsupportedMode = False
+        Me.SheetView.DefaultEnabled = True
         Me.SheetView.SetFontBold(False)
         Me.SheetView.SetFontName(StringTable.GetString(1771175933))
         Me.SheetView.SetFontSize(12)
@@ -215,10 +215,10 @@ Partial Class MainForm3
         Me.SheetView.PrintRepeatRows(0)
         Me.SheetView.NoOpCount(0)
         Me.SheetView.NoOpCount2(30)
-        Me.SheetView.ZoomLevel(0)
+        Me.SheetView.ZoomLevel = 0
         Me.SheetView.Location = New System.Drawing.Point(0, 49)
         Me.SheetView.Margin = New System.Windows.Forms.Padding(2)
-        Me.SheetView.ColumnLimit(1)
+        Me.SheetView.ColumnLimit = 1
         Me.SheetView.RowLimit(1)
         Me.SheetView.WorkbookModified(False)
         Me.SheetView.DefaultAlignment(ViewMode.Normal)
@@ -232,8 +232,8 @@ Partial Class MainForm3
         Me.SheetView.FitToWidth(False)
         Me.SheetView.UnsupportedPrintTitles(String.Empty)
         Me.SheetView.UnsupportedState(False)
-        Me.SheetView.GridlineWidth(0)
-        Me.SheetView.PrintCopies(0)
+        Me.SheetView.GridlineWidth = 0
+        Me.SheetView.PrintCopies = 0
         Me.SheetView.UnsupportedOption(0)
         Me.SheetView.PageSpacing(0)
         Me.SheetView.SetPrintReady(False)
@@ -243,7 +243,7 @@ Partial Class MainForm3
         Me.SheetView.NoOpLabel(String.Empty)
         Me.SheetView.NoOpText(String.Empty)
         Me.SheetView.UnsupportedSetting(0)
-        Me.SheetView.NoOpIndex(0)
+        Me.SheetView.NoOpIndex = 0
         Me.SheetView.WorkbookSetState = resources.GetString(StringTable.GetString(1771175897))
         '
         'MainForm3

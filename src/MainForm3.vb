@@ -330,9 +330,9 @@ b1:     errorCode = ConfigFileLoader.LastErrorCode : errorState = ConfigFileLoad
         ' In category 2 the grid starts 101 columns wide so the scan below can find saved item
         ' columns. It is narrowed to the real item count further down.
         If ReportBuilder.Category = 2 Then
-            Me.SheetView.ColumnLimit(101)
+            Me.SheetView.ColumnLimit = 101
         Else
-            Me.SheetView.ColumnLimit(5)
+            Me.SheetView.ColumnLimit = 5
         End If
         Me.SheetView.FrozenRows = 4 + offset
         Me.SheetView.ShowWorkbookTabs(0)
@@ -428,7 +428,7 @@ b1:     errorCode = ConfigFileLoader.LastErrorCode : errorState = ConfigFileLoad
         If ReportBuilder.Category = 2 Then
             ' The width is one label column plus one column per filled item, with a minimum of 5.
             ' For example, 3 items give 4 columns, which is raised to 5.
-            Me.SheetView.ColumnLimit(itemCount + 1)
+            Me.SheetView.ColumnLimit = itemCount + 1
             If itemCount < 5 Then Me.SheetView.ColumnLimit(5)
         End If
 

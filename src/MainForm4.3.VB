@@ -61,7 +61,7 @@ Partial Public Class MainForm4
         OpenFileDialog.Title = StringTable.GetText(1771114525)
         OpenFileDialog.InitialDirectory = ReportBuilder.BasePath
         OpenFileDialog.Filter = StringTable.GetText(1771306352)
-        If OpenFileDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
             '* El proceso es cancelado
             ReportBuilder.ErrorCode = -1
         End If
@@ -72,7 +72,7 @@ Partial Public Class MainForm4
         OpenFileDialog.Title = StringTable.GetText(1771114525)
         OpenFileDialog.InitialDirectory = ReportBuilder.BasePath
         OpenFileDialog.Filter = StringTable.GetText(1771306352)
-        If OpenFileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             TTr = OpenFileDialog.FileName
         Else
             TTr = String.Empty

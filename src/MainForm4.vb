@@ -97,7 +97,7 @@ Partial Public NotInheritable Class MainForm4
 
         'Add any initialization after the InitializeComponent() call.
 
-        Me.MdiParent = AppHost.aje()
+        Me.MdiParent = AppHost.GetInstance()
 
         ' An existing default instance is never replaced here; later forms built with New stay
         ' separate from it.

@@ -217,7 +217,7 @@ Partial Class MainForm5
         Me.WorkbookHost.ZoomLevel = 0
         Me.WorkbookHost.Location = New System.Drawing.Point(0, 52)
         Me.WorkbookHost.Margin = New System.Windows.Forms.Padding(2)
-        Me.WorkbookHost.ColumnLimit(15)
+        Me.WorkbookHost.ColumnLimit = 15
         Me.WorkbookHost.RowLimit(110)
         Me.WorkbookHost.WorkbookModified(False)
         Me.WorkbookHost.DefaultAlignment(ViewMode.Normal)

@@ -27,7 +27,7 @@ Partial Public NotInheritable Class MainForm6
     InitializeComponent()
 
     'Add any initialization after the InitializeComponent() call
-    Me.MdiParent = AppHost.MdiForm()
+    Me.MdiParent = AppHost.GetInstance()
 
     ' set the instance of the object to the current instantiated object.
     If singleInstance Is Nothing Then
@@ -81,7 +81,7 @@ Partial Public NotInheritable Class MainForm6
     Dim itemColumn As Int32 = 0
     Dim itemCount As Int32 = 0
     Dim openedBook As Object = Nothing
-    Me.MdiParent = AppHost.MdiForm()
+    Me.MdiParent = AppHost.GetInstance()
     ' Any error jumps to vxerr, which sets ErrorFlag and skips the closing log lines. Matrix cells
     ' already written keep their values.
     On Error GoTo vxerr

@@ -484,8 +484,8 @@ Partial Class MainForm7
         Me.Viewer.UnsupportedFlagSetting(False)
         Me.Viewer.BackgroundCalculation = False
         Me.Viewer.SetUserData(Nothing)
-        Me.Viewer.UnsupportedMode(False)
-        Me.Viewer.DefaultEnabled(True)
+        Me.Viewer.UnsupportedMode = False
+        Me.Viewer.DefaultEnabled = True
         Me.Viewer.SetFontBold(False)
         Me.Viewer.SetFontName(StringTable.GetText(1771175933))
         Me.Viewer.SetFontSize(12)
@@ -495,9 +495,9 @@ Partial Class MainForm7
         Me.Viewer.PrintRepeatRows(0)
         Me.Viewer.NoOpCount(0)
         Me.Viewer.NoOpCount2(30)
-        Me.Viewer.ZoomLevel(0)
+        Me.Viewer.ZoomLevel = 0
         Me.Viewer.Location = New System.Drawing.Point(295, 672)
-        Me.Viewer.ColumnLimit(50)
+        Me.Viewer.ColumnLimit = 50
         Me.Viewer.RowLimit(1000)
         Me.Viewer.WorkbookModified(False)
         Me.Viewer.DefaultAlignment(ViewMode.Normal)
@@ -511,8 +511,8 @@ Partial Class MainForm7
         Me.Viewer.FitToWidth(False)
         Me.Viewer.UnsupportedPrintTitles(String.Empty)
         Me.Viewer.UnsupportedState(False)
-        Me.Viewer.GridlineWidth(0)
-        Me.Viewer.PrintCopies(0)
+        Me.Viewer.GridlineWidth = 0
+        Me.Viewer.PrintCopies = 0
         Me.Viewer.UnsupportedOption(0)
         Me.Viewer.PageSpacing(0)
         Me.Viewer.SetPrintReady(False)
@@ -522,15 +522,15 @@ Partial Class MainForm7
         Me.Viewer.NoOpLabel(String.Empty)
         Me.Viewer.NoOpText(String.Empty)
         Me.Viewer.UnsupportedSetting(0)
-        Me.Viewer.NoOpIndex(0)
+        Me.Viewer.NoOpIndex = 0
         Me.Viewer.Visible = False
         Me.Viewer.WorkbookSetState = resources.GetString(StringTable.GetText(1771123914))
         'Reader
         Me.Reader.UnsupportedFlagSetting(False)
         Me.Reader.BackgroundCalculation = False
         Me.Reader.SetUserData(Nothing)
-        Me.Reader.UnsupportedMode(False)
-        Me.Reader.DefaultEnabled(True)
+        Me.Reader.UnsupportedMode = False
+        Me.Reader.DefaultEnabled = True
         Me.Reader.SetFontBold(False)
         Me.Reader.SetFontName(StringTable.GetText(1771175933))
         Me.Reader.SetFontSize(12)
@@ -540,9 +540,9 @@ Partial Class MainForm7
         Me.Reader.PrintRepeatRows(0)
         Me.Reader.NoOpCount(0)
         Me.Reader.NoOpCount2(30)
-        Me.Reader.ZoomLevel(0)
+        Me.Reader.ZoomLevel = 0
         Me.Reader.Location = New System.Drawing.Point(90, 52)
-        Me.Reader.ColumnLimit(50)
+        Me.Reader.ColumnLimit = 50
         Me.Reader.RowLimit(1048576)
         Me.Reader.WorkbookModified(False)
         Me.Reader.DefaultAlignment(ViewMode.Normal)
@@ -556,8 +556,8 @@ Partial Class MainForm7
         Me.Reader.FitToWidth(False)
         Me.Reader.UnsupportedPrintTitles(String.Empty)
         Me.Reader.UnsupportedState(False)
-        Me.Reader.GridlineWidth(0)
-        Me.Reader.PrintCopies(0)
+        Me.Reader.GridlineWidth = 0
+        Me.Reader.PrintCopies = 0
         Me.Reader.UnsupportedOption(0)
         Me.Reader.PageSpacing(0)
         Me.Reader.SetPrintReady(False)
@@ -567,7 +567,7 @@ Partial Class MainForm7
         Me.Reader.NoOpLabel(String.Empty)
         Me.Reader.NoOpText(String.Empty)
         Me.Reader.UnsupportedSetting(0)
-        Me.Reader.NoOpIndex(0)
+        Me.Reader.NoOpIndex = 0
         Me.Reader.WorkbookSetState = resources.GetString(StringTable.GetText(1771175897))
         'MainForm7
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)

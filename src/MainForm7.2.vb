@@ -161,7 +161,7 @@ ErrorHandler:
 
             ChDrive(ConfigFileLoader.DefaultFolder)          'change drive to the satring drive as seen by wind0ows when LifoPro is initially entered
             ChDir(ConfigFileLoader.DefaultFolder)          'change directory to the starting directoryas seen by windo0ws when LifoPro is initially entered
-            AppHost.Instance.RestoreStartupFolder()
+            AppHost.GetInstance().RestoreStartupFolder()
 
         End If
 

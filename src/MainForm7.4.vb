@@ -29,14 +29,14 @@ Partial Public NotInheritable Class MainForm7
         Dim cancelled As Integer
         Dim startFolder As String = String.Empty
 
-        MdiParent = AppHost.GetMainForm()
+        MdiParent = AppHost.GetInstance()
 
         ' From here on, any runtime error jumps to FileMenuErrorHandler. See the Resume Next
         ' there, which returns into the body instead of leaving it.
         On Error GoTo FileMenuErrorHandler
 
-        FormStyler.ApplyStyle(Me)
-        ReportBuilder.ErrorFlag = 0
+        _host.RecordControlLayout(Me)
+        ConfigFileLoader.ErrorFlag = 0
         System.Windows.Forms.Cursor.Current = Cursors.Default
         Me.GetProgressBar.Visible = False
 
@@ -507,7 +507,7 @@ FileMenuErrorHandler:
 
         'IF THE ERROR NUMBER IS FOR USER CANCEL THEN EXIT SUB WITHOUT DISPLAY ANY MESSAGE
         If ConfigFileLoader.LastErrorCode = ConfigFileLoader.CancelRequested Then
-            ReportBuilder.ErrorFlag = 1
+            ConfigFileLoader.ErrorFlag = 1
             If cancelled = 1 Then
                 ChDrive(ConfigFileLoader.DefaultFolder)
                 ChDir(ConfigFileLoader.DefaultFolder)

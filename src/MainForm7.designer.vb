@@ -49,7 +49,7 @@ Partial Public NotInheritable Class MainForm7
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Sub New()
         InitializeComponent()
-        MdiParent = AppHost.GetMdiParent()
+        MdiParent = AppHost.GetInstance()
         If _defaultInstance Is Nothing Or _isCreatingInstance Then
             If _isCreatingInstance Then
                 _defaultInstance = Me

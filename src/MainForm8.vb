@@ -142,7 +142,7 @@ Public NotInheritable Class MainForm8
         ' Clearing the instance after Close makes the next GetInstance build a fresh form instead
         ' of returning the disposed one.
         SetInstance(Nothing)
-        AppHost.GetInstance().RefreshScreen()
+        AppHost.GetInstance().RefreshMenus()
 
         Exit Sub
 L0:

@@ -429,7 +429,7 @@ Partial Public NotInheritable Class MainForm9
             PrimaryView.SelectRange(8, 3, outRow + 1, 3)
 
             PrimaryView.NumberFormat = "Tahoma"
-            PrimaryView.ColumnLimit(15)
+            PrimaryView.ColumnLimit = 15
             ' The view's row limit is lastRow + 10 with a floor of 30. For example, lastRow 12
             ' gives 30 and lastRow 45 gives 55.
             PrimaryView.RowLimit(CInt(lastRow + 10))
@@ -809,7 +809,7 @@ Partial Public NotInheritable Class MainForm9
                 SecondaryView.SelectRange(8, 3, outRow + 1, 3)
 
                 SecondaryView.NumberFormat = "Times New Roman"
-                SecondaryView.ColumnLimit(15)
+                SecondaryView.ColumnLimit = 15
                 SecondaryView.RowLimit(CInt(lastRow + 10))
 
                 If SecondaryView.RowLimit() < 30 Then

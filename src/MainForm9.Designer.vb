@@ -236,7 +236,7 @@ Partial Class MainForm9
         Me.MainView.NoOpCount2(30)
         Me.MainView.ZoomLevel = 0
         Me.MainView.Location = New System.Drawing.Point(0, 89)
-        Me.MainView.ColumnLimit(12)
+        Me.MainView.ColumnLimit = 12
         Me.MainView.RowLimit(1000)
         Me.MainView.WorkbookModified(False)
         Me.MainView.DefaultAlignment(ViewMode.Normal)
@@ -282,7 +282,7 @@ Partial Class MainForm9
         Me.ExportView.NoOpCount2(30)
         Me.ExportView.ZoomLevel = 0
         Me.ExportView.Location = New System.Drawing.Point(554, 431)
-        Me.ExportView.ColumnLimit(50)
+        Me.ExportView.ColumnLimit = 50
         Me.ExportView.RowLimit(1000)
         Me.ExportView.WorkbookModified(False)
         Me.ExportView.DefaultAlignment(ViewMode.Normal)
@@ -328,7 +328,7 @@ Partial Class MainForm9
         Me.DetailView.NoOpCount2(30)
         Me.DetailView.ZoomLevel = 0
         Me.DetailView.Location = New System.Drawing.Point(495, 118)
-        Me.DetailView.ColumnLimit(50)
+        Me.DetailView.ColumnLimit = 50
         Me.DetailView.RowLimit(1000)
         Me.DetailView.WorkbookModified(False)
         Me.DetailView.DefaultAlignment(ViewMode.Normal)
@@ -374,7 +374,7 @@ Partial Class MainForm9
         Me.SecondaryView.NoOpCount2(30)
         Me.SecondaryView.ZoomLevel = 0
         Me.SecondaryView.Location = New System.Drawing.Point(291, 232)
-        Me.SecondaryView.ColumnLimit(50)
+        Me.SecondaryView.ColumnLimit = 50
         Me.SecondaryView.RowLimit(1000)
         Me.SecondaryView.WorkbookModified(False)
         Me.SecondaryView.DefaultAlignment(ViewMode.Normal)
@@ -420,7 +420,7 @@ Partial Class MainForm9
         Me.PrimaryView.NoOpCount2(30)
         Me.PrimaryView.ZoomLevel = 0
         Me.PrimaryView.Location = New System.Drawing.Point(12, 148)
-        Me.PrimaryView.ColumnLimit(6)
+        Me.PrimaryView.ColumnLimit = 6
         Me.PrimaryView.RowLimit(30)
         Me.PrimaryView.WorkbookModified(False)
         Me.PrimaryView.DefaultAlignment(ViewMode.Normal)

@@ -25,7 +25,7 @@ Partial Public NotInheritable Class MainForm9
     <DebuggerNonUserCode()>
     Public Sub New()
         InitializeComponent()
-        MdiParent = AppHost.aje()
+        MdiParent = AppHost.GetInstance()
         ' An existing shared copy is never replaced here, so a second direct New leaves
         ' GetInstance returning the first form.
         If _instance Is Nothing Then

@@ -264,7 +264,7 @@ Partial Public NotInheritable Class PrintForm
                     ' at 4.
                     For ReportBuilder.ActiveIndex = 2 To ReportBuilder.ItemCount
                         If Len(ReportBuilder.ItemTexts(ReportBuilder.ActiveIndex)) > 0 Then
-                            My.Forms.MainForm13.LoadNextItem()
+                            MainForm13.GetInstance().LoadNextItem()
                             MainForm13.GetInstance().OnSaveClick(Nothing, New EventArgs())
                         End If
                     Next
@@ -277,7 +277,7 @@ Partial Public NotInheritable Class PrintForm
                 If ReportBuilder.ItemCount > 1 Then
                     For ReportBuilder.ActiveIndex = 2 To ReportBuilder.ItemCount
                         If Len(ReportBuilder.ItemTexts(ReportBuilder.ActiveIndex)) > 0 Then
-                            My.Forms.MainForm13.LoadNextItem()
+                            MainForm13.GetInstance().LoadNextItem()
                             MainForm13.GetInstance().OnRunClick(Nothing, New EventArgs())
                         End If
                     Next
@@ -421,7 +421,7 @@ Err_Handler:
         ReportBuilder.ChoiceMode = 0
         Me.Close()
         SetInstance(Nothing)
-        AppHost.GetInstance().ShowHost()
+        AppHost.GetInstance().RefreshMenus()
     End Sub
 
     Private Sub LoadChoices(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)

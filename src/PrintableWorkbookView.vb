@@ -33,7 +33,7 @@ Public NotInheritable Class PrintableWorkbookView
 		MyBase.New()
 		MyBase.ActiveWorkbookSet.BackgroundCalculation = False
 		RowLimit(1000)
-		ColumnLimit(50)
+		ColumnLimit = 50
 		BackgroundCalculation = False
 		' With limits 1000 and 50, the starting selection is zero-based rows 0 to 999 and columns
 		' 0 to 49, which is A1:AX1000.
@@ -146,19 +146,23 @@ Public NotInheritable Class PrintableWorkbookView
 		End Set
 	End Property
 	Dim zoom As Integer
-	Public Function ZoomLevel() As Integer
-		Return zoom
-	End Function
-	Public Sub ZoomLevel(ByVal val As Integer)
-		zoom = val
-	End Sub
+	Public Property ZoomLevel() As Integer
+		Get
+			Return zoom
+		End Get
+		Set(ByVal val As Integer)
+			zoom = val
+		End Set
+	End Property
 	Dim maxColumns As Integer
-	Public Function ColumnLimit() As Integer
-		Return maxColumns
-	End Function
-	Public Sub ColumnLimit(ByVal val As Integer)
-		maxColumns = val
-	End Sub
+	Public Property ColumnLimit() As Integer
+		Get
+			Return maxColumns
+		End Get
+		Set(ByVal val As Integer)
+			maxColumns = val
+		End Set
+	End Property
 	Dim maxRows As Integer
 	Public Function RowLimit() As Integer
 		Return maxRows
@@ -184,19 +188,23 @@ Public NotInheritable Class PrintableWorkbookView
 		pageSpacingValue = val
 	End Sub
 	Dim gridlineWidthValue As Integer
-	Public Function GridlineWidth() As Integer
-		Return gridlineWidthValue
-	End Function
-	Public Sub GridlineWidth(ByVal val As Integer)
-		gridlineWidthValue = val
-	End Sub
+	Public Property GridlineWidth() As Integer
+		Get
+			Return gridlineWidthValue
+		End Get
+		Set(ByVal val As Integer)
+			gridlineWidthValue = val
+		End Set
+	End Property
 	Dim printCopiesValue As Integer
-	Public Function PrintCopies() As Integer
-		Return printCopiesValue
-	End Function
-	Public Sub PrintCopies(ByVal val As Integer)
-		printCopiesValue = val
-	End Sub
+	Public Property PrintCopies() As Integer
+		Get
+			Return printCopiesValue
+		End Get
+		Set(ByVal val As Integer)
+			printCopiesValue = val
+		End Set
+	End Property
 	Public Sub SetDefaultColor(ByVal val As System.Drawing.Color)
 		System.Drawing.ColorTranslator.FromOle(Convert.ToInt32(RGB(192, 192, 192)))
 	End Sub
@@ -330,11 +338,13 @@ Public NotInheritable Class PrintableWorkbookView
 	Public Function UnsupportedMode2() As Boolean
 		Return False
 	End Function
-	Public Sub UnsupportedMode(ByVal val As Boolean)
-	End Sub
-	Public Function UnsupportedMode() As Boolean
-		Return False
-	End Function
+	Public Property UnsupportedMode() As Boolean
+		Get
+			Return False
+		End Get
+		Set(ByVal val As Boolean)
+		End Set
+	End Property
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Overloads Property LandscapeOrientation() As Boolean
 		Get
 			Return IIf(CurrentPageSetup.Orientation = PageOrientation.Portrait, True, False)
@@ -345,12 +355,12 @@ Public NotInheritable Class PrintableWorkbookView
 	End Property
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Overloads Property LegalPaper() As Boolean
 		Get
-			Return IIf(CurrentPageSetup.PaperSize = PaperSize.PaperLegal, True, False)
+			Return IIf(CurrentPageSetup.PaperSize = PaperSize.Legal, True, False)
 		End Get
 		Set(ByVal Value As Boolean)
 			' False selects Letter rather than restoring an earlier size. The getter reports True
 			' only for Legal.
-			CurrentPageSetup.PaperSize = IIf(Value, PaperSize.PaperLegal, PaperSize.PaperLetter)
+			CurrentPageSetup.PaperSize = IIf(Value, PaperSize.Legal, PaperSize.Letter)
 		End Set
 	End Property
 	Public Sub NoOpLevel(ByVal val As Integer)
@@ -378,11 +388,13 @@ Public NotInheritable Class PrintableWorkbookView
 	Public Function NoOpText() As String
 		Return String.Empty
 	End Function
-	Public Sub DefaultEnabled(ByVal val As Boolean)
-	End Sub
-	Public Function DefaultEnabled() As Boolean
-		Return True
-	End Function
+	Public Property DefaultEnabled() As Boolean
+		Get
+			Return True
+		End Get
+		Set(ByVal val As Boolean)
+		End Set
+	End Property
 	Public Sub NoOpCount(ByVal val As Integer)
 	End Sub
 	Public Function NoOpCount() As Integer
@@ -393,11 +405,13 @@ Public NotInheritable Class PrintableWorkbookView
 	Public Function DefaultSpacing() As Integer
 		Return 30
 	End Function
-	Public Sub NoOpIndex(ByVal val As Integer)
-	End Sub
-	Public Function NoOpIndex() As Integer
-		Return 0
-	End Function
+	Public Property NoOpIndex() As Integer
+		Get
+			Return 0
+		End Get
+		Set(ByVal val As Integer)
+		End Set
+	End Property
 	Public Sub NoOpLabel(ByVal val As String)
 	End Sub
 	Public Function NoOpLabel() As String

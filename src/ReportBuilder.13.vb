@@ -8,8 +8,6 @@ Partial Module ReportBuilder
 
     Public OverrideMatrix(,) As Integer
 
-    Public Declare Function GetVersionExA Lib "kernel32" (ByRef versionInfo As OsVersionInfo) As Integer
-    Public Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef connectionFlags As Integer, ByVal reserved As Integer) As Integer
 
     Public Sub BuildHeaderSection()
         Dim found As Integer
@@ -616,12 +614,12 @@ L0:
 
     Public Sub RefreshEntryList()
         Dim index As Integer
-        ' When the file is missing, the list keeps its old items and ProductName keeps its
+        ' When the file is missing, the list keeps its old items and ReferenceFile keeps its
         ' previous value.
         If FileOrDirectoryExists(CurrentFileName) Then
             ConfigFileLoader.ReadListFile()
             DirectoryPickerForm.GetInstance().ChooseButton.Text = ConfigFileLoader.DefaultFolder
-            DirectoryPickerForm.GetInstance().PathInput.Text = ConfigFileLoader.ProductName
+            DirectoryPickerForm.GetInstance().PathInput.Text = ConfigFileLoader.ReferenceFile
             DirectoryPickerForm.GetInstance().DirectoryGroup.Items.Clear()
             For index = 2 To UBound(SourceLines, 1)
                 If Len(Trim(SourceLines(index))) <> 0 Then
@@ -629,16 +627,16 @@ L0:
                 End If
             Next
         End If
-        If Len(Trim(ConfigFileLoader.ProductName)) <> 0 Then
-            DirectoryPickerForm.GetInstance().DirectoryGroup.Text = ConfigFileLoader.ProductName
+        If Len(Trim(ConfigFileLoader.ReferenceFile)) <> 0 Then
+            DirectoryPickerForm.GetInstance().DirectoryGroup.Text = ConfigFileLoader.ReferenceFile
         Else
             DirectoryPickerForm.GetInstance().DirectoryGroup.Text = ""
         End If
         ' Both outcomes are logged, so LogFileNumber must be open for output.
         If FileOrDirectoryExists(CurrentFileName) Then
-            PrintLine(LogFileNumber, StringTable.GetString(1771141431) & ConfigFileLoader.ProductName & StringTable.GetString(1771141397) & CurrentFileName)
+            PrintLine(LogFileNumber, StringTable.GetString(1771141431) & ConfigFileLoader.ReferenceFile & StringTable.GetString(1771141397) & CurrentFileName)
         Else
-            PrintLine(LogFileNumber, StringTable.GetString(1771141497) & ConfigFileLoader.ProductName & StringTable.GetString(1771141397) & CurrentFileName)
+            PrintLine(LogFileNumber, StringTable.GetString(1771141497) & ConfigFileLoader.ReferenceFile & StringTable.GetString(1771141397) & CurrentFileName)
         End If
     End Sub
 

@@ -1,7 +1,5 @@
 Partial Module ReportBuilder
 
-    Public Declare Function GetVersionExA Lib "kernel32" Alias "GetVersionExA" (ByRef lpVersionInformation As OsVersionInfo) As Integer
-    Public Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef lpdwFlags As Integer, ByVal dwReserved As Integer) As Integer
 
     ''' <summary>
     ''' ParseSpan finds the first and last sepText. If they differ, it reads the month from up to

@@ -1,6 +1,4 @@
 Partial Module ReportBuilder
-    Public Declare Ansi Function GetVersionExA Lib "kernel32" (ByRef lpVersionInformation As OsVersionInfo) As Integer
-    Public Declare Ansi Function InternetGetConnectedState Lib "wininet.dll" (ByRef lpdwFlags As Integer, ByVal dwReserved As Integer) As Integer
 
     Public Sub ProcessBlocks()
         Dim j As Integer, sDTRO As String

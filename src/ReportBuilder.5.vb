@@ -2,9 +2,7 @@ Option Strict Off
 Option Explicit On
 Partial Module ReportBuilder
 
-    Public Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef lpdwFlags As Integer, ByVal dwReserved As Integer) As Integer
 
-    Declare Function GetVersionExA Lib "kernel32" (ByRef lpVersionInformation As OsVersionInfo) As Integer
 
 
     ''' <summary>

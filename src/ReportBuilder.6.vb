@@ -7,10 +7,6 @@ Imports System.Security.Cryptography
 
 Partial Public Module ReportBuilder
 
-    Public Declare Function GetVersionExA Lib "kernel32" (ByRef lpVersionInformation As OsVersionInfo) As Integer
-
-    Public Declare Function InternetGetConnectedState Lib "wininet.dll" _
-                   (ByRef dwflags As Integer, ByVal dwReserved As Integer) As Integer
 
     Sub ScanBackForBreak(ByRef xs As Integer, y As Integer, ByRef os As Integer, a(,) As Integer, co As Integer, aas As Integer, ByRef ns As Integer, ye As Integer, enl() As String, iret() As Integer, apc() As String, rt As Integer)
         '-FINDS NEXT AVAILABLE PRODUCT UP STACK, IF IN STACK

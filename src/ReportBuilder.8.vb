@@ -1,7 +1,5 @@
 Partial Module ReportBuilder
 
-    Public Declare Function GetVersionExA Lib "kernel32" (ByRef lpVersionInformation As OsVersionInfo) As Integer
-    Public Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef lpdwFlags As Integer, ByVal dwReserved As Integer) As Integer
 
     Public Tokens() As String
 

@@ -3,8 +3,6 @@ Option Explicit On
 Imports System.Runtime.InteropServices
 
 Partial Module ReportBuilder
-	Declare Function GetVersionExA Lib "kernel32" (ByRef versionInfo As OsVersionInfo) As Integer
-	Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef flags As Integer, ByVal reserved As Integer) As Integer
 
 	Sub LoadRecords()
 		Dim overflowFlag As Integer

@@ -140,9 +140,9 @@ Partial Public Module ReportBuilder
     Public SummaryCells(,) As String
     Public HeaderCells(,) As String
     Public ReportCells(,) As String
-    Public Entry17 As String = String.Empty
+    Public PeriodCode As String = String.Empty
     Public ProjectPath As String = String.Empty
-    Public Entry18 As String = String.Empty
+    Public Entry18 As Integer = 0
     Public BaseAmounts() As Double = Nothing
     Public NumberList1() As Double = Nothing
     Public NumberList2() As Double = Nothing
@@ -163,7 +163,7 @@ Partial Public Module ReportBuilder
     Public NumberList8() As Double = Nothing
     Public SingleGrid1(,) As Single
     Public KeywordFlags(,) As Integer
-    Public SingleGrid2(,) As Single
+    Public ColumnFactors(,) As Single
     Public ItemTotal As Integer = 0
     Public ItemEnabled() As Integer = Nothing
     Public Scale As Single = 0
@@ -577,7 +577,7 @@ Partial Public Module ReportBuilder
     Public StepDone As Integer = 0
     Public Counter106 As Integer = 0
     Public Figure28 As Double = 0
-    Public IntList11(24) As Integer
+    Public ColumnMap(24) As Integer
     Public ReportMode As Integer = 0
     Public _savedValues() As Double = Nothing
     Public Override As Integer = 0

@@ -1,4 +1,405 @@
 Partial Module ReportBuilder
+    Public ceg As Integer
+    Public cep As String
+    Public cgj As Integer
+    Public cig As Integer
+    Public cjk As String
+    Public ColM_MCN As Integer
+    Public ConfirmChoice As Integer
+    Public Counts() As Double
+    Public CurrentKey As String
+    Public DataWarning As Integer
+    Public FixedSavePath As String
+    Public HasValueDelimiter As Integer
+    Public ItemFiveChoice As Integer
+    Public ItemFourChoice As Integer
+    Public ItemOneChoice As Integer
+    Public ItemThreeChoice As Integer
+    Public ItemTwoChoice As Integer
+    Public LastSheetIndex As Integer
+    Public Length_New As String
+    Public LogChoice As Integer
+    Public MachineType As Integer
+    Public MailChoice As Integer
+    Public MCN_Count As Integer
+    Public NotifyAvailable As Integer
+    Public OptionB As Integer
+    Public PrintChoice As String
+    Public ReportChoice As Integer
+    Public RunMode As Integer
+    Public SheetReady As Integer
+    Public shts As Integer
+    Public SourceFolder As String
+    Public SourceMode As String
+    Public SyncChoice As Integer
+    Public TaskNumber As Integer
+    Public TransactionDate As String
+    Public TreeMode As Integer
+    Public UnitLabel As String
+    Public UseFixedSavePath As Integer
+    Public UserRole As Integer
+    Public ValidateChoice As Integer
+    Public ActivitySubTotals() As Double
+    Public ActivityTotals() As Double
+    Public AliasKeys() As String
+    Public AmountMatrix(,) As Double
+    Public AmountTotals() As Double
+    Public AutoContinue As Integer
+    Public Balance2Totals() As Double
+    Public BalanceTotals() As Double
+    Public bon As Integer
+    Public boo As Integer
+    Public box(,) As Integer
+    Public bpd() As Double
+    Public bpj() As Integer
+    Public bpm As Integer
+    Public bpo(,) As Double
+    Public bpv() As Double
+    Public bqk As Integer
+    Public brf As String
+    Public BrowsePending As Integer
+    Public btr As Integer
+    Public btw As String
+    Public bua As Integer
+    Public buf As Integer
+    Public bvq As String
+    Public bvr As String
+    Public bxe As String
+    Public bxo As Integer
+    Public bxp As String
+    Public bxy As String
+    Public bxz As String
+    Public byv As String
+    Public byw As String
+    Public bzd As String
+    Public bzk As String
+    Public bzn As Integer
+    Public car As Integer
+    Public cbt As Integer
+    Public cdm As Integer
+    Public CdsFile As String
+    Public CdsPressure As String
+    Public cel(,) As Integer
+    Public CentralMode As Integer
+    Public chc As String
+    Public chm() As String
+    Public chp As Integer
+    Public ColM_InputF As Integer
+    Public ColumnCounts(100) As Integer
+    Public CombinedTotals(,) As Double
+    Public CompareMode As Integer
+    Public CurrentLevel As Integer
+    Public CustArray(2) As Object
+    Public DeferredTotals() As Double
+    Public DenominatorTotals() As Double
+    Public DensityDeviation As Integer
+    Public DeviationFile As String
+    Public DischInform(500, 2) As String
+    Public DisposalTotals(,) As Double
+    Public EndingTotals() As Double
+    Public EpcTotal As Integer
+    Public ExceptionFile As String
+    Public ExpiryDate As Date
+    Public ExtendedValues() As Double
+    Public FeeTotals() As Double
+    Public FileNameSuffix As String
+    Public FileSuffix As String
+    Public GridMode As Integer
+    Public GroupValues(,) As Double
+    Public HiddenMode As Integer
+    Public iExitThisPrgmV As Integer
+    Public InstrumentFilter As Integer
+    Public InterestTotals() As Double
+    Public IsRunning As Integer
+    Public IsWriting As Integer
+    Public ItemLevels() As Integer
+    Public KeywordList() As String
+    Public LastRow As Integer
+    Public LimitValue As Double
+    Public LoadInform(500, 2) As String
+    Public LoadMode As Integer
+    Public ManualPrinterSettings As Integer
+    Public MarkerOffset As Integer
+    Public MetaDbSetting As String
+    Public MeterDeviation As Integer
+    Public ModeText As String
+    Public ModuleActive As Integer
+    Public NZ_Row(0) As String
+    Public Option24 As Integer
+    Public Option25 As Integer
+    Public Option26 As Integer
+    Public Option27 As Integer
+    Public Option28 As Integer
+    Public Option29 As Integer
+    Public Option30 As Integer
+    Public Option31 As Integer
+    Public Option32 As Integer
+    Public Option33 As Integer
+    Public Option34 As Integer
+    Public Option35 As Integer
+    Public Option36 As Integer
+    Public OptionA As Integer
+    Public OptionC As Integer
+    Public OutputPath As String
+    Public PathText As String
+    Public PaymentTotals() As Double
+    Public PeriodCount As Integer
+    Public PIT_TypW(2) As String
+    Public PlainMode As Integer
+    Public PopulatingFlag As Integer
+    Public PrimaryContactFlag As Integer
+    Public PrimaryDivisors() As Double
+    Public PrimaryMode As String
+    Public PrincipalSubTotals() As Double
+    Public PrincipalTotals() As Double
+    Public PrinterName As String
+    Public PrintFlag As Integer
+    Public PriorEndName As String
+    Public PriorStartName As String
+    Public ProgramContext As String
+    Public RateTotals() As Double
+    Public ReopenSheet As Integer
+    Public ReportWritten As Integer
+    Public ReserveFlag As Integer
+    Public ReturnToMenu As Integer
+    Public RunCount As Integer
+    Public RunIndex As Integer
+    Public RunningValues() As Double
+    Public RunStage As Integer
+    Public RZ_Row(0) As String
+    Public SampleType As String
+    Public SavedValues(2) As String
+    Public SaveFileName As String
+    Public SaveFlag As Integer
+    Public SecondaryContactFlag As Integer
+    Public SelectedPrefixes() As String
+    Public sEncodedCodeTrial As String
+    Public sEncodedTrialStart As String
+    Public SettingsChanged As Integer
+    Public SibsFile As String
+    Public SibsFileType As String
+    Public SourcePath As String
+    Public SourceValues(,) As Double
+    Public StatusColumnIndex As Integer
+    Public StatusFilePath As String
+    Public sThisApp As String
+    Public SuppressCheckEvents As Integer
+    Public SwitchA As String
+    Public SwitchB As String
+    Public SwitchC As String
+    Public TankWagonFile As String
+    Public TargetTotal As Double
+    Public TemplateFile As String
+    Public ToggleOption As Integer
+    Public UserGroup As Integer
+    Public UserId As Integer
+    Public WorkbookStatus As Integer
+    Public WorkingFolder As String
+    Public AccountId As String
+    Public AliasCount As Integer
+    Public AliasValues() As String
+    Public Approved() As Double
+    Public AppServerText As String
+    Public AutoCorrectState As Integer
+    Public AutoLoadFlag As Integer
+    Public AutoRun As Integer
+    Public Averages2() As Double
+    Public Averages3() As Double
+    Public Averages4() As Double
+    Public BalanceTotal As Double
+    Public BaseAmounts2() As Double
+    Public BaseAmounts3() As Double
+    Public BaseAmounts4() As Double
+    Public BaseTotals2() As Double
+    Public biy As String
+    Public bkq As String
+    Public bkr As String
+    Public BkUse As Integer
+    Public boe As String
+    Public bop As Integer
+    Public boq As Integer
+    Public bpw() As Double
+    Public btq As Integer
+    Public btx As Date
+    Public bty As Date
+    Public btz As String
+    Public buk As Integer
+    Public bwl As Integer
+    Public byb As String
+    Public bye As Integer
+    Public byo(,) As String
+    Public byz As Integer
+    Public bzc As Integer
+    Public CalcType As String
+    Public cbs() As Integer
+    Public CdsTemperature As String
+    Public cev As Integer
+    Public cfk As Integer
+    Public cgg As Integer
+    Public ChangeMarks(,) As Integer
+    Public ChartLastRow As Integer
+    Public CheckTotals As Integer
+    Public chn() As String
+    Public cho As Integer
+    Public cil As Integer
+    Public cjj As String
+    Public cjz As Integer
+    Public ClosingFlag As Integer
+    Public ColM_Dest As Integer
+    Public ColumnSet1 As Integer
+    Public ColumnSet2 As Integer
+    Public ColumnSet3 As Integer
+    Public ColumnSet4 As Integer
+    Public ColumnSet5 As Integer
+    Public ColumnSet6 As Integer
+    Public ColumnSet7 As Integer
+    Public ColumnSet8 As Integer
+    Public ColumnValue1 As Integer
+    Public ColumnValue2 As Integer
+    Public ColumnValue3 As Integer
+    Public ColumnValue4 As Integer
+    Public ColumnValue5 As Integer
+    Public ColumnValue6 As Integer
+    Public ColumnValue7 As Integer
+    Public ColumnValue8 As Integer
+    Public ConvertFlag As Integer
+    Public CurrentEntry As String
+    Public DatabaseName As String
+    Public DateRead As Integer
+    Public DirtyFlag As Integer
+    Public DocumentName As String
+    Public EditionCode As String
+    Public EndDate As Date
+    Public EndPeriod As String
+    Public EndYear As String
+    Public ErrorState As Integer
+    Public ExcelFile As String
+    Public ExcelScheme As String
+    Public ExecCheckState As Integer
+    Public ExtendedPromptMode As Integer
+    Public ExtraOption As Integer
+    Public ExtraOptionFlag As Integer
+    Public ExtraText As String
+    Public ExtraText1 As String
+    Public ExtraText2 As String
+    Public ExtraText3 As String
+    Public ExtraText4 As String
+    Public FeatureEnabled As Boolean
+    Public FieldSeparator As String
+    Public FileCounter As Integer
+    Public FilePrinterName As String
+    Public FilterOption As Integer
+    Public Format_Name_Active As String
+    Public FormatFileNo As Integer
+    Public GasFilter As Integer
+    Public GlobalExit As Integer
+    Public GroupPromptMode As Integer
+    Public GroupTotals(,) As Double
+    Public HeaderText As String
+    Public HomeFileName As String
+    Public HomeTally As String
+    Public id_oldval As Integer
+    Public ImportState As Integer
+    Public InputFile As String
+    Public KeywordCount As Integer
+    Public KeywordSource As Integer
+    Public kkkkk As Integer
+    Public LastIndex As Integer
+    Public LayoutCode As Integer
+    Public LoadedBook As Integer
+    Public LoadFormat As Integer
+    Public LocalPrinter As String
+    Public LocationName As String
+    Public LotLoadControl As Integer
+    Public MainWindowMode As Integer
+    Public MarkMode As Integer
+    Public MessageType As Integer
+    Public MetaDbEnabled As Boolean
+    Public MinimizeMainForm As Integer
+    Public ModifyChangeType As Integer
+    Public Name_Countri_MCN(500) As String
+    Public NumberSetting As Integer
+    Public NumericLimit As Long
+    Public OpenOption As Integer
+    Public OpenPromptFlag As Integer
+    Public OrientationMode As Integer
+    Public OtherPriorityFlag As Integer
+    Public OutputFile As String
+    Public OutputFolder As String
+    Public OutputSuffix As String
+    Public OwnerMatrix(,) As Integer
+    Public PeriodHeading As String
+    Public PeriodNote As String
+    Public PeriodRange As String
+    Public PrinterNameFile As String
+    Public PrintFileName As String
+    Public PrintOption As Integer
+    Public PrintTitle As String
+    Public PrintToFileFlag As Integer
+    Public PriorYear As String
+    Public PriorYearFlag As Integer
+    Public ProcessedCount As Integer
+    Public ProcessState As Integer
+    Public ReportFileName As String
+    Public ReportPrefix As String
+    Public ReportReady As Integer
+    Public ReportState As Integer
+    Public RestrictionCount As Integer
+    Public ReturnFlag As Integer
+    Public RunFlag As Integer
+    Public RunState As Integer
+    Public SamePriorityFlag As Integer
+    Public SavedWindowState As Integer
+    Public ScaleFactor As Single
+    Public ScaleValues() As Double
+    Public ServerName As String
+    Public SessionValue1 As String
+    Public SessionValue2 As String
+    Public StartDate As Date
+    Public StartHour As String
+    Public StartMinute As String
+    Public StartPeriod As String
+    Public StartYear As String
+    Public StaticMode As Integer
+    Public StatusFlag As Integer
+    Public StatusValue As Integer
+    Public StockFileRead As Integer
+    Public StrictMatch As Integer
+    Public SummaryCount As Integer
+    Public SummaryTotal As Double
+    Public SuppressFlags(150) As Integer
+    Public Text20 As String
+    Public Text21 As String
+    Public Text22 As String
+    Public Text23 As String
+    Public Text24 As String
+    Public Text25 As String
+    Public Text26 As String
+    Public Text27 As String
+    Public TextExtra As String
+    Public TextSettingA As String
+    Public TextSettingB As String
+    Public TextSettingC As String
+    Public TextSettingD As String
+    Public TextSettingE As String
+    Public TextSettingF As String
+    Public ToolBarStyle As Integer
+    Public TotalAmount As Double
+    Public TotalMode As Integer
+    Public TransferMode As Integer
+    Public UnitOption1 As Integer
+    Public UnitOption2 As Integer
+    Public UnitOption3 As Integer
+    Public UseInPrintsDefaultPrinterName As String
+    Public UseSourceFile As Boolean
+    Public ValuationMethod As String
+    Public ValuesA() As Double
+    Public ValuesB() As Double
+    Public ValuesC() As Double
+    Public ValuesD() As Double
+    Public WorkFlag As Integer
+    Public YearRollback As Integer
+
     Public Sub BuildReport2()
         Dim row, shift, i As Integer
         Dim rateValue As Single
@@ -332,11 +733,11 @@ Partial Module ReportBuilder
                 If Flags(9) = 0 Then
                     SummaryCells(row, 4) = CStr(ColumnFactors(column, ConfigFileLoader.Index))
                     SummaryCells(row, 5) = CStr(rateValue)
-                    SummaryCells(row, 4) = FormatHelpers.FormatValue(SummaryCells(row, 4), fmt)
-                    SummaryCells(row, 5) = FormatHelpers.FormatValue(SummaryCells(row, 5), fmt)
+                    SummaryCells(row, 4) = FormHelpers.FormatValue(SummaryCells(row, 4), fmt)
+                    SummaryCells(row, 5) = FormHelpers.FormatValue(SummaryCells(row, 5), fmt)
                 Else
                     SummaryCells(row, 4) = CStr(ItemWeights(ConfigFileLoader.Index) * UnitData(ConfigFileLoader.Index, 1))
-                    SummaryCells(row, 4) = FormatHelpers.FormatValue(SummaryCells(row, 4), fmt)
+                    SummaryCells(row, 4) = FormHelpers.FormatValue(SummaryCells(row, 4), fmt)
                     shift = 0
                     If Flags(9) = 2 Then
                         ' Values below 1.2 are multiplied by the item weight and written back into
@@ -346,19 +747,19 @@ Partial Module ReportBuilder
                         End If
                         SummaryCells(row, 5) = Convert.ToString(ExtraValues(ConfigFileLoader.Index))
                         shift = 1
-                        SummaryCells(row, 5) = FormatHelpers.FormatValue(SummaryCells(row, 5), fmt)
+                        SummaryCells(row, 5) = FormHelpers.FormatValue(SummaryCells(row, 5), fmt)
                     End If
                     SummaryCells(row, 5 + shift) = CStr(ColumnFactors(column, ConfigFileLoader.Index))
                     SummaryCells(row, 6 + shift) = CStr(rateValue)
-                    SummaryCells(row, 5 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 5 + shift), fmt)
+                    SummaryCells(row, 5 + shift) = FormHelpers.FormatValue(SummaryCells(row, 5 + shift), fmt)
                     SummaryCells(row, 7 + shift) = Str(UnitData(ConfigFileLoader.Index, 1))
                     SummaryCells(row, 8 + shift) = CStr(UnitData(ConfigFileLoader.Index, 2))
-                    SummaryCells(row, 7 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 7 + shift), fmt)
-                    SummaryCells(row, 8 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 8 + shift), fmt)
+                    SummaryCells(row, 7 + shift) = FormHelpers.FormatValue(SummaryCells(row, 7 + shift), fmt)
+                    SummaryCells(row, 8 + shift) = FormHelpers.FormatValue(SummaryCells(row, 8 + shift), fmt)
                     If UnitData(ConfigFileLoader.Index, 2) <> 0 Then
                         SummaryCells(row, 9 + shift) = CStr(UnitData(ConfigFileLoader.Index, 1) / UnitData(ConfigFileLoader.Index, 2))
                     End If
-                    SummaryCells(row, 9 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 9 + shift), fmt)
+                    SummaryCells(row, 9 + shift) = FormHelpers.FormatValue(SummaryCells(row, 9 + shift), fmt)
                     If UnitData(ConfigFileLoader.Index, 2) > 0 Then
                         ' Unit rate = factor * first unit value / second, e.g. 1.1 * 20 / 10 =
                         ' 2.2; with a non-positive divisor it is 0.
@@ -367,12 +768,12 @@ Partial Module ReportBuilder
                         unitRate = 0
                     End If
                     SummaryCells(row, 10 + shift) = CStr(unitRate)
-                    SummaryCells(row, 10 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 10 + shift), fmt)
+                    SummaryCells(row, 10 + shift) = FormHelpers.FormatValue(SummaryCells(row, 10 + shift), fmt)
                     ' After scaling, a zero unit rate becomes 1 - Scale; this scaled value feeds
                     ' scaledUnitSum and Averages.
                     unitRate = (unitRate - 1) * Scale + 1
                     SummaryCells(row, 11 + shift) = CStr(unitRate)
-                    SummaryCells(row, 11 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 11 + shift), fmt)
+                    SummaryCells(row, 11 + shift) = FormHelpers.FormatValue(SummaryCells(row, 11 + shift), fmt)
                 End If
                 totalWeight += ItemWeights(ConfigFileLoader.Index)
                 ' InStr returns a position, which counts as true when nonzero, so blank items and
@@ -445,9 +846,9 @@ Partial Module ReportBuilder
                     End If
                     If Flags(9) = 0 Then
                         ' The format string rounds the stored average to the displayed precision.
-                        Averages(ConfigFileLoader.Index) = CDbl(FormatHelpers.FormatValue(rateValue, StringTable.GetString(1771144083)))
+                        Averages(ConfigFileLoader.Index) = CDbl(FormHelpers.FormatValue(rateValue, StringTable.GetString(1771144083)))
                     Else
-                        Averages(ConfigFileLoader.Index) = CDbl(FormatHelpers.FormatValue(unitRate, StringTable.GetString(1771144083)))
+                        Averages(ConfigFileLoader.Index) = CDbl(FormHelpers.FormatValue(unitRate, StringTable.GetString(1771144083)))
                     End If
                 End If
             End If
@@ -465,9 +866,9 @@ Partial Module ReportBuilder
             ' CInt rounds halves to even, e.g. 2.5 shows as 2.
             Dim difference As Integer = CInt(Math.Abs(ExpectedTotal - totalWeight))
             Beep()
-            totalText = FormatHelpers.FormatValue(totalWeight, StringTable.GetString(1771165852))
-            expectedText = FormatHelpers.FormatValue(ExpectedTotal, StringTable.GetString(1771165852))
-            diffText = FormatHelpers.FormatValue(difference, StringTable.GetString(1771165852))
+            totalText = FormHelpers.FormatValue(totalWeight, StringTable.GetString(1771165852))
+            expectedText = FormHelpers.FormatValue(ExpectedTotal, StringTable.GetString(1771165852))
+            diffText = FormHelpers.FormatValue(difference, StringTable.GetString(1771165852))
             Dim messageText As String = StringTable.GetString(1771144160) & totalText & StringTable.GetString(1771144155) & expectedText
             diffMessage = StringTable.GetString(1771143936) & diffText
             MessageBox.Show(messageText & diffMessage, StringTable.GetString(1771144034), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -719,6 +1120,106 @@ Partial Module ReportBuilder
         unitFlags = Nothing
         Exit Sub
 ' ReportWritten stays 0 when the error comes after it was reset.
+L0:
+        ConfigFileLoader.ErrorFlag = 1
+    End Sub
+    ''' <summary>
+    ''' Writes each record of the list as one line of comma-separated fields to the file BasePath followed by fileName.
+    ''' </summary>
+    Public Sub ExportRecordList(ByVal list As List(Of PeriodRecord), ByVal fileName As String)
+        Dim fileNumber As Integer
+        On Error GoTo L0
+        fileNumber = FreeFile()
+        FileOpen(fileNumber, BasePath & fileName, OpenMode.Output)
+        For Each record As PeriodRecord In list
+            WriteLine(fileNumber, record.Balance, record.RateFactor, record.FallbackPrice, record.Denominator, record.Activity,
+                record.Multiplier2, record.PrincipalBalance, record.Ratio, record.Amount, record.Balance2, record.Payment,
+                record.InterestAmount, record.EndingBalance, record.DeferredBalance, record.Accrual, record.AccruedAmount,
+                record.AccruedTotal)
+        Next
+        FileClose(fileNumber)
+        Exit Sub
+L0:
+        ConfigFileLoader.ErrorFlag = 1
+        FileClose(fileNumber)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the rows of the secondary workbook's active sheet in MainForm9 into Restrictions,
+    ''' columns 1 to 9, one entry per row from row 1; RestrictionCount is the number of rows.
+    ''' </summary>
+    Public Sub LoadRestrictions()
+        Dim source As PrintableWorkbookView
+        Dim row, col As Integer
+        On Error GoTo L0
+        RestrictionCount = 0
+        source = MainForm9.GetInstance().SecondaryView
+        RestrictionCount = source.ActiveWorksheet.UsedRange.RowCount
+        ReDim Restrictions(RestrictionCount, 9)
+        For row = 1 To RestrictionCount
+            For col = 1 To 9
+                Restrictions(row, col) = source.GetCellValueText(row, col)
+            Next col
+        Next row
+        Exit Sub
+L0:
+        ConfigFileLoader.ErrorFlag = 1
+    End Sub
+
+    ''' <summary>
+    ''' Sets buf to the number of the first month whose name appears in monthText, ignoring case.
+    ''' With no match buf keeps its value.
+    ''' </summary>
+    Public Sub SetOsCodeFromName(ByVal monthText As String)
+        Dim month As Integer
+        For month = 1 To 12
+            If InStr(1, UCase(monthText), UCase(MonthName(month))) > 0 Then
+                buf = month
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Puts the name of month code (1 to 12) into StatusMessage; other codes leave it unchanged.
+    ''' </summary>
+    Public Sub SetMessageForCode(ByVal code As Integer)
+        If code >= 1 And code <= 12 Then StatusMessage = MonthName(code)
+    End Sub
+
+    ''' <summary>
+    ''' A negative month code counts back from the year end: -1 is month 11, -2 month 10, and so on.
+    ''' </summary>
+    Public Sub MapNegativeCode(ByVal code As Integer)
+        SetMessageForCode(((code Mod 12) + 12) Mod 12)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the caller's message with Yes and No; No sets DialogShown to 1 so the caller stops.
+    ''' </summary>
+    Public Sub ShowConnectionMessage(ByRef MsgTitle As String, ByRef sMsgText As String, ByRef sMsgExtra As String, ByRef sMsgExtra2 As String, ByRef Response As String)
+        Dim answer As MsgBoxResult
+        answer = MsgBox(sMsgText & sMsgExtra & sMsgExtra2, MsgBoxStyle.YesNo, MsgTitle)
+        Response = CStr(answer)
+        If answer = MsgBoxResult.No Then DialogShown = 1
+    End Sub
+
+    ''' <summary>
+    ''' Shows the caller's message and puts the master sheet's selection back on its top-left cell.
+    ''' </summary>
+    Public Sub SetGridCorner(ByRef MsgTitle As String, ByRef sMsgText As String, ByRef sMsgExtra As String, ByRef sMsgExtra2 As String, ByRef Response As String)
+        Response = CStr(MsgBox(sMsgText & sMsgExtra & sMsgExtra2, MsgBoxStyle.OkOnly, MsgTitle))
+        Calculator.Instance().MasterSheet().SelectRange(1, 1, 1, 1)
+    End Sub
+
+    ''' <summary>
+    ''' Starts the update program named by ProxyHost; a failure only sets ErrorFlag.
+    ''' </summary>
+    Public Sub RunUpdate()
+        On Error GoTo L0
+        PrintLine(LogFileNumber, ProxyHost)
+        Shell(ProxyHost, AppWinStyle.NormalFocus)
+        Exit Sub
 L0:
         ConfigFileLoader.ErrorFlag = 1
     End Sub

@@ -27,7 +27,7 @@ Partial Public NotInheritable Class ReportForm
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        MdiParent = CType(AppHost.GetMainForm(), System.Windows.Forms.Form)
+        MdiParent = CType(AppHost.GetInstance(), System.Windows.Forms.Form)
         ' This runs only when no shared instance exists or while GetInstance is constructing. The
         ' non-short-circuit Or evaluates both operands, which is harmless here because both are
         ' plain fields.
@@ -340,7 +340,7 @@ Partial Public NotInheritable Class ReportForm
         Me.WorkbookView.ZoomLevel = 0
         Me.WorkbookView.Location = New System.Drawing.Point(0, 46)
         Me.WorkbookView.Margin = New System.Windows.Forms.Padding(2)
-        Me.WorkbookView.ColumnLimit(50)
+        Me.WorkbookView.ColumnLimit = 50
         Me.WorkbookView.RowLimit(5000)
         Me.WorkbookView.WorkbookModified(False)
         Me.WorkbookView.DefaultAlignment(ViewMode.Normal)

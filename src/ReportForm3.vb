@@ -17,7 +17,7 @@ Partial Public NotInheritable Class ReportForm3
 
         Call InitializeComponent()
 
-        Me.MdiParent = AppHost.GetMainForm()
+        Me.MdiParent = AppHost.GetInstance()
 
         ' A default instance is stored only when none exists. It is either the one GetInstance is
         ' building or, for the start-up form, the first one created. Any failure in the entry
@@ -92,7 +92,7 @@ Partial Public NotInheritable Class ReportForm3
         Me.Close()
         ' Clearing the default instance makes the next GetInstance build a fresh form.
         Call SetInstance(Nothing)
-        Call AppHost.GetMainForm().ПоказатьГлавноеМеню()
+        Call AppHost.GetInstance().ShowMainWindow()
         Exit Sub
 ' Any failure in the sum or the dialogs leaves the form open and only sets ErrorFlag.
 ErrHand:
@@ -191,7 +191,7 @@ ErrHand:
         Dim доп As Integer = 0
         col = 0
 
-        Me.MdiParent = AppHost.GetMainForm()
+        Me.MdiParent = AppHost.GetInstance()
         On Error GoTo ErrHand
         ' The layout is recorded before any change, so later resizes scale from the designed
         ' sizes.

@@ -99,7 +99,7 @@ ErrorHandler:
         MainForm4.GetInstance().WindowState = FormWindowState.Maximized
         Me.Close()
         SetInstance(Nothing)
-        AppHost.GetInstance().CloseForm()
+        AppHost.GetInstance().RefreshMenus()
     End Sub
 
     Private Sub CopyMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyMenuItem.Click
@@ -191,10 +191,10 @@ ErrorHandler:
 
         SaveDialog.FileName = LTrim(SaveDialog.FileName & "00headfont ")
 
-        ' MonthDocText is refreshed only when SelectedIndex is in 1..ItemCount2. Otherwise the
+        ' MonthDocText is refreshed only when SelectedIndex is in 1..CurrentIndex. Otherwise the
         ' earlier value is kept and still appended.
-        If ReportBuilder.SelectedIndex > 0 And ReportBuilder.SelectedIndex <= ReportBuilder.ItemCount2 Then
-            ReportBuilder.MonthDocText = ReportBuilder.Items(ReportBuilder.SelectedIndex)
+        If ReportBuilder.SelectedIndex > 0 And ReportBuilder.SelectedIndex <= ReportBuilder.CurrentIndex Then
+            ReportBuilder.MonthDocText = ReportBuilder.InputLines(ReportBuilder.SelectedIndex)
             ' "/" is not allowed in file names. For example, "a/b-c" becomes "a_b_c".
             If InStr(ReportBuilder.MonthDocText, "/") <> 0 Then ReportBuilder.MonthDocText = ReportBuilder.MonthDocText.Replace("/"c, "_"c)
             If InStr(ReportBuilder.MonthDocText, "-") <> 0 Then ReportBuilder.MonthDocText = ReportBuilder.MonthDocText.Replace("-"c, "_"c)
@@ -208,7 +208,7 @@ ErrorHandler:
 
         SaveDialog.Filter = "xls files (*.xlsx)|*.xlsx"
 
-        If (SaveDialog.ShowDialog = Windows.Forms.DialogResult.OK) Then
+        If (SaveDialog.ShowDialog = System.Windows.Forms.DialogResult.OK) Then
             WorkbookHost.ActiveWorkbook.SaveAs(SaveDialog.FileName, FileFormat.OpenXMLWorkbook)
             ' This keeps the folder up to and including the last backslash. With no backslash,
             ' InStrRev gives 0 and the result is empty.

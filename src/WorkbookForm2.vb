@@ -20,7 +20,7 @@ Partial Public NotInheritable Class WorkbookForm2
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
-        MdiParent = AppHost.aje()
+        MdiParent = AppHost.GetInstance()
 
         If m_DefaultInstance Is Nothing Then
             If m_InitializingInstance Then
@@ -154,7 +154,7 @@ Partial Public NotInheritable Class WorkbookForm2
         ' builds a new form instead of returning this one.
         Me.Close()
         SetInstance(Nothing)
-        AppHost.aje().ajh()
+        AppHost.GetInstance().RefreshMenus()
         Exit Sub
 ErrorHandler:
         ' Any failure above leaves the form open and only raises the shared error flag. No message
@@ -298,13 +298,13 @@ ErrorHandler:
             ps.PaperSize = PaperSize.Letter
         End If
 
-        SheetView.SheetTitle(ReportBuilder.cha & StringTable.drh(1771123984))
+        SheetView.SheetTitle(ReportBuilder.Entry87 & StringTable.drh(1771123984))
         Me.PrintWorkBook(SheetView)
         GetInstance().SheetView.Focus()
         Exit Sub
 ErrorHandler:
-        ErrNum = ConfigFileLoader.zj
-        ErrFlag = ConfigFileLoader.zk
+        ErrNum = ConfigFileLoader.ErrorNumber
+        ErrFlag = ConfigFileLoader.ErrorHandled
 
     End Sub
 
@@ -357,7 +357,7 @@ ErrorHandler:
 
         ' Also set in the constructor, so the form stays a child of the main window however this
         ' routine is reached.
-        Me.MdiParent = AppHost.aje()
+        Me.MdiParent = AppHost.GetInstance()
 
         On Error GoTo ErrorHandler
 
@@ -368,7 +368,7 @@ ErrorHandler:
         LIFOOpenWorksheet = ReportBuilder.BasePath & StringTable.drh(1771174314)
 
         If ReportBuilder.FileOrDirectoryExists(LIFOOpenWorksheet) Then
-            SheetView.OpenWorkbook(LIFOOpenWorksheet, ReportBuilder.cef)
+            SheetView.OpenWorkbook(LIFOOpenWorksheet, ReportBuilder.Counter109)
         Else
             ' Used only when no saved workbook exists. Column 2 is seeded with each positive
             ' multiplier, four rows below its index, so Multipliers(1) lands in row 5.
@@ -601,12 +601,12 @@ ErrorHandler:
             End If
         Next
 
-        ReportBuilder.chc = ReportBuilder.cha & StringTable.drh(1771124103)
+        ReportBuilder.chc = ReportBuilder.Entry87 & StringTable.drh(1771124103)
 ChangeDir: ChDrive(idxS) : ChDir(idxS)
 
         Exit Sub
 ChdirError:
-        If ConfigFileLoader.zj = CInt(ConfigFileLoader.zk) Then GoTo ChangeDir
+        If ConfigFileLoader.ErrorNumber = CInt(ConfigFileLoader.ErrorHandled) Then GoTo ChangeDir
 
     End Sub
 
@@ -645,7 +645,7 @@ ChdirError:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = ReportBuilder.cha & StringTable.drh(1771123984)
+                document.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771123984)
                 If dialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                     document.Print()
                 End If
@@ -674,7 +674,7 @@ ChdirError:
                     dialog.UseEXDialog = True
                 End If
 
-                document.DocumentName = ReportBuilder.cha & StringTable.drh(1771123984)
+                document.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771123984)
                 If dialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                     document.Print()
                 End If

@@ -10,7 +10,7 @@ Partial Public NotInheritable Class WorkbookForm3
     Public Sub New()
         MyBase.New()
         InitializeComponent()
-        MdiParent = AppHost.aje()
+        MdiParent = AppHost.GetInstance()
         ' ViewChild is set here, before LoadReport runs. GetInstance calls made during loading
         ' therefore return this form and do not construct another one.
         If ViewChild Is Nothing Then
@@ -630,10 +630,10 @@ Partial Public NotInheritable Class WorkbookForm3
             WorkbookView.SetFormattedCell(6, col, StringTable.drh(1771288371))
         End If
         GetInstance().WorkbookView.SelectRange(3, statusCol + 1, 3, WorkbookView.ActiveWorksheet.UsedRange.ColumnCount)
-        ConfigFileLoader.aaa = 16777088
-        ConfigFileLoader.zz = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
-        ConfigFileLoader.zy = 2
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+        ConfigFileLoader.FillColor = 16777088
+        ConfigFileLoader.PatternColor = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
+        ConfigFileLoader.FillPattern = 2
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
         If bw.Mode = 1 Then
             WorkbookView.SetFormattedCell(4, statusCol + 1, String.Empty)
             WorkbookView.SetFormattedCell(5, statusCol + 1, StringTable.drh(1771294394))
@@ -930,7 +930,7 @@ L0:
 ' cases.
 L0:
         WorkbookView.Focus()
-        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
+        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
         End If
@@ -950,7 +950,7 @@ L0:
         End If
         WorkbookView.UnsupportedFlagSetting2(True)
         WorkbookView.PrintGridlines = True
-        WorkbookView.SheetTitle(bw.cha & StringTable.drh(1771286579))
+        WorkbookView.SheetTitle(bw.Entry87 & StringTable.drh(1771286579))
         PrintActiveSheet(WorkbookView)
         WorkbookView.Focus()
         Exit Sub
@@ -990,7 +990,7 @@ L0:
         Close()
         SetInstance(Nothing)
         bw.bqn = 0
-        AppHost.aje().ajh()
+        AppHost.GetInstance().RefreshMenus()
         WorkbookView.Focus()
     End Sub
 
@@ -1056,9 +1056,9 @@ L0:
         Close()
         SetInstance(Nothing)
         Calculator.dxc(Nothing)
-        AppHost.aje().ajh()
+        AppHost.GetInstance().RefreshMenus()
 L0:
-        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
+        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
         End If
@@ -1219,7 +1219,7 @@ L0:
         headerOffset = 0
         columnWidth = 0
         savedFileName = String.Empty
-        MdiParent = AppHost.aje()
+        MdiParent = AppHost.GetInstance()
         On Error GoTo L0
         WorkbookView.Height = 589
         WorkbookView.Width = 1204
@@ -1248,10 +1248,10 @@ L0:
         Dim windowInfo As SpreadsheetGear.IWorksheetWindowInfo = WorkbookView.ActiveWorksheetWindowInfo
         workbook.WindowInfo.DisplayWorkbookTabs = False
         GetInstance().WorkbookView.SelectRange(4, 1, 6, WorkbookView.ActiveWorksheet.UsedRange.ColumnCount)
-        ConfigFileLoader.aaa = 16777088
-        ConfigFileLoader.zz = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
-        ConfigFileLoader.zy = 2
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+        ConfigFileLoader.FillColor = 16777088
+        ConfigFileLoader.PatternColor = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
+        ConfigFileLoader.FillPattern = 2
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
         Dim currentDir As String = CurDir()
         WorkbookView.SetFormattedCell(1, 2, bw.ReportName)
         Dim lastSep As Short
@@ -1690,30 +1690,30 @@ L0:
         ' The same shading marks the input columns the user edits: 4, 6, finalCol, factorCol,
         ' totalCol and totalCol + 1, and categoryCol.
         WorkbookView.SelectRange(firstRow, 4, lastItemRow, 4)
-        ConfigFileLoader.aaa = 16777088
-        ConfigFileLoader.zz = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
-        ConfigFileLoader.zy = 2
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+        ConfigFileLoader.FillColor = 16777088
+        ConfigFileLoader.PatternColor = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
+        ConfigFileLoader.FillPattern = 2
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
         WorkbookView.SelectRange(firstRow, 6, lastItemRow, 6)
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
         If bw.Mode > 4 Then
             WorkbookView.SelectRange(firstRow, finalCol, lastItemRow, finalCol)
-            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
         End If
         If bw.Basis = 1 Then
             WorkbookView.SelectRange(firstRow, factorCol, lastItemRow, factorCol)
-            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
             WorkbookView.SelectRange(firstRow, totalCol, lastItemRow, totalCol + 1)
-            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
         End If
         If bw.Category >= 5 Then
             WorkbookView.SelectRange(firstRow, categoryCol, lastItemRow, categoryCol)
-            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
         End If
-        ConfigFileLoader.aaa = 16777088
-        ConfigFileLoader.zz = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
-        ConfigFileLoader.zy = 2
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
+        ConfigFileLoader.FillColor = 16777088
+        ConfigFileLoader.PatternColor = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
+        ConfigFileLoader.FillPattern = 2
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
         GetInstance().WorkbookView.SetFormattedCell(4, 1, String.Empty)
         ' bqn marks the form as loaded, and the close paths reset it. The recorded active cell
         ' starts at row 7, column 4, so BuildReport's bql(2) check starts from a known column.
@@ -1797,9 +1797,9 @@ L0:
         End If
         bw.FileName = bw.bzx
         Exit Sub
-' ErrorCode -1 and the default-folder reset apply only when zj equals zk.
+' ErrorCode -1 and the default-folder reset apply only when ErrorNumber equals ErrorHandled.
 L0:
-        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
+        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
             bw.ErrorCode = -1
@@ -1874,7 +1874,7 @@ L0:
 
     Private Sub OpenMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OpenMenuItem.Click
         OpenButton_Click(Nothing, New EventArgs())
-        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
+        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
         End If
@@ -1933,7 +1933,7 @@ L0:
         WorkbookView.ShowHeadings = True
         SaveDialog.Title = StringTable.drh(1771277793)
         SaveDialog.InitialDirectory = bw.BasePath
-        SaveDialog.FileName = bw.cha & StringTable.drh(1771173413) & bw.ReportName
+        SaveDialog.FileName = bw.Entry87 & StringTable.drh(1771173413) & bw.ReportName
         SaveDialog.FileName = SaveDialog.FileName.Replace(StringTable.drh(1771302899), String.Empty)
         SaveDialog.FileName = LTrim(SaveDialog.FileName & StringTable.drh(1771277786))
         SaveDialog.FileName = LTrim(SaveDialog.FileName)
@@ -1948,10 +1948,10 @@ L0:
         bw.cgj = 0
         ChDrive(currentDir)
         Exit Sub
-' Errors resume at the next statement unless zj equals zk; in that case control jumps to the
+' Errors resume at the next statement unless ErrorNumber equals ErrorHandled; in that case control jumps to the
 ' common exit.
 L1:
-        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
+        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
             GoTo L0
         End If
         Resume Next
@@ -2014,7 +2014,7 @@ L0:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = bw.cha & StringTable.drh(1771286579)
+                document.DocumentName = bw.Entry87 & StringTable.drh(1771286579)
                 If dialog.ShowDialog(Me) = DialogResult.OK Then
                     document.Print()
                 End If
@@ -2035,7 +2035,7 @@ L0:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = bw.cha & StringTable.drh(1771286579)
+                document.DocumentName = bw.Entry87 & StringTable.drh(1771286579)
                 If dialog.ShowDialog(Me) = DialogResult.OK Then
                     document.Print()
                 End If

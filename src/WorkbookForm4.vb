@@ -125,7 +125,7 @@ LoadWorkbook_err:
         ' Clearing the instance after Close makes the next GetInstance build a new form.
         Me.Close()
         SetInstance(Nothing)
-        Call AppHost.GetInstance().SetDropdownEnabled()
+        Call AppHost.GetInstance().RefreshMenus()
 
     End Sub
 
