@@ -111,13 +111,13 @@ Public NotInheritable Class AppHost
         ElseIf sender Is MainForm8MenuItem Then
             screen = MainForm8.GetInstance()
         ElseIf sender Is MainForm6MenuItem Then
-            screen = MainForm6.GetInstance()
+            screen = MainForm6.Instance()
         ElseIf sender Is MainForm7MenuItem Then
             screen = MainForm7.GetInstance()
         ElseIf sender Is MainForm9MenuItem Then
             screen = MainForm9.GetInstance()
         ElseIf sender Is MainForm18MenuItem Then
-            screen = MainForm18.GetInstance()
+            screen = MainForm18.getDefInstance()
         ElseIf sender Is ExportForm2MenuItem Then
             screen = ExportForm2.GetInstance()
         ElseIf sender Is FtpDownloadMenuItem Then

@@ -71,16 +71,16 @@ Public NotInheritable Class ChoiceForm
         Select Case ReportBuilder.PendingAction
             Case 1L
                 MainForm14.GetInstance().Show()
-                MainForm14.GetInstance().EntryField.Focus()
+                MainForm14.GetInstance().store.Focus()
                 ReportBuilder.ErrorCode = 0L
 
             Case 2L
                 ReportBuilder.Scheme = StringTable.GetString(1771157603)
-                ReportBuilder.StatusCode = 16L
+                ConfigFileLoader.StatusCode = 16L
                 MainForm6.Instance().Visible = False
                 MainForm6.Instance().Close()
                 MainForm14.GetInstance().Show()
-                MainForm14.GetInstance().EntryField.Focus()
+                MainForm14.GetInstance().store.Focus()
 
             Case 3L
                 WorkbookForm.GetInstance().Show()

@@ -96,6 +96,63 @@ Partial Public Module ConfigFileLoader
     Public LastErrorCode As Integer
     Public LastErrorState As Boolean
     Public CancelRequested As Integer
+    ' Short names some forms use for the fields above.
+    Public Property irn As Integer
+        Get
+            Return CurrentRow
+        End Get
+        Set(ByVal value As Integer)
+            CurrentRow = value
+        End Set
+    End Property
+    Public Property chan As Integer
+        Get
+            Return CurrentColumn
+        End Get
+        Set(ByVal value As Integer)
+            CurrentColumn = value
+        End Set
+    End Property
+    Public Property aaa As Integer
+        Get
+            Return FillColor
+        End Get
+        Set(ByVal value As Integer)
+            FillColor = value
+        End Set
+    End Property
+    Public Property zz As Integer
+        Get
+            Return PatternColor
+        End Get
+        Set(ByVal value As Integer)
+            PatternColor = value
+        End Set
+    End Property
+    Public Property zy As Integer
+        Get
+            Return FillPattern
+        End Get
+        Set(ByVal value As Integer)
+            FillPattern = value
+        End Set
+    End Property
+    Public ReadOnly Property zj As Integer
+        Get
+            Return ErrorNumber
+        End Get
+    End Property
+    Public ReadOnly Property zk As Boolean
+        Get
+            Return ErrorHandled
+        End Get
+    End Property
+    ' The root folder of the projects, under the name the log and the folder picker use.
+    Public ReadOnly Property ProductName As String
+        Get
+            Return ReferenceFile
+        End Get
+    End Property
 
     Public Sub WriteReportFile()
         Dim vGas As String
@@ -330,7 +387,7 @@ ScanFolder_Error:
         ' Column 1 holds the line number and column 2 the line text, followed by one column per
         ' non-blank item.
         view.ColumnLimit = 2 + count
-        view.RowLimit = UBound(ReportBuilder.InputLines) + 1
+        view.RowLimit(UBound(ReportBuilder.InputLines) + 1)
         view.ActiveWorksheet.Cells.Clear()
         ' InputLines index 0 is never shown; line n goes to sheet row n + 1, below the header row.
         For row = 1 To view.RowLimit - 1
@@ -596,5 +653,98 @@ WriteListFile_Error:
                 MiddleValue = CInt(Val(Mid(vText, FirstPos + 1, LastPos - (FirstPos + 1))))
             End If
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Fills ReportBuilder.FileNames and the buffer, from index 0, with every folder under SPath
+    ''' (SPath included) that holds a file named vCh, depth first and in name order, so folders
+    ''' with a common parent stay next to each other. MaxStringLen returns the length of the
+    ''' longest folder name and MaxI the index of the last entry. The entries after the last one
+    ''' are emptied, since readers stop at the first empty entry.
+    ''' </summary>
+    Public Sub SumDirectorySizes(ByVal SPath As String, ByVal vCh As String, ByRef MaxStringLen As Integer, ByRef MaxI As Integer)
+        Dim I As Integer = 0
+        Dim folder As String
+        Dim subFolders() As String
+        Dim pending As New Stack(Of String)
+        pending.Push(SPath)
+        Do While pending.Count > 0 And I < UBound(ReportBuilder.FileNames)
+            folder = pending.Pop()
+            If File.Exists(Path.Combine(folder, vCh)) Then
+                ReportBuilder.FileNames(I) = folder
+                If Len(folder) > 1 Then ReportBuilder.FileNames(I) = folder.TrimEnd(Path.DirectorySeparatorChar)
+                ReportBuilder.GetBuffer()(I) = ReportBuilder.FileNames(I)
+                If Len(ReportBuilder.FileNames(I)) > MaxStringLen Then MaxStringLen = Len(ReportBuilder.FileNames(I))
+                MaxI = I
+                I = I + 1
+            End If
+            ' Folders that cannot be read are left out of the scan.
+            Try
+                subFolders = Directory.GetDirectories(folder)
+            Catch
+                subFolders = New String() {}
+            End Try
+            Array.Sort(subFolders, StringComparer.OrdinalIgnoreCase)
+            For J As Integer = UBound(subFolders) To 0 Step -1
+                pending.Push(subFolders(J))
+            Next J
+        Loop
+        For J As Integer = I To UBound(ReportBuilder.FileNames)
+            ReportBuilder.FileNames(J) = ""
+            ReportBuilder.GetBuffer()(J) = ""
+        Next J
+    End Sub
+
+    ''' <summary>
+    ''' Gives a time span as hours:minutes:seconds, with the milliseconds after a point when
+    ''' showMilliseconds is True. 1 minute 5.25 seconds gives "00:01:05" or "00:01:05.250".
+    ''' </summary>
+    Public Function FormatDuration(ByVal duration As TimeSpan, ByVal showMilliseconds As Boolean) As String
+        FormatDuration = Format(Int(duration.TotalHours), "00") & ":" & Format(duration.Minutes, "00") & ":" & Format(duration.Seconds, "00")
+        If showMilliseconds Then FormatDuration = FormatDuration & "." & Format(duration.Milliseconds, "000")
+    End Function
+
+    ''' <summary>
+    ''' Removes the access log after it has been copied, so it starts again empty when it is
+    ''' reopened.
+    ''' </summary>
+    Public Sub ResetLog()
+        If ReportBuilder.FileOrDirectoryExists(LogFilePath) Then Kill(LogFilePath)
+    End Sub
+
+    Public Sub RotateLog()
+        ResetLog()
+    End Sub
+
+    ''' <summary>
+    ''' Back from the home screen to the menu, as MainForm4.ReturnToMenu does from a company: the
+    ''' last folder, or the first scanned folder when none is open, becomes the selected folder.
+    ''' </summary>
+    Public Sub ReturnToMenu()
+        ReportBuilder.Strict = 1
+        ReportBuilder.Scheme = StringTable.GetString(1771157603)
+        ReportBuilder.Remark = ReportBuilder.BasePath
+        If Len(Trim(ReportBuilder.Remark)) = 0 AndAlso Len(Trim(ReportBuilder.GetBuffer()(0))) <> 0 Then
+            ReportBuilder.Remark = ReportBuilder.GetBuffer()(0) & StringTable.GetString(1771165662)
+        End If
+        ReportBuilder.SelectedFolder = ReportBuilder.Remark
+        MainForm.GetInstance().Show()
+    End Sub
+
+    ''' <summary>
+    ''' Ends the program. ShutdownFlag = 1 keeps MainForm7 from disposing itself again while the
+    ''' host closes; closing the host saves the settings and closes the access log.
+    ''' </summary>
+    Public Sub Shutdown()
+        ShutdownFlag = 1
+        AppHost.GetInstance().Close()
+    End Sub
+
+    ''' <summary>
+    ''' Checks the registration key typed in TrialForm (cjj). Only the licence server can tell a
+    ''' valid key and none answers here, so every key is refused: cjk is set back to the "no" token.
+    ''' </summary>
+    Public Sub aaf()
+        ReportBuilder.cjk = StringTable.drh(1771162482)
     End Sub
 End Module

@@ -453,4 +453,86 @@ Partial Module ConfigFileLoader
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Writes applist.INI in ReportBuilder.BasePath, one KEY=value line for each setting that
+    ''' LoadSettings reads back, so a save followed by a load gives the same values.
+    ''' </summary>
+    Public Sub SaveSettings()
+        Dim y As String
+        On Error GoTo SaveSettings_Error
+        ReportPath = ReportBuilder.BasePath & "applist.INI"
+        ReportBuilder.FileHandle = FreeFile()
+        FileOpen(ReportBuilder.FileHandle, ReportPath, OpenMode.Output)
+        ' LoadSettings tests the value for this text rather than comparing the whole value.
+        If ReportBuilder.PrimaryMode = StringTable.GetString(1771160639) Then
+            PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160794) & "=" & StringTable.GetString(1771161738))
+        Else
+            PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160794) & "=" & ReportBuilder.PrimaryMode)
+        End If
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160577) & "=" & ReportBuilder.PrintChoice)
+        ' This key is only recognised when both of its texts are on the line.
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160646) & StringTable.GetString(1771161000) & "=" & IIf(ReportBuilder.OptionA = 1, StringTable.GetString(1771174005), StringTable.GetString(1771152692)))
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160966) & "=" & IIf(ReportBuilder.OptionB = 1, StringTable.GetString(1771174005), StringTable.GetString(1771152692)))
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161066) & "=" & IIf(ReportBuilder.OptionC = 1, StringTable.GetString(1771174005), StringTable.GetString(1771152692)))
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161027) & "=" & ReportBuilder.SwitchA)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160889) & "=" & ReportBuilder.SwitchB)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160845) & "=" & ReportBuilder.SwitchC)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160854) & "=" & Trim(CStr(ReportBuilder.FirstLevel)))
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771160906) & "=" & Trim(CStr(ReportBuilder.LastLevel)))
+        ' Any override line forces layout 0/0 when read, so it is written only with that layout.
+        If ReportBuilder.LayoutKind = 0 And ReportBuilder.LayoutVariant = 0 Then
+            PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161262) & "=" & ReportBuilder.OverrideMode)
+        End If
+        ' The layout is written under the first name that LoadSettings maps to it.
+        y = ""
+        If ReportBuilder.LayoutKind = 0 And ReportBuilder.LayoutVariant = 0 Then
+            If ReportBuilder.OverrideMode = StringTable.GetString(1771160698) Then
+                y = StringTable.GetString(1771160002)
+            Else
+                y = StringTable.GetString(1771160052)
+            End If
+        ElseIf ReportBuilder.LayoutKind = 1 And ReportBuilder.LayoutVariant = 0 Then
+            y = StringTable.GetString(1771160016)
+        ElseIf ReportBuilder.LayoutKind = 1 And ReportBuilder.LayoutVariant = 1 Then
+            y = StringTable.GetString(1771160202)
+        ElseIf ReportBuilder.LayoutKind = 1 And ReportBuilder.LayoutVariant = 2 Then
+            y = StringTable.GetString(1771160166)
+        ElseIf ReportBuilder.LayoutKind = 2 And ReportBuilder.LayoutVariant = 0 Then
+            y = StringTable.GetString(1771160528)
+        End If
+        If Len(y) <> 0 Then
+            PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161245) & "=" & y)
+        End If
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161336) & "=" & ReportBuilder.ColumnText1)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161136) & "=" & ReportBuilder.ColumnText2)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161114) & "=" & ReportBuilder.ColumnText3)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161512) & "=" & ReportBuilder.ColumnText4)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161523) & "=" & ReportBuilder.ColumnText5)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161291) & "=" & ReportBuilder.ColumnText6)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161298) & "=" & ReportBuilder.ColumnText7)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161597) & "=" & ReportBuilder.ColumnText8)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161489) & "=" & ReportBuilder.ExtraText1)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161563) & "=" & ReportBuilder.ExtraText2)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161405) & "=" & ReportBuilder.ExtraText3)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161459) & "=" & ReportBuilder.ExtraText4)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161362) & "=" & Trim(CStr(ReportBuilder.NumericLimit)))
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771161427) & "=" & Trim(CStr(ReportBuilder.NumberSetting)))
+        ' Str writes a point as the decimal separator, which is what Val reads.
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771159738) & "=" & Trim(Str(ReportBuilder.ScaleFactor)))
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771159682) & "=" & ReportBuilder.TextSettingA)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771159791) & "=" & ReportBuilder.TextSettingB)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771159759) & "=" & ReportBuilder.TextSettingC)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771159572) & "=" & ReportBuilder.TextSettingD)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771159631) & "=" & ReportBuilder.TextSettingE)
+        PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771159995) & "=" & ReportBuilder.TextSettingF)
+        ' Any value turns the feature on when read, so the key is written only while it is on.
+        If ReportBuilder.FeatureEnabled Then
+            PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771159611) & "=" & StringTable.GetString(1771174005))
+        End If
+        FileClose(ReportBuilder.FileHandle)
+        Exit Sub
+SaveSettings_Error:
+        ErrorFlag = 1
+    End Sub
 End Module

@@ -327,7 +327,7 @@ ErrHandler:
                 End If
 
 ERROR_ROUTINE: '************************ ERROR TRAPPED IN THIS ROUTINE ***************************
-                If TEST_NEW_DRIVE = CInt(ConfigFileLoader.ErrorHandled) Then
+                If TEST_NEW_DRIVE = CInt(ConfigFileLoader.zk) Then
                     ChDrive(ConfigFileLoader.DefaultFolder)
                     ChDir(ConfigFileLoader.DefaultFolder)
                     Exit Sub

@@ -171,7 +171,7 @@ Public NotInheritable Class ExpiryNoticeForm
     End Sub
 
     Private Function GetTrialStartupSettings() As String()
-        Dim sHost As String = "sftp.host.example"
+        Dim sHost As String = SettingsAccess.AppSettings.TrialCodeHost
         Dim sUser As String = "SFTP_USER_PLACEHOLDER"
         Dim sPassword As String = "SFTP_PASSWORD_PLACEHOLDER"
         Dim sRemotePath As String = "" & sStartupFileName

@@ -290,7 +290,7 @@ SeTrror56:
     End Sub
 
     Private Sub OnRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        RefreshReport(Nothing, New EventArgs())
+        RefreshWorkbook(Nothing, New EventArgs())
     End Sub
 
     Public Sub BuildReportSheet()

@@ -71,7 +71,7 @@ next_prev_ticket:
             Do While rowcnt <= pos_cnt2
 
                 ' Summary rows match item rows on the last 20 characters of column 2.
-                looking_for = Right(Spreadsheet().cell_text(rowcnt, 2), 20)
+                looking_for = Strings.Right(Spreadsheet().cell_text(rowcnt, 2), 20)
 
                 oldamt = 0 : vardbl1 = 0 : oldusd = 0
 
@@ -79,7 +79,7 @@ next_prev_ticket:
                 b = 9
                 Do While b <= rowcnt2
 
-                    If looking_for = Right(Spreadsheet().cell_text(b, 2), 20) Then
+                    If looking_for = Strings.Right(Spreadsheet().cell_text(b, 2), 20) Then
 
                         ReportBuilder.ActiveIndex = Spreadsheet()(b, 1)
                         oldamt = oldamt + Spreadsheet()(b, 6)

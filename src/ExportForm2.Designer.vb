@@ -37,8 +37,8 @@ Partial Public NotInheritable Class ExportForm2
     Private _printCheck As System.Windows.Forms.CheckBox
     Private _hiddenCheck As System.Windows.Forms.CheckBox
     Private _resizer As LarcomAndYoung.Windows.Forms.ReSize
-    Private _saveDialog As System.Windows.Forms.SaveFileDialog
-    Private _openDialog As System.Windows.Forms.OpenFileDialog
+    Private SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Private OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
     Private _pathLabel As System.Windows.Forms.Label
     Private _pathBox As System.Windows.Forms.TextBox
     Private _authorLabel As System.Windows.Forms.Label
@@ -79,6 +79,14 @@ Partial Public NotInheritable Class ExportForm2
     Private _activeSheet2 As SpreadsheetGear.IWorksheet
     Private _selectedIndex As Short
     Private _copyNumber As Long
+    Private FRastrdr, FRmeek, FRpagtble, FRpagin, FRproject, FRformat, FRcolOUTLEVELS, FRcolOUTLEVELS2, FRcomplete As String
+    Private FRdetailedcost, FRdetailedtime, FRfldeyrlycost, FRfldeyrlytime, FRcheatsheetcost, FRcheatsheettime As String
+    Private FRofficeml, FRofficemlcode, FRofficemltype, FRofficemlIDorcccid, FRdocreplace, FRqualityreviewinclu As String
+    Private finalignoreidsuggestions, finalidstoignore, gbcCodeTemplateIds, gStrPDFPrinterName As String
+    Private FRstrtslide, FRstopslide, FRpagSep, FRpagBrk, FRoscarlvls, FRinitiaload As Integer
+    Private FRstopsinclu As Single
+    Private FRtotalcost As Double
+    Private CopyComplete, CopyInProgress, CopyMode, errnum, keyv, WSI_n, heynow, WorkbookPassword As Integer
 
     <DebuggerNonUserCode()>
     Public Sub New()

@@ -21,7 +21,7 @@ Partial NotInheritable Class ExportForm3
     Friend WithEvents AutoFitCheck As System.Windows.Forms.CheckBox
     Friend WithEvents FreezePanesCheck As System.Windows.Forms.CheckBox
     Friend WithEvents PrintGridCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents PageNumbersCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents Chkp19Supplyp As System.Windows.Forms.CheckBox
     Friend WithEvents HiddenRowsCheck As System.Windows.Forms.CheckBox
     Friend WithEvents BoldHeadersCheck As System.Windows.Forms.CheckBox
     Friend WithEvents ItalicCheck As System.Windows.Forms.CheckBox
@@ -36,7 +36,7 @@ Partial NotInheritable Class ExportForm3
     Friend WithEvents ColumnTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SheetNameTextBox As System.Windows.Forms.TextBox
     Friend WithEvents FormatTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents RangeTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents OverallExactTextBox As System.Windows.Forms.TextBox
     Friend WithEvents FontSizeTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ColorTextBox As System.Windows.Forms.TextBox
     Friend WithEvents BorderTextBox As System.Windows.Forms.TextBox
@@ -44,8 +44,8 @@ Partial NotInheritable Class ExportForm3
     Friend WithEvents IndentTextBox As System.Windows.Forms.TextBox
     Friend WithEvents NoteTextBox As System.Windows.Forms.TextBox
     Friend WithEvents LabelTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents TitleTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents SubtitleTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents GetTitle As System.Windows.Forms.TextBox
+    Friend WithEvents GetName As System.Windows.Forms.TextBox
     Friend WithEvents FilterTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SearchTextBox As System.Windows.Forms.TextBox
     Friend WithEvents ReplaceTextBox As System.Windows.Forms.TextBox
@@ -55,12 +55,12 @@ Partial NotInheritable Class ExportForm3
     Friend WithEvents FooterTextBox As System.Windows.Forms.TextBox
     Friend WithEvents PrefixTextBox As System.Windows.Forms.TextBox
     Friend WithEvents SuffixTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents SeparatorTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Txtl8Dl As System.Windows.Forms.TextBox
     Friend WithEvents MaxValueTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents MinValueTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Txtl1No As System.Windows.Forms.TextBox
     Friend WithEvents DefaultTextBox As System.Windows.Forms.TextBox
     Public WithEvents PreviewGroup As System.Windows.Forms.GroupBox
-    Friend WithEvents AdvancedCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents Chkp6Itemnamep As System.Windows.Forms.CheckBox
     Friend WithEvents EnabledCheck As System.Windows.Forms.CheckBox
     Friend WithEvents GetUser As System.Windows.Forms.TextBox
     Friend WithEvents Txtl11Cityo As System.Windows.Forms.TextBox
@@ -72,4 +72,5 @@ Partial NotInheritable Class ExportForm3
     Friend WithEvents Txtl16Extrafiveo As System.Windows.Forms.TextBox
     Friend WithEvents GetSave As System.Windows.Forms.Button
     Friend WithEvents ReportKindCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents AltPrintGridCheck As System.Windows.Forms.CheckBox
 End Class

@@ -12,21 +12,21 @@ Partial Public NotInheritable Class ExportForm3
     Private Sub FormLoad(sender As Object, e As EventArgs) Handles MyBase.Load, Me.ControlRemoved
         If _closing = False Then
             _closing = True
-            _exportCheck5.Visible = False : _exportTextBox.Visible = False : _refreshButton.Visible = False
+            GetLog.Visible = False : ExtraNoteTextBox.Visible = False : GetRefresh.Visible = False
             Try
                 _configStore.RecordControlLayout(Me)
                 ' ResetState runs before LoadSettingsFile, so any field the loader leaves alone
-                ' stays cleared. _exportCheck5 is set again later from IsEnabled.
-                _exportCheck5.Checked = True : ReportBuilder.IsEnabled = True : ResetState() : ConfigFileLoader.LoadSettingsFile()
-                _modeComboBox.Height = 19
-                _modeComboBox.Items.Add(StringTable.GetString(1771114661))
-                _modeComboBox.Items.Add(StringTable.GetString(1771114673))
-                _modeComboBox.Items.Add(StringTable.GetString(1771114634))
-                _modeComboBox.Items.Add(StringTable.GetString(1771114651))
-                _modeComboBox.Items.Add(StringTable.GetString(1771114735))
-                _modeComboBox.Items.Add(StringTable.GetString(1771114736))
-                _modeComboBox.Items.Add(StringTable.GetString(1771117605))
-                LoadLabels() : _firstDataSource.ActiveSheetIndex = 1
+                ' stays cleared. GetLog is set again later from IsEnabled.
+                GetLog.Checked = True : ReportBuilder.IsEnabled = True : ResetState() : ConfigFileLoader.LoadSettingsFile()
+                PrefixComboBox.Height = 19
+                PrefixComboBox.Items.Add(StringTable.GetString(1771114661))
+                PrefixComboBox.Items.Add(StringTable.GetString(1771114673))
+                PrefixComboBox.Items.Add(StringTable.GetString(1771114634))
+                PrefixComboBox.Items.Add(StringTable.GetString(1771114651))
+                PrefixComboBox.Items.Add(StringTable.GetString(1771114735))
+                PrefixComboBox.Items.Add(StringTable.GetString(1771114736))
+                PrefixComboBox.Items.Add(StringTable.GetString(1771117605))
+                LoadLabels() : GetPrimaryRule.ActiveSheetIndex = 1
                 ' LoadMode 3 restores only Option17, 19 and 21. It is then reset to 0, so the next
                 ' load restores every option.
                 If ReportBuilder.LoadMode <> 3 Then
@@ -44,9 +44,9 @@ Partial Public NotInheritable Class ExportForm3
                         RightToLeftCheck.CheckState = CheckState.Unchecked
                     End If
                     If ReportBuilder.Option03 = 1 Then
-                        AutoFitCheck.CheckState = CheckState.Checked
+                        Option03Check.CheckState = CheckState.Checked
                     Else
-                        AutoFitCheck.CheckState = CheckState.Unchecked
+                        Option03Check.CheckState = CheckState.Unchecked
                     End If
                     If ReportBuilder.Option04 = 1 Then
                         WrapCellsCheck.CheckState = CheckState.Checked
@@ -93,35 +93,35 @@ Partial Public NotInheritable Class ExportForm3
                     End If
 
                     If ReportBuilder.Option12 = 1 Then
-                        PageNumbersCheck.CheckState = CheckState.Checked
+                        Option12Check.CheckState = CheckState.Checked
                     Else
-                        PageNumbersCheck.CheckState = CheckState.Unchecked
+                        Option12Check.CheckState = CheckState.Unchecked
                     End If
                     If ReportBuilder.FilterOption = 1 Then
-                        _enableFilterCheck.CheckState = CheckState.Checked
+                        GetEnableFilter.CheckState = CheckState.Checked
                     Else
-                        _enableFilterCheck.CheckState = CheckState.Unchecked
+                        GetEnableFilter.CheckState = CheckState.Unchecked
                     End If
 
                     If ReportBuilder.ObjectFlag1 = 1 Then
-                        _deleteCheck.CheckState = CheckState.Checked
+                        GetDelete.CheckState = CheckState.Checked
                     Else
-                        _deleteCheck.CheckState = CheckState.Unchecked
+                        GetDelete.CheckState = CheckState.Unchecked
                     End If
 
                     If ReportBuilder.ObjectFlag2 = 1 Then
-                        _archiveCheck.CheckState = CheckState.Checked
+                        GetArchive.CheckState = CheckState.Checked
                     Else
-                        _archiveCheck.CheckState = CheckState.Unchecked
+                        GetArchive.CheckState = CheckState.Unchecked
                     End If
 
                     If ReportBuilder.ObjectFlag3 = 1 Then
-                        _exportCheck1.CheckState = CheckState.Checked
+                        GetFlag.CheckState = CheckState.Checked
                     Else
-                        _exportCheck1.CheckState = CheckState.Unchecked
+                        GetFlag.CheckState = CheckState.Unchecked
                     End If
 
-                    ' The merge, lock and _checkTwoCheck boxes are offered only when this file exists
+                    ' The merge, lock and GetCheckTwo boxes are offered only when this file exists
                     ' under BasePath. When they are hidden, their check states are left as they
                     ' were.
                     If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771160830)) Then
@@ -137,14 +137,14 @@ Partial Public NotInheritable Class ExportForm3
                         Else
                             LockCellsCheck.CheckState = CheckState.Unchecked
                         End If
-                        _checkTwoCheck.Visible = True
+                        GetCheckTwo.Visible = True
                         If ReportBuilder.Option15 = 1 Then
-                            _checkTwoCheck.CheckState = CheckState.Checked
+                            GetCheckTwo.CheckState = CheckState.Checked
                         Else
-                            _checkTwoCheck.CheckState = CheckState.Unchecked
+                            GetCheckTwo.CheckState = CheckState.Unchecked
                         End If
                     Else
-                        MergeCellsCheck.Visible = False : LockCellsCheck.Visible = False : _checkTwoCheck.Visible = False
+                        MergeCellsCheck.Visible = False : LockCellsCheck.Visible = False : GetCheckTwo.Visible = False
                     End If
                     If ReportBuilder.Option16 = 1 Then
                         EnabledCheck.CheckState = CheckState.Checked
@@ -153,9 +153,9 @@ Partial Public NotInheritable Class ExportForm3
                     End If
 
                     If ReportBuilder.Option17 = 1 Then
-                        _advancedCheck4.CheckState = CheckState.Checked
+                        GetHideOnClose.CheckState = CheckState.Checked
                     Else
-                        _advancedCheck4.CheckState = CheckState.Unchecked
+                        GetHideOnClose.CheckState = CheckState.Unchecked
                     End If
                     If ReportBuilder.Option18 = 1 Then
                         BoldHeadersCheck.CheckState = CheckState.Checked
@@ -163,32 +163,32 @@ Partial Public NotInheritable Class ExportForm3
                         BoldHeadersCheck.CheckState = CheckState.Unchecked
                     End If
                     If ReportBuilder.Option19 = 1 Then
-                        AdvancedCheck.CheckState = CheckState.Checked
+                        Option19Check.CheckState = CheckState.Checked
                     Else
-                        AdvancedCheck.CheckState = CheckState.Unchecked
+                        Option19Check.CheckState = CheckState.Unchecked
                     End If
 
                     If ReportBuilder.Option21 = 1 Then
-                        _advancedCheck3.CheckState = CheckState.Checked
+                        Option21Check.CheckState = CheckState.Checked
                     Else
-                        _advancedCheck3.CheckState = CheckState.Unchecked
+                        Option21Check.CheckState = CheckState.Unchecked
                     End If
                 Else
                     If ReportBuilder.Option17 = 1 Then
-                        _advancedCheck4.CheckState = CheckState.Checked
+                        GetHideOnClose.CheckState = CheckState.Checked
                     Else
-                        _advancedCheck4.CheckState = CheckState.Unchecked
+                        GetHideOnClose.CheckState = CheckState.Unchecked
                     End If
                     If ReportBuilder.Option19 = 1 Then
-                        AdvancedCheck.CheckState = CheckState.Checked
+                        Option19Check.CheckState = CheckState.Checked
                     Else
-                        AdvancedCheck.CheckState = CheckState.Unchecked
+                        Option19Check.CheckState = CheckState.Unchecked
                     End If
 
                     If ReportBuilder.Option21 = 1 Then
-                        _advancedCheck3.CheckState = CheckState.Checked
+                        Option21Check.CheckState = CheckState.Checked
                     Else
-                        _advancedCheck3.CheckState = CheckState.Unchecked
+                        Option21Check.CheckState = CheckState.Unchecked
                     End If
                     ReportBuilder.LoadMode = 0
                 End If
@@ -196,39 +196,39 @@ Partial Public NotInheritable Class ExportForm3
                 ' Notify controls follow the visibility of the main form's options panel.
                 ' NotifyAvailable records that choice for ExportWorkbook.
                 If MainForm4.GetInstance().OptionsPanel.Visible = False Then
-                    _notifyCheck.Visible = False : _notifyCheck.Enabled = False
-                    SeparatorTextBox.Visible = False : MaxValueTextBox.Visible = False
+                    GetNotify.Visible = False : GetNotify.Enabled = False
+                    NotifyCaption.Visible = False : MaxValueTextBox.Visible = False
                     ColorTextBox.Visible = False : FontSizeTextBox.Visible = False
-                    _notifyCheck.CheckState = CheckState.Unchecked
+                    GetNotify.CheckState = CheckState.Unchecked
                     ColorTextBox.Text = String.Empty : FontSizeTextBox.Text = String.Empty
                     ReportBuilder.NotifyAvailable = 0
                 Else
                     ReportBuilder.NotifyAvailable = 1
-                    _notifyCheck.Visible = True : _notifyCheck.Enabled = True
-                    SeparatorTextBox.Visible = True : MaxValueTextBox.Visible = True
+                    GetNotify.Visible = True : GetNotify.Enabled = True
+                    NotifyCaption.Visible = True : MaxValueTextBox.Visible = True
                     ColorTextBox.Visible = True : FontSizeTextBox.Visible = True
                     If ReportBuilder.Option23 = 1 Then
-                        _notifyCheck.CheckState = CheckState.Checked
+                        GetNotify.CheckState = CheckState.Checked
                     Else
-                        _notifyCheck.CheckState = CheckState.Unchecked
+                        GetNotify.CheckState = CheckState.Unchecked
                     End If
                 End If
                 ' This overrides the True set earlier, so the box reflects IsEnabled as it stands
                 ' after the settings file has loaded.
                 If ReportBuilder.IsEnabled Then
-                    _exportCheck5.Checked = True
+                    GetLog.Checked = True
                 Else
-                    _exportCheck5.Checked = False
+                    GetLog.Checked = False
                 End If
 
                 If ReportBuilder.ExtraNote.Length > 0 Then
-                    _exportTextBox.Text = ReportBuilder.ExtraNote
+                    ExtraNoteTextBox.Text = ReportBuilder.ExtraNote
                 Else
-                    _exportTextBox.Text = String.Empty
+                    ExtraNoteTextBox.Text = String.Empty
                 End If
-                _firstDataSource.ActiveSheetIndex = 1
-                _browseButton.BackColor = System.Drawing.Color.DarkSlateGray
-                If _browseButton.BackColor = System.Drawing.Color.DarkSlateGray Then
+                GetPrimaryRule.ActiveSheetIndex = 1
+                GetBrowse.BackColor = System.Drawing.Color.DarkSlateGray
+                If GetBrowse.BackColor = System.Drawing.Color.DarkSlateGray Then
                     ' The suffix depends on whether ItemCount is exactly 1.
                     If ReportBuilder.ItemCount = 1 Then
                         ShowGridCheck.Text = StringTable.GetString(1771114690) & ReportBuilder.ItemCount & StringTable.GetString(1771114536)
@@ -236,10 +236,10 @@ Partial Public NotInheritable Class ExportForm3
                         ShowGridCheck.Text = StringTable.GetString(1771114690) & ReportBuilder.ItemCount & StringTable.GetString(1771114532)
                     End If
                 End If
-                _firstDataSource.GetCellText(1, 800)
-                _firstDataSource.GetCellText(1, 800)
-                _firstDataSource.ActivateCell(4, 2)
-                _firstDataSource.Focus()
+                GetPrimaryRule.GetCellText(1, 800)
+                GetPrimaryRule.GetCellText(1, 800)
+                GetPrimaryRule.ActivateCell(4, 2)
+                GetPrimaryRule.Focus()
             Catch z As Exception
                 MessageBox.Show(z.Message)
                 ConfigFileLoader.ErrorFlag = 1
@@ -258,13 +258,13 @@ Partial Public NotInheritable Class ExportForm3
         BorderTextBox.Text = ReportBuilder.Text2
         ColorTextBox.Text = ReportBuilder.Text3
         FontSizeTextBox.Text = ReportBuilder.Text4
-        RangeTextBox.Text = ReportBuilder.Text5
+        SummaryTextBox.Text = ReportBuilder.Text5
         GetTime.Text = ReportBuilder.Text6
-        _dateTextBox.Text = ReportBuilder.Text7
+        GetDate.Text = ReportBuilder.Text7
         GetSize.Text = ReportBuilder.Text8
         GetComment.Text = ReportBuilder.Text9
-        TitleTextBox.Text = ReportBuilder.Text10
-        _nameTextBox.Text = ReportBuilder.Text11
+        GetTitle.Text = ReportBuilder.Text10
+        GetName.Text = ReportBuilder.Text11
         HeaderTextBox.Text = ReportBuilder.Text12
         SheetNameTextBox.Text = ReportBuilder.Text13
         ColumnTextBox.Text = ReportBuilder.Text14
@@ -292,7 +292,7 @@ Partial Public NotInheritable Class ExportForm3
     End Sub
 
     Public Sub ExportWorkbook()
-        ' Any runtime error, including CInt on a non-numeric _portTextBox text, jumps to L1. L1 only
+        ' Any runtime error, including CInt on a non-numeric GetPort text, jumps to L1. L1 only
         ' sets ErrorFlag, so every step after the failing one is skipped.
         On Error GoTo L1
         ReportBuilder.Busy = 1
@@ -304,8 +304,8 @@ Partial Public NotInheritable Class ExportForm3
         ' A DimGray button works as a guard, so the period lookup runs only while the button has
         ' another colour. FormLoad sets it to DarkSlateGray to allow the next lookup, and it is
         ' set back to DimGray straight away so that a nested call skips the lookup.
-        If Not _browseButton.BackColor = System.Drawing.Color.DimGray Then
-            _browseButton.BackColor = System.Drawing.Color.DimGray
+        If Not GetBrowse.BackColor = System.Drawing.Color.DimGray Then
+            GetBrowse.BackColor = System.Drawing.Color.DimGray
             If ReportBuilder.Busy = 1 Then
                 If BoldHeadersCheck.CheckState = CheckState.Checked Then
                     ' The first month whose name appears in ConfigValues(5) is used, with case
@@ -339,17 +339,17 @@ Partial Public NotInheritable Class ExportForm3
                     ' its earlier value, and the dialog below is skipped if that value is
                     ' non-empty.
                     If ReportBuilder.FileOrDirectoryExists(rel_File) Then
-                        _secondDataSource.OpenWorkbook(rel_File, ReportBuilder.OpenResult)
+                        GetSecondaryRule.OpenWorkbook(rel_File, ReportBuilder.OpenResult)
                         ReportBuilder.PeriodFile = rel_File
                     End If
-                    ' The dialog opens when no period file is known yet or when _checkOneCheck asks
+                    ' The dialog opens when no period file is known yet or when GetCheckOne asks
                     ' for a manual choice.
-                    If ReportBuilder.PeriodFile = String.Empty Or _checkOneCheck.CheckState = CheckState.Checked Then
+                    If ReportBuilder.PeriodFile = String.Empty Or GetCheckOne.CheckState = CheckState.Checked Then
                         OpenDialog.Title = StringTable.GetString(1771114525)
                         OpenDialog.InitialDirectory = ReportBuilder.BasePath
                         OpenDialog.Filter = StringTable.GetString(1771114567)
                         If OpenDialog.ShowDialog() = DialogResult.OK Then
-                            _secondDataSource.OpenWorkbook(OpenDialog.FileName, ReportBuilder.OpenResult)
+                            GetSecondaryRule.OpenWorkbook(OpenDialog.FileName, ReportBuilder.OpenResult)
                         Else
                             ReportBuilder.PeriodFile = Nothing : rel_File = Nothing
                         End If
@@ -358,40 +358,40 @@ Partial Public NotInheritable Class ExportForm3
                         ' still reports.
                         ReportBuilder.PeriodFile = OpenDialog.FileName : rel_File = OpenDialog.FileName
                     End If
-                    _secondDataSource.ActiveSheetIndex = 1
+                    GetSecondaryRule.ActiveSheetIndex = 1
                     ' The period is read only when the file exists and cell (2,1) holds the
                     ' marker. A nonzero InStr result counts as true.
-                    If ReportBuilder.FileOrDirectoryExists(rel_File) = True And InStr(_secondDataSource.GetCellValueText(2, 1), StringTable.GetString(1771114880)) Then
+                    If ReportBuilder.FileOrDirectoryExists(rel_File) = True And InStr(GetSecondaryRule.GetCellValueText(2, 1), StringTable.GetString(1771114880)) Then
                         ' The scan runs from row DefaultSpacing up to row 1, and Exit For stops at
                         ' the first hit. The lowest matching row in the sheet therefore supplies
                         ' the period values.
-                        For i = _secondDataSource.DefaultSpacing To 1 Step -1
-                            If InStr(_secondDataSource.GetCellValueText(i, 1), StringTable.GetString(1771116806)) <> 0 Then : HiddenRowsCheck.Checked = True : End If
-                            If InStr(1, _secondDataSource.GetCellValueText(i, 1), StringTable.GetString(1771114979)) > 0 Then
+                        For i = GetSecondaryRule.DefaultSpacing To 1 Step -1
+                            If InStr(GetSecondaryRule.GetCellValueText(i, 1), StringTable.GetString(1771116806)) <> 0 Then : HiddenRowsCheck.Checked = True : End If
+                            If InStr(1, GetSecondaryRule.GetCellValueText(i, 1), StringTable.GetString(1771114979)) > 0 Then
                                 ' The values are fixed one-based character slices of the cell
                                 ' text: date 21-28, code 30-32 and type 34-39. A shorter cell
                                 ' gives shorter or empty strings rather than an error.
-                                ReportBuilder.PeriodDate = Mid(_secondDataSource.GetCellValueText(i, 1), 21, 8) : ReportBuilder.PeriodCode = Mid(_secondDataSource.GetCellValueText(i, 1), 30, 3)
-                                ReportBuilder.PeriodType = Mid(_secondDataSource.GetCellValueText(i, 1), 34, 6)
-                                If InStr(_secondDataSource.GetCellValueText(i, 1), StringTable.GetString(1771144363)) > 0 Then
+                                ReportBuilder.PeriodDate = Mid(GetSecondaryRule.GetCellValueText(i, 1), 21, 8) : ReportBuilder.PeriodCode = Mid(GetSecondaryRule.GetCellValueText(i, 1), 30, 3)
+                                ReportBuilder.PeriodType = Mid(GetSecondaryRule.GetCellValueText(i, 1), 34, 6)
+                                If InStr(GetSecondaryRule.GetCellValueText(i, 1), StringTable.GetString(1771144363)) > 0 Then
                                     ' The end date comes from chars 53-60 when the first marker is
                                     ' present. Otherwise it comes from 60-67, or from 59-66 when
                                     ' the second marker is present, and in that case the type
                                     ' becomes that marker.
-                                    ReportBuilder.PeriodEndDate = Mid(_secondDataSource.GetCellValueText(i, 1), 53, 8)
+                                    ReportBuilder.PeriodEndDate = Mid(GetSecondaryRule.GetCellValueText(i, 1), 53, 8)
                                 Else
-                                    ReportBuilder.PeriodEndDate = Mid(_secondDataSource.GetCellValueText(i, 1), 60, 8)
-                                    If InStr(_secondDataSource.GetCellValueText(i, 1), StringTable.GetString(1771150472)) > 0 Then : ReportBuilder.PeriodEndDate = Mid(_secondDataSource.GetCellValueText(i, 1), 59, 8) : ReportBuilder.PeriodType = StringTable.GetString(1771150472) : End If
+                                    ReportBuilder.PeriodEndDate = Mid(GetSecondaryRule.GetCellValueText(i, 1), 60, 8)
+                                    If InStr(GetSecondaryRule.GetCellValueText(i, 1), StringTable.GetString(1771150472)) > 0 Then : ReportBuilder.PeriodEndDate = Mid(GetSecondaryRule.GetCellValueText(i, 1), 59, 8) : ReportBuilder.PeriodType = StringTable.GetString(1771150472) : End If
                                 End If
                                 ReportBuilder.PeriodCode2 = ReportBuilder.PeriodCode
-                                If ReportBuilder.PeriodType = StringTable.GetString(1771114957) Then : ReportBuilder.PeriodType = StringTable.GetString(1771150468) : ReportBuilder.PeriodEndDate = Mid(_secondDataSource.GetCellValueText(i, 1), 53, 8) : ReportBuilder.PeriodCode2 = ReportBuilder.PeriodCode : End If
+                                If ReportBuilder.PeriodType = StringTable.GetString(1771114957) Then : ReportBuilder.PeriodType = StringTable.GetString(1771150468) : ReportBuilder.PeriodEndDate = Mid(GetSecondaryRule.GetCellValueText(i, 1), 53, 8) : ReportBuilder.PeriodCode2 = ReportBuilder.PeriodCode : End If
                                 ReportBuilder.Updating = 1
-                                GetInstance().RangeTextBox.Text = StringTable.GetString(1771114968) & ReportBuilder.PeriodDate & StringTable.GetString(1771173437) & ReportBuilder.PeriodEndDate & StringTable.GetString(1771174429)
+                                GetInstance().SummaryTextBox.Text = StringTable.GetString(1771114968) & ReportBuilder.PeriodDate & StringTable.GetString(1771173437) & ReportBuilder.PeriodEndDate & StringTable.GetString(1771174429)
                                 ReportBuilder.Updating = 0
                                 ' These repeat the date and code slices. ReportValues(5) takes
                                 ' PeriodType after any override above.
-                                ReportBuilder.ReportValues(3) = Mid(_secondDataSource.GetCellValueText(i, 1), 21, 8)
-                                ReportBuilder.ReportValues(4) = Mid(_secondDataSource.GetCellValueText(i, 1), 30, 3)
+                                ReportBuilder.ReportValues(3) = Mid(GetSecondaryRule.GetCellValueText(i, 1), 21, 8)
+                                ReportBuilder.ReportValues(4) = Mid(GetSecondaryRule.GetCellValueText(i, 1), 30, 3)
                                 ReportBuilder.ReportValues(5) = ReportBuilder.PeriodType
                                 Exit For
                             End If
@@ -401,62 +401,62 @@ Partial Public NotInheritable Class ExportForm3
                     ' With BoldHeadersCheck unchecked, the period data is cleared. ReportValues(6)
                     ' gets a default that is replaced when the same BasePath file checked in
                     ' FormLoad exists.
-                    GetInstance().RangeTextBox.Text = String.Empty : ReportBuilder.Text5 = String.Empty : ReportBuilder.PeriodFile = String.Empty
+                    GetInstance().SummaryTextBox.Text = String.Empty : ReportBuilder.Text5 = String.Empty : ReportBuilder.PeriodFile = String.Empty
                     ReportBuilder.PeriodDate = String.Empty : ReportBuilder.PeriodCode = String.Empty : ReportBuilder.PeriodType = String.Empty
                     ReportBuilder.PeriodEndDate = String.Empty : ReportBuilder.PeriodCode2 = String.Empty
                     ReportBuilder.ReportValues(6) = StringTable.GetString(1771114786)
                     If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771160830)) Then
-                        RangeTextBox.Text = StringTable.GetString(1771114762)
+                        SummaryTextBox.Text = StringTable.GetString(1771114762)
                         ReportBuilder.Text5 = StringTable.GetString(1771114762)
                         ReportBuilder.ReportValues(6) = StringTable.GetString(1771114762)
                     End If
                 End If
                 ReportBuilder.Busy = 0
-                ' Clearing _checkOneCheck means a forced browse applies to one export only.
-                _checkOneCheck.CheckState = CheckState.Unchecked
-                _browseButton.BackColor = System.Drawing.Color.DimGray
+                ' Clearing GetCheckOne means a forced browse applies to one export only.
+                GetCheckOne.CheckState = CheckState.Unchecked
+                GetBrowse.BackColor = System.Drawing.Color.DimGray
             End If
         End If
 
-        GetInstance()._firstDataSource.GetLock()
-        Me._firstDataSource.ActiveSheetIndex = 1
+        GetInstance().GetPrimaryRule.GetLock()
+        Me.GetPrimaryRule.ActiveSheetIndex = 1
         ' SpreadsheetGear Cells uses zero-based indexes, so this covers rows 2 to 35 of column A.
-        GetInstance()._firstDataSource.ActiveWorksheet.Cells(1, 0, 34, 0).HorizontalAlignment = HAlign.Left
-        Me._firstDataSource.SelectRange(1, 1, 35, 1)
-        _firstDataSource.SetFontSize(11)
-        _firstDataSource.GetCellText(1, 20000)
-        _firstDataSource.LeftMargin = 0.6
-        AddLogoPicture(_firstDataSource)
-        _firstDataSource.ActiveWorksheet.Cells(1, 1, 35, 1).EntireRow.AutoFit()
-        _firstDataSource.ActiveWorksheet.Cells(StringTable.GetString(1771114857)).Interior.Color = SpreadsheetGear.Colors.AntiqueWhite
-        _firstDataSource.SelectRange(2, 1, 4, 1)
-        _firstDataSource.SetFontBold(True)
-        If _portTextBox.Text = String.Empty Then
-            _firstDataSource.SetFontSize(16)
+        GetInstance().GetPrimaryRule.ActiveWorksheet.Cells(1, 0, 34, 0).HorizontalAlignment = HAlign.Left
+        Me.GetPrimaryRule.SelectRange(1, 1, 35, 1)
+        GetPrimaryRule.SetFontSize(11)
+        GetPrimaryRule.GetCellText(1, 20000)
+        GetPrimaryRule.LeftMargin = 0.6
+        AddLogoPicture(GetPrimaryRule)
+        GetPrimaryRule.ActiveWorksheet.Cells(1, 1, 35, 1).EntireRow.AutoFit()
+        GetPrimaryRule.ActiveWorksheet.Cells(StringTable.GetString(1771114857)).Interior.Color = SpreadsheetGear.Colors.AntiqueWhite
+        GetPrimaryRule.SelectRange(2, 1, 4, 1)
+        GetPrimaryRule.SetFontBold(True)
+        If GetPort.Text = String.Empty Then
+            GetPrimaryRule.SetFontSize(16)
         Else
-            _firstDataSource.SetFontSize(CInt(_portTextBox.Text))
+            GetPrimaryRule.SetFontSize(CInt(GetPort.Text))
         End If
-        ' The last item in _modeComboBox means no prefix is added to the heading.
-        If _modeComboBox.Text = StringTable.GetString(1771117605) Then
-            _firstDataSource.SetFormattedCell(2, 1, IndentTextBox.Text)
+        ' The last item in PrefixComboBox means no prefix is added to the heading.
+        If PrefixComboBox.Text = StringTable.GetString(1771117605) Then
+            GetPrimaryRule.SetFormattedCell(2, 1, IndentTextBox.Text)
         Else
-            _firstDataSource.SetFormattedCell(2, 1, _modeComboBox.Text & IndentTextBox.Text)
+            GetPrimaryRule.SetFormattedCell(2, 1, PrefixComboBox.Text & IndentTextBox.Text)
         End If
-        _firstDataSource.SetFormattedCell(3, 1, ReportBuilder.ReportName)
+        GetPrimaryRule.SetFormattedCell(3, 1, ReportBuilder.ReportName)
         ' VB's And here mixes a Boolean with an Integer, so Len of ConfigValues(5) counts as true
         ' whenever it is nonzero. The heading joins both values only when the input line has at
         ' most four characters and ConfigValues(5) is non-empty, e.g. "March" and "2024".
         If Len(ReportBuilder.InputLines(ReportBuilder.CurrentIndex)) <= 4 And Len(ReportBuilder.ConfigValues(5)) Then
-            _firstDataSource.SetFormattedCell(4, 1, StringTable.GetString(1771114852) & ReportBuilder.ConfigValues(5) & StringTable.GetString(1771153644) & ReportBuilder.InputLines(ReportBuilder.CurrentIndex))
-            BorderTextBox.Text = _firstDataSource.GetCellValueText(4, 1)
+            GetPrimaryRule.SetFormattedCell(4, 1, StringTable.GetString(1771114852) & ReportBuilder.ConfigValues(5) & StringTable.GetString(1771153644) & ReportBuilder.InputLines(ReportBuilder.CurrentIndex))
+            BorderTextBox.Text = GetPrimaryRule.GetCellValueText(4, 1)
         Else
-            _firstDataSource.SetFormattedCell(4, 1, StringTable.GetString(1771114852) & ReportBuilder.InputLines(ReportBuilder.CurrentIndex))
-            BorderTextBox.Text = _firstDataSource.GetCellValueText(4, 1)
+            GetPrimaryRule.SetFormattedCell(4, 1, StringTable.GetString(1771114852) & ReportBuilder.InputLines(ReportBuilder.CurrentIndex))
+            BorderTextBox.Text = GetPrimaryRule.GetCellValueText(4, 1)
         End If
         ' ColorTextBox depends on whether notify is available and checked. FontSizeTextBox is
         ' cleared unless notify is available and checked.
         If ReportBuilder.NotifyAvailable = 1 Then
-            If _notifyCheck.CheckState = CheckState.Unchecked Then
+            If GetNotify.CheckState = CheckState.Unchecked Then
                 ReportBuilder.Updating = 1
                 ColorTextBox.Text = StringTable.GetString(1771114826) : FontSizeTextBox.Text = String.Empty
             Else
@@ -469,29 +469,29 @@ Partial Public NotInheritable Class ExportForm3
         End If
         ' Updating stays at 1 for the rest of this method.
         ReportBuilder.Updating = 1
-        _firstDataSource.SetFormattedCell(6, 1, ColorTextBox.Text)
-        _firstDataSource.SetFormattedCell(7, 1, FontSizeTextBox.Text)
-        _firstDataSource.SetFormattedCell(12, 1, GetTime.Text)
-        _firstDataSource.SetFormattedCell(13, 1, _dateTextBox.Text)
-        _firstDataSource.SetFormattedCell(14, 1, GetSize.Text)
-        _firstDataSource.SetFormattedCell(15, 1, GetComment.Text)
-        _firstDataSource.SetFormattedCell(16, 1, TitleTextBox.Text)
-        _firstDataSource.SetFormattedCell(17, 1, _nameTextBox.Text)
-        _firstDataSource.SetFormattedCell(9, 1, RangeTextBox.Text)
-        _firstDataSource.SetFormattedCell(24, 1, HeaderTextBox.Text)
-        _firstDataSource.SelectRange(25, 1, 25, 1) : _firstDataSource.SetFontBold(True) : _firstDataSource.SetFontSize(16)
-        _firstDataSource.SetFormattedCell(25, 1, SheetNameTextBox.Text)
-        _firstDataSource.SetFormattedCell(26, 1, ColumnTextBox.Text)
-        _firstDataSource.SetFormattedCell(27, 1, RowTextBox.Text)
-        _firstDataSource.SetFormattedCell(29, 1, HeightTextBox.Text)
-        _firstDataSource.SetFormattedCell(30, 1, WidthTextBox.Text)
-        _firstDataSource.SetFormattedCell(32, 1, LabelTextBox.Text)
-        _firstDataSource.SetFormattedCell(33, 1, NoteTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(6, 1, ColorTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(7, 1, FontSizeTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(12, 1, GetTime.Text)
+        GetPrimaryRule.SetFormattedCell(13, 1, GetDate.Text)
+        GetPrimaryRule.SetFormattedCell(14, 1, GetSize.Text)
+        GetPrimaryRule.SetFormattedCell(15, 1, GetComment.Text)
+        GetPrimaryRule.SetFormattedCell(16, 1, GetTitle.Text)
+        GetPrimaryRule.SetFormattedCell(17, 1, GetName.Text)
+        GetPrimaryRule.SetFormattedCell(9, 1, SummaryTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(24, 1, HeaderTextBox.Text)
+        GetPrimaryRule.SelectRange(25, 1, 25, 1) : GetPrimaryRule.SetFontBold(True) : GetPrimaryRule.SetFontSize(16)
+        GetPrimaryRule.SetFormattedCell(25, 1, SheetNameTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(26, 1, ColumnTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(27, 1, RowTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(29, 1, HeightTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(30, 1, WidthTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(32, 1, LabelTextBox.Text)
+        GetPrimaryRule.SetFormattedCell(33, 1, NoteTextBox.Text)
         ' StartTime records when the export filled the sheet and is printed in row 35.
         ReportBuilder.StartTime = Now
-        _firstDataSource.SetFormattedCell(35, 1, ReportBuilder.StartTime.ToString(StringTable.GetString(1771115239)))
-        _firstDataSource.ActivateCell(1, 1)
-        _firstDataSource.ReleaseLock()
+        GetPrimaryRule.SetFormattedCell(35, 1, ReportBuilder.StartTime.ToString(StringTable.GetString(1771115239)))
+        GetPrimaryRule.ActivateCell(1, 1)
+        GetPrimaryRule.ReleaseLock()
         OptionChanged01(Nothing, New EventArgs)
         Exit Sub
 L1:     ConfigFileLoader.ErrorFlag = 1

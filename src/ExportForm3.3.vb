@@ -23,62 +23,62 @@ Partial Public Class ExportForm3
         On Error GoTo L2
 
         ' PageNumber is fixed at 2, so both loops below cover sheets 1 and 2 only.
-        _firstDataSource.PageNumber = 2
+        GetPrimaryRule.PageNumber = 2
 
-        For I = 1 To _firstDataSource.PageNumber
-            GetInstance()._firstDataSource.NoOpHiddenSetting(I, True)
+        For I = 1 To GetPrimaryRule.PageNumber
+            GetInstance().GetPrimaryRule.NoOpHiddenSetting(I, True)
             If I = 1 Then
-                _firstDataSource.ActiveSheetIndex = 1
-                _firstDataSource.SelectRange(1, 1, 34, 1)
-                _firstDataSource.BackColor = System.Drawing.Color.White
-                With _firstDataSource.ActiveWorksheet.Cells
+                GetPrimaryRule.ActiveSheetIndex = 1
+                GetPrimaryRule.SelectRange(1, 1, 34, 1)
+                GetPrimaryRule.BackColor = System.Drawing.Color.White
+                With GetPrimaryRule.ActiveWorksheet.Cells
                     .Item("").Interior.Color = Colors.White
                 End With
             End If
         Next
-        Dim K As Integer = GetInstance()._firstDataSource.ActiveSheetIndex
+        Dim K As Integer = GetInstance().GetPrimaryRule.ActiveSheetIndex
         ' Sheets are added to the printable set from PageNumber down to 1, so sheet 2 is queued
         ' before sheet 1.
-        For j = GetInstance()._firstDataSource.PageNumber To 1 Step -1
-            GetInstance()._firstDataSource.ActiveSheetIndex = j
+        For j = GetInstance().GetPrimaryRule.PageNumber To 1 Step -1
+            GetInstance().GetPrimaryRule.ActiveSheetIndex = j
             ' Each sheet's selection spans rows 1 to RowLimit() in columns 1 and 2 when
             ' AddPrintable runs.
-            GetInstance()._firstDataSource.SelectRange(1, 1, GetInstance()._firstDataSource.RowLimit(), 2)
+            GetInstance().GetPrimaryRule.SelectRange(1, 1, GetInstance().GetPrimaryRule.RowLimit(), 2)
 
-            GetInstance()._firstDataSource.AddPrintable()
+            GetInstance().GetPrimaryRule.AddPrintable()
 
         Next
 
         ' When enabled, output goes straight to a file on the configured printer with no dialog;
         ' otherwise the user picks the printer.
         If ReportBuilder.IsEnabled = True Then
-            PrintToFile(_firstDataSource, "")
+            PrintToFile(GetPrimaryRule, "")
         Else
-            ShowPrintDialog(_firstDataSource)
+            ShowPrintDialog(GetPrimaryRule)
         End If
         ' Afterwards the selection is put back on the single cell at row 7, column 2.
-        _firstDataSource.SelectRange(7, 2, 7, 2)
-        _firstDataSource.Focus()
+        GetPrimaryRule.SelectRange(7, 2, 7, 2)
+        GetPrimaryRule.Focus()
         GoTo L2
         Dim I1 As Integer = 0
         On Error GoTo L2
 
         PrintLine(ReportBuilder.LogFileNumber, " PRINTING ALL " + ConfigFileLoader.SessionName)
 
-        Dim ReportBook As IWorkbook = _firstDataSource.ActiveWorkbook
+        Dim ReportBook As IWorkbook = GetPrimaryRule.ActiveWorkbook
         Dim ReportBookSheets As IWorksheets = ReportBook.Worksheets
-        Dim Mywinfo As IWorksheetWindowInfo = _firstDataSource.ActiveWorksheetWindowInfo
+        Dim Mywinfo As IWorksheetWindowInfo = GetPrimaryRule.ActiveWorksheetWindowInfo
 
-        _firstDataSource.PageNumber = ReportBookSheets.Count()
-        For I1 = _firstDataSource.PageNumber To 1 Step -1
+        GetPrimaryRule.PageNumber = ReportBookSheets.Count()
+        For I1 = GetPrimaryRule.PageNumber To 1 Step -1
 
-            _firstDataSource.ActiveWorksheet = ReportBookSheets(I1 - 1)
-            PrintWorkbook(_firstDataSource, New EventArgs())
+            GetPrimaryRule.ActiveWorksheet = ReportBookSheets(I1 - 1)
+            PrintWorkbook(GetPrimaryRule, New EventArgs())
 
         Next
         PrintLine(ReportBuilder.LogFileNumber, " COMPLETELY DONE")
 
-        _firstDataSource.Focus()
+        GetPrimaryRule.Focus()
         PrintLine(ReportBuilder.LogFileNumber, " DONE PRINTING ALL " + ConfigFileLoader.SessionName)
         Exit Sub
 L2:
@@ -212,13 +212,13 @@ L2:
         ' Any error, including an out-of-range InputLines index or a failed save, jumps to L0 and
         ' ends the routine without a message.
         On Error GoTo L0
-        Dim book As IWorkbook = _firstDataSource.ActiveWorkbook
+        Dim book As IWorkbook = GetPrimaryRule.ActiveWorkbook
         Dim sheets As IWorksheets = book.Worksheets
-        Dim winInfo As IWorksheetWindowInfo = _firstDataSource.ActiveWorksheetWindowInfo
+        Dim winInfo As IWorksheetWindowInfo = GetPrimaryRule.ActiveWorksheetWindowInfo
         ' Headings and sheet tabs are switched on before the dialog and stay on whether or not the
         ' user saves.
-        _firstDataSource.HeadingsVisible = True
-        _firstDataSource.ShowHeadings = True
+        GetPrimaryRule.HeadingsVisible = True
+        GetPrimaryRule.ShowHeadings = True
         book.WindowInfo.DisplayWorkbookTabs = True
         SaveDialog.Title = ""
         SaveDialog.InitialDirectory = ReportBuilder.BasePath
@@ -233,7 +233,7 @@ L2:
         SaveDialog.FileName = fileName
         SaveDialog.Filter = ""
         If SaveDialog.ShowDialog() = DialogResult.OK Then
-            _firstDataSource.ActiveWorkbook.SaveAs(SaveDialog.FileName, CType(2, FileFormat))
+            GetPrimaryRule.ActiveWorkbook.SaveAs(SaveDialog.FileName, CType(2, FileFormat))
         End If
         ReportBuilder.SaveFlag = 1
         ReportBuilder.SaveFlag = 0
@@ -241,7 +241,7 @@ L2:
 L0:
     End Sub
 
-    Private Sub SaveAsClicked(sender As Object, e As EventArgs) Handles GetSave.Click
+    Private Sub SaveAsClicked(sender As Object, e As EventArgs)
         GetInstance().SaveWorkbookAs(Nothing, New EventArgs())
     End Sub
 
@@ -253,45 +253,45 @@ L0:
 
     End Sub
 
-    Private Sub ResetAndCloseClick(sender As Object, e As EventArgs) Handles _exitMenuItem.Click
+    Private Sub ResetAndCloseClick(sender As Object, e As EventArgs)
         GetInstance().ResetAndClose(Nothing, New EventArgs())
     End Sub
 
     Private Sub ZoomInClick(sender As Object, e As EventArgs)
-        GetInstance()._firstDataSource.CopySelection()
+        GetInstance().GetPrimaryRule.CopySelection()
     End Sub
 
     Private Sub ZoomOutClick(sender As Object, e As EventArgs)
-        GetInstance()._firstDataSource.CutSelection()
+        GetInstance().GetPrimaryRule.CutSelection()
     End Sub
 
     Private Sub ZoomResetClick(sender As Object, e As EventArgs)
-        GetInstance()._firstDataSource.PasteSelection()
+        GetInstance().GetPrimaryRule.PasteSelection()
     End Sub
 
     Private Sub FreezePanesClick(sender As Object, e As EventArgs)
-        _firstDataSource.NoOpReset()
+        GetPrimaryRule.NoOpReset()
     End Sub
 
     Private Sub AddSheetClick(sender As Object, e As EventArgs)
         ' The new sheet is inserted at position PageNumber + 1.
-        _firstDataSource.AddSheets(_firstDataSource.PageNumber + 1, 1)
+        GetPrimaryRule.AddSheets(GetPrimaryRule.PageNumber + 1, 1)
     End Sub
 
     Private Sub LayoutClick(sender As Object, e As EventArgs)
-        _firstDataSource.DeleteColumns2(7, 8, 7, 9, Me.Left)
+        GetPrimaryRule.DeleteColumns2(7, 8, 7, 9, Me.Left)
     End Sub
 
     Private Sub LayoutMenuClick(sender As Object, e As EventArgs)
-        _firstDataSource.DeleteColumns2(7, 8, 7, 9, Me.Left)
+        GetPrimaryRule.DeleteColumns2(7, 8, 7, 9, Me.Left)
     End Sub
 
-    Private Sub PrintClick(sender As Object, e As EventArgs) Handles ApplyButton.Click
+    Private Sub PrintClick(sender As Object, e As EventArgs)
         ExportWorkbook()
     End Sub
 
-    Private Sub PopulateControls(sender As Object, e As EventArgs) Handles ClearButton.Click
-        _firstDataSource.ActiveWorksheet.Cells(1, 3, 30, 3).HorizontalAlignment = CType(2, HAlign)
+    Private Sub PopulateControls(sender As Object, e As EventArgs)
+        GetPrimaryRule.ActiveWorksheet.Cells(1, 3, 30, 3).HorizontalAlignment = CType(2, HAlign)
         ' PopulatingFlag stays 1 while the controls are filled and returns to 0 at the end.
         ReportBuilder.PopulatingFlag = 1
         IndentTextBox.Text = ""
@@ -306,12 +306,12 @@ L0:
         ColorTextBox.Text = ""
         HeaderTextBox.Text = ""
         GetTime.Text = String.Empty
-        _dateTextBox.Text = String.Empty
+        GetDate.Text = String.Empty
         GetSize.Text = String.Empty
         GetComment.Text = String.Empty
-        TitleTextBox.Text = String.Empty
-        TitleTextBox.Text = String.Empty
-        _nameTextBox.Text = ""
+        GetTitle.Text = String.Empty
+        GetTitle.Text = String.Empty
+        SubtitleTextBox.Text = ""
         SheetNameTextBox.Text = ""
         ColumnTextBox.Text = ""
         RowTextBox.Text = ""
@@ -329,7 +329,7 @@ L0:
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & "") Then
             MergeCellsCheck.Checked = True
             LockCellsCheck.Checked = True
-            _checkTwoCheck.Checked = True
+            GetCheckTwo.Checked = True
         End If
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & "") Then
             BoldHeadersCheck.Checked = True

@@ -6,7 +6,7 @@ Imports SpreadsheetGear.Windows.Forms
 Partial Public NotInheritable Class ExportForm3
     Inherits Form
 
-    Private Sub RunButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunButton.Click
+    Private Sub RunButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim savedReportKind As Integer
         Dim workbookOpened As Integer
         Dim copyPending As Short
@@ -20,7 +20,7 @@ Partial Public NotInheritable Class ExportForm3
         On Error GoTo ErrorHandler
         ' ExtraNote is copied from the box before the check, so the folder tested is the one every
         ' print call below receives.
-        ReportBuilder.ExtraNote = _exportTextBox.Text
+        ReportBuilder.ExtraNote = OutputFolderTextBox.Text
         If ReportBuilder.IsEnabled Then
             ' The message and exit come before PassNumber, ReportKind or IsRunning change, so
             ' nothing needs restoring.
@@ -40,25 +40,25 @@ Partial Public NotInheritable Class ExportForm3
             ReportBuilder.ReportKind = 0
         End If
         ReportBuilder.IsRunning = 1
-        ReportBuilder.PathText = _pathTextBox.Text
+        ReportBuilder.PathText = GetPath.Text
 
-        If Not _optionCheck2.Checked Then
-            If Not _optionCheck3.Checked Then
+        If Not GetVerbose.Checked Then
+            If Not GetSsl.Checked Then
                 PrintWorkbook(Nothing, New EventArgs())
             End If
         End If
 
-        ' Each report block follows one pattern. _notifyCheck picks which MainForm4 call opens the
-        ' report, then _optionCheck2 picks saving (and dropping the stored instance) over printing
-        ' and closing. Any _notifyCheck state other than Unchecked, Indeterminate included, takes the
+        ' Each report block follows one pattern. GetNotify picks which MainForm4 call opens the
+        ' report, then GetVerbose picks saving (and dropping the stored instance) over printing
+        ' and closing. Any GetNotify state other than Unchecked, Indeterminate included, takes the
         ' second call.
         If WrapTextCheck.CheckState = CheckState.Checked Then
-            If _notifyCheck.CheckState = CheckState.Unchecked Then
+            If GetNotify.CheckState = CheckState.Unchecked Then
                 MainForm4.GetInstance().StartSession(Nothing, New EventArgs())
             Else
                 MainForm4.GetInstance().OpenCheckout(Nothing, New EventArgs())
             End If
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 MainForm5.GetInstance().SaveWorkbook(Nothing, New EventArgs())
                 MainForm5.SetInstance(Nothing)
             Else
@@ -99,12 +99,12 @@ Partial Public NotInheritable Class ExportForm3
         End If
 
         If ShowGridCheck.CheckState = CheckState.Checked Or ShowHeadersCheck.CheckState = CheckState.Checked Then
-            If _notifyCheck.CheckState = CheckState.Unchecked Then
+            If GetNotify.CheckState = CheckState.Unchecked Then
                 MainForm4.GetInstance().OpenOptions(Nothing, New EventArgs())
             Else
                 MainForm4.GetInstance().StartNewRun(Nothing, New EventArgs())
             End If
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 MainForm15.GetInstance().SaveAs(Nothing, New EventArgs())
                 MainForm15.SetInstance(Nothing)
             Else
@@ -119,7 +119,7 @@ Partial Public NotInheritable Class ExportForm3
         ' differing only in the string before ReportName; keep them in step. LogFileNumber must
         ' refer to a file already open for output, or PrintLine raises an error that goes to
         ' ErrorHandler.
-        If AutoFitCheck.CheckState = CheckState.Checked Then
+        If DetailReportCheck.CheckState = CheckState.Checked Then
             PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
             PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771096014) & ReportBuilder.ReportName & StringTable.GetString(1771166221) & CStr(Now))
             PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771095912) & ReportBuilder.InputLines(ReportBuilder.CurrentIndex))
@@ -131,15 +131,15 @@ Partial Public NotInheritable Class ExportForm3
             PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771120913) & ReportBuilder.Remark)
             PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771095888) & CStr(ReportBuilder.ErrorCode))
             ' CheckState is written as its integer: 0 Unchecked, 1 Checked, 2 Indeterminate.
-            PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771094181) & Convert.ToString(CInt(_notifyCheck.CheckState)))
+            PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771094181) & Convert.ToString(CInt(GetNotify.CheckState)))
             PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
-            If _notifyCheck.CheckState = CheckState.Unchecked Then
+            If GetNotify.CheckState = CheckState.Unchecked Then
                 MainForm4.GetInstance().StartTimedRun(Nothing, New EventArgs())
             Else
                 MainForm4.GetInstance().WriteStatusLog(Nothing, New EventArgs())
             End If
             System.Windows.Forms.Application.DoEvents()
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 MainForm14.GetInstance().ExportWorkbook(Nothing, New EventArgs())
                 MainForm14.SetInstance(Nothing)
             Else
@@ -150,13 +150,13 @@ Partial Public NotInheritable Class ExportForm3
         End If
 
         If WrapCellsCheck.CheckState = CheckState.Checked Then
-            If _notifyCheck.CheckState = CheckState.Unchecked Then
+            If GetNotify.CheckState = CheckState.Unchecked Then
                 MainForm4.GetInstance().OpenSelectedFolder(Nothing, New EventArgs())
             Else
                 MainForm4.GetInstance().OpenAfterClosingSplash(Nothing, New EventArgs())
             End If
             System.Windows.Forms.Application.DoEvents()
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 WorkbookForm4.GetInstance().SaveWorkbook(Nothing, New EventArgs())
                 WorkbookForm4.SetInstance(Nothing)
             Else
@@ -167,13 +167,13 @@ Partial Public NotInheritable Class ExportForm3
         End If
 
         If ItalicCheck.CheckState = CheckState.Checked Then
-            If _notifyCheck.CheckState = CheckState.Unchecked Then
+            If GetNotify.CheckState = CheckState.Unchecked Then
                 MainForm4.GetInstance().OpenLoader(Nothing, New EventArgs())
             Else
                 MainForm4.GetInstance().RunSetup(Nothing, New EventArgs())
             End If
             System.Windows.Forms.Application.DoEvents()
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 WorkbookForm.GetInstance().SaveWorkbook(Nothing, New EventArgs())
                 WorkbookForm.SetInstance(Nothing)
             Else
@@ -184,7 +184,7 @@ Partial Public NotInheritable Class ExportForm3
         End If
 
         If UnderlineCheck.CheckState = CheckState.Checked Then
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 ReportForm2.GetInstance().GenerateReport(Nothing, New EventArgs())
                 ReportForm2.GetInstance().OnSaveAsClick(Nothing, New EventArgs())
                 ReportForm2.SetInstance(Nothing)
@@ -217,7 +217,7 @@ Partial Public NotInheritable Class ExportForm3
         workbookOpened = 0
         copyPending = 0
         If MergeCellsCheck.CheckState = CheckState.Checked Then
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 copyPending = 1
             Else
                 If MergeCellsCheck.CheckState = CheckState.Checked And workbookOpened = 0 Then
@@ -234,7 +234,7 @@ Partial Public NotInheritable Class ExportForm3
         End If
 
         If LockCellsCheck.CheckState = CheckState.Checked Then
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 copyPending = 1
             Else
                 If LockCellsCheck.CheckState = CheckState.Checked And workbookOpened = 0 Then
@@ -256,11 +256,11 @@ Partial Public NotInheritable Class ExportForm3
             End If
         End If
 
-        If _checkTwoCheck.CheckState = CheckState.Checked Then
-            If _optionCheck2.Checked Then
+        If GetCheckTwo.CheckState = CheckState.Checked Then
+            If GetVerbose.Checked Then
                 copyPending = 1
             Else
-                If _checkTwoCheck.CheckState = CheckState.Checked And workbookOpened = 0 Then
+                If GetCheckTwo.CheckState = CheckState.Checked And workbookOpened = 0 Then
                     ExportForm2.GetInstance().OpenWorkbook(Nothing, New EventArgs())
                     System.Windows.Forms.Application.DoEvents()
                     workbookOpened = 1
@@ -272,7 +272,7 @@ Partial Public NotInheritable Class ExportForm3
                     End If
                 Next
             End If
-            ' These lines sit outside the Else above, so they also run when _optionCheck2 is checked.
+            ' These lines sit outside the Else above, so they also run when GetVerbose is checked.
             ' In that case SheetCounter holds whatever an earlier loop or other code left in it.
             System.Windows.Forms.Application.DoEvents()
             ' The search loop leaves SheetCounter at the matching sheet, or at 10 when no name
@@ -319,7 +319,7 @@ Partial Public NotInheritable Class ExportForm3
         End If
 
         If BoldHeadersCheck.CheckState = CheckState.Checked Then
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 ReportForm.GetInstance().SaveReportAs(Nothing, New EventArgs())
                 ReportForm.SetInstance(Nothing)
             Else
@@ -333,7 +333,7 @@ Partial Public NotInheritable Class ExportForm3
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771120905) & ReportBuilder.Tally)
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771120913) & ReportBuilder.Remark)
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771095888) & CStr(ReportBuilder.ErrorCode))
-                PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771094181) & Convert.ToString(CInt(_notifyCheck.CheckState)))
+                PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771094181) & Convert.ToString(CInt(GetNotify.CheckState)))
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
                 MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, New EventArgs())
                 ReportForm.GetInstance().PrintReport(Nothing, New EventArgs())
@@ -344,11 +344,11 @@ Partial Public NotInheritable Class ExportForm3
 
         ' SheetIndex is 0 for a single item and 1 when there are several; the save loop then moves
         ' it through 2 to ItemCount.
-        ReportBuilder.SheetIndex = 0
+        ConfigFileLoader.SheetIndex = 0
         If FreezePanesCheck.CheckState = CheckState.Checked Then
-            If _optionCheck2.Checked Then
+            If GetVerbose.Checked Then
                 If ReportBuilder.ItemCount > 1 Then
-                    ReportBuilder.SheetIndex = 1
+                    ConfigFileLoader.SheetIndex = 1
                 End If
                 MainForm13.GetInstance().OnSaveClick(Nothing, New EventArgs())
                 If ReportBuilder.ItemCount > 1 Then
@@ -357,7 +357,7 @@ Partial Public NotInheritable Class ExportForm3
                     ' each further save.
                     For ReportBuilder.ActiveIndex = 2 To ReportBuilder.ItemCount
                         ' CShort raises an overflow error for values above 32767.
-                        ReportBuilder.SheetIndex = CShort(ReportBuilder.ActiveIndex)
+                        ConfigFileLoader.SheetIndex = CShort(ReportBuilder.ActiveIndex)
                         If Len(ReportBuilder.ItemTexts(ReportBuilder.ActiveIndex)) > 0 Then
                             AppModule.Forms.GetSheetForm().RefreshSheet()
                             MainForm13.GetInstance().OnSaveClick(Nothing, New EventArgs())
@@ -367,7 +367,7 @@ Partial Public NotInheritable Class ExportForm3
                 MainForm13.SetInstance(Nothing)
             Else
                 If ReportBuilder.ItemCount > 1 Then
-                    ReportBuilder.SheetIndex = 1
+                    ConfigFileLoader.SheetIndex = 1
                 End If
                 MainForm4.GetInstance().OpenReports(Nothing, New EventArgs())
                 MainForm13.GetInstance().ExportSheets(ReportBuilder.IsEnabled, ReportBuilder.ExtraNote)
@@ -377,7 +377,7 @@ Partial Public NotInheritable Class ExportForm3
         End If
 
         ' The path is cleared after all report steps, so the next run starts with an empty path.
-        _pathTextBox.Text = String.Empty
+        GetPath.Text = String.Empty
         ReportBuilder.PathText = String.Empty
 
         ' Checked is True for both Checked and Indeterminate, while the report steps above test
@@ -394,7 +394,7 @@ Partial Public NotInheritable Class ExportForm3
         Else
             ReportBuilder.Option02 = 0
         End If
-        If AutoFitCheck.Checked Then
+        If DetailReportCheck.Checked Then
             ReportBuilder.Option03 = 1
         Else
             ReportBuilder.Option03 = 0
@@ -434,7 +434,7 @@ Partial Public NotInheritable Class ExportForm3
         Else
             ReportBuilder.Option10 = 0
         End If
-        If PrintGridCheck.Checked Or _printGridlinesCheck.Checked Then
+        If PrintGridCheck.Checked Or AltPrintGridCheck.Checked Then
             ReportBuilder.Option11 = 1
         Else
             ReportBuilder.Option11 = 0
@@ -481,293 +481,293 @@ ErrorHandler:
     ''' </summary>
     Private Sub NonRunAllRadioButtonActivated(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         ReportBuilder.SettingsChanged = 1
 
     End Sub
 
     ''' <summary>
-    ''' The OptionChanged handlers only color _browseButton; none of them sets SettingsChanged.
+    ''' The OptionChanged handlers only color GetBrowse; none of them sets SettingsChanged.
     ''' </summary>
-    Private Sub OptionChanged01(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FreezePanesCheck.CheckedChanged
+    Private Sub OptionChanged01(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged02(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RightToLeftCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged03(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoFitCheck.CheckedChanged
+    Private Sub OptionChanged02(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged04(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WrapCellsCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged05(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ItalicCheck.CheckedChanged
+    Private Sub OptionChanged03(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged06(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WrapTextCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged07(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowGridCheck.CheckedChanged
+    Private Sub OptionChanged04(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged08(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShowHeadersCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged09(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnderlineCheck.CheckedChanged
+    Private Sub OptionChanged05(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged10(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HiddenRowsCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged11(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintGridCheck.CheckedChanged, _printGridlinesCheck.CheckedChanged
+    Private Sub OptionChanged06(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged12(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PageNumbersCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged13(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MergeCellsCheck.CheckedChanged
+    Private Sub OptionChanged07(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged14(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LockCellsCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged15(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _checkTwoCheck.CheckedChanged
+    Private Sub OptionChanged08(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged16(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EnabledCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged17(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _advancedCheck4.CheckedChanged
+    Private Sub OptionChanged09(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
-
-    End Sub
-
-    Private Sub OptionChanged18(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BoldHeadersCheck.CheckedChanged
-
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged19(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AdvancedCheck.CheckedChanged
+    Private Sub OptionChanged10(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged11(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged12(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged13(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged14(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged15(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged16(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged17(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged18(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
+
+    End Sub
+
+    Private Sub OptionChanged19(ByVal sender As System.Object, ByVal e As System.EventArgs)
+
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
     Private Sub OptionChanged20(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
     ''' <summary>
-    ''' Changes made while IsLoading is nonzero leave _browseButton's color as it is.
+    ''' Changes made while IsLoading is nonzero leave GetBrowse's color as it is.
     ''' </summary>
-    Private Sub SettingChanged01(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IndentTextBox.TextChanged
+    Private Sub SettingChanged01(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged02(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AlignTextBox.TextChanged
+    Private Sub SettingChanged02(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged03(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BorderTextBox.TextChanged
+    Private Sub SettingChanged03(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged04(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorTextBox.TextChanged
+    Private Sub SettingChanged04(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged05(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FontSizeTextBox.TextChanged
+    Private Sub SettingChanged05(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged06(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RangeTextBox.TextChanged
+    Private Sub SettingChanged06(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged07(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetTime.TextChanged
+    Private Sub SettingChanged07(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged08(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _dateTextBox.TextChanged
+    Private Sub SettingChanged08(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged09(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetSize.TextChanged
+    Private Sub SettingChanged09(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged10(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GetComment.TextChanged
+    Private Sub SettingChanged10(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged11(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TitleTextBox.TextChanged
+    Private Sub SettingChanged11(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged12(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _nameTextBox.TextChanged
+    Private Sub SettingChanged12(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged13(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FormatTextBox.TextChanged
+    Private Sub SettingChanged13(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged14(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SheetNameTextBox.TextChanged
+    Private Sub SettingChanged14(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged15(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColumnTextBox.TextChanged
+    Private Sub SettingChanged15(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged16(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RowTextBox.TextChanged
+    Private Sub SettingChanged16(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged17(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HeightTextBox.TextChanged
+    Private Sub SettingChanged17(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged18(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WidthTextBox.TextChanged
+    Private Sub SettingChanged18(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged19(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelTextBox.TextChanged
+    Private Sub SettingChanged19(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
 
-    Private Sub SettingChanged20(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NoteTextBox.TextChanged
+    Private Sub SettingChanged20(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         If ReportBuilder.IsLoading = 0 Then
-            _browseButton.BackColor = System.Drawing.Color.OrangeRed
+            GetBrowse.BackColor = System.Drawing.Color.OrangeRed
         End If
 
     End Sub
@@ -804,21 +804,21 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub OptionChanged21(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _advancedCheck3.CheckedChanged
+    Private Sub OptionChanged21(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
     Private Sub OptionChanged22(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
-    Private Sub OptionChanged23(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _notifyCheck.CheckedChanged
+    Private Sub OptionChanged23(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        _browseButton.BackColor = System.Drawing.Color.OrangeRed
+        GetBrowse.BackColor = System.Drawing.Color.OrangeRed
 
     End Sub
 
@@ -829,9 +829,9 @@ ErrorHandler:
     ''' Only checking the box sets the texts; unchecking leaves them. Text0 and Text12 to Text19 are
     ''' set in ReportBuilder first and then copied to the boxes, so both hold the same defaults.
     ''' </summary>
-    Private Sub CompressCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _compressCheck.CheckedChanged
+    Private Sub CompressCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        If _compressCheck.Checked Then
+        If GetCompress.Checked Then
             ReportBuilder.Text0 = StringTable.GetString(1771154326)
             ReportBuilder.Text12 = StringTable.GetString(1771154431)
             ReportBuilder.Text13 = StringTable.GetString(1771154368)
@@ -842,7 +842,7 @@ ErrorHandler:
             ReportBuilder.Text18 = StringTable.GetString(1771154265)
             ReportBuilder.Text19 = StringTable.GetString(1771152568)
             IndentTextBox.Text = ReportBuilder.Text0
-            FormatTextBox.Text = ReportBuilder.Text12
+            CaptionTextBox.Text = ReportBuilder.Text12
             SheetNameTextBox.Text = ReportBuilder.Text13
             ColumnTextBox.Text = ReportBuilder.Text14
             RowTextBox.Text = ReportBuilder.Text15
@@ -854,16 +854,16 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub LogCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _exportCheck5.CheckedChanged
+    Private Sub LogCheckChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ' RunButtonClick sets IsEnabled to False before reading it, replacing the value stored
         ' here.
-        ReportBuilder.IsEnabled = _exportCheck5.Checked
+        ReportBuilder.IsEnabled = GetLog.Checked
 
     End Sub
 
-    Private Sub OpenOutputFolder(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _refreshButton.Click
-        ' ExtraNote follows _exportTextBox through OutputFolderTextChanged, so this opens the
+    Private Sub OpenOutputFolder(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' ExtraNote follows OutputFolderTextBox through OutputFolderTextChanged, so this opens the
         ' folder currently typed.
         Dim folderPath As String = ReportBuilder.ExtraNote
 
@@ -877,9 +877,9 @@ ErrorHandler:
 
     End Sub
 
-    Private Sub OutputFolderTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _exportTextBox.TextChanged
+    Private Sub OutputFolderTextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        ReportBuilder.ExtraNote = _exportTextBox.Text
+        ReportBuilder.ExtraNote = OutputFolderTextBox.Text
 
     End Sub
 

@@ -14,17 +14,17 @@ Partial Class ExportForm3
         Me.GetUser = New System.Windows.Forms.TextBox()
         Me.Txtl11Cityo = New System.Windows.Forms.TextBox()
         Me.Txtl10Stateo = New System.Windows.Forms.TextBox()
-        Me._excludeTextBox = New System.Windows.Forms.TextBox()
-        Me._extensionTextBox = New System.Windows.Forms.TextBox()
+        Me.GetFilter = New System.Windows.Forms.TextBox()
+        Me.GetExtension = New System.Windows.Forms.TextBox()
         Me.Txtl7Addresstwoo = New System.Windows.Forms.TextBox()
-        Me._nameTextBox = New System.Windows.Forms.TextBox()
-        Me.TitleTextBox = New System.Windows.Forms.TextBox()
+        Me.GetName = New System.Windows.Forms.TextBox()
+        Me.GetTitle = New System.Windows.Forms.TextBox()
         Me.GetComment = New System.Windows.Forms.TextBox()
         Me.GetSize = New System.Windows.Forms.TextBox()
-        Me._dateTextBox = New System.Windows.Forms.TextBox()
+        Me.GetDate = New System.Windows.Forms.TextBox()
         Me.GetTime = New System.Windows.Forms.TextBox()
-        Me._hostTextBox = New System.Windows.Forms.TextBox()
-        Me._modeComboBox = New System.Windows.Forms.ComboBox()
+        Me.GetHost = New System.Windows.Forms.TextBox()
+        Me.Txtl13Emailo = New System.Windows.Forms.ComboBox()
         Me.Txtl16Extrafiveo = New System.Windows.Forms.TextBox()
         Me.FilterTextBox = New System.Windows.Forms.TextBox()
         Me.SearchTextBox = New System.Windows.Forms.TextBox()
@@ -35,9 +35,9 @@ Partial Class ExportForm3
         Me.FooterTextBox = New System.Windows.Forms.TextBox()
         Me.PrefixTextBox = New System.Windows.Forms.TextBox()
         Me.SuffixTextBox = New System.Windows.Forms.TextBox()
-        Me.SeparatorTextBox = New System.Windows.Forms.TextBox()
+        Me.Txtl8Dl = New System.Windows.Forms.TextBox()
         Me.MaxValueTextBox = New System.Windows.Forms.TextBox()
-        Me.MinValueTextBox = New System.Windows.Forms.TextBox()
+        Me.Txtl1No = New System.Windows.Forms.TextBox()
         Me.DefaultTextBox = New System.Windows.Forms.TextBox()
         Me.NoteTextBox = New System.Windows.Forms.TextBox()
         Me.LabelTextBox = New System.Windows.Forms.TextBox()
@@ -47,7 +47,7 @@ Partial Class ExportForm3
         Me.ColumnTextBox = New System.Windows.Forms.TextBox()
         Me.SheetNameTextBox = New System.Windows.Forms.TextBox()
         Me.FormatTextBox = New System.Windows.Forms.TextBox()
-        Me.RangeTextBox = New System.Windows.Forms.TextBox()
+        Me.OverallExactTextBox = New System.Windows.Forms.TextBox()
         Me.FontSizeTextBox = New System.Windows.Forms.TextBox()
         Me.ColorTextBox = New System.Windows.Forms.TextBox()
         Me.BorderTextBox = New System.Windows.Forms.TextBox()
@@ -62,14 +62,14 @@ Partial Class ExportForm3
         Me.MainMenu = New System.Windows.Forms.MenuStrip()
         Me.FileMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EditMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me._exitMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GetExit = New System.Windows.Forms.ToolStripMenuItem()
         Me.ShowGridCheck = New System.Windows.Forms.CheckBox()
         Me.OptionsGroup = New System.Windows.Forms.GroupBox()
-        Me._enableFilterCheck = New System.Windows.Forms.CheckBox()
-        Me._checkTwoCheck = New System.Windows.Forms.CheckBox()
+        Me.GetEnableFilter = New System.Windows.Forms.CheckBox()
+        Me.GetCheckTwo = New System.Windows.Forms.CheckBox()
         Me.FreezePanesCheck = New System.Windows.Forms.CheckBox()
         Me.PrintGridCheck = New System.Windows.Forms.CheckBox()
-        Me.PageNumbersCheck = New System.Windows.Forms.CheckBox()
+        Me.Chkp19Supplyp = New System.Windows.Forms.CheckBox()
         Me.HiddenRowsCheck = New System.Windows.Forms.CheckBox()
         Me.BoldHeadersCheck = New System.Windows.Forms.CheckBox()
         Me.ItalicCheck = New System.Windows.Forms.CheckBox()
@@ -83,45 +83,45 @@ Partial Class ExportForm3
         Me.ValueLabel = New System.Windows.Forms.Label()
         Me.RightToLeftCheck = New System.Windows.Forms.CheckBox()
         Me.PreviewGroup = New System.Windows.Forms.GroupBox()
-        Me.AdvancedCheck = New System.Windows.Forms.CheckBox()
+        Me.Chkp6Itemnamep = New System.Windows.Forms.CheckBox()
         Me.EnabledCheck = New System.Windows.Forms.CheckBox()
-        Me._advancedCheck3 = New System.Windows.Forms.CheckBox()
-        Me._advancedCheck4 = New System.Windows.Forms.CheckBox()
-        Me._advancedLabel = New System.Windows.Forms.Label()
-        Me._exportGroup = New System.Windows.Forms.GroupBox()
-        Me._archiveCheck = New System.Windows.Forms.CheckBox()
-        Me._exportCheck1 = New System.Windows.Forms.CheckBox()
-        Me._exportLabel = New System.Windows.Forms.Label()
-        Me._deleteCheck = New System.Windows.Forms.CheckBox()
-        Me._browseButton = New System.Windows.Forms.Button()
-        Me._pathTextBox = New System.Windows.Forms.TextBox()
-        Me._pathLabel = New System.Windows.Forms.Label()
-        Me._pathCheck = New System.Windows.Forms.CheckBox()
+        Me.Chkpsettingcbp = New System.Windows.Forms.CheckBox()
+        Me.GetHideOnClose = New System.Windows.Forms.CheckBox()
+        Me.GetStatus = New System.Windows.Forms.Label()
+        Me.GetOptions = New System.Windows.Forms.GroupBox()
+        Me.GetArchive = New System.Windows.Forms.CheckBox()
+        Me.GetFlag = New System.Windows.Forms.CheckBox()
+        Me.GetHint = New System.Windows.Forms.Label()
+        Me.GetDelete = New System.Windows.Forms.CheckBox()
+        Me.GetBrowse = New System.Windows.Forms.Button()
+        Me.GetPath = New System.Windows.Forms.TextBox()
+        Me.Btnp2Submit = New System.Windows.Forms.Label()
+        Me.Txtp2Extractsymbol = New System.Windows.Forms.CheckBox()
         Me.GetSave = New System.Windows.Forms.Button()
-        Me._notifyCheck = New System.Windows.Forms.CheckBox()
-        Me._optionCheck2 = New System.Windows.Forms.CheckBox()
-        Me._readOnlyCheck = New System.Windows.Forms.CheckBox()
-        Me._hiddenCheck = New System.Windows.Forms.CheckBox()
-        Me._portTextBox = New System.Windows.Forms.TextBox()
-        Me._optionCheck3 = New System.Windows.Forms.CheckBox()
-        Me._checkOneCheck = New System.Windows.Forms.CheckBox()
-        Me._enableSearchCheck = New System.Windows.Forms.CheckBox()
-        Me._compressCheck = New System.Windows.Forms.CheckBox()
-        Me._directoryEntry = New System.DirectoryServices.DirectoryEntry()
-        Me._exportCheck5 = New System.Windows.Forms.CheckBox()
-        Me._exportTextBox = New System.Windows.Forms.TextBox()
-        Me._refreshButton = New System.Windows.Forms.Button()
-        Me._fileWatcher = New System.IO.FileSystemWatcher()
-        Me._secondDataSource = New PrintableWorkbookView()
-        Me._firstDataSource = New PrintableWorkbookView()
+        Me.GetNotify = New System.Windows.Forms.CheckBox()
+        Me.GetVerbose = New System.Windows.Forms.CheckBox()
+        Me.GetReadOnly = New System.Windows.Forms.CheckBox()
+        Me.GetHidden = New System.Windows.Forms.CheckBox()
+        Me.GetPort = New System.Windows.Forms.TextBox()
+        Me.GetSsl = New System.Windows.Forms.CheckBox()
+        Me.GetCheckOne = New System.Windows.Forms.CheckBox()
+        Me.GetEnableSearch = New System.Windows.Forms.CheckBox()
+        Me.GetCompress = New System.Windows.Forms.CheckBox()
+        Me.DirectoryEntry1 = New System.DirectoryServices.DirectoryEntry()
+        Me.GetLog = New System.Windows.Forms.CheckBox()
+        Me.Txtrefreshsubbtn = New System.Windows.Forms.TextBox()
+        Me.GetRefresh = New System.Windows.Forms.Button()
+        Me.FileSystemWatcher1 = New System.IO.FileSystemWatcher()
+        Me.GetSecondaryRule = New PrintableWorkbookView()
+        Me.GetPrimaryRule = New PrintableWorkbookView()
         Me.ReportKindCheck = New System.Windows.Forms.CheckBox()
-        Me._printGridlinesCheck = New System.Windows.Forms.CheckBox()
+        Me.AltPrintGridCheck = New System.Windows.Forms.CheckBox()
         Me.InputGroup.SuspendLayout()
         Me.MainMenu.SuspendLayout()
         Me.OptionsGroup.SuspendLayout()
         Me.PreviewGroup.SuspendLayout()
-        Me._exportGroup.SuspendLayout()
-        CType(Me._fileWatcher, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.GetOptions.SuspendLayout()
+        CType(Me.FileSystemWatcher1, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'RunButton
@@ -150,17 +150,17 @@ Partial Class ExportForm3
         Me.InputGroup.Controls.Add(Me.GetUser)
         Me.InputGroup.Controls.Add(Me.Txtl11Cityo)
         Me.InputGroup.Controls.Add(Me.Txtl10Stateo)
-        Me.InputGroup.Controls.Add(Me._excludeTextBox)
-        Me.InputGroup.Controls.Add(Me._extensionTextBox)
+        Me.InputGroup.Controls.Add(Me.GetFilter)
+        Me.InputGroup.Controls.Add(Me.GetExtension)
         Me.InputGroup.Controls.Add(Me.Txtl7Addresstwoo)
-        Me.InputGroup.Controls.Add(Me._nameTextBox)
-        Me.InputGroup.Controls.Add(Me.TitleTextBox)
+        Me.InputGroup.Controls.Add(Me.GetName)
+        Me.InputGroup.Controls.Add(Me.GetTitle)
         Me.InputGroup.Controls.Add(Me.GetComment)
         Me.InputGroup.Controls.Add(Me.GetSize)
-        Me.InputGroup.Controls.Add(Me._dateTextBox)
+        Me.InputGroup.Controls.Add(Me.GetDate)
         Me.InputGroup.Controls.Add(Me.GetTime)
-        Me.InputGroup.Controls.Add(Me._hostTextBox)
-        Me.InputGroup.Controls.Add(Me._modeComboBox)
+        Me.InputGroup.Controls.Add(Me.GetHost)
+        Me.InputGroup.Controls.Add(Me.Txtl13Emailo)
         Me.InputGroup.Controls.Add(Me.Txtl16Extrafiveo)
         Me.InputGroup.Controls.Add(Me.FilterTextBox)
         Me.InputGroup.Controls.Add(Me.SearchTextBox)
@@ -171,9 +171,9 @@ Partial Class ExportForm3
         Me.InputGroup.Controls.Add(Me.FooterTextBox)
         Me.InputGroup.Controls.Add(Me.PrefixTextBox)
         Me.InputGroup.Controls.Add(Me.SuffixTextBox)
-        Me.InputGroup.Controls.Add(Me.SeparatorTextBox)
+        Me.InputGroup.Controls.Add(Me.Txtl8Dl)
         Me.InputGroup.Controls.Add(Me.MaxValueTextBox)
-        Me.InputGroup.Controls.Add(Me.MinValueTextBox)
+        Me.InputGroup.Controls.Add(Me.Txtl1No)
         Me.InputGroup.Controls.Add(Me.DefaultTextBox)
         Me.InputGroup.Controls.Add(Me.NoteTextBox)
         Me.InputGroup.Controls.Add(Me.LabelTextBox)
@@ -183,7 +183,7 @@ Partial Class ExportForm3
         Me.InputGroup.Controls.Add(Me.ColumnTextBox)
         Me.InputGroup.Controls.Add(Me.SheetNameTextBox)
         Me.InputGroup.Controls.Add(Me.FormatTextBox)
-        Me.InputGroup.Controls.Add(Me.RangeTextBox)
+        Me.InputGroup.Controls.Add(Me.OverallExactTextBox)
         Me.InputGroup.Controls.Add(Me.FontSizeTextBox)
         Me.InputGroup.Controls.Add(Me.ColorTextBox)
         Me.InputGroup.Controls.Add(Me.BorderTextBox)
@@ -224,21 +224,21 @@ Partial Class ExportForm3
         Me.Txtl10Stateo.TabIndex = 115
         Me.Txtl10Stateo.Text = "State No"
         '
-        '_excludeTextBox
+        'GetFilter
         '
-        Me._excludeTextBox.Location = New System.Drawing.Point(7, 241)
-        Me._excludeTextBox.Name = "Txtl9Countryo"
-        Me._excludeTextBox.Size = New System.Drawing.Size(69, 19)
-        Me._excludeTextBox.TabIndex = 114
-        Me._excludeTextBox.Text = "Country No"
+        Me.GetFilter.Location = New System.Drawing.Point(7, 241)
+        Me.GetFilter.Name = "Txtl9Countryo"
+        Me.GetFilter.Size = New System.Drawing.Size(69, 19)
+        Me.GetFilter.TabIndex = 114
+        Me.GetFilter.Text = "Country No"
         '
-        '_extensionTextBox
+        'GetExtension
         '
-        Me._extensionTextBox.Location = New System.Drawing.Point(7, 161)
-        Me._extensionTextBox.Name = "Txtl8Addressthree"
-        Me._extensionTextBox.Size = New System.Drawing.Size(69, 19)
-        Me._extensionTextBox.TabIndex = 113
-        Me._extensionTextBox.Text = "Address Three"
+        Me.GetExtension.Location = New System.Drawing.Point(7, 161)
+        Me.GetExtension.Name = "Txtl8Addressthree"
+        Me.GetExtension.Size = New System.Drawing.Size(69, 19)
+        Me.GetExtension.TabIndex = 113
+        Me.GetExtension.Text = "Address Three"
         '
         'Txtl7Addresstwoo
         '
@@ -248,19 +248,19 @@ Partial Class ExportForm3
         Me.Txtl7Addresstwoo.TabIndex = 112
         Me.Txtl7Addresstwoo.Text = "Address Two"
         '
-        '_nameTextBox
+        'GetName
         '
-        Me._nameTextBox.Location = New System.Drawing.Point(84, 261)
-        Me._nameTextBox.Name = "Txtl6Addressoneo"
-        Me._nameTextBox.Size = New System.Drawing.Size(247, 19)
-        Me._nameTextBox.TabIndex = 111
+        Me.GetName.Location = New System.Drawing.Point(84, 261)
+        Me.GetName.Name = "Txtl6Addressoneo"
+        Me.GetName.Size = New System.Drawing.Size(247, 19)
+        Me.GetName.TabIndex = 111
         '
-        'TitleTextBox
+        'GetTitle
         '
-        Me.TitleTextBox.Location = New System.Drawing.Point(84, 241)
-        Me.TitleTextBox.Name = "Txtl5Contactpersono"
-        Me.TitleTextBox.Size = New System.Drawing.Size(247, 19)
-        Me.TitleTextBox.TabIndex = 110
+        Me.GetTitle.Location = New System.Drawing.Point(84, 241)
+        Me.GetTitle.Name = "Txtl5Contactpersono"
+        Me.GetTitle.Size = New System.Drawing.Size(247, 19)
+        Me.GetTitle.TabIndex = 110
         '
         'GetComment
         '
@@ -276,12 +276,12 @@ Partial Class ExportForm3
         Me.GetSize.Size = New System.Drawing.Size(247, 19)
         Me.GetSize.TabIndex = 108
         '
-        '_dateTextBox
+        'GetDate
         '
-        Me._dateTextBox.Location = New System.Drawing.Point(84, 181)
-        Me._dateTextBox.Name = "Txtl2Companynameo"
-        Me._dateTextBox.Size = New System.Drawing.Size(247, 19)
-        Me._dateTextBox.TabIndex = 107
+        Me.GetDate.Location = New System.Drawing.Point(84, 181)
+        Me.GetDate.Name = "Txtl2Companynameo"
+        Me.GetDate.Size = New System.Drawing.Size(247, 19)
+        Me.GetDate.TabIndex = 107
         '
         'GetTime
         '
@@ -290,22 +290,22 @@ Partial Class ExportForm3
         Me.GetTime.Size = New System.Drawing.Size(247, 19)
         Me.GetTime.TabIndex = 106
         '
-        '_hostTextBox
+        'GetHost
         '
-        Me._hostTextBox.Location = New System.Drawing.Point(6, 15)
-        Me._hostTextBox.Name = "Txtl14Telephoneo"
-        Me._hostTextBox.Size = New System.Drawing.Size(69, 19)
-        Me._hostTextBox.TabIndex = 105
-        Me._hostTextBox.Text = "Warehouse"
+        Me.GetHost.Location = New System.Drawing.Point(6, 15)
+        Me.GetHost.Name = "Txtl14Telephoneo"
+        Me.GetHost.Size = New System.Drawing.Size(69, 19)
+        Me.GetHost.TabIndex = 105
+        Me.GetHost.Text = "Warehouse"
         '
-        '_modeComboBox
+        'Txtl13Emailo
         '
-        Me._modeComboBox.FormattingEnabled = True
-        Me._modeComboBox.Location = New System.Drawing.Point(82, 15)
-        Me._modeComboBox.Name = "_modeComboBox"
-        Me._modeComboBox.Size = New System.Drawing.Size(247, 21)
-        Me._modeComboBox.TabIndex = 104
-        Me._modeComboBox.Text = "Enter Your Warehouse Here"
+        Me.Txtl13Emailo.FormattingEnabled = True
+        Me.Txtl13Emailo.Location = New System.Drawing.Point(82, 15)
+        Me.Txtl13Emailo.Name = "Txtl13Emailo"
+        Me.Txtl13Emailo.Size = New System.Drawing.Size(247, 21)
+        Me.Txtl13Emailo.TabIndex = 104
+        Me.Txtl13Emailo.Text = "Enter Your Warehouse Here"
         '
         'Txtl16Extrafiveo
         '
@@ -388,13 +388,13 @@ Partial Class ExportForm3
         Me.SuffixTextBox.Text = "Revenue Code"
         Me.SuffixTextBox.Visible = False
         '
-        'SeparatorTextBox
+        'Txtl8Dl
         '
-        Me.SeparatorTextBox.Location = New System.Drawing.Point(6, 97)
-        Me.SeparatorTextBox.Name = "SeparatorTextBox"
-        Me.SeparatorTextBox.Size = New System.Drawing.Size(69, 19)
-        Me.SeparatorTextBox.TabIndex = 93
-        Me.SeparatorTextBox.Text = "DL Number"
+        Me.Txtl8Dl.Location = New System.Drawing.Point(6, 97)
+        Me.Txtl8Dl.Name = "Txtl8Dl"
+        Me.Txtl8Dl.Size = New System.Drawing.Size(69, 19)
+        Me.Txtl8Dl.TabIndex = 93
+        Me.Txtl8Dl.Text = "DL Number"
         '
         'MaxValueTextBox
         '
@@ -404,13 +404,13 @@ Partial Class ExportForm3
         Me.MaxValueTextBox.TabIndex = 92
         Me.MaxValueTextBox.Text = "CIN"
         '
-        'MinValueTextBox
+        'Txtl1No
         '
-        Me.MinValueTextBox.Location = New System.Drawing.Point(6, 57)
-        Me.MinValueTextBox.Name = "MinValueTextBox"
-        Me.MinValueTextBox.Size = New System.Drawing.Size(69, 19)
-        Me.MinValueTextBox.TabIndex = 91
-        Me.MinValueTextBox.Text = "PAN No"
+        Me.Txtl1No.Location = New System.Drawing.Point(6, 57)
+        Me.Txtl1No.Name = "Txtl1No"
+        Me.Txtl1No.Size = New System.Drawing.Size(69, 19)
+        Me.Txtl1No.TabIndex = 91
+        Me.Txtl1No.Text = "PAN No"
         '
         'DefaultTextBox
         '
@@ -484,13 +484,13 @@ Partial Class ExportForm3
         Me.FormatTextBox.TabIndex = 81
         Me.FormatTextBox.Text = ""
         '
-        'RangeTextBox
+        'OverallExactTextBox
         '
-        Me.RangeTextBox.Location = New System.Drawing.Point(83, 137)
-        Me.RangeTextBox.Name = "RangeTextBox"
-        Me.RangeTextBox.Size = New System.Drawing.Size(247, 19)
-        Me.RangeTextBox.TabIndex = 80
-        Me.RangeTextBox.Text = ""
+        Me.OverallExactTextBox.Location = New System.Drawing.Point(83, 137)
+        Me.OverallExactTextBox.Name = "OverallExactTextBox"
+        Me.OverallExactTextBox.Size = New System.Drawing.Size(247, 19)
+        Me.OverallExactTextBox.TabIndex = 80
+        Me.OverallExactTextBox.Text = ""
         '
         'FontSizeTextBox
         '
@@ -578,7 +578,7 @@ Partial Class ExportForm3
         'MainMenu
         '
         Me.MainMenu.ImageScalingSize = New System.Drawing.Size(20, 20)
-        Me.MainMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenuItem, Me.EditMenuItem, Me._exitMenuItem})
+        Me.MainMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenuItem, Me.EditMenuItem, Me.GetExit})
         Me.MainMenu.Location = New System.Drawing.Point(0, 0)
         Me.MainMenu.Name = "MenuStrip1"
         Me.MainMenu.Padding = New System.Windows.Forms.Padding(4, 2, 0, 2)
@@ -597,11 +597,11 @@ Partial Class ExportForm3
         Me.EditMenuItem.Size = New System.Drawing.Size(44, 20)
         Me.EditMenuItem.Text = "Warn"
         '
-        '_exitMenuItem
+        'GetExit
         '
-        Me._exitMenuItem.Name = "SettingsToolStripMenuItem"
-        Me._exitMenuItem.Size = New System.Drawing.Size(93, 20)
-        Me._exitMenuItem.Text = "Menu -Setting"
+        Me.GetExit.Name = "SettingsToolStripMenuItem"
+        Me.GetExit.Size = New System.Drawing.Size(93, 20)
+        Me.GetExit.Text = "Menu -Setting"
         '
         'ShowGridCheck
         '
@@ -617,11 +617,11 @@ Partial Class ExportForm3
         '
         Me.OptionsGroup.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.OptionsGroup.BackColor = System.Drawing.Color.DimGray
-        Me.OptionsGroup.Controls.Add(Me._enableFilterCheck)
-        Me.OptionsGroup.Controls.Add(Me._checkTwoCheck)
+        Me.OptionsGroup.Controls.Add(Me.GetEnableFilter)
+        Me.OptionsGroup.Controls.Add(Me.GetCheckTwo)
         Me.OptionsGroup.Controls.Add(Me.FreezePanesCheck)
         Me.OptionsGroup.Controls.Add(Me.PrintGridCheck)
-        Me.OptionsGroup.Controls.Add(Me.PageNumbersCheck)
+        Me.OptionsGroup.Controls.Add(Me.Chkp19Supplyp)
         Me.OptionsGroup.Controls.Add(Me.HiddenRowsCheck)
         Me.OptionsGroup.Controls.Add(Me.BoldHeadersCheck)
         Me.OptionsGroup.Controls.Add(Me.ItalicCheck)
@@ -644,27 +644,27 @@ Partial Class ExportForm3
         Me.OptionsGroup.TabStop = False
         Me.OptionsGroup.Text = "Fill The ""Amazon Sheet"" Cloumns,Then click on this button"
         '
-        '_enableFilterCheck
+        'GetEnableFilter
         '
-        Me._enableFilterCheck.AutoSize = True
-        Me._enableFilterCheck.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._enableFilterCheck.ForeColor = System.Drawing.Color.White
-        Me._enableFilterCheck.Location = New System.Drawing.Point(112, 252)
-        Me._enableFilterCheck.Name = "Chkp23Igstp"
-        Me._enableFilterCheck.Size = New System.Drawing.Size(83, 17)
-        Me._enableFilterCheck.TabIndex = 122
-        Me._enableFilterCheck.Text = "IGST(ItemTc)"
-        Me._enableFilterCheck.UseVisualStyleBackColor = True
+        Me.GetEnableFilter.AutoSize = True
+        Me.GetEnableFilter.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GetEnableFilter.ForeColor = System.Drawing.Color.White
+        Me.GetEnableFilter.Location = New System.Drawing.Point(112, 252)
+        Me.GetEnableFilter.Name = "Chkp23Igstp"
+        Me.GetEnableFilter.Size = New System.Drawing.Size(83, 17)
+        Me.GetEnableFilter.TabIndex = 122
+        Me.GetEnableFilter.Text = "IGST(ItemTc)"
+        Me.GetEnableFilter.UseVisualStyleBackColor = True
         '
-        '_checkTwoCheck
+        'GetCheckTwo
         '
-        Me._checkTwoCheck.AutoSize = True
-        Me._checkTwoCheck.Location = New System.Drawing.Point(14, 317)
-        Me._checkTwoCheck.Name = "Chkp22Cgstp"
-        Me._checkTwoCheck.Size = New System.Drawing.Size(82, 17)
-        Me._checkTwoCheck.TabIndex = 103
-        Me._checkTwoCheck.Text = "CGST(ItemTc)"
-        Me._checkTwoCheck.UseVisualStyleBackColor = True
+        Me.GetCheckTwo.AutoSize = True
+        Me.GetCheckTwo.Location = New System.Drawing.Point(14, 317)
+        Me.GetCheckTwo.Name = "Chkp22Cgstp"
+        Me.GetCheckTwo.Size = New System.Drawing.Size(82, 17)
+        Me.GetCheckTwo.TabIndex = 103
+        Me.GetCheckTwo.Text = "CGST(ItemTc)"
+        Me.GetCheckTwo.UseVisualStyleBackColor = True
         '
         'FreezePanesCheck
         '
@@ -686,15 +686,15 @@ Partial Class ExportForm3
         Me.PrintGridCheck.Text = "Utgst(ItemTc)"
         Me.PrintGridCheck.UseVisualStyleBackColor = True
         '
-        'PageNumbersCheck
+        'Chkp19Supplyp
         '
-        Me.PageNumbersCheck.AutoSize = True
-        Me.PageNumbersCheck.Location = New System.Drawing.Point(16, 226)
-        Me.PageNumbersCheck.Name = "PageNumbersCheck"
-        Me.PageNumbersCheck.Size = New System.Drawing.Size(106, 17)
-        Me.PageNumbersCheck.TabIndex = 101
-        Me.PageNumbersCheck.Text = "SupplyType"
-        Me.PageNumbersCheck.UseVisualStyleBackColor = True
+        Me.Chkp19Supplyp.AutoSize = True
+        Me.Chkp19Supplyp.Location = New System.Drawing.Point(16, 226)
+        Me.Chkp19Supplyp.Name = "Chkp19Supplyp"
+        Me.Chkp19Supplyp.Size = New System.Drawing.Size(106, 17)
+        Me.Chkp19Supplyp.TabIndex = 101
+        Me.Chkp19Supplyp.Text = "SupplyType"
+        Me.Chkp19Supplyp.UseVisualStyleBackColor = True
         '
         'HiddenRowsCheck
         '
@@ -818,11 +818,11 @@ Partial Class ExportForm3
         '
         Me.PreviewGroup.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
         Me.PreviewGroup.BackColor = System.Drawing.Color.DimGray
-        Me.PreviewGroup.Controls.Add(Me.AdvancedCheck)
+        Me.PreviewGroup.Controls.Add(Me.Chkp6Itemnamep)
         Me.PreviewGroup.Controls.Add(Me.EnabledCheck)
-        Me.PreviewGroup.Controls.Add(Me._advancedCheck3)
-        Me.PreviewGroup.Controls.Add(Me._advancedCheck4)
-        Me.PreviewGroup.Controls.Add(Me._advancedLabel)
+        Me.PreviewGroup.Controls.Add(Me.Chkpsettingcbp)
+        Me.PreviewGroup.Controls.Add(Me.GetHideOnClose)
+        Me.PreviewGroup.Controls.Add(Me.GetStatus)
         Me.PreviewGroup.Controls.Add(Me.RightToLeftCheck)
         Me.PreviewGroup.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.8!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.PreviewGroup.ForeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
@@ -834,15 +834,15 @@ Partial Class ExportForm3
         Me.PreviewGroup.TabStop = False
         Me.PreviewGroup.Text = "Excel Report"
         '
-        'AdvancedCheck
+        'Chkp6Itemnamep
         '
-        Me.AdvancedCheck.AutoSize = True
-        Me.AdvancedCheck.Location = New System.Drawing.Point(9, 80)
-        Me.AdvancedCheck.Name = "AdvancedCheck"
-        Me.AdvancedCheck.Size = New System.Drawing.Size(107, 17)
-        Me.AdvancedCheck.TabIndex = 109
-        Me.AdvancedCheck.Text = "Item Quantity"
-        Me.AdvancedCheck.UseVisualStyleBackColor = True
+        Me.Chkp6Itemnamep.AutoSize = True
+        Me.Chkp6Itemnamep.Location = New System.Drawing.Point(9, 80)
+        Me.Chkp6Itemnamep.Name = "Chkp6Itemnamep"
+        Me.Chkp6Itemnamep.Size = New System.Drawing.Size(107, 17)
+        Me.Chkp6Itemnamep.TabIndex = 109
+        Me.Chkp6Itemnamep.Text = "Item Quantity"
+        Me.Chkp6Itemnamep.UseVisualStyleBackColor = True
         '
         'EnabledCheck
         '
@@ -854,149 +854,149 @@ Partial Class ExportForm3
         Me.EnabledCheck.Text = "Item name"
         Me.EnabledCheck.UseVisualStyleBackColor = True
         '
-        '_advancedCheck3
+        'Chkpsettingcbp
         '
-        Me._advancedCheck3.AutoSize = True
-        Me._advancedCheck3.Location = New System.Drawing.Point(10, 57)
-        Me._advancedCheck3.Name = "_advancedCheck3"
-        Me._advancedCheck3.Size = New System.Drawing.Size(102, 17)
-        Me._advancedCheck3.TabIndex = 110
-        Me._advancedCheck3.Text = "Sku(product)"
-        Me._advancedCheck3.UseVisualStyleBackColor = True
+        Me.Chkpsettingcbp.AutoSize = True
+        Me.Chkpsettingcbp.Location = New System.Drawing.Point(10, 57)
+        Me.Chkpsettingcbp.Name = "Chkpsettingcbp"
+        Me.Chkpsettingcbp.Size = New System.Drawing.Size(102, 17)
+        Me.Chkpsettingcbp.TabIndex = 110
+        Me.Chkpsettingcbp.Text = "Sku(product)"
+        Me.Chkpsettingcbp.UseVisualStyleBackColor = True
         '
-        '_advancedCheck4
+        'GetHideOnClose
         '
-        Me._advancedCheck4.AutoSize = True
-        Me._advancedCheck4.Location = New System.Drawing.Point(9, 37)
-        Me._advancedCheck4.Name = "Lblp0Title"
-        Me._advancedCheck4.Size = New System.Drawing.Size(75, 17)
-        Me._advancedCheck4.TabIndex = 108
-        Me._advancedCheck4.Text = "Order Date"
-        Me._advancedCheck4.UseVisualStyleBackColor = True
+        Me.GetHideOnClose.AutoSize = True
+        Me.GetHideOnClose.Location = New System.Drawing.Point(9, 37)
+        Me.GetHideOnClose.Name = "Lblp0Title"
+        Me.GetHideOnClose.Size = New System.Drawing.Size(75, 17)
+        Me.GetHideOnClose.TabIndex = 108
+        Me.GetHideOnClose.Text = "Order Date"
+        Me.GetHideOnClose.UseVisualStyleBackColor = True
         '
-        '_advancedLabel
+        'GetStatus
         '
-        Me._advancedLabel.AutoSize = True
-        Me._advancedLabel.Location = New System.Drawing.Point(11, 380)
-        Me._advancedLabel.Name = "ChkP3Eligible"
-        Me._advancedLabel.Size = New System.Drawing.Size(0, 13)
-        Me._advancedLabel.TabIndex = 74
+        Me.GetStatus.AutoSize = True
+        Me.GetStatus.Location = New System.Drawing.Point(11, 380)
+        Me.GetStatus.Name = "ChkP3Eligible"
+        Me.GetStatus.Size = New System.Drawing.Size(0, 13)
+        Me.GetStatus.TabIndex = 74
         '
-        '_exportGroup
+        'GetOptions
         '
-        Me._exportGroup.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
-        Me._exportGroup.BackColor = System.Drawing.Color.DimGray
-        Me._exportGroup.Controls.Add(Me._archiveCheck)
-        Me._exportGroup.Controls.Add(Me._exportCheck1)
-        Me._exportGroup.Controls.Add(Me._exportLabel)
-        Me._exportGroup.Controls.Add(Me._deleteCheck)
-        Me._exportGroup.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.8!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._exportGroup.ForeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        Me._exportGroup.Location = New System.Drawing.Point(12, 524)
-        Me._exportGroup.Name = "GroupBox1p"
-        Me._exportGroup.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._exportGroup.Size = New System.Drawing.Size(208, 82)
-        Me._exportGroup.TabIndex = 112
-        Me._exportGroup.TabStop = False
-        Me._exportGroup.Text = "Past/Unshipped Stuck Order Copy"
+        Me.GetOptions.AutoSizeMode = System.Windows.Forms.AutoSizeMode.GrowAndShrink
+        Me.GetOptions.BackColor = System.Drawing.Color.DimGray
+        Me.GetOptions.Controls.Add(Me.GetArchive)
+        Me.GetOptions.Controls.Add(Me.GetFlag)
+        Me.GetOptions.Controls.Add(Me.GetHint)
+        Me.GetOptions.Controls.Add(Me.GetDelete)
+        Me.GetOptions.Font = New System.Drawing.Font("Microsoft Sans Serif", 7.8!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GetOptions.ForeColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.GetOptions.Location = New System.Drawing.Point(12, 524)
+        Me.GetOptions.Name = "GroupBox1p"
+        Me.GetOptions.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.GetOptions.Size = New System.Drawing.Size(208, 82)
+        Me.GetOptions.TabIndex = 112
+        Me.GetOptions.TabStop = False
+        Me.GetOptions.Text = "Past/Unshipped Stuck Order Copy"
         '
-        '_archiveCheck
+        'GetArchive
         '
-        Me._archiveCheck.AutoSize = True
-        Me._archiveCheck.Location = New System.Drawing.Point(9, 59)
-        Me._archiveCheck.Name = "Btnp6Browseoverfiles"
-        Me._archiveCheck.Size = New System.Drawing.Size(191, 17)
-        Me._archiveCheck.TabIndex = 111
-        Me._archiveCheck.Text = "Browse Saved Files in This Folder"
-        Me._archiveCheck.UseVisualStyleBackColor = True
+        Me.GetArchive.AutoSize = True
+        Me.GetArchive.Location = New System.Drawing.Point(9, 59)
+        Me.GetArchive.Name = "Btnp6Browseoverfiles"
+        Me.GetArchive.Size = New System.Drawing.Size(191, 17)
+        Me.GetArchive.TabIndex = 111
+        Me.GetArchive.Text = "Browse Saved Files in This Folder"
+        Me.GetArchive.UseVisualStyleBackColor = True
         '
-        '_exportCheck1
+        'GetFlag
         '
-        Me._exportCheck1.AutoSize = True
-        Me._exportCheck1.Location = New System.Drawing.Point(9, 39)
-        Me._exportCheck1.Name = "Txtp7Saveinextra"
-        Me._exportCheck1.Size = New System.Drawing.Size(174, 17)
-        Me._exportCheck1.TabIndex = 110
-        Me._exportCheck1.Text = "Save In Extra Folder(Paste Here)"
-        Me._exportCheck1.UseVisualStyleBackColor = True
+        Me.GetFlag.AutoSize = True
+        Me.GetFlag.Location = New System.Drawing.Point(9, 39)
+        Me.GetFlag.Name = "Txtp7Saveinextra"
+        Me.GetFlag.Size = New System.Drawing.Size(174, 17)
+        Me.GetFlag.TabIndex = 110
+        Me.GetFlag.Text = "Save In Extra Folder(Paste Here)"
+        Me.GetFlag.UseVisualStyleBackColor = True
         '
-        '_exportLabel
+        'GetHint
         '
-        Me._exportLabel.AutoSize = True
-        Me._exportLabel.Location = New System.Drawing.Point(11, 380)
-        Me._exportLabel.Name = "Btnp5Stucksheetfileclick"
-        Me._exportLabel.Size = New System.Drawing.Size(0, 13)
-        Me._exportLabel.TabIndex = 74
+        Me.GetHint.AutoSize = True
+        Me.GetHint.Location = New System.Drawing.Point(11, 380)
+        Me.GetHint.Name = "Btnp5Stucksheetfileclick"
+        Me.GetHint.Size = New System.Drawing.Size(0, 13)
+        Me.GetHint.TabIndex = 74
         '
-        '_deleteCheck
+        'GetDelete
         '
-        Me._deleteCheck.AutoSize = True
-        Me._deleteCheck.Location = New System.Drawing.Point(9, 18)
-        Me._deleteCheck.Name = "Txtp4Stuckerp"
-        Me._deleteCheck.Size = New System.Drawing.Size(192, 17)
-        Me._deleteCheck.TabIndex = 92
-        Me._deleteCheck.Text = "This is common for both files"
-        Me._deleteCheck.UseVisualStyleBackColor = True
+        Me.GetDelete.AutoSize = True
+        Me.GetDelete.Location = New System.Drawing.Point(9, 18)
+        Me.GetDelete.Name = "Txtp4Stuckerp"
+        Me.GetDelete.Size = New System.Drawing.Size(192, 17)
+        Me.GetDelete.TabIndex = 92
+        Me.GetDelete.Text = "This is common for both files"
+        Me.GetDelete.UseVisualStyleBackColor = True
         '
-        '_browseButton
+        'GetBrowse
         '
-        Me._browseButton.BackColor = System.Drawing.Color.DimGray
-        Me._browseButton.ForeColor = System.Drawing.Color.Aqua
-        Me._browseButton.Location = New System.Drawing.Point(136, 31)
-        Me._browseButton.Name = "Lblp3Stuckfilesheet"
-        Me._browseButton.Size = New System.Drawing.Size(112, 28)
-        Me._browseButton.TabIndex = 109
-        Me._browseButton.Text = "Stuck report"
-        Me._browseButton.UseVisualStyleBackColor = False
+        Me.GetBrowse.BackColor = System.Drawing.Color.DimGray
+        Me.GetBrowse.ForeColor = System.Drawing.Color.Aqua
+        Me.GetBrowse.Location = New System.Drawing.Point(136, 31)
+        Me.GetBrowse.Name = "Lblp3Stuckfilesheet"
+        Me.GetBrowse.Size = New System.Drawing.Size(112, 28)
+        Me.GetBrowse.TabIndex = 109
+        Me.GetBrowse.Text = "Stuck report"
+        Me.GetBrowse.UseVisualStyleBackColor = False
         '
-        '_pathTextBox
+        'GetPath
         '
-        Me._pathTextBox.AcceptsReturn = True
-        Me._pathTextBox.BackColor = System.Drawing.Color.White
-        Me._pathTextBox.Cursor = System.Windows.Forms.Cursors.IBeam
-        Me._pathTextBox.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._pathTextBox.ForeColor = System.Drawing.SystemColors.WindowText
-        Me._pathTextBox.Location = New System.Drawing.Point(351, 568)
-        Me._pathTextBox.Margin = New System.Windows.Forms.Padding(2)
-        Me._pathTextBox.MaximumSize = New System.Drawing.Size(100, 50)
-        Me._pathTextBox.MaxLength = 0
-        Me._pathTextBox.Name = "Chkp1Empname"
-        Me._pathTextBox.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._pathTextBox.Size = New System.Drawing.Size(100, 20)
-        Me._pathTextBox.TabIndex = 111
+        Me.GetPath.AcceptsReturn = True
+        Me.GetPath.BackColor = System.Drawing.Color.White
+        Me.GetPath.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.GetPath.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GetPath.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.GetPath.Location = New System.Drawing.Point(351, 568)
+        Me.GetPath.Margin = New System.Windows.Forms.Padding(2)
+        Me.GetPath.MaximumSize = New System.Drawing.Size(100, 50)
+        Me.GetPath.MaxLength = 0
+        Me.GetPath.Name = "Chkp1Empname"
+        Me.GetPath.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.GetPath.Size = New System.Drawing.Size(100, 20)
+        Me.GetPath.TabIndex = 111
         '
-        '_pathLabel
+        'Btnp2Submit
         '
-        Me._pathLabel.BackColor = System.Drawing.Color.Honeydew
-        Me._pathLabel.Cursor = System.Windows.Forms.Cursors.Default
-        Me._pathLabel.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me._pathLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._pathLabel.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._pathLabel.Location = New System.Drawing.Point(224, 568)
-        Me._pathLabel.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
-        Me._pathLabel.Name = "_pathLabel"
-        Me._pathLabel.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._pathLabel.Size = New System.Drawing.Size(121, 20)
-        Me._pathLabel.TabIndex = 113
-        Me._pathLabel.Text = "Semi Auto Mode"
+        Me.Btnp2Submit.BackColor = System.Drawing.Color.Honeydew
+        Me.Btnp2Submit.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Btnp2Submit.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.Btnp2Submit.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Btnp2Submit.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Btnp2Submit.Location = New System.Drawing.Point(224, 568)
+        Me.Btnp2Submit.Margin = New System.Windows.Forms.Padding(2, 0, 2, 0)
+        Me.Btnp2Submit.Name = "Btnp2Submit"
+        Me.Btnp2Submit.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Btnp2Submit.Size = New System.Drawing.Size(121, 20)
+        Me.Btnp2Submit.TabIndex = 113
+        Me.Btnp2Submit.Text = "Semi Auto Mode"
         '
-        '_pathCheck
+        'Txtp2Extractsymbol
         '
-        Me._pathCheck.BackColor = System.Drawing.Color.Honeydew
-        Me._pathCheck.CheckAlign = System.Drawing.ContentAlignment.TopLeft
-        Me._pathCheck.Checked = True
-        Me._pathCheck.CheckState = System.Windows.Forms.CheckState.Checked
-        Me._pathCheck.Cursor = System.Windows.Forms.Cursors.Default
-        Me._pathCheck.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._pathCheck.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._pathCheck.Location = New System.Drawing.Point(224, 544)
-        Me._pathCheck.Margin = New System.Windows.Forms.Padding(2)
-        Me._pathCheck.Name = "_pathCheck"
-        Me._pathCheck.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._pathCheck.Size = New System.Drawing.Size(227, 17)
-        Me._pathCheck.TabIndex = 115
-        Me._pathCheck.Text = "Extract the data including the last"
-        Me._pathCheck.UseVisualStyleBackColor = False
+        Me.Txtp2Extractsymbol.BackColor = System.Drawing.Color.Honeydew
+        Me.Txtp2Extractsymbol.CheckAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.Txtp2Extractsymbol.Checked = True
+        Me.Txtp2Extractsymbol.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.Txtp2Extractsymbol.Cursor = System.Windows.Forms.Cursors.Default
+        Me.Txtp2Extractsymbol.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Txtp2Extractsymbol.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.Txtp2Extractsymbol.Location = New System.Drawing.Point(224, 544)
+        Me.Txtp2Extractsymbol.Margin = New System.Windows.Forms.Padding(2)
+        Me.Txtp2Extractsymbol.Name = "Txtp2Extractsymbol"
+        Me.Txtp2Extractsymbol.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.Txtp2Extractsymbol.Size = New System.Drawing.Size(227, 17)
+        Me.Txtp2Extractsymbol.TabIndex = 115
+        Me.Txtp2Extractsymbol.Text = "Extract the data including the last"
+        Me.Txtp2Extractsymbol.UseVisualStyleBackColor = False
         '
         'GetSave
         '
@@ -1014,254 +1014,254 @@ Partial Class ExportForm3
         Me.GetSave.Text = "Upcoming ✓"
         Me.GetSave.UseVisualStyleBackColor = False
         '
-        '_notifyCheck
+        'GetNotify
         '
-        Me._notifyCheck.BackColor = System.Drawing.Color.Honeydew
-        Me._notifyCheck.CheckAlign = System.Drawing.ContentAlignment.TopLeft
-        Me._notifyCheck.Cursor = System.Windows.Forms.Cursors.Default
-        Me._notifyCheck.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._notifyCheck.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._notifyCheck.Location = New System.Drawing.Point(224, 638)
-        Me._notifyCheck.Margin = New System.Windows.Forms.Padding(2)
-        Me._notifyCheck.Name = "Chkp4Checksku"
-        Me._notifyCheck.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._notifyCheck.Size = New System.Drawing.Size(227, 17)
-        Me._notifyCheck.TabIndex = 112
-        Me._notifyCheck.Text = "Check sku"
-        Me._notifyCheck.UseVisualStyleBackColor = False
+        Me.GetNotify.BackColor = System.Drawing.Color.Honeydew
+        Me.GetNotify.CheckAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.GetNotify.Cursor = System.Windows.Forms.Cursors.Default
+        Me.GetNotify.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GetNotify.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.GetNotify.Location = New System.Drawing.Point(224, 638)
+        Me.GetNotify.Margin = New System.Windows.Forms.Padding(2)
+        Me.GetNotify.Name = "Chkp4Checksku"
+        Me.GetNotify.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.GetNotify.Size = New System.Drawing.Size(227, 17)
+        Me.GetNotify.TabIndex = 112
+        Me.GetNotify.Text = "Check sku"
+        Me.GetNotify.UseVisualStyleBackColor = False
         '
-        '_optionCheck2
+        'GetVerbose
         '
-        Me._optionCheck2.AutoSize = True
-        Me._optionCheck2.BackColor = System.Drawing.Color.Honeydew
-        Me._optionCheck2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._optionCheck2.Location = New System.Drawing.Point(224, 522)
-        Me._optionCheck2.Name = "Chkcomp3p4"
-        Me._optionCheck2.Size = New System.Drawing.Size(132, 17)
-        Me._optionCheck2.TabIndex = 114
-        Me._optionCheck2.Text = "Save In All FileCurr"
-        Me._optionCheck2.UseVisualStyleBackColor = False
+        Me.GetVerbose.AutoSize = True
+        Me.GetVerbose.BackColor = System.Drawing.Color.Honeydew
+        Me.GetVerbose.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.GetVerbose.Location = New System.Drawing.Point(224, 522)
+        Me.GetVerbose.Name = "Chkcomp3p4"
+        Me.GetVerbose.Size = New System.Drawing.Size(132, 17)
+        Me.GetVerbose.TabIndex = 114
+        Me.GetVerbose.Text = "Save In All FileCurr"
+        Me.GetVerbose.UseVisualStyleBackColor = False
         '
-        '_readOnlyCheck
+        'GetReadOnly
         '
-        Me._readOnlyCheck.BackColor = System.Drawing.Color.Honeydew
-        Me._readOnlyCheck.CheckAlign = System.Drawing.ContentAlignment.TopLeft
-        Me._readOnlyCheck.Checked = True
-        Me._readOnlyCheck.CheckState = System.Windows.Forms.CheckState.Checked
-        Me._readOnlyCheck.Cursor = System.Windows.Forms.Cursors.Default
-        Me._readOnlyCheck.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._readOnlyCheck.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._readOnlyCheck.Location = New System.Drawing.Point(11, 637)
-        Me._readOnlyCheck.Margin = New System.Windows.Forms.Padding(2)
-        Me._readOnlyCheck.Name = "Chkcomptabp5"
-        Me._readOnlyCheck.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._readOnlyCheck.Size = New System.Drawing.Size(184, 29)
-        Me._readOnlyCheck.TabIndex = 116
-        Me._readOnlyCheck.Text = "Common Tab =Unshipped"
-        Me._readOnlyCheck.UseVisualStyleBackColor = False
-        Me._readOnlyCheck.Visible = False
+        Me.GetReadOnly.BackColor = System.Drawing.Color.Honeydew
+        Me.GetReadOnly.CheckAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.GetReadOnly.Checked = True
+        Me.GetReadOnly.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.GetReadOnly.Cursor = System.Windows.Forms.Cursors.Default
+        Me.GetReadOnly.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GetReadOnly.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.GetReadOnly.Location = New System.Drawing.Point(11, 637)
+        Me.GetReadOnly.Margin = New System.Windows.Forms.Padding(2)
+        Me.GetReadOnly.Name = "Chkcomptabp5"
+        Me.GetReadOnly.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.GetReadOnly.Size = New System.Drawing.Size(184, 29)
+        Me.GetReadOnly.TabIndex = 116
+        Me.GetReadOnly.Text = "Common Tab =Unshipped"
+        Me.GetReadOnly.UseVisualStyleBackColor = False
+        Me.GetReadOnly.Visible = False
         '
-        '_hiddenCheck
+        'GetHidden
         '
-        Me._hiddenCheck.BackColor = System.Drawing.Color.White
-        Me._hiddenCheck.CheckAlign = System.Drawing.ContentAlignment.TopLeft
-        Me._hiddenCheck.Cursor = System.Windows.Forms.Cursors.Default
-        Me._hiddenCheck.FlatStyle = System.Windows.Forms.FlatStyle.System
-        Me._hiddenCheck.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._hiddenCheck.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._hiddenCheck.Location = New System.Drawing.Point(222, 659)
-        Me._hiddenCheck.Margin = New System.Windows.Forms.Padding(2)
-        Me._hiddenCheck.Name = "Chkp6Saveallcurrakey"
-        Me._hiddenCheck.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._hiddenCheck.Size = New System.Drawing.Size(107, 33)
-        Me._hiddenCheck.TabIndex = 117
-        Me._hiddenCheck.Text = "Save Totall/Sku Sale"
-        Me._hiddenCheck.UseVisualStyleBackColor = False
-        Me._hiddenCheck.Visible = False
+        Me.GetHidden.BackColor = System.Drawing.Color.White
+        Me.GetHidden.CheckAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.GetHidden.Cursor = System.Windows.Forms.Cursors.Default
+        Me.GetHidden.FlatStyle = System.Windows.Forms.FlatStyle.System
+        Me.GetHidden.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GetHidden.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.GetHidden.Location = New System.Drawing.Point(222, 659)
+        Me.GetHidden.Margin = New System.Windows.Forms.Padding(2)
+        Me.GetHidden.Name = "Chkp6Saveallcurrakey"
+        Me.GetHidden.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.GetHidden.Size = New System.Drawing.Size(107, 33)
+        Me.GetHidden.TabIndex = 117
+        Me.GetHidden.Text = "Save Totall/Sku Sale"
+        Me.GetHidden.UseVisualStyleBackColor = False
+        Me.GetHidden.Visible = False
         '
-        '_portTextBox
+        'GetPort
         '
-        Me._portTextBox.Location = New System.Drawing.Point(543, 524)
-        Me._portTextBox.Name = "Txtp7Other"
-        Me._portTextBox.Size = New System.Drawing.Size(11, 20)
-        Me._portTextBox.TabIndex = 120
-        Me._portTextBox.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.GetPort.Location = New System.Drawing.Point(543, 524)
+        Me.GetPort.Name = "Txtp7Other"
+        Me.GetPort.Size = New System.Drawing.Size(11, 20)
+        Me.GetPort.TabIndex = 120
+        Me.GetPort.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
-        '_optionCheck3
+        'GetSsl
         '
-        Me._optionCheck3.AutoSize = True
-        Me._optionCheck3.BackColor = System.Drawing.Color.Honeydew
-        Me._optionCheck3.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._optionCheck3.Location = New System.Drawing.Point(224, 593)
-        Me._optionCheck3.Name = "Chklastrow7p"
-        Me._optionCheck3.Size = New System.Drawing.Size(227, 17)
-        Me._optionCheck3.TabIndex = 121
-        Me._optionCheck3.Text = "Exclude Last Row =copynooftimes"
-        Me._optionCheck3.UseVisualStyleBackColor = False
+        Me.GetSsl.AutoSize = True
+        Me.GetSsl.BackColor = System.Drawing.Color.Honeydew
+        Me.GetSsl.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.GetSsl.Location = New System.Drawing.Point(224, 593)
+        Me.GetSsl.Name = "Chklastrow7p"
+        Me.GetSsl.Size = New System.Drawing.Size(227, 17)
+        Me.GetSsl.TabIndex = 121
+        Me.GetSsl.Text = "Exclude Last Row =copynooftimes"
+        Me.GetSsl.UseVisualStyleBackColor = False
         '
-        '_checkOneCheck
+        'GetCheckOne
         '
-        Me._checkOneCheck.AutoSize = True
-        Me._checkOneCheck.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._checkOneCheck.ForeColor = System.Drawing.Color.White
-        Me._checkOneCheck.Location = New System.Drawing.Point(128, 230)
-        Me._checkOneCheck.Name = "Chkp8Mergeamazon"
-        Me._checkOneCheck.Size = New System.Drawing.Size(75, 17)
-        Me._checkOneCheck.TabIndex = 103
-        Me._checkOneCheck.Text = "Merge Qty"
-        Me._checkOneCheck.UseVisualStyleBackColor = True
+        Me.GetCheckOne.AutoSize = True
+        Me.GetCheckOne.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GetCheckOne.ForeColor = System.Drawing.Color.White
+        Me.GetCheckOne.Location = New System.Drawing.Point(128, 230)
+        Me.GetCheckOne.Name = "Chkp8Mergeamazon"
+        Me.GetCheckOne.Size = New System.Drawing.Size(75, 17)
+        Me.GetCheckOne.TabIndex = 103
+        Me.GetCheckOne.Text = "Merge Qty"
+        Me.GetCheckOne.UseVisualStyleBackColor = True
         '
-        '_enableSearchCheck
+        'GetEnableSearch
         '
-        Me._enableSearchCheck.AutoSize = True
-        Me._enableSearchCheck.BackColor = System.Drawing.Color.Honeydew
-        Me._enableSearchCheck.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._enableSearchCheck.Location = New System.Drawing.Point(224, 616)
-        Me._enableSearchCheck.Name = "Chkp9Automerge"
-        Me._enableSearchCheck.Size = New System.Drawing.Size(213, 17)
-        Me._enableSearchCheck.TabIndex = 122
-        Me._enableSearchCheck.Text = "FINAL-Merge Qty Sku A-Z Pelneza"
-        Me._enableSearchCheck.UseVisualStyleBackColor = False
+        Me.GetEnableSearch.AutoSize = True
+        Me.GetEnableSearch.BackColor = System.Drawing.Color.Honeydew
+        Me.GetEnableSearch.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.GetEnableSearch.Location = New System.Drawing.Point(224, 616)
+        Me.GetEnableSearch.Name = "Chkp9Automerge"
+        Me.GetEnableSearch.Size = New System.Drawing.Size(213, 17)
+        Me.GetEnableSearch.TabIndex = 122
+        Me.GetEnableSearch.Text = "FINAL-Merge Qty Sku A-Z Pelneza"
+        Me.GetEnableSearch.UseVisualStyleBackColor = False
         '
-        '_compressCheck
+        'GetCompress
         '
-        Me._compressCheck.AutoSize = True
-        Me._compressCheck.BackColor = System.Drawing.Color.Honeydew
-        Me._compressCheck.ForeColor = System.Drawing.SystemColors.ControlText
-        Me._compressCheck.Location = New System.Drawing.Point(12, 612)
-        Me._compressCheck.Name = "Txtp10Mergingfile"
-        Me._compressCheck.Size = New System.Drawing.Size(156, 17)
-        Me._compressCheck.TabIndex = 123
-        Me._compressCheck.Text = "Uncheck if You Are Merging"
-        Me._compressCheck.UseVisualStyleBackColor = False
-        Me._compressCheck.Visible = False
+        Me.GetCompress.AutoSize = True
+        Me.GetCompress.BackColor = System.Drawing.Color.Honeydew
+        Me.GetCompress.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.GetCompress.Location = New System.Drawing.Point(12, 612)
+        Me.GetCompress.Name = "Txtp10Mergingfile"
+        Me.GetCompress.Size = New System.Drawing.Size(156, 17)
+        Me.GetCompress.TabIndex = 123
+        Me.GetCompress.Text = "Uncheck if You Are Merging"
+        Me.GetCompress.UseVisualStyleBackColor = False
+        Me.GetCompress.Visible = False
         '
-        '_exportCheck5
+        'GetLog
         '
-        Me._exportCheck5.AutoSize = True
-        Me._exportCheck5.Location = New System.Drawing.Point(12, 731)
-        Me._exportCheck5.Name = "Chkrefresh7Exhautsted"
-        Me._exportCheck5.Size = New System.Drawing.Size(158, 17)
-        Me._exportCheck5.TabIndex = 124
-        Me._exportCheck5.Text = "RefreshSub For Exhausted"
-        Me._exportCheck5.UseVisualStyleBackColor = True
+        Me.GetLog.AutoSize = True
+        Me.GetLog.Location = New System.Drawing.Point(12, 731)
+        Me.GetLog.Name = "Chkrefresh7Exhautsted"
+        Me.GetLog.Size = New System.Drawing.Size(158, 17)
+        Me.GetLog.TabIndex = 124
+        Me.GetLog.Text = "RefreshSub For Exhausted"
+        Me.GetLog.UseVisualStyleBackColor = True
         '
-        '_exportTextBox
+        'Txtrefreshsubbtn
         '
-        Me._exportTextBox.Location = New System.Drawing.Point(167, 731)
-        Me._exportTextBox.Name = "_exportTextBox"
-        Me._exportTextBox.Size = New System.Drawing.Size(312, 20)
-        Me._exportTextBox.TabIndex = 125
+        Me.Txtrefreshsubbtn.Location = New System.Drawing.Point(167, 731)
+        Me.Txtrefreshsubbtn.Name = "Txtrefreshsubbtn"
+        Me.Txtrefreshsubbtn.Size = New System.Drawing.Size(312, 20)
+        Me.Txtrefreshsubbtn.TabIndex = 125
         '
-        '_refreshButton
+        'GetRefresh
         '
-        Me._refreshButton.BackColor = System.Drawing.Color.DimGray
-        Me._refreshButton.ForeColor = System.Drawing.Color.Aqua
-        Me._refreshButton.Location = New System.Drawing.Point(485, 731)
-        Me._refreshButton.Name = "Btnrefreshsub"
-        Me._refreshButton.Size = New System.Drawing.Size(74, 22)
-        Me._refreshButton.TabIndex = 126
-        Me._refreshButton.Text = "Refresh_1"
-        Me._refreshButton.UseVisualStyleBackColor = False
+        Me.GetRefresh.BackColor = System.Drawing.Color.DimGray
+        Me.GetRefresh.ForeColor = System.Drawing.Color.Aqua
+        Me.GetRefresh.Location = New System.Drawing.Point(485, 731)
+        Me.GetRefresh.Name = "Btnrefreshsub"
+        Me.GetRefresh.Size = New System.Drawing.Size(74, 22)
+        Me.GetRefresh.TabIndex = 126
+        Me.GetRefresh.Text = "Refresh_1"
+        Me.GetRefresh.UseVisualStyleBackColor = False
         '
-        '_fileWatcher
+        'FileSystemWatcher1
         '
-        Me._fileWatcher.EnableRaisingEvents = True
-        Me._fileWatcher.SynchronizingObject = Me
+        Me.FileSystemWatcher1.EnableRaisingEvents = True
+        Me.FileSystemWatcher1.SynchronizingObject = Me
         '
-        '_secondDataSource
+        'GetSecondaryRule
         '
-        Me._secondDataSource.UnsupportedFlagSetting(False)
-        Me._secondDataSource.BackgroundCalculation = False
-        Me._secondDataSource.SetUserData(Nothing)
-        Me._secondDataSource.UnsupportedMode = False
-        Me._secondDataSource.DefaultEnabled = True
-        Me._secondDataSource.SetFontBold(False)
-        Me._secondDataSource.SetFontName("")
-        Me._secondDataSource.SetFontSize(12)
-        Me._secondDataSource.SetUnderline(False)
-        Me._secondDataSource.FormulaBar = Me.FormulaBarView
-        Me._secondDataSource.NoOpLevel(0)
-        Me._secondDataSource.PrintRepeatRows(0)
-        Me._secondDataSource.NoOpCount(0)
-        Me._secondDataSource.NoOpCount2(30)
-        Me._secondDataSource.ZoomLevel = 0
-        Me._secondDataSource.Location = New System.Drawing.Point(468, 521)
-        Me._secondDataSource.ColumnLimit = 50
-        Me._secondDataSource.RowLimit(1000)
-        Me._secondDataSource.WorkbookModified(False)
-        Me._secondDataSource.DefaultAlignment(ViewMode.Normal)
-        Me._secondDataSource.Name = "UC_FlightPlan1"
-        Me._secondDataSource.PrintArea(String.Empty)
-        Me._secondDataSource.PrintScale(0.0R)
-        Me._secondDataSource.NoOpSetting(False)
-        Me._secondDataSource.UnsupportedFactor(0.0R)
-        Me._secondDataSource.UnsupportedScale(0.0R)
-        Me._secondDataSource.UnsupportedFlagSetting2(False)
-        Me._secondDataSource.FitToWidth(False)
-        Me._secondDataSource.UnsupportedPrintTitles(String.Empty)
-        Me._secondDataSource.UnsupportedState(False)
-        Me._secondDataSource.GridlineWidth = 0
-        Me._secondDataSource.PrintCopies = 0
-        Me._secondDataSource.UnsupportedOption(0)
-        Me._secondDataSource.PageSpacing(0)
-        Me._secondDataSource.SetPrintReady(False)
-        Me._secondDataSource.Size = New System.Drawing.Size(86, 108)
-        Me._secondDataSource.TabIndex = 128
-        Me._secondDataSource.SheetTitle(Nothing)
-        Me._secondDataSource.NoOpLabel(String.Empty)
-        Me._secondDataSource.NoOpText(String.Empty)
-        Me._secondDataSource.UnsupportedSetting(0)
-        Me._secondDataSource.NoOpIndex = 0
-        Me._secondDataSource.Visible = False
-        Me._secondDataSource.WorkbookSetState = resources.GetString("UC_FlightPlan1.WorkbookSetState")
+        Me.GetSecondaryRule.UnsupportedFlagSetting(False)
+        Me.GetSecondaryRule.BackgroundCalculation = False
+        Me.GetSecondaryRule.SetUserData(Nothing)
+        Me.GetSecondaryRule.UnsupportedMode = False
+        Me.GetSecondaryRule.DefaultEnabled = True
+        Me.GetSecondaryRule.SetFontBold(False)
+        Me.GetSecondaryRule.SetFontName("")
+        Me.GetSecondaryRule.SetFontSize(12)
+        Me.GetSecondaryRule.SetUnderline(False)
+        Me.GetSecondaryRule.FormulaBar = Me.FormulaBarView
+        Me.GetSecondaryRule.NoOpLevel(0)
+        Me.GetSecondaryRule.PrintRepeatRows(0)
+        Me.GetSecondaryRule.NoOpCount(0)
+        Me.GetSecondaryRule.NoOpCount2(30)
+        Me.GetSecondaryRule.ZoomLevel = 0
+        Me.GetSecondaryRule.Location = New System.Drawing.Point(468, 521)
+        Me.GetSecondaryRule.ColumnLimit = 50
+        Me.GetSecondaryRule.RowLimit(1000)
+        Me.GetSecondaryRule.WorkbookModified(False)
+        Me.GetSecondaryRule.DefaultAlignment(ViewMode.Normal)
+        Me.GetSecondaryRule.Name = "UC_FlightPlan1"
+        Me.GetSecondaryRule.PrintArea(String.Empty)
+        Me.GetSecondaryRule.PrintScale(0.0R)
+        Me.GetSecondaryRule.NoOpSetting(False)
+        Me.GetSecondaryRule.UnsupportedFactor(0.0R)
+        Me.GetSecondaryRule.UnsupportedScale(0.0R)
+        Me.GetSecondaryRule.UnsupportedFlagSetting2(False)
+        Me.GetSecondaryRule.FitToWidth(False)
+        Me.GetSecondaryRule.UnsupportedPrintTitles(String.Empty)
+        Me.GetSecondaryRule.UnsupportedState(False)
+        Me.GetSecondaryRule.GridlineWidth = 0
+        Me.GetSecondaryRule.PrintCopies = 0
+        Me.GetSecondaryRule.UnsupportedOption(0)
+        Me.GetSecondaryRule.PageSpacing(0)
+        Me.GetSecondaryRule.SetPrintReady(False)
+        Me.GetSecondaryRule.Size = New System.Drawing.Size(86, 108)
+        Me.GetSecondaryRule.TabIndex = 128
+        Me.GetSecondaryRule.SheetTitle(Nothing)
+        Me.GetSecondaryRule.NoOpLabel(String.Empty)
+        Me.GetSecondaryRule.NoOpText(String.Empty)
+        Me.GetSecondaryRule.UnsupportedSetting(0)
+        Me.GetSecondaryRule.NoOpIndex = 0
+        Me.GetSecondaryRule.Visible = False
+        Me.GetSecondaryRule.WorkbookSetState = resources.GetString("UC_FlightPlan1.WorkbookSetState")
         '
-        '_firstDataSource
+        'GetPrimaryRule
         '
-        Me._firstDataSource.UnsupportedFlagSetting(False)
-        Me._firstDataSource.BackgroundCalculation = False
-        Me._firstDataSource.SetUserData(Nothing)
-        Me._firstDataSource.Dock = System.Windows.Forms.DockStyle.Right
-        Me._firstDataSource.UnsupportedMode = False
-        Me._firstDataSource.DefaultEnabled = True
-        Me._firstDataSource.SetFontBold(False)
-        Me._firstDataSource.SetFontName("")
-        Me._firstDataSource.SetFontSize(12)
-        Me._firstDataSource.SetUnderline(False)
-        Me._firstDataSource.FormulaBar = Me.FormulaBarView
-        Me._firstDataSource.NoOpLevel(0)
-        Me._firstDataSource.PrintRepeatRows(0)
-        Me._firstDataSource.NoOpCount(0)
-        Me._firstDataSource.NoOpCount2(30)
-        Me._firstDataSource.ZoomLevel = 0
-        Me._firstDataSource.Location = New System.Drawing.Point(565, 24)
-        Me._firstDataSource.ColumnLimit = 50
-        Me._firstDataSource.RowLimit(1000)
-        Me._firstDataSource.WorkbookModified(False)
-        Me._firstDataSource.DefaultAlignment(ViewMode.Normal)
-        Me._firstDataSource.Name = "GroupBox2l1"
-        Me._firstDataSource.PrintArea(String.Empty)
-        Me._firstDataSource.PrintScale(0.0R)
-        Me._firstDataSource.NoOpSetting(False)
-        Me._firstDataSource.UnsupportedFactor(0.0R)
-        Me._firstDataSource.UnsupportedScale(0.0R)
-        Me._firstDataSource.UnsupportedFlagSetting2(False)
-        Me._firstDataSource.FitToWidth(False)
-        Me._firstDataSource.UnsupportedPrintTitles(String.Empty)
-        Me._firstDataSource.UnsupportedState(False)
-        Me._firstDataSource.GridlineWidth = 0
-        Me._firstDataSource.PrintCopies = 0
-        Me._firstDataSource.UnsupportedOption(0)
-        Me._firstDataSource.PageSpacing(0)
-        Me._firstDataSource.SetPrintReady(False)
-        Me._firstDataSource.Size = New System.Drawing.Size(792, 738)
-        Me._firstDataSource.TabIndex = 127
-        Me._firstDataSource.SheetTitle(Nothing)
-        Me._firstDataSource.NoOpLabel(String.Empty)
-        Me._firstDataSource.NoOpText(String.Empty)
-        Me._firstDataSource.UnsupportedSetting(0)
-        Me._firstDataSource.NoOpIndex = 0
-        Me._firstDataSource.WorkbookSetState = resources.GetString("GroupBox2l1.WorkbookSetState")
+        Me.GetPrimaryRule.UnsupportedFlagSetting(False)
+        Me.GetPrimaryRule.BackgroundCalculation = False
+        Me.GetPrimaryRule.SetUserData(Nothing)
+        Me.GetPrimaryRule.Dock = System.Windows.Forms.DockStyle.Right
+        Me.GetPrimaryRule.UnsupportedMode = False
+        Me.GetPrimaryRule.DefaultEnabled = True
+        Me.GetPrimaryRule.SetFontBold(False)
+        Me.GetPrimaryRule.SetFontName("")
+        Me.GetPrimaryRule.SetFontSize(12)
+        Me.GetPrimaryRule.SetUnderline(False)
+        Me.GetPrimaryRule.FormulaBar = Me.FormulaBarView
+        Me.GetPrimaryRule.NoOpLevel(0)
+        Me.GetPrimaryRule.PrintRepeatRows(0)
+        Me.GetPrimaryRule.NoOpCount(0)
+        Me.GetPrimaryRule.NoOpCount2(30)
+        Me.GetPrimaryRule.ZoomLevel = 0
+        Me.GetPrimaryRule.Location = New System.Drawing.Point(565, 24)
+        Me.GetPrimaryRule.ColumnLimit = 50
+        Me.GetPrimaryRule.RowLimit(1000)
+        Me.GetPrimaryRule.WorkbookModified(False)
+        Me.GetPrimaryRule.DefaultAlignment(ViewMode.Normal)
+        Me.GetPrimaryRule.Name = "GroupBox2l1"
+        Me.GetPrimaryRule.PrintArea(String.Empty)
+        Me.GetPrimaryRule.PrintScale(0.0R)
+        Me.GetPrimaryRule.NoOpSetting(False)
+        Me.GetPrimaryRule.UnsupportedFactor(0.0R)
+        Me.GetPrimaryRule.UnsupportedScale(0.0R)
+        Me.GetPrimaryRule.UnsupportedFlagSetting2(False)
+        Me.GetPrimaryRule.FitToWidth(False)
+        Me.GetPrimaryRule.UnsupportedPrintTitles(String.Empty)
+        Me.GetPrimaryRule.UnsupportedState(False)
+        Me.GetPrimaryRule.GridlineWidth = 0
+        Me.GetPrimaryRule.PrintCopies = 0
+        Me.GetPrimaryRule.UnsupportedOption(0)
+        Me.GetPrimaryRule.PageSpacing(0)
+        Me.GetPrimaryRule.SetPrintReady(False)
+        Me.GetPrimaryRule.Size = New System.Drawing.Size(792, 738)
+        Me.GetPrimaryRule.TabIndex = 127
+        Me.GetPrimaryRule.SheetTitle(Nothing)
+        Me.GetPrimaryRule.NoOpLabel(String.Empty)
+        Me.GetPrimaryRule.NoOpText(String.Empty)
+        Me.GetPrimaryRule.UnsupportedSetting(0)
+        Me.GetPrimaryRule.NoOpIndex = 0
+        Me.GetPrimaryRule.WorkbookSetState = resources.GetString("GroupBox2l1.WorkbookSetState")
         '
         'ReportKindCheck
         '
@@ -1270,12 +1270,12 @@ Partial Class ExportForm3
         Me.ReportKindCheck.Name = "ReportKindCheck"
         Me.ReportKindCheck.Text = "ReportKindCheck"
         '
-        '_printGridlinesCheck
+        'AltPrintGridCheck
         '
-        Me._printGridlinesCheck.AutoSize = True
-        Me._printGridlinesCheck.Location = New System.Drawing.Point(351, 616)
-        Me._printGridlinesCheck.Name = "_printGridlinesCheck"
-        Me._printGridlinesCheck.Text = "_printGridlinesCheck"
+        Me.AltPrintGridCheck.AutoSize = True
+        Me.AltPrintGridCheck.Location = New System.Drawing.Point(351, 616)
+        Me.AltPrintGridCheck.Name = "AltPrintGridCheck"
+        Me.AltPrintGridCheck.Text = "AltPrintGridCheck"
         '
         'ExportForm3
         '
@@ -1285,27 +1285,27 @@ Partial Class ExportForm3
         Me.BackColor = System.Drawing.Color.DimGray
         Me.ClientSize = New System.Drawing.Size(1357, 762)
         Me.Controls.Add(Me.ReportKindCheck)
-        Me.Controls.Add(Me._printGridlinesCheck)
-        Me.Controls.Add(Me._secondDataSource)
-        Me.Controls.Add(Me._firstDataSource)
-        Me.Controls.Add(Me._refreshButton)
-        Me.Controls.Add(Me._exportTextBox)
-        Me.Controls.Add(Me._exportCheck5)
-        Me.Controls.Add(Me._compressCheck)
-        Me.Controls.Add(Me._exportGroup)
-        Me.Controls.Add(Me._enableSearchCheck)
-        Me.Controls.Add(Me._checkOneCheck)
-        Me.Controls.Add(Me._optionCheck3)
-        Me.Controls.Add(Me._portTextBox)
-        Me.Controls.Add(Me._hiddenCheck)
-        Me.Controls.Add(Me._readOnlyCheck)
-        Me.Controls.Add(Me._pathTextBox)
-        Me.Controls.Add(Me._pathLabel)
-        Me.Controls.Add(Me._pathCheck)
+        Me.Controls.Add(Me.AltPrintGridCheck)
+        Me.Controls.Add(Me.GetSecondaryRule)
+        Me.Controls.Add(Me.GetPrimaryRule)
+        Me.Controls.Add(Me.GetRefresh)
+        Me.Controls.Add(Me.Txtrefreshsubbtn)
+        Me.Controls.Add(Me.GetLog)
+        Me.Controls.Add(Me.GetCompress)
+        Me.Controls.Add(Me.GetOptions)
+        Me.Controls.Add(Me.GetEnableSearch)
+        Me.Controls.Add(Me.GetCheckOne)
+        Me.Controls.Add(Me.GetSsl)
+        Me.Controls.Add(Me.GetPort)
+        Me.Controls.Add(Me.GetHidden)
+        Me.Controls.Add(Me.GetReadOnly)
+        Me.Controls.Add(Me.GetPath)
+        Me.Controls.Add(Me.Btnp2Submit)
+        Me.Controls.Add(Me.Txtp2Extractsymbol)
         Me.Controls.Add(Me.GetSave)
-        Me.Controls.Add(Me._notifyCheck)
-        Me.Controls.Add(Me._optionCheck2)
-        Me.Controls.Add(Me._browseButton)
+        Me.Controls.Add(Me.GetNotify)
+        Me.Controls.Add(Me.GetVerbose)
+        Me.Controls.Add(Me.GetBrowse)
         Me.Controls.Add(Me.PreviewGroup)
         Me.Controls.Add(Me.OptionsGroup)
         Me.Controls.Add(Me.MainMenu)
@@ -1327,11 +1327,62 @@ Partial Class ExportForm3
         Me.OptionsGroup.PerformLayout()
         Me.PreviewGroup.ResumeLayout(False)
         Me.PreviewGroup.PerformLayout()
-        Me._exportGroup.ResumeLayout(False)
-        Me._exportGroup.PerformLayout()
-        CType(Me._fileWatcher, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.GetOptions.ResumeLayout(False)
+        Me.GetOptions.PerformLayout()
+        CType(Me.FileSystemWatcher1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
+        AddHandler Me.RunButton.Click, AddressOf RunButtonClick
+        AddHandler Me.ApplyButton.Click, AddressOf PrintClick
+        AddHandler Me.ClearButton.Click, AddressOf PopulateControls
+        AddHandler Me.GetSave.Click, AddressOf SaveAsClicked
+        AddHandler Me.GetExit.Click, AddressOf ResetAndCloseClick
+        AddHandler Me.GetCompress.CheckedChanged, AddressOf CompressCheckChanged
+        AddHandler Me.GetLog.CheckedChanged, AddressOf LogCheckChanged
+        AddHandler Me.GetRefresh.Click, AddressOf OpenOutputFolder
+        AddHandler Me.Txtrefreshsubbtn.TextChanged, AddressOf OutputFolderTextChanged
+        AddHandler Me.FreezePanesCheck.CheckedChanged, AddressOf OptionChanged01
+        AddHandler Me.RightToLeftCheck.CheckedChanged, AddressOf OptionChanged02
+        AddHandler Me.AutoFitCheck.CheckedChanged, AddressOf OptionChanged03
+        AddHandler Me.WrapCellsCheck.CheckedChanged, AddressOf OptionChanged04
+        AddHandler Me.ItalicCheck.CheckedChanged, AddressOf OptionChanged05
+        AddHandler Me.WrapTextCheck.CheckedChanged, AddressOf OptionChanged06
+        AddHandler Me.ShowGridCheck.CheckedChanged, AddressOf OptionChanged07
+        AddHandler Me.ShowHeadersCheck.CheckedChanged, AddressOf OptionChanged08
+        AddHandler Me.UnderlineCheck.CheckedChanged, AddressOf OptionChanged09
+        AddHandler Me.HiddenRowsCheck.CheckedChanged, AddressOf OptionChanged10
+        AddHandler Me.PrintGridCheck.CheckedChanged, AddressOf OptionChanged11
+        AddHandler Me.Chkp19Supplyp.CheckedChanged, AddressOf OptionChanged12
+        AddHandler Me.MergeCellsCheck.CheckedChanged, AddressOf OptionChanged13
+        AddHandler Me.LockCellsCheck.CheckedChanged, AddressOf OptionChanged14
+        AddHandler Me.GetCheckTwo.CheckedChanged, AddressOf OptionChanged15
+        AddHandler Me.EnabledCheck.CheckedChanged, AddressOf OptionChanged16
+        AddHandler Me.GetHideOnClose.CheckedChanged, AddressOf OptionChanged17
+        AddHandler Me.BoldHeadersCheck.CheckedChanged, AddressOf OptionChanged18
+        AddHandler Me.Chkp6Itemnamep.CheckedChanged, AddressOf OptionChanged19
+        AddHandler Me.Chkpsettingcbp.CheckedChanged, AddressOf OptionChanged21
+        AddHandler Me.GetNotify.CheckedChanged, AddressOf OptionChanged23
+        AddHandler Me.AltPrintGridCheck.CheckedChanged, AddressOf OptionChanged11
+        AddHandler Me.IndentTextBox.TextChanged, AddressOf SettingChanged01
+        AddHandler Me.AlignTextBox.TextChanged, AddressOf SettingChanged02
+        AddHandler Me.BorderTextBox.TextChanged, AddressOf SettingChanged03
+        AddHandler Me.ColorTextBox.TextChanged, AddressOf SettingChanged04
+        AddHandler Me.FontSizeTextBox.TextChanged, AddressOf SettingChanged05
+        AddHandler Me.OverallExactTextBox.TextChanged, AddressOf SettingChanged06
+        AddHandler Me.GetTime.TextChanged, AddressOf SettingChanged07
+        AddHandler Me.GetDate.TextChanged, AddressOf SettingChanged08
+        AddHandler Me.GetSize.TextChanged, AddressOf SettingChanged09
+        AddHandler Me.GetComment.TextChanged, AddressOf SettingChanged10
+        AddHandler Me.GetTitle.TextChanged, AddressOf SettingChanged11
+        AddHandler Me.GetName.TextChanged, AddressOf SettingChanged12
+        AddHandler Me.FormatTextBox.TextChanged, AddressOf SettingChanged13
+        AddHandler Me.SheetNameTextBox.TextChanged, AddressOf SettingChanged14
+        AddHandler Me.ColumnTextBox.TextChanged, AddressOf SettingChanged15
+        AddHandler Me.RowTextBox.TextChanged, AddressOf SettingChanged16
+        AddHandler Me.HeightTextBox.TextChanged, AddressOf SettingChanged17
+        AddHandler Me.WidthTextBox.TextChanged, AddressOf SettingChanged18
+        AddHandler Me.LabelTextBox.TextChanged, AddressOf SettingChanged19
+        AddHandler Me.NoteTextBox.TextChanged, AddressOf SettingChanged20
 
     End Sub
 End Class

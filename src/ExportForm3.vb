@@ -16,7 +16,7 @@ Partial Public NotInheritable Class ExportForm3
     Private _okButton As Button
     Private _cancelButton As Button
     Private _printOptionsGroup As GroupBox
-    Private WithEvents _printGridlinesCheck As CheckBox
+    Private _printGridlinesCheck As CheckBox
     Private _printTitlesCheck As CheckBox
     Private _printLabel As Label
     Private _printFooterCheck As CheckBox
@@ -26,7 +26,7 @@ Partial Public NotInheritable Class ExportForm3
     Private _protectCheck As CheckBox
     Private _hiddenSheetsCheck As CheckBox
     Private _recalcCheck As CheckBox
-    Private _readOnlyCheck As CheckBox
+    Private GetReadOnly As CheckBox
     Private _valueBox1 As TextBox
     Private _valueBox2 As TextBox
     Private _valueBox3 As TextBox
@@ -59,50 +59,50 @@ Partial Public NotInheritable Class ExportForm3
     Private _advancedGroup As GroupBox
     Private _advancedCheck1 As CheckBox
     Private _advancedCheck2 As CheckBox
-    Private WithEvents _advancedCheck3 As CheckBox
-    Private WithEvents _advancedCheck4 As CheckBox
-    Private _advancedLabel As Label
-    Private _browseButton As Button
-    Private WithEvents _exitMenuItem As ToolStripMenuItem
-    Private _pathTextBox As TextBox
-    Private _pathLabel As Label
-    Private _pathCheck As CheckBox
-    Private WithEvents _notifyCheck As CheckBox
-    Private _optionCheck2 As CheckBox
-    Private _optionCheck3 As CheckBox
-    Private _hiddenCheck As CheckBox
-    Private _modeComboBox As ComboBox
-    Private _hostTextBox As TextBox
-    Private _portTextBox As TextBox
+    Private Chkpsettingcbp As CheckBox
+    Private GetHideOnClose As CheckBox
+    Private GetStatus As Label
+    Private GetBrowse As Button
+    Private GetExit As ToolStripMenuItem
+    Private GetPath As TextBox
+    Private Btnp2Submit As Label
+    Private Txtp2Extractsymbol As CheckBox
+    Private GetNotify As CheckBox
+    Private GetVerbose As CheckBox
+    Private GetSsl As CheckBox
+    Private GetHidden As CheckBox
+    Private Txtl13Emailo As ComboBox
+    Private GetHost As TextBox
+    Private GetPort As TextBox
     Private _sheetCheck As CheckBox
     Private _sheetTextBox3 As TextBox
     Private _passwordTextBox As TextBox
     Private _domainTextBox As TextBox
-    Private _extensionTextBox As TextBox
-    Private _excludeTextBox As TextBox
-    Private WithEvents _nameTextBox As TextBox
+    Private GetExtension As TextBox
+    Private GetFilter As TextBox
+    Private _nameTextBox As TextBox
     Private _sheetTextBox10 As TextBox
     Private _sheetTextBox12 As TextBox
-    Private WithEvents _dateTextBox As TextBox
+    Private GetDate As TextBox
     Private _sheetTextBox14 As TextBox
-    Private _checkOneCheck As CheckBox
-    Private WithEvents _checkTwoCheck As CheckBox
+    Private GetCheckOne As CheckBox
+    Private GetCheckTwo As CheckBox
     Private _checkThreeCheck As CheckBox
-    Private _enableFilterCheck As CheckBox
-    Private _enableSearchCheck As CheckBox
-    Private _exportGroup As GroupBox
-    Private _exportCheck1 As CheckBox
-    Private _exportLabel As Label
-    Private _deleteCheck As CheckBox
-    Private _archiveCheck As CheckBox
-    Private WithEvents _compressCheck As CheckBox
-    Private WithEvents _exportTextBox As TextBox
-    Private WithEvents _exportCheck5 As CheckBox
-    Private _directoryEntry As System.DirectoryServices.DirectoryEntry
-    Private WithEvents _refreshButton As Button
-    Private _fileWatcher As IO.FileSystemWatcher
-    Private _firstDataSource As PrintableWorkbookView
-    Private _secondDataSource As PrintableWorkbookView
+    Private GetEnableFilter As CheckBox
+    Private GetEnableSearch As CheckBox
+    Private GetOptions As GroupBox
+    Private GetFlag As CheckBox
+    Private GetHint As Label
+    Private GetDelete As CheckBox
+    Private GetArchive As CheckBox
+    Private GetCompress As CheckBox
+    Private Txtrefreshsubbtn As TextBox
+    Private GetLog As CheckBox
+    Private DirectoryEntry1 As System.DirectoryServices.DirectoryEntry
+    Private GetRefresh As Button
+    Private FileSystemWatcher1 As IO.FileSystemWatcher
+    Private GetPrimaryRule As PrintableWorkbookView
+    Private GetSecondaryRule As PrintableWorkbookView
     Private _configStore As New ControlLayoutRecorder()
     Private _isDisposed As Boolean = False
     Private _previousForm As ExportForm3

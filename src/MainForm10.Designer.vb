@@ -263,7 +263,7 @@ Partial Class MainForm10
         Me.ReportView.Location = New System.Drawing.Point(200, 90)
         Me.ReportView.Margin = New System.Windows.Forms.Padding(2)
         Me.ReportView.ColumnLimit = 1
-        Me.ReportView.RowLimit = 1
+        Me.ReportView.RowLimit(1)
         Me.ReportView.WorkbookModified(False)
         Me.ReportView.DefaultAlignment(ViewMode.Normal)
         Me.ReportView.Name = StringTable.drh(1771175883)
@@ -309,7 +309,7 @@ Partial Class MainForm10
         Me.HelperView.ZoomLevel = 0
         Me.HelperView.Location = New System.Drawing.Point(0, 0)
         Me.HelperView.ColumnLimit = 50
-        Me.HelperView.RowLimit = 1000
+        Me.HelperView.RowLimit(1000)
         Me.HelperView.WorkbookModified(False)
         Me.HelperView.DefaultAlignment(ViewMode.Normal)
         Me.HelperView.Name = StringTable.drh(1771123964)

@@ -228,7 +228,7 @@ Partial Class MainForm11
         Me.Workbook.Location = New System.Drawing.Point(0, 52)
         Me.Workbook.Margin = New System.Windows.Forms.Padding(2)
         Me.Workbook.ColumnLimit = 1
-        Me.Workbook.RowLimit = 1
+        Me.Workbook.RowLimit(1)
         Me.Workbook.WorkbookModified(False)
         Me.Workbook.DefaultAlignment(ViewMode.Normal)
         Me.Workbook.Name = "WorkbookView2"

@@ -100,7 +100,7 @@ Partial Public NotInheritable Class MainForm11
         col = 1
         GetInstance().Workbook.SetFormattedCell(1, col, "")
         GetInstance().Workbook.SetFormattedCell(2, col, "")
-        If ReportBuilder.StatusText = "" Then
+        If ConfigFileLoader.StatusText = "" Then
             GetInstance().Workbook.SetFormattedCell(2, col, "")
         End If
         GetInstance().Workbook.SetFormattedCell(3, col, "")
@@ -178,7 +178,7 @@ Partial Public NotInheritable Class MainForm11
         GetInstance().Workbook.SetFormattedCell(7, 14, "")
         ' Subtotal and total headings are written only when StatusText is empty; the total column
         ' also requires Category 2.
-        If ReportBuilder.StatusText = "" Then
+        If ConfigFileLoader.StatusText = "" Then
             GetInstance().Workbook.SetFormattedCell(6, ReportBuilder.SubtotalColumn, "")
             GetInstance().Workbook.SetFormattedCell(7, ReportBuilder.SubtotalColumn, "")
             Workbook.SetFormattedCell(6, ReportBuilder.SubtotalColumn + 1, "")
@@ -223,7 +223,7 @@ Partial Public NotInheritable Class MainForm11
             End If
             ' Subtotal headings are shaded only when they were written above, with an empty
             ' StatusText; the total column also needs Category 2.
-            If ReportBuilder.StatusText = "" And ReportBuilder.Category > 0 Then
+            If ConfigFileLoader.StatusText = "" And ReportBuilder.Category > 0 Then
                 GetInstance().Workbook.SelectRange(5, ReportBuilder.SubtotalColumn, 7, ReportBuilder.SubtotalColumn + 2)
                 GetInstance().Workbook.SetInteriorColor(ConfigFileLoader.FillPattern, System.Drawing.ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), System.Drawing.ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
                 If ReportBuilder.Category = 2 Then
@@ -261,7 +261,7 @@ L0:
         Dim sheets As IWorksheets = Workbook.ActiveWorkbook.Worksheets
         Dim windowInfo As IWorksheetWindowInfo = Workbook.ActiveWorksheetWindowInfo
         ' The print area and page count follow the rows actually used on the active sheet.
-        Workbook.RowLimit = Workbook.ActiveWorksheet.UsedRange.RowCount
+        Workbook.RowLimit(Workbook.ActiveWorksheet.UsedRange.RowCount)
         rowsPerPage = 70
         If Workbook.RowLimit <= rowsPerPage Then
             pageCount = 1

@@ -3,7 +3,7 @@ Partial Public NotInheritable Class MainForm14
 
     ''' <summary>
     ''' Writes one row per period of the active item group, from the bottom row up to row 7. Columns
-    ''' 2 to 6 are fixed; every other column comes from ReportBuilder.ColumnMap, where 0 means the column
+    ''' 2 to 6 are fixed; every other column comes from ReportBuilder.cds, where 0 means the column
     ''' is not shown. Any runtime error jumps to zm, sets ErrorFlag2 and leaves the remaining rows
     ''' unwritten.
     ''' </summary>
@@ -26,32 +26,32 @@ Partial Public NotInheritable Class MainForm14
         wd = WorkbookGrid().ActiveWorksheetWindowInfo
         CType(WorkbookGrid().GetSheet(ReportBuilder.shts), SpreadsheetGear.ISheet).Select()
         dtot = 0
-        ' Row 7 is the first data row. With CurrentIndex = 20 and ItemGroups(wbtg) = 11, CurrentRow starts
+        ' Row 7 is the first data row. With ItemCount2 = 20 and ItemGroups(wbtg) = 11, irn starts
         ' at 16, so ten rows are written from 16 down to 7.
-        ConfigFileLoader.CurrentRow = ReportBuilder.CurrentIndex - ReportBuilder.ItemGroups(wbtg) + 6 + 1
+        ConfigFileLoader.irn = ReportBuilder.ItemCount2 - ReportBuilder.ItemGroups(wbtg) + 6 + 1
 
-        While ConfigFileLoader.CurrentRow >= 7
+        While ConfigFileLoader.irn >= 7
 
             WorkbookGrid().Recalculate(False)
-            ConfigFileLoader.CurrentColumn = 1
-            ' A row maps to item index CurrentRow - 6 + ItemGroups(ActiveIndex) - 1. With
+            ConfigFileLoader.chan = 1
+            ' A row maps to item index irn - 6 + ItemGroups(ActiveIndex) - 1. With
             ' ItemGroups(ActiveIndex) = 11, row 7 reads item 11 and row 9 reads item 13.
-            WorkbookGrid().SetCellValue(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn, ReportBuilder.InputLines(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)))
+            WorkbookGrid().SetCellValue(ConfigFileLoader.irn, ConfigFileLoader.chan, ReportBuilder.Items(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)))
 
             ' The three length checks run in sequence and the last match wins. A 14-character
             ' label gets size 9 and then size 8.
-            If Len(WorkbookGrid().GetCellValue(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn)) > 10 Then
-                GetInstance().WorkbookGrid().SelectRange(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn, ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn)
+            If Len(WorkbookGrid().GetCellValue(ConfigFileLoader.irn, ConfigFileLoader.chan)) > 10 Then
+                GetInstance().WorkbookGrid().SelectRange(ConfigFileLoader.irn, ConfigFileLoader.chan, ConfigFileLoader.irn, ConfigFileLoader.chan)
                 GetInstance().WorkbookGrid().SetFontSize(9)
             End If
 
-            If Len(WorkbookGrid().GetCellValue(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn)) > 13 Then
-                GetInstance().WorkbookGrid().SelectRange(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn, ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn)
+            If Len(WorkbookGrid().GetCellValue(ConfigFileLoader.irn, ConfigFileLoader.chan)) > 13 Then
+                GetInstance().WorkbookGrid().SelectRange(ConfigFileLoader.irn, ConfigFileLoader.chan, ConfigFileLoader.irn, ConfigFileLoader.chan)
                 GetInstance().WorkbookGrid().SetFontSize(8)
             End If
 
-            If Len(WorkbookGrid().GetCellValue(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn)) > 16 Then
-                GetInstance().WorkbookGrid().SelectRange(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn, ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn)
+            If Len(WorkbookGrid().GetCellValue(ConfigFileLoader.irn, ConfigFileLoader.chan)) > 16 Then
+                GetInstance().WorkbookGrid().SelectRange(ConfigFileLoader.irn, ConfigFileLoader.chan, ConfigFileLoader.irn, ConfigFileLoader.chan)
                 GetInstance().WorkbookGrid().SetFontSize(7)
             End If
 
@@ -62,67 +62,67 @@ Partial Public NotInheritable Class MainForm14
                 ' as an If on the suppress flag.
                 Do While ReportBuilder.SuppressFlags(ConfigFileLoader.ReportIndex) = 0
 
-                    ConfigFileLoader.CurrentColumn = 2
+                    ConfigFileLoader.chan = 2
                     ' Each value goes through FormatValue and back through CDbl, so the cell holds
                     ' a number, not text.
-                    WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Balances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771290971)))
+                    WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Balances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771290971)))
                     ' Column 5 is filled before column 4 on purpose, because the check below reads
                     ' column 5 from the sheet to decide what column 4 shows.
-                    ConfigFileLoader.CurrentColumn = 5
-                    WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Denominators(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771290971)))
-                    ConfigFileLoader.CurrentColumn = 4
-                    WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.FallbackPrices(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                    ConfigFileLoader.chan = 5
+                    WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771290971)))
+                    ConfigFileLoader.chan = 4
+                    WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.FallbackPrices(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
 
                     ' A nonzero denominator replaces the fallback price with Balances /
                     ' Denominators. For example, 500 / 4 gives 125. Otherwise the fallback price
                     ' stays in column 4.
-                    If WorkbookGrid()(ConfigFileLoader.CurrentRow, 5) <> 0 Then
-                        WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Balances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Denominators(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                    If WorkbookGrid()(ConfigFileLoader.irn, 5) <> 0 Then
+                        WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Balances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                     End If
 
-                    ConfigFileLoader.CurrentColumn = 3
+                    ConfigFileLoader.chan = 3
 
                     ' The "- 1" index is the previous period. On row 7 it is the item just before
                     ' the group start.
-                    If ReportBuilder.FallbackPrices(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1) > 0 Then
+                    If ReportBuilder.FallbackPrices(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1) > 0 Then
 
                         ' ratl and ratio are not reset for each row. When a denominator is zero,
                         ' the value from the row processed just before (the row below) is kept.
-                        If ReportBuilder.Denominators(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 Then
-                            ratl = ReportBuilder.Balances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Denominators(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
+                        If ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 Then
+                            ratl = ReportBuilder.Balances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
                         End If
 
-                        If ReportBuilder.Denominators(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1) <> 0 Then
-                            ratio = ReportBuilder.Balances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1) / ReportBuilder.Denominators(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1)
+                        If ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1) <> 0 Then
+                            ratio = ReportBuilder.Balances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1) / ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1)
                         End If
 
                         ' Column 3 is the current ratio over the previous one. For example, 1.1 /
                         ' 1.0 gives 1.1. When ratio is 0 and RateFactors is not positive, the cell
                         ' is left unwritten.
                         If ratio <> 0 Then
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ratl / ratio, StringTable.GetString(1771292551)))
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ratl / ratio, StringTable.GetString(1771292551)))
                         Else
 
-                            If ReportBuilder.RateFactors(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 Then
-                                WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.RateFactors(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                            If ReportBuilder.RateFactors(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 Then
+                                WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.RateFactors(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                             End If
                         End If
                     End If
 
-                    ConfigFileLoader.CurrentColumn = 6
-                    WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Activities(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771290971)))
+                    ConfigFileLoader.chan = 6
+                    WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771290971)))
                     ' izin = 1 marks a row whose average already equals Multipliers2. Such a row
                     ' only gets a number format and no value.
                     izin = 0
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(7)
+                    ConfigFileLoader.chan = ReportBuilder.cds(7)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
+                    If ConfigFileLoader.chan <> 0 Then
 
                         ' This test also passes for negative Activities, because only the upper
                         ' bound is checked.
-                        If ReportBuilder.Activities(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 And ReportBuilder.Activities(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) < 0.000001 Then
-                            avgi = ReportBuilder.PrincipalBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Activities(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
-                            navg = ReportBuilder.Multipliers2(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
+                        If ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 And ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) < 0.000001 Then
+                            avgi = ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
+                            navg = ReportBuilder.Multipliers2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
 
                             ' avgi and navg are Single, so they are compared within a tolerance
                             ' rather than for equality.
@@ -131,153 +131,153 @@ Partial Public NotInheritable Class MainForm14
                             End If
                         End If
 
-                        If izin = 1 Or ReportBuilder.Multipliers2(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) = 0 Then
-                            WorkbookGrid().SetNumberFormat(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn, StringTable.GetString(1771123079))
+                        If izin = 1 Or ReportBuilder.Multipliers2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) = 0 Then
+                            WorkbookGrid().SetNumberFormat(ConfigFileLoader.irn, ConfigFileLoader.chan, StringTable.GetString(1771123079))
                         Else
 
                             ' The first row has no previous period, so it shows Multipliers2
                             ' unscaled. Later rows divide Multipliers2 by the previous fallback
                             ' price.
-                            If ConfigFileLoader.CurrentRow = 7 Then
-                                WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Multipliers2(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                            If ConfigFileLoader.irn = 7 Then
+                                WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Multipliers2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                             Else
-                                avgi = ReportBuilder.FallbackPrices(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1)
-                                avgi = ReportBuilder.Multipliers2(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / avgi
-                                WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(avgi, StringTable.GetString(1771292551)))
+                                avgi = ReportBuilder.FallbackPrices(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1)
+                                avgi = ReportBuilder.Multipliers2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / avgi
+                                WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(avgi, StringTable.GetString(1771292551)))
                             End If
                         End If
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(8)
+                    ConfigFileLoader.chan = ReportBuilder.cds(8)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
+                    If ConfigFileLoader.chan <> 0 Then
 
                         ' The threshold keeps the division off zero and near-zero Activities.
                         ' Below it, column 8 shows Multipliers2 in a different format.
-                        If Math.Abs(ReportBuilder.Activities(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))) > 0.0000001 Then
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Activities(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771291300)))
+                        If Math.Abs(ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))) > 0.0000001 Then
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771291300)))
                         Else
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Multipliers2(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Multipliers2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                         End If
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(9)
-                    WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(10)
+                    ConfigFileLoader.chan = ReportBuilder.cds(9)
+                    WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    ConfigFileLoader.chan = ReportBuilder.cds(10)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
+                    If ConfigFileLoader.chan <> 0 Then
 
                         ' A zero principal balance falls back to the stored Ratios value instead
                         ' of dividing.
-                        If ReportBuilder.PrincipalBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 Then
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Amounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.PrincipalBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                        If ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 Then
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Amounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                         Else
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Ratios(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Ratios(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                         End If
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(11)
+                    ConfigFileLoader.chan = ReportBuilder.cds(11)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
-                        WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Amounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    If ConfigFileLoader.chan <> 0 Then
+                        WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Amounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(12)
+                    ConfigFileLoader.chan = ReportBuilder.cds(12)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
+                    If ConfigFileLoader.chan <> 0 Then
 
                         ' A zero amount falls back to RateMatrix for the active index instead of
                         ' dividing.
-                        If ReportBuilder.Amounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 Then
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.FeeBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Amounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                        If ReportBuilder.Amounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 Then
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.FeeBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Amounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                         Else
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.RateMatrix(ReportBuilder.ActiveIndex, ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.RateMatrix(ReportBuilder.ActiveIndex, ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                         End If
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(13)
+                    ConfigFileLoader.chan = ReportBuilder.cds(13)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
-                        WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.FeeBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    If ConfigFileLoader.chan <> 0 Then
+                        WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.FeeBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(14)
+                    ConfigFileLoader.chan = ReportBuilder.cds(14)
 
                     ' When StatusText matches, column 14 adds the running total of FeeBalances
                     ' from the group start through the current item. For group start 11 and row 9,
                     ' that is items 11, 12 and 13.
-                    If ReportBuilder.StatusText = StringTable.GetString(1771157603) Then
+                    If ConfigFileLoader.StatusText = StringTable.GetString(1771157603) Then
                         ' dtot is reset for each row because the sum always restarts at the group
                         ' start.
                         dtot = 0
 
-                        For i = ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) To ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)
+                        For i = ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) To ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)
                             dtot = dtot + ReportBuilder.FeeBalances(i)
                         Next
 
-                        If ConfigFileLoader.CurrentColumn <> 0 Then
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Balances2(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) + dtot, StringTable.GetString(1771292648)))
+                        If ConfigFileLoader.chan <> 0 Then
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Balances2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) + dtot, StringTable.GetString(1771292648)))
                         End If
                     Else
 
-                        If ConfigFileLoader.CurrentColumn <> 0 Then
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Balances2(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                        If ConfigFileLoader.chan <> 0 Then
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Balances2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
                         End If
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(15)
-                    If ConfigFileLoader.CurrentColumn <> 0 Then WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.EndingBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(16)
+                    ConfigFileLoader.chan = ReportBuilder.cds(15)
+                    If ConfigFileLoader.chan <> 0 Then WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.EndingBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    ConfigFileLoader.chan = ReportBuilder.cds(16)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
+                    If ConfigFileLoader.chan <> 0 Then
 
                         ' Only a positive balance is used as the divisor. Zero or negative
                         ' balances show 0.
-                        If ReportBuilder.Balances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 Then
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.EndingBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Balances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
+                        If ReportBuilder.Balances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 Then
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.EndingBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Balances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292551)))
                         Else
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = 0
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = 0
                         End If
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(17)
-                    If ConfigFileLoader.CurrentColumn <> 0 Then WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Payments(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(18)
-                    If ConfigFileLoader.CurrentColumn <> 0 Then WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.InterestAmounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(19)
-                    If ConfigFileLoader.CurrentColumn <> 0 Then WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.DeferredBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(20)
+                    ConfigFileLoader.chan = ReportBuilder.cds(17)
+                    If ConfigFileLoader.chan <> 0 Then WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Payments(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    ConfigFileLoader.chan = ReportBuilder.cds(18)
+                    If ConfigFileLoader.chan <> 0 Then WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.InterestAmounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    ConfigFileLoader.chan = ReportBuilder.cds(19)
+                    If ConfigFileLoader.chan <> 0 Then WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.DeferredBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    ConfigFileLoader.chan = ReportBuilder.cds(20)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
+                    If ConfigFileLoader.chan <> 0 Then
 
                         ' Dividing by Amounts / PrincipalBalances is the same as Accrued *
                         ' Principal / Amounts. For example, 50 / (200 / 1000) gives 250.
-                        If (ReportBuilder.PrincipalBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 And ReportBuilder.Amounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0) Then
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / (ReportBuilder.Amounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.PrincipalBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))), StringTable.GetString(1771292648)))
+                        If (ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 And ReportBuilder.Amounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0) Then
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / (ReportBuilder.Amounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))), StringTable.GetString(1771292648)))
                         Else
-                            WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = 0
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = 0
                         End If
 
                         ' This check must follow the write above, because it can overwrite column
                         ' 20 with PrincipalBalances when DeferredBalances is within 0.5 of
                         ' Activities.
-                        If ReportBuilder.DeferredBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 Then
+                        If ReportBuilder.DeferredBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 Then
 
-                            If Math.Abs(ReportBuilder.DeferredBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) - ReportBuilder.Activities(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))) < 0.5 Then
-                                WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                            If Math.Abs(ReportBuilder.DeferredBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) - ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))) < 0.5 Then
+                                WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
                             End If
                         End If
                     End If
 
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(21)
-                    If ConfigFileLoader.CurrentColumn <> 0 Then WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(22)
-                    If ConfigFileLoader.CurrentColumn <> 0 Then WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.Reading20(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
-                    ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(23)
+                    ConfigFileLoader.chan = ReportBuilder.cds(21)
+                    If ConfigFileLoader.chan <> 0 Then WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    ConfigFileLoader.chan = ReportBuilder.cds(22)
+                    If ConfigFileLoader.chan <> 0 Then WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Reading20(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                    ConfigFileLoader.chan = ReportBuilder.cds(23)
 
-                    If ConfigFileLoader.CurrentColumn <> 0 Then
+                    If ConfigFileLoader.chan <> 0 Then
                         ' Column 23 is the sum of the two values written to columns 21 and 22.
-                        WorkbookGrid()(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn) = CDbl(FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) + ReportBuilder.Reading20(ConfigFileLoader.CurrentRow - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
+                        WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) + ReportBuilder.Reading20(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771292648)))
                     End If
 
                     Exit Do
@@ -285,7 +285,7 @@ Partial Public NotInheritable Class MainForm14
             End If
 
             ' Rows are filled upward, so the loop stops after row 7.
-            ConfigFileLoader.CurrentRow = ConfigFileLoader.CurrentRow - 1
+            ConfigFileLoader.irn = ConfigFileLoader.irn - 1
         End While
 
         ' In ReportMode 0 the filled sheet is kept.

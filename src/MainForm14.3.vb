@@ -44,9 +44,9 @@ Partial Public NotInheritable Class MainForm14
         ' As1 is the dollar-value column for the chosen basis: Item(11) under Basis 1, otherwise
         ' Item(9). Item(14) is treated as its running total.
         If ReportBuilder.Basis = 1 Then
-            As1 = ReportBuilder.ColumnMap(11)
+            As1 = ReportBuilder.Item(11)
         Else
-            As1 = ReportBuilder.ColumnMap(9)
+            As1 = ReportBuilder.Item(9)
         End If
         EmptyRowFlag = 0
         dg = 0
@@ -93,11 +93,11 @@ Partial Public NotInheritable Class MainForm14
             ' text; for example 12000 - 9000 = 3000.
             If GetInstance().GetLifoGrid()(rowbg, As1) = 0 Then
                 If rowbg = 7 Then
-                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14)) > 0 Then
-                        GetInstance().GetLifoGrid()(rowbg, As1) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14))
+                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14)) > 0 Then
+                        GetInstance().GetLifoGrid()(rowbg, As1) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14))
                     End If
-                ElseIf Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(14)))) > 0 And Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg - 1, ReportBuilder.ColumnMap(14)))) > 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, As1) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14)) - GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.ColumnMap(14))
+                ElseIf Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(14)))) > 0 And Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg - 1, ReportBuilder.Item(14)))) > 0 Then
+                    GetInstance().GetLifoGrid()(rowbg, As1) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14)) - GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(14))
                 End If
             End If
 
@@ -105,10 +105,10 @@ Partial Public NotInheritable Class MainForm14
                 ' Under Basis 1, marked Item(10) text goes straight into Ratios(Step) when Item(9)
                 ' and Item(11) are both not positive. Later steps only overwrite it under the
                 ' conditions at 374 and 480.
-                If InStr(1, UCase(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10))), StringTable.GetString(1771067580)) > 0 Then
-                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <= 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) <= 0 Then
-                        If ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10))) > 0 Then
-                            ReportBuilder.Ratios(ReportBuilder.Step) = ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10)))
+                If InStr(1, UCase(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10))), StringTable.GetString(1771067580)) > 0 Then
+                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <= 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) <= 0 Then
+                        If ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10))) > 0 Then
+                            ReportBuilder.Ratios(ReportBuilder.Step) = ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10)))
                         End If
                     End If
                 End If
@@ -117,20 +117,20 @@ Partial Public NotInheritable Class MainForm14
             ' Item(19)–(21). Basis 1 needs all three of those cells, while the other basis needs
             ' only 19 and 21. Row 7 also seeds Item(15) from Item(21) when Item(15) and Item(16)
             ' are both blank.
-            If Len(GetInstance().GetLifoGrid().CellText(rowbg, 2)) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, 5)) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, 6)) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, As1)) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(14))) = 0 Then
+            If Len(GetInstance().GetLifoGrid().CellText(rowbg, 2)) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, 5)) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, 6)) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, As1)) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(14))) = 0 Then
                 If ReportBuilder.Basis = 1 Then
-                    If Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(19))) > 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(20))) > 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(21))) > 0 Then
-                        GetInstance().GetLifoGrid()(rowbg, 6) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(19))
-                        GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(20))
-                        GetInstance().GetLifoGrid()(rowbg, As1) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(21))
-                        If rowbg = 7 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(15))) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(16))) = 0 Then
-                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(21))
+                    If Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(19))) > 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(20))) > 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(21))) > 0 Then
+                        GetInstance().GetLifoGrid()(rowbg, 6) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(19))
+                        GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(20))
+                        GetInstance().GetLifoGrid()(rowbg, As1) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(21))
+                        If rowbg = 7 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(15))) = 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(16))) = 0 Then
+                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(21))
                         End If
                     End If
                 Else
-                    If Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(19))) > 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(21))) > 0 Then
-                        GetInstance().GetLifoGrid()(rowbg, 6) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(19))
-                        GetInstance().GetLifoGrid()(rowbg, As1) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(21))
+                    If Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(19))) > 0 And Len(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(21))) > 0 Then
+                        GetInstance().GetLifoGrid()(rowbg, 6) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(19))
+                        GetInstance().GetLifoGrid()(rowbg, As1) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(21))
                     End If
                 End If
             End If
@@ -138,11 +138,11 @@ Partial Public NotInheritable Class MainForm14
             ' Item(8) is filled as Item(9) / column 6 when both are nonzero, or in Mode 1 from the
             ' index. The same block repeats at 170 so that columns 6 and 4, derived in between,
             ' can feed it.
-            If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(8)))) = 0 Then
-                If GetInstance().GetLifoGrid()(rowbg, 6) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) / GetInstance().GetLifoGrid()(rowbg, 6)
+            If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(8)))) = 0 Then
+                If GetInstance().GetLifoGrid()(rowbg, 6) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0 Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) / GetInstance().GetLifoGrid()(rowbg, 6)
                 ElseIf ReportBuilder.Mode = 1 And GetInstance().GetLifoGrid()(rowbg, 4) > 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) = GetInstance().GetLifoGrid()(rowbg, 4)
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) = GetInstance().GetLifoGrid()(rowbg, 4)
                 End If
             End If
             ' Column 5 is the running total of column 6. A blank column 5 becomes column 6 plus
@@ -170,7 +170,7 @@ Partial Public NotInheritable Class MainForm14
                         GetInstance().GetLifoGrid()(rowbg, 4) = 0
                     End If
                 ElseIf ReportBuilder.Mode < 5 And GetInstance().GetLifoGrid()(rowbg, 6) > 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, 4) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8))
+                    GetInstance().GetLifoGrid()(rowbg, 4) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8))
                 ElseIf rowbg = 7 Then
                     If GetInstance().GetLifoGrid()(rowbg, 3) > 0 Then
                         GetInstance().GetLifoGrid()(rowbg, 4) = GetInstance().GetLifoGrid()(rowbg, 3)
@@ -219,11 +219,11 @@ Partial Public NotInheritable Class MainForm14
                 GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, 5) * GetInstance().GetLifoGrid()(rowbg, 4)
             End If
 
-            If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(8)))) = 0 Then
-                If GetInstance().GetLifoGrid()(rowbg, 6) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) / GetInstance().GetLifoGrid()(rowbg, 6)
+            If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(8)))) = 0 Then
+                If GetInstance().GetLifoGrid()(rowbg, 6) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0 Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) / GetInstance().GetLifoGrid()(rowbg, 6)
                 ElseIf ReportBuilder.Mode = 1 And GetInstance().GetLifoGrid()(rowbg, 4) > 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) = GetInstance().GetLifoGrid()(rowbg, 4)
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) = GetInstance().GetLifoGrid()(rowbg, 4)
                 End If
             End If
 
@@ -232,23 +232,23 @@ Partial Public NotInheritable Class MainForm14
             ' twice so that a value found by a later step can feed an earlier one. For example,
             ' 2.5 × 400 = 1000 for Item(9), then 1.2 × 1000 = 1200 for Item(11).
             If ReportBuilder.Basis = 1 Then
-                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(9)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) <> 0 And GetInstance().GetLifoGrid()(rowbg, 6) > 0) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) * GetInstance().GetLifoGrid()(rowbg, 6)
+                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(9)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) <> 0 And GetInstance().GetLifoGrid()(rowbg, 6) > 0) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) * GetInstance().GetLifoGrid()(rowbg, 6)
                 End If
-                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(11)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) > 0) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9))
+                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(11)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) > 0) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9))
                 End If
-                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) / GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9))
+                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) / GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9))
                 End If
-                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(9)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) <> 0 And GetInstance().GetLifoGrid()(rowbg, 6) > 0) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) * GetInstance().GetLifoGrid()(rowbg, 6)
+                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(9)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) <> 0 And GetInstance().GetLifoGrid()(rowbg, 6) > 0) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) * GetInstance().GetLifoGrid()(rowbg, 6)
                 End If
-                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(11)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) > 0) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9))
+                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(11)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) > 0) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9))
                 End If
-                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) / GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9))
+                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10)))) = 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) / GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9))
                 End If
             End If
 
@@ -280,55 +280,55 @@ Partial Public NotInheritable Class MainForm14
             End If
             ' The cumulative column is filled only when it is zero. For example, 3000 + 9000 =
             ' 12000.
-            If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, As1))) <> 0 AndAlso GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14)) = 0 Then
-                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14)) = GetInstance().GetLifoGrid()(rowbg, As1) + GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.ColumnMap(14))
+            If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, As1))) <> 0 AndAlso GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14)) = 0 Then
+                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14)) = GetInstance().GetLifoGrid()(rowbg, As1) + GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(14))
             End If
             ' Item(15) is filled only under Basis 1, when it is zero and column 2 is not. If
             ' column 2 holds the StringTable text, it is copied. If Item(16) is nonzero, Item(15)
             ' = column 2 × Item(16). Only on the last row is a price searched through Item(16),
             ' then column 9, then As1 / Item(9), then Item(10). As a last resort, the previous
             ' Item(15) is carried and Item(16) is set to Item(15) / column 2.
-            If ReportBuilder.Basis = 1 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0) Then
+            If ReportBuilder.Basis = 1 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0) Then
                 If GetInstance().GetLifoGrid().CellText(rowbg, 2) = StringTable.GetString(1771162482) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = GetInstance().GetLifoGrid()(rowbg, 2)
-                ElseIf GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(16)) <> 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = GetInstance().GetLifoGrid()(rowbg, 2) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(16))
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = GetInstance().GetLifoGrid()(rowbg, 2)
+                ElseIf GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(16)) <> 0 Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = GetInstance().GetLifoGrid()(rowbg, 2) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(16))
                 Else
                     If rowbg > 7 And GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg - 1, 2) Then
-                        If GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.ColumnMap(15)) > 0 Then
-                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14)) = GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.ColumnMap(15))
+                        If GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(15)) > 0 Then
+                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14)) = GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(15))
                         End If
                     End If
                     If rowbg = 7 + ReportBuilder.CurrentIndex - ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) Then
-                        PriceOriginal = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(16))
+                        PriceOriginal = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(16))
                         If PriceOriginal <= 0 Then
                             PriceOriginal = GetInstance().GetLifoGrid()(rowbg, 9)
                         End If
-                        If PriceOriginal <= 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) > 0 And GetInstance().GetLifoGrid()(rowbg, As1) > 0) Then
-                            PriceOriginal = GetInstance().GetLifoGrid()(rowbg, As1) / GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9))
+                        If PriceOriginal <= 0 AndAlso (GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) > 0 And GetInstance().GetLifoGrid()(rowbg, As1) > 0) Then
+                            PriceOriginal = GetInstance().GetLifoGrid()(rowbg, As1) / GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9))
                         End If
                         If PriceOriginal <= 0 Then
-                            PriceOriginal = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
+                            PriceOriginal = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
                         End If
-                        If PriceOriginal > 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = 0 Then
-                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = GetInstance().GetLifoGrid()(rowbg, 2) * PriceOriginal
+                        If PriceOriginal > 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = 0 Then
+                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = GetInstance().GetLifoGrid()(rowbg, 2) * PriceOriginal
                         End If
                     End If
-                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = 0 And GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.ColumnMap(15)) <> 0 Then
-                        GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.ColumnMap(15))
-                        GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(16)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) / GetInstance().GetLifoGrid()(rowbg, 2)
+                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = 0 And GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(15)) <> 0 Then
+                        GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(15))
+                        GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(16)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) / GetInstance().GetLifoGrid()(rowbg, 2)
                     End If
                 End If
             End If
             ' Rows past 7 record a positive Item(8) and Item(7) by Step. The ValueA checks at 486
             ' read these, and a 0 means nothing was recorded.
             If rowbg > 7 Then
-                If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) > 0 Then
-                    TransArray(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8))
+                If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) > 0 Then
+                    TransArray(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8))
                 End If
-                If ReportBuilder.ColumnMap(7) <> 0 Then
-                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(7)) > 0 Then
-                        CostArray(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(7))
+                If ReportBuilder.Item(7) <> 0 Then
+                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(7)) > 0 Then
+                        CostArray(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(7))
                     End If
                 End If
             End If
@@ -341,8 +341,8 @@ Partial Public NotInheritable Class MainForm14
         If GetInstance().GetLifoGrid()(rowbg, 5) = 0 And GetInstance().GetLifoGrid()(rowbg, 6) <> 0 Then
             GetInstance().GetLifoGrid()(rowbg, 5) = GetInstance().GetLifoGrid()(rowbg, 6)
         End If
-        If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0 Then
-            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) = GetInstance().GetLifoGrid()(rowbg, 2)
+        If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0 Then
+            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) = GetInstance().GetLifoGrid()(rowbg, 2)
         End If
         If GetInstance().GetLifoGrid()(rowbg, 5) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0 Then
             GetInstance().GetLifoGrid()(rowbg, 5) = GetInstance().GetLifoGrid()(rowbg, 2)
@@ -360,8 +360,8 @@ Partial Public NotInheritable Class MainForm14
         If GetInstance().GetLifoGrid()(rowbg, 5) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0 Then
             GetInstance().GetLifoGrid()(rowbg, 5) = GetInstance().GetLifoGrid()(rowbg, 2)
         End If
-        If GetInstance().GetLifoGrid()(rowbg, 2) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0 Then
-            GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9))
+        If GetInstance().GetLifoGrid()(rowbg, 2) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0 Then
+            GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9))
         End If
         If GetInstance().GetLifoGrid()(rowbg, 2) = 0 And GetInstance().GetLifoGrid()(rowbg, 4) <> 0 And GetInstance().GetLifoGrid()(rowbg, 5) <> 0 Then
             GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, 5) * GetInstance().GetLifoGrid()(rowbg, 4)
@@ -370,23 +370,23 @@ Partial Public NotInheritable Class MainForm14
             GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, 5)
         End If
         If ReportBuilder.Basis = 1 Then
-            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = 0 Then
-                If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14)) <> 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14))
-                ElseIf GetInstance().GetLifoGrid()(rowbg, 2) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, 2) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
-                ElseIf GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
+            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = 0 Then
+                If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14)) <> 0 Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14))
+                ElseIf GetInstance().GetLifoGrid()(rowbg, 2) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, 2) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
+                ElseIf GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
                 End If
             End If
-            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) <> 0 Then
-                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
+            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) <> 0 Then
+                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
             End If
-            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) <> 0 Then
-                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15))
+            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) <> 0 Then
+                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15))
             End If
-            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) <> 0 Then
-                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11))
+            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) <> 0 Then
+                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11))
             End If
         End If
         ' This is the second pass of the base-row chain above. Removing it leaves row 7 cells
@@ -394,8 +394,8 @@ Partial Public NotInheritable Class MainForm14
         If GetInstance().GetLifoGrid()(rowbg, 5) = 0 And GetInstance().GetLifoGrid()(rowbg, 6) <> 0 Then
             GetInstance().GetLifoGrid()(rowbg, 5) = GetInstance().GetLifoGrid()(rowbg, 6)
         End If
-        If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0 Then
-            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) = GetInstance().GetLifoGrid()(rowbg, 2)
+        If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0 Then
+            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) = GetInstance().GetLifoGrid()(rowbg, 2)
         End If
         If GetInstance().GetLifoGrid()(rowbg, 5) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0 Then
             GetInstance().GetLifoGrid()(rowbg, 5) = GetInstance().GetLifoGrid()(rowbg, 2)
@@ -413,8 +413,8 @@ Partial Public NotInheritable Class MainForm14
         If GetInstance().GetLifoGrid()(rowbg, 5) = 0 And GetInstance().GetLifoGrid()(rowbg, 2) <> 0 Then
             GetInstance().GetLifoGrid()(rowbg, 5) = GetInstance().GetLifoGrid()(rowbg, 2)
         End If
-        If GetInstance().GetLifoGrid()(rowbg, 2) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0 Then
-            GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9))
+        If GetInstance().GetLifoGrid()(rowbg, 2) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0 Then
+            GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9))
         End If
         If GetInstance().GetLifoGrid()(rowbg, 2) = 0 And GetInstance().GetLifoGrid()(rowbg, 4) <> 0 And GetInstance().GetLifoGrid()(rowbg, 5) <> 0 Then
             GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, 5) * GetInstance().GetLifoGrid()(rowbg, 4)
@@ -423,23 +423,23 @@ Partial Public NotInheritable Class MainForm14
             GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg, 5)
         End If
         If ReportBuilder.Basis = 1 Then
-            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = 0 Then
-                If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14)) <> 0 Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(14))
-                ElseIf GetInstance().GetLifoGrid()(rowbg, 2) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, 2) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
-                ElseIf GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) Then
-                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
+            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = 0 Then
+                If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14)) <> 0 Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14))
+                ElseIf GetInstance().GetLifoGrid()(rowbg, 2) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, 2) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
+                ElseIf GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) Then
+                    GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
                 End If
             End If
-            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) <> 0 Then
-                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
+            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) <> 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) <> 0 Then
+                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) * GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
             End If
-            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) <> 0 Then
-                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15))
+            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) <> 0 Then
+                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15))
             End If
-            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11)) <> 0 Then
-                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11))
+            If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11)) <> 0 Then
+                GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11))
             End If
         End If
 
@@ -450,24 +450,24 @@ Partial Public NotInheritable Class MainForm14
             ' Item(9) and EndingBalances mirror column 2.
             ReportBuilder.Balances(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, 2)
             ReportBuilder.Denominators(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, 5)
-            ReportBuilder.PrincipalBalances(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9))
+            ReportBuilder.PrincipalBalances(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9))
             ' Under Basis 1, Ratios takes Item(10) only when Amounts is positive. For zero or
             ' negative Amounts, only a positive or marked Item(10) can replace the stored ratio.
             If ReportBuilder.Basis = 1 Then
-                ReportBuilder.Amounts(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(11))
-                ReportBuilder.EndingBalances(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15))
+                ReportBuilder.Amounts(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(11))
+                ReportBuilder.EndingBalances(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15))
                 If ReportBuilder.Amounts(ReportBuilder.Step) > 0 Then
-                    ReportBuilder.Ratios(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
+                    ReportBuilder.Ratios(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
                 ElseIf ReportBuilder.Amounts(ReportBuilder.Step) = 0 Then
-                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10)) > 0 Then
-                        ReportBuilder.Ratios(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
+                    If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10)) > 0 Then
+                        ReportBuilder.Ratios(ReportBuilder.Step) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
                     End If
-                    If InStr(1, UCase(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10))), StringTable.GetString(1771067580)) And ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10))) > 0 Then
-                        ReportBuilder.Ratios(ReportBuilder.Step) = ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10)))
+                    If InStr(1, UCase(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10))), StringTable.GetString(1771067580)) And ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10))) > 0 Then
+                        ReportBuilder.Ratios(ReportBuilder.Step) = ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10)))
                     End If
                 ElseIf ReportBuilder.Amounts(ReportBuilder.Step) < 0 Then
-                    If InStr(1, UCase(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10))), StringTable.GetString(1771067580)) And ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10))) > 0 Then
-                        ReportBuilder.Ratios(ReportBuilder.Step) = ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10)))
+                    If InStr(1, UCase(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10))), StringTable.GetString(1771067580)) And ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10))) > 0 Then
+                        ReportBuilder.Ratios(ReportBuilder.Step) = ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10)))
                     End If
                 End If
             Else
@@ -483,11 +483,11 @@ Partial Public NotInheritable Class MainForm14
                 If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, 5))) = 0 Then
                     EmptyRowFlag = 1
                 End If
-                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(9)))) = 0 Then
+                If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(9)))) = 0 Then
                     EmptyRowFlag = 1
                 End If
                 If ReportBuilder.Basis = 1 Then
-                    If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(11)))) = 0 Then
+                    If Len(Trim(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(11)))) = 0 Then
                         EmptyRowFlag = 1
                     End If
                 End If
@@ -508,31 +508,31 @@ Partial Public NotInheritable Class MainForm14
                     ' Item(7) or 1. Mode 3 halves the rate's excess over 1, so CurrentRate 1.08
                     ' gives 1.04. Any other case gives 1.
                     If ReportBuilder.Mode <> 4 Then
-                        If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) > 0 Then
+                        If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) > 0 Then
                             If rowbg = 7 Then
-                                ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8))
+                                ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8))
                             ElseIf GetInstance().GetLifoGrid()(rowbg - 1, 4) > 0 Then
-                                ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) / GetInstance().GetLifoGrid()(rowbg - 1, 4)
+                                ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) / GetInstance().GetLifoGrid()(rowbg - 1, 4)
                             End If
-                        ElseIf GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) > 0 And GetInstance().GetLifoGrid()(rowbg, 6) Then
-                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(9)) / GetInstance().GetLifoGrid()(rowbg, 6)
+                        ElseIf GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) > 0 And GetInstance().GetLifoGrid()(rowbg, 6) Then
+                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(9)) / GetInstance().GetLifoGrid()(rowbg, 6)
                             If rowbg = 7 Then
-                                ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8))
+                                ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8))
                             ElseIf GetInstance().GetLifoGrid()(rowbg - 1, 4) > 0 Then
-                                ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) / GetInstance().GetLifoGrid()(rowbg - 1, 4)
+                                ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) / GetInstance().GetLifoGrid()(rowbg - 1, 4)
                             End If
                         ElseIf ReportBuilder.Mode > 1 Then
                             If ReportBuilder.Mode = 2 Then
                                 If rowbg = 7 Then
-                                    ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8))
-                                ElseIf GetInstance().GetLifoGrid()(rowbg - 1, 4) > 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) > 0 Then
-                                    ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(8)) / GetInstance().GetLifoGrid()(rowbg - 1, 4)
+                                    ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8))
+                                ElseIf GetInstance().GetLifoGrid()(rowbg - 1, 4) > 0 And GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) > 0 Then
+                                    ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(8)) / GetInstance().GetLifoGrid()(rowbg - 1, 4)
                                 Else
                                     ReportBuilder.FinalValue = 1
                                 End If
                             ElseIf ReportBuilder.Mode = 5 Then
-                                If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(7)) > 0 Then
-                                    ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(7))
+                                If GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(7)) > 0 Then
+                                    ReportBuilder.FinalValue = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(7))
                                 Else
                                     ReportBuilder.FinalValue = 1
                                 End If
@@ -558,16 +558,16 @@ Partial Public NotInheritable Class MainForm14
                     ' stores it into Ratios. CurrentTotal falls back to Item(15) / column 2 when
                     ' Item(16) is zero.
                     If ReportBuilder.Basis = 1 Then
-                        ReportBuilder.CurrentFactor = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(10))
-                        If InStr(1, UCase(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10))), StringTable.GetString(1771067580)) And ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10))) > 0 Then
-                            ReportBuilder.CurrentFactor = ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.ColumnMap(10)))
+                        ReportBuilder.CurrentFactor = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(10))
+                        If InStr(1, UCase(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10))), StringTable.GetString(1771067580)) And ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10))) > 0 Then
+                            ReportBuilder.CurrentFactor = ReportBuilder.ParseNumber(GetInstance().GetLifoGrid().CellText(rowbg, ReportBuilder.Item(10)))
                         End If
                         If ReportBuilder.Step = ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) Then
                             ReportBuilder.Ratios(ReportBuilder.Step) = ReportBuilder.CurrentFactor
                         End If
-                        ReportBuilder.CurrentTotal = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(16))
+                        ReportBuilder.CurrentTotal = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(16))
                         If ReportBuilder.CurrentTotal = 0 AndAlso GetInstance().GetLifoGrid()(rowbg, 2) > 0 Then
-                            ReportBuilder.CurrentTotal = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.ColumnMap(15)) / GetInstance().GetLifoGrid()(rowbg, 2)
+                            ReportBuilder.CurrentTotal = GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) / GetInstance().GetLifoGrid()(rowbg, 2)
                         End If
                     End If
                     ReportBuilder.Calculate()
@@ -635,17 +635,17 @@ Partial Public NotInheritable Class MainForm14
             ' index is nonzero.
             GetInstance().GetLifoGrid().WriteText(ConfigFileLoader.CurrentRow, dg, ReportBuilder.InputLines(tr))
             dg = 2
-            GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Balances(tr), StringTable.GetString(1771292648))
+            GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Balances(tr), StringTable.GetString(1771292648))
             dg = 3
             GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = Convert.ToString(ReportBuilder.RateFactors(tr))
             dg = 4
             GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = Convert.ToString(ReportBuilder.FallbackPrices(tr))
             dg = 5
-            GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Denominators(tr), StringTable.GetString(1771292648))
+            GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Denominators(tr), StringTable.GetString(1771292648))
             dg = 6
-            GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Activities(tr), StringTable.GetString(1771292648))
+            GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Activities(tr), StringTable.GetString(1771292648))
             FoundFlag = 0
-            dg = ReportBuilder.ColumnMap(7)
+            dg = ReportBuilder.Item(7)
             If dg <> 0 Then
                 If ReportBuilder.Activities(tr) <> 0 And ReportBuilder.Activities(tr) < 0.000001 Then
                     cppa = ReportBuilder.PrincipalBalances(tr) / ReportBuilder.Activities(tr)
@@ -661,106 +661,106 @@ Partial Public NotInheritable Class MainForm14
                 If FoundFlag = 1 Or ReportBuilder.Multipliers2(tr) = 0 Then
                     GetLifoGrid().WriteLabel(ConfigFileLoader.CurrentRow, dg, StringTable.GetString(1771123079))
                 ElseIf ConfigFileLoader.CurrentRow = 7 Then
-                    GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Multipliers2(tr), StringTable.GetString(1771291300))
+                    GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Multipliers2(tr), StringTable.GetString(1771291300))
                 Else
                     cppa = ReportBuilder.FallbackPrices(tr - 1)
                     cppa = ReportBuilder.Multipliers2(tr) / cppa
-                    GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(cppa, StringTable.GetString(1771291300))
+                    GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(cppa, StringTable.GetString(1771291300))
                 End If
             End If
-            dg = ReportBuilder.ColumnMap(8)
+            dg = ReportBuilder.Item(8)
             If dg <> 0 Then
                 ' Item(8) is PrincipalBalances / Activities, for example 1000 / 400 = 2.5. When
                 ' Activities is within 0.0000001 of zero, Multipliers2 is shown instead.
                 If Math.Abs(ReportBuilder.Activities(tr)) > 0.0000001 Then
-                    GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(tr) / ReportBuilder.Activities(tr), StringTable.GetString(1771291300))
+                    GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.PrincipalBalances(tr) / ReportBuilder.Activities(tr), StringTable.GetString(1771291300))
                 Else
-                    GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Multipliers2(tr), StringTable.GetString(1771291300))
+                    GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Multipliers2(tr), StringTable.GetString(1771291300))
                 End If
             End If
-            dg = ReportBuilder.ColumnMap(9)
-            GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(tr), StringTable.GetString(1771292648))
-            dg = ReportBuilder.ColumnMap(10)
+            dg = ReportBuilder.Item(9)
+            GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.PrincipalBalances(tr), StringTable.GetString(1771292648))
+            dg = ReportBuilder.Item(10)
             If dg <> 0 Then
                 ' Item(10) is Amounts / PrincipalBalances, for example 1200 / 1000 = 1.2. When the
                 ' principal is zero, the stored ratio is shown.
                 If ReportBuilder.PrincipalBalances(tr) <> 0 Then
-                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Amounts(tr) / ReportBuilder.PrincipalBalances(tr), StringTable.GetString(1771100182))
+                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Amounts(tr) / ReportBuilder.PrincipalBalances(tr), StringTable.GetString(1771100182))
                 Else
-                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Ratios(tr), StringTable.GetString(1771100182))
+                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Ratios(tr), StringTable.GetString(1771100182))
                 End If
             End If
-            dg = ReportBuilder.ColumnMap(11)
+            dg = ReportBuilder.Item(11)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Amounts(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Amounts(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(12)
+            dg = ReportBuilder.Item(12)
             If dg <> 0 Then
                 ' The fee ratio is used only under the Scheme matching the StringTable text, and
                 ' only when Amounts is nonzero.
                 If ReportBuilder.Amounts(tr) <> 0 And ReportBuilder.Scheme = StringTable.GetString(1771157603) Then
-                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.FeeBalances(tr) / ReportBuilder.Amounts(tr), StringTable.GetString(1771100182))
+                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.FeeBalances(tr) / ReportBuilder.Amounts(tr), StringTable.GetString(1771100182))
                 Else
-                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Reading10(tr), StringTable.GetString(1771100182))
+                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Reading10(tr), StringTable.GetString(1771100182))
                 End If
             End If
-            dg = ReportBuilder.ColumnMap(13)
+            dg = ReportBuilder.Item(13)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.FeeBalances(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.FeeBalances(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(14)
+            dg = ReportBuilder.Item(14)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Balances2(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Balances2(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(15)
+            dg = ReportBuilder.Item(15)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.EndingBalances(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.EndingBalances(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(16)
+            dg = ReportBuilder.Item(16)
             If dg <> 0 Then
                 ' Item(16) is EndingBalances / Balances, or 0 when Balances is zero.
                 If ReportBuilder.Balances(tr) <> 0 Then
-                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.EndingBalances(tr) / ReportBuilder.Balances(tr), StringTable.GetString(1771292551))
+                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.EndingBalances(tr) / ReportBuilder.Balances(tr), StringTable.GetString(1771292551))
                 Else
                     GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = 0
                 End If
             End If
-            dg = ReportBuilder.ColumnMap(17)
+            dg = ReportBuilder.Item(17)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Payments(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Payments(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(18)
+            dg = ReportBuilder.Item(18)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.InterestAmounts(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.InterestAmounts(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(19)
+            dg = ReportBuilder.Item(19)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.DeferredBalances(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.DeferredBalances(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(20)
+            dg = ReportBuilder.Item(20)
             ' Item(20) is AccruedAmounts divided by the Amounts / PrincipalBalances ratio; for
             ' example 6000 / 1.2 = 5000. This column is tested with > 0 rather than <> 0. It is
             ' then overwritten with PrincipalBalances when DeferredBalances is within 0.5 of
             ' Activities.
             If ReportBuilder.Amounts(tr) > 0 And ReportBuilder.PrincipalBalances(tr) > 0 And dg > 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(tr) / (ReportBuilder.Amounts(tr) / ReportBuilder.PrincipalBalances(tr)), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.AccruedAmounts(tr) / (ReportBuilder.Amounts(tr) / ReportBuilder.PrincipalBalances(tr)), StringTable.GetString(1771292648))
             End If
             If ReportBuilder.DeferredBalances(tr) > 0 And dg > 0 Then
                 If Math.Abs(ReportBuilder.DeferredBalances(tr) - ReportBuilder.Activities(tr)) < 0.5 Then
-                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.PrincipalBalances(tr), StringTable.GetString(1771292648))
+                    GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.PrincipalBalances(tr), StringTable.GetString(1771292648))
                 End If
             End If
-            dg = ReportBuilder.ColumnMap(21)
+            dg = ReportBuilder.Item(21)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.AccruedAmounts(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(22)
+            dg = ReportBuilder.Item(22)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.Reading20(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.Reading20(tr), StringTable.GetString(1771292648))
             End If
-            dg = ReportBuilder.ColumnMap(23)
+            dg = ReportBuilder.Item(23)
             If dg <> 0 Then
-                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormHelpers.FormatValue(ReportBuilder.AccruedAmounts(tr) + ReportBuilder.Reading20(tr), StringTable.GetString(1771292648))
+                GetInstance().GetLifoGrid()(ConfigFileLoader.CurrentRow, dg) = FormatHelpers.FormatValue(ReportBuilder.AccruedAmounts(tr) + ReportBuilder.Reading20(tr), StringTable.GetString(1771292648))
             End If
             ConfigFileLoader.CurrentRow = ConfigFileLoader.CurrentRow - 1
         Loop
@@ -779,57 +779,57 @@ Partial Public NotInheritable Class MainForm14
         ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), 4, String.Empty, StringTable.GetString(1771091224), 2400)
         ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), 5, String.Empty, StringTable.GetString(1771294363), 3100)
         ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), 6, String.Empty, StringTable.GetString(1771294363), 3100)
-        If ReportBuilder.ColumnMap(7) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(7), String.Empty, StringTable.GetString(1771091224), 2400)
+        If ReportBuilder.Item(7) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(7), String.Empty, StringTable.GetString(1771091224), 2400)
         End If
-        If ReportBuilder.ColumnMap(8) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(8), String.Empty, StringTable.GetString(1771091224), 2400)
+        If ReportBuilder.Item(8) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(8), String.Empty, StringTable.GetString(1771091224), 2400)
         End If
-        If ReportBuilder.ColumnMap(9) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(9), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(9) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(9), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
         ' Item(10) is tested with > 0, while the other optional columns use <> 0.
-        If ReportBuilder.ColumnMap(10) > 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(10), String.Empty, StringTable.GetString(1771091224), 2400)
+        If ReportBuilder.Item(10) > 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(10), String.Empty, StringTable.GetString(1771091224), 2400)
         End If
-        If ReportBuilder.ColumnMap(11) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(11), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(11) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(11), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(12) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(12), String.Empty, StringTable.GetString(1771091224), 2400)
+        If ReportBuilder.Item(12) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(12), String.Empty, StringTable.GetString(1771091224), 2400)
         End If
-        If ReportBuilder.ColumnMap(13) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(13), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(13) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(13), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(14) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(14), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(14) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(14), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(15) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(15), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(15) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(15), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(16) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(16), String.Empty, StringTable.GetString(1771091224), 2400)
+        If ReportBuilder.Item(16) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(16), String.Empty, StringTable.GetString(1771091224), 2400)
         End If
-        If ReportBuilder.ColumnMap(17) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(17), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(17) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(17), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(18) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(18), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(18) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(18), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(19) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(19), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(19) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(19), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(20) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(20), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(20) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(20), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(21) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(21), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(21) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(21), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(22) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(22), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(22) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(22), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
-        If ReportBuilder.ColumnMap(23) <> 0 Then
-            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.ColumnMap(23), String.Empty, StringTable.GetString(1771294363), 3100)
+        If ReportBuilder.Item(23) <> 0 Then
+            ConfigFileLoader.ApplySheetStyle(GetInstance().GetLifoGrid(), CInt(Val(ConfigFileLoader.LastCellAddress)), ReportBuilder.Item(23), String.Empty, StringTable.GetString(1771294363), 3100)
         End If
         GetInstance().GetLifoGrid().RefreshRange(4, 2, GetInstance().GetLifoGrid().LastRow(), GetInstance().GetLifoGrid().LastColumn(), True)
         ' Selecting the year rows and then cell (7, 2) leaves the cursor on the base year.

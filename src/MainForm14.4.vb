@@ -265,7 +265,7 @@ Partial Public NotInheritable Class MainForm14
             If ReportBuilder.Activities(R) > 0 Then
                 ReportBuilder.ActivitySubTotals(R) = ReportBuilder.ActivitySubTotals(R) + ReportBuilder.Activities(R)
                 ReportBuilder.PrincipalSubTotals(R) = ReportBuilder.PrincipalSubTotals(R) + ReportBuilder.PrincipalBalances(R)
-                ReportBuilder.Weights(R) = ReportBuilder.Weights(R) + ReportBuilder.Amounts(R)
+                ReportBuilder.AmountSubTotals(R) = ReportBuilder.AmountSubTotals(R) + ReportBuilder.Amounts(R)
             End If
         Next R
     End Sub

@@ -93,7 +93,7 @@ Partial Public NotInheritable Class MainForm14
         ReDim ReportBuilder.CombinedTotals(ReportBuilder.CurrentIndex, 1)
         ReDim ReportBuilder.ActivitySubTotals(ReportBuilder.CurrentIndex)
         ReDim ReportBuilder.PrincipalSubTotals(ReportBuilder.CurrentIndex)
-        ReDim ReportBuilder.Weights(ReportBuilder.CurrentIndex)
+        ReDim ReportBuilder.AmountSubTotals(ReportBuilder.CurrentIndex)
         ReDim ReportBuilder.FeeTotals(ReportBuilder.CurrentIndex)
         ReDim lows(ReportBuilder.CurrentIndex)
         If ReportBuilder.ItemCount = 1 Then

@@ -39,16 +39,16 @@ Partial Public NotInheritable Class MainForm14
             End If
 
             ConfigFileLoader.CurrentColumn = 2
-            SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.PrimaryAmounts(i)))
+            SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.BalanceTotals(i)))
 
             ConfigFileLoader.CurrentColumn = 4
-            If ReportBuilder.PrimaryAmounts(i) <> 0 Then
+            If ReportBuilder.BalanceTotals(i) <> 0 Then
                 ' A ratio is written only when the two amounts agree within two parts per million
-                ' of PrimaryAmounts. For example, 1,000,000 allows a gap under 2. A negative
-                ' PrimaryAmounts makes the bound negative, so column 4 is never written for it.
+                ' of BalanceTotals. For example, 1,000,000 allows a gap under 2. A negative
+                ' BalanceTotals makes the bound negative, so column 4 is never written for it.
                 ' Otherwise the cell keeps whatever it held.
-                If Math.Abs(ReportBuilder.PrimaryAmounts(i) - ReportBuilder.CompareAmounts(i)) < 0.000002 * ReportBuilder.PrimaryAmounts(i) And ReportBuilder.CompareAmounts(i) <> 0 Then
-                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.PrimaryAmounts(i) / ReportBuilder.CompareAmounts(i)))
+                If Math.Abs(ReportBuilder.BalanceTotals(i) - ReportBuilder.DenominatorTotals(i)) < 0.000002 * ReportBuilder.BalanceTotals(i) And ReportBuilder.DenominatorTotals(i) <> 0 Then
+                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.BalanceTotals(i) / ReportBuilder.DenominatorTotals(i)))
                 End If
             End If
 
@@ -56,25 +56,25 @@ Partial Public NotInheritable Class MainForm14
             ' Column 3 is never written for the first item row. It is written on other rows only
             ' when the divisor is positive.
             If ConfigFileLoader.CurrentRow <> 7 Then
-                If ReportBuilder.PrimaryDivisors(i) > 0 Then
+                If ReportBuilder.RateTotals(i) > 0 Then
                     ' Formatting and then converting back with CDbl rounds the stored value to the
                     ' precision of that format.
-                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Format(ReportBuilder.PrimaryAmounts(i) / ReportBuilder.PrimaryDivisors(i), StringTable.GetString(1771091224)))
+                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Format(ReportBuilder.BalanceTotals(i) / ReportBuilder.RateTotals(i), StringTable.GetString(1771091224)))
                 End If
             End If
 
             ConfigFileLoader.CurrentColumn = 5
-            SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.CompareAmounts(i)))
+            SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.DenominatorTotals(i)))
 
             ConfigFileLoader.CurrentColumn = 6
-            SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.Counts(i)))
+            SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.ActivityTotals(i)))
 
             ' A ColumnMap entry of 0 means the column is not shown, and its write is skipped. A
             ' zero count writes 0 instead of dividing.
             ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(8)
             If ConfigFileLoader.CurrentColumn <> 0 Then
-                If ReportBuilder.Counts(i) <> 0 Then
-                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.Weights(i) / ReportBuilder.Counts(i)))
+                If ReportBuilder.ActivityTotals(i) <> 0 Then
+                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.PrincipalTotals(i) / ReportBuilder.ActivityTotals(i)))
                 Else
                     SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = 0
                 End If
@@ -82,15 +82,15 @@ Partial Public NotInheritable Class MainForm14
 
             ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(9)
             If ConfigFileLoader.CurrentColumn <> 0 Then
-                SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.Weights(i)))
+                SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.PrincipalTotals(i)))
             End If
 
             ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(10)
             If ConfigFileLoader.CurrentColumn <> 0 Then
                 ' Only Basis 1 gets a ratio. Every other basis writes 0, as does a zero weight.
                 If ReportBuilder.Basis = 1 Then
-                    If ReportBuilder.Weights(i) <> 0 Then
-                        SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.AdjustedWeights(i) / ReportBuilder.Weights(i)))
+                    If ReportBuilder.PrincipalTotals(i) <> 0 Then
+                        SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.AmountTotals(i) / ReportBuilder.PrincipalTotals(i)))
                     Else
                         SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = 0
                     End If
@@ -103,7 +103,7 @@ Partial Public NotInheritable Class MainForm14
             ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(11)
             If ConfigFileLoader.CurrentColumn <> 0 Then
                 If ReportBuilder.Basis = 1 Then
-                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.AdjustedWeights(i)))
+                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(Convert.ToString(ReportBuilder.AmountTotals(i)))
                 Else
                     SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = 0
                 End If
@@ -111,13 +111,13 @@ Partial Public NotInheritable Class MainForm14
 
             ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(12)
             If ConfigFileLoader.CurrentColumn <> 0 Then
-                ' AdjustedWeights must be nonzero even for the GroupValues branch. Without it, 0
+                ' AmountTotals must be nonzero even for the GroupValues branch. Without it, 0
                 ' is written.
-                If ReportBuilder.AdjustedWeights(i) <> 0 Then
+                If ReportBuilder.AmountTotals(i) <> 0 Then
                     If ReportBuilder.AverageValues(i) > 0 Then
                         SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(FormHelpers.FormatValue(ReportBuilder.GroupValues(i, 0) / ReportBuilder.AverageValues(i), StringTable.GetString(1771292551)))
                     Else
-                        SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(FormHelpers.FormatValue(ReportBuilder.ItemValues(i) / ReportBuilder.AdjustedWeights(i), StringTable.GetString(1771292551)))
+                        SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(FormHelpers.FormatValue(ReportBuilder.ItemValues(i) / ReportBuilder.AmountTotals(i), StringTable.GetString(1771292551)))
                     End If
                 Else
                     SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = 0
@@ -157,8 +157,8 @@ Partial Public NotInheritable Class MainForm14
             ConfigFileLoader.CurrentColumn = ReportBuilder.ColumnMap(16)
             If ConfigFileLoader.CurrentColumn <> 0 Then
                 ' Zero or negative amounts leave this cell untouched rather than writing 0.
-                If ReportBuilder.PrimaryAmounts(i) > 0 Then
-                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(FormHelpers.FormatValue(ReportBuilder.ExtendedValues(i) / ReportBuilder.PrimaryAmounts(i), StringTable.GetString(1771292551)))
+                If ReportBuilder.BalanceTotals(i) > 0 Then
+                    SheetData.Workbook.ActiveSheet.Cells(ConfigFileLoader.CurrentRow, ConfigFileLoader.CurrentColumn).Value = CDbl(FormHelpers.FormatValue(ReportBuilder.ExtendedValues(i) / ReportBuilder.BalanceTotals(i), StringTable.GetString(1771292551)))
                 End If
             End If
 

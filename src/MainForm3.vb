@@ -105,19 +105,19 @@ Public NotInheritable Class MainForm3
         ' Both branches set the same six controls. A new view control must be added to both, or it
         ' keeps whatever state it last had.
         If ReportBuilder.FileOrDirectoryExists(file_path) And showFlag = 1 Then
-            MainForm4.GetInstance().ButtonViewTotaliseRows.Visible = True
-            MainForm4.GetInstance().ButtonViewListRowsIndividually.Visible = True
-            MainForm4.GetInstance().ButtonViewShowCellsNotEmpty.Visible = True
-            MainForm4.GetInstance().LabelViewRows.Visible = True
-            MainForm4.GetInstance().ButtonViewShowCells.Visible = True
-            MainForm4.GetInstance().LabelViewCells.Visible = True
+            MainForm4.GetInstance().ReportButton1.Visible = True
+            MainForm4.GetInstance().ReportButton2.Visible = True
+            MainForm4.GetInstance().ReportButton3.Visible = True
+            MainForm4.GetInstance().ReportButton4.Visible = True
+            MainForm4.GetInstance().ReportButton5.Visible = True
+            MainForm4.GetInstance().ReportButton6.Visible = True
         Else
-            MainForm4.GetInstance().ButtonViewTotaliseRows.Visible = False
-            MainForm4.GetInstance().ButtonViewListRowsIndividually.Visible = False
-            MainForm4.GetInstance().ButtonViewShowCellsNotEmpty.Visible = False
-            MainForm4.GetInstance().LabelViewRows.Visible = False
-            MainForm4.GetInstance().ButtonViewShowCells.Visible = False
-            MainForm4.GetInstance().LabelViewCells.Visible = False
+            MainForm4.GetInstance().ReportButton1.Visible = False
+            MainForm4.GetInstance().ReportButton2.Visible = False
+            MainForm4.GetInstance().ReportButton3.Visible = False
+            MainForm4.GetInstance().ReportButton4.Visible = False
+            MainForm4.GetInstance().ReportButton5.Visible = False
+            MainForm4.GetInstance().ReportButton6.Visible = False
         End If
 
         ' Close the form first, then clear the slot. The next GetInstance then builds a fresh
@@ -429,7 +429,7 @@ b1:     errorCode = ConfigFileLoader.LastErrorCode : errorState = ConfigFileLoad
             ' The width is one label column plus one column per filled item, with a minimum of 5.
             ' For example, 3 items give 4 columns, which is raised to 5.
             Me.SheetView.ColumnLimit = itemCount + 1
-            If itemCount < 5 Then Me.SheetView.ColumnLimit(5)
+            If itemCount < 5 Then Me.SheetView.ColumnLimit = 5
         End If
 
         worksheets = Me.SheetView.ActiveWorkbook.Worksheets

@@ -33,7 +33,7 @@ Partial Public NotInheritable Class MainForm4
         ExportForm3.GetInstance().Show()
     End Sub
 
-    Public Sub StartSession(sender As Object, e As EventArgs)
+    Public Sub StartSession(sender As Object, e As EventArgs) Handles StartButton.Click
         ' StartSession, OpenSettings, OpenLoader and OpenDataEntry clear Scheme. The run, setup,
         ' checkout and menu entry points set it to the same table string instead.
         ReportBuilder.Scheme = String.Empty
@@ -52,26 +52,26 @@ Partial Public NotInheritable Class MainForm4
         MainForm5.GetInstance().Show()
     End Sub
 
-    Public Sub ClearData(sender As Object, e As EventArgs)
+    Public Sub ClearData(sender As Object, e As EventArgs) Handles ThirdButton.Click
         ReportBuilder.RunAnalysis()
     End Sub
 
-    Public Sub OpenSettings(sender As Object, e As EventArgs)
+    Public Sub OpenSettings(sender As Object, e As EventArgs) Handles SecondaryButton.Click
         ReportBuilder.Scheme = String.Empty
         WorkbookForm3.GetInstance().Show()
         WorkbookForm3.GetInstance().InputView.Focus()
     End Sub
 
-    Public Sub OpenReports(sender As Object, e As EventArgs)
+    Public Sub OpenReports(sender As Object, e As EventArgs) Handles ReportButton5.Click
         ReportBuilder.ReportMode = 1
         MainForm13.GetInstance().Show()
     End Sub
 
-    Public Sub OpenHelp(sender As Object, e As EventArgs)
+    Public Sub OpenHelp(sender As Object, e As EventArgs) Handles ReportButton6.Click
         ReportForm2.GetInstance().Show()
     End Sub
 
-    Public Sub ResetCounters(sender As Object, e As EventArgs)
+    Public Sub ResetCounters(sender As Object, e As EventArgs) Handles FifthButton.Click
         ReportBuilder.SelectedIndex = 0
         ReportBuilder.PendingAction = 5
         StartTimedRun(Nothing, New EventArgs())
@@ -79,9 +79,9 @@ Partial Public NotInheritable Class MainForm4
         MainForm14.GetInstance().GetUndoItem.Checked = False
     End Sub
 
-    Public Sub StartNewRun(sender As Object, e As EventArgs)
+    Public Sub StartNewRun(sender As Object, e As EventArgs) Handles ReportButton3.Click
         ReportBuilder.Scheme = StringTable.GetString(1771157603)
-        ReportBuilder.StatusCode = 16
+        ConfigFileLoader.StatusCode = 16
         ' MainForm6 is hidden and then closed here, but its stored instance is kept. Only
         ' EndSession also clears it with SetInstance(Nothing).
         MainForm6.Instance().Visible = False
@@ -97,7 +97,7 @@ Partial Public NotInheritable Class MainForm4
         MainForm15.GetInstance().Show()
     End Sub
 
-    Public Sub OpenLoader(sender As Object, e As EventArgs)
+    Public Sub OpenLoader(sender As Object, e As EventArgs) Handles LoadButton.Click
         ReportBuilder.Scheme = String.Empty
         ReportBuilder.BasePath = ReportBuilder.SelectedFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetString(1771174335)
@@ -112,7 +112,7 @@ Partial Public NotInheritable Class MainForm4
         WorkbookForm.GetInstance().Show()
     End Sub
 
-    Public Sub ValidateAndProcess(sender As Object, e As EventArgs)
+    Public Sub ValidateAndProcess(sender As Object, e As EventArgs) Handles ReportButton1.Click
         Dim title As String = String.Empty
         Dim prompted As Integer = 0
         Dim j As Integer = 0
@@ -232,7 +232,7 @@ Partial Public NotInheritable Class MainForm4
         End If
     End Sub
 
-    Public Sub OpenDataEntry(sender As Object, e As EventArgs)
+    Public Sub OpenDataEntry(sender As Object, e As EventArgs) Handles BrowseButton.Click
         ReportBuilder.Scheme = String.Empty
         ReportBuilder.Remark = ReportBuilder.BasePath
         ' A blank BasePath falls back to buffer entry 0 plus a fixed suffix. If both are blank,
@@ -249,7 +249,7 @@ Partial Public NotInheritable Class MainForm4
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771299636))
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771299608))
         ReportBuilder.Scheme = StringTable.GetString(1771157603)
-        ReportBuilder.StatusCode = 16
+        ConfigFileLoader.StatusCode = 16
         MainForm6.Instance().Visible = False
         MainForm6.Instance().Close()
         ' Unlike the other entry points, this also clears the stored MainForm6 instance.
@@ -262,7 +262,7 @@ Partial Public NotInheritable Class MainForm4
         ReportBuilder.ErrorCode = 0
     End Sub
 
-    Public Sub WriteStatusLog(sender As Object, e As EventArgs)
+    Public Sub WriteStatusLog(sender As Object, e As EventArgs) Handles EighthButton.Click
         ReportBuilder.BasePath = ReportBuilder.SelectedFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetString(1771174335)
         ReportBuilder.Strict = 0
@@ -290,10 +290,10 @@ Partial Public NotInheritable Class MainForm4
         End If
     End Sub
 
-    Public Sub RunSetup(sender As Object, e As EventArgs)
+    Public Sub RunSetup(sender As Object, e As EventArgs) Handles NinthButton.Click
         ReportBuilder.Scheme = StringTable.GetString(1771157603)
         ReportBuilder.Strict = 0
-        ReportBuilder.StatusCode = 16
+        ConfigFileLoader.StatusCode = 16
         MainForm6.Instance().Visible = False
         MainForm6.Instance().Close()
         ReportBuilder.BasePath = ReportBuilder.SelectedFolder
@@ -317,10 +317,10 @@ Partial Public NotInheritable Class MainForm4
         End If
     End Sub
 
-    Public Sub OpenCheckout(sender As Object, e As EventArgs)
+    Public Sub OpenCheckout(sender As Object, e As EventArgs) Handles CheckoutButton.Click
         ReportBuilder.Strict = 1
         ReportBuilder.Scheme = StringTable.GetString(1771157603)
-        ReportBuilder.StatusCode = 16
+        ConfigFileLoader.StatusCode = 16
         MainForm6.Instance().Visible = False
         MainForm6.Instance().Close()
         ReportBuilder.BasePath = ReportBuilder.SelectedFolder
@@ -337,7 +337,7 @@ Partial Public NotInheritable Class MainForm4
         ReportBuilder.Strict = 0
     End Sub
 
-    Public Sub ReturnToMenu(sender As Object, e As EventArgs)
+    Public Sub ReturnToMenu(sender As Object, e As EventArgs) Handles SixthButton.Click
         ' Close does not end this method. The state changes and MainForm display below still run
         ' after this form closes.
         Close()
@@ -351,7 +351,7 @@ Partial Public NotInheritable Class MainForm4
         MainForm.GetInstance().Show()
     End Sub
 
-    Public Sub ExitToLobby(sender As Object, e As EventArgs)
+    Public Sub ExitToLobby(sender As Object, e As EventArgs) Handles SeventhButton.Click
         ReportBuilder.ReturnFlag = 1
         ' The base path and Basis are saved before closing, with ReturnFlag = 1 marking the values
         ' as set.
@@ -361,14 +361,14 @@ Partial Public NotInheritable Class MainForm4
         MainForm.GetInstance().Show()
     End Sub
 
-    Public Sub OpenMaximized(sender As Object, e As EventArgs)
+    Public Sub OpenMaximized(sender As Object, e As EventArgs) Handles FourthButton.Click
         MainForm16.GetInstance().Show()
         MainForm16.GetInstance().WindowState = FormWindowState.Maximized
     End Sub
 
     Private Sub WriteDiagnostics()
         ReportBuilder.SelectedIndex = 0
-        ReportForm4.GetInstance().Show()
+        MainForm14.GetInstance().Show()
         ' A separator line is written before and after, so each diagnostics block is delimited in
         ' the log.
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
@@ -384,5 +384,20 @@ Partial Public NotInheritable Class MainForm4
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
         ' ErrorCode is cleared only after being written above, so the log keeps the last value.
         ReportBuilder.ErrorCode = 0
+    End Sub
+
+    ' Runs from the constructor: the layout is recorded once, before any caption changes it.
+    Private Sub aqe(sender As Object, e As EventArgs)
+        _state.RecordControlLayout(Me)
+    End Sub
+
+    ' Ends a run from the panel: an open calculator window finishes its run, and the panel is shown
+    ' again maximized.
+    Public Sub FinishRun(sender As Object, e As EventArgs) Handles FinishButton.Click
+        If ConfigFileLoader.CalculatorOpened <> 0 Then
+            Calculator.GetInstance().FinishRun(sender, e)
+        End If
+        Me.WindowState = FormWindowState.Maximized
+        Me.Show()
     End Sub
 End Class

@@ -7,7 +7,7 @@ Imports System.Net.Mail
 Partial Public Class MainForm4
     Inherits System.Windows.Forms.Form
 
-    Private Sub ConfirmAndStart(sender As Object, e As EventArgs)
+    Private Sub ConfirmAndStart(sender As Object, e As EventArgs) Handles PrintMenuItem.Click
         Dim Ctr As Integer
         Dim TmpTitle As String
         Dim Message As String
@@ -82,7 +82,7 @@ Partial Public Class MainForm4
     End Function
 
     '* Opcion Cargar Automaticamente el archivo
-    Public Sub CheckFileAndShowStatus(sender As Object, e As EventArgs)
+    Public Sub CheckFileAndShowStatus(sender As Object, e As EventArgs) Handles RecordsMenuItem.Click
         ReportBuilder.AutoLoadFlag = 1
         ReportBuilder.ImportState = 0
         If StringTable.GetText(1771059293) <> "" Then
@@ -100,7 +100,7 @@ Partial Public Class MainForm4
             End If
         End If
     End Sub
-    Public Sub OpenSelectedFolder(sender As Object, e As EventArgs)
+    Public Sub OpenSelectedFolder(sender As Object, e As EventArgs) Handles ReportButton4.Click
         '* Valida si existe el archivo de empresas
         ReportBuilder.Scheme = ""
         '* Asigna el directorio que trae la unidad de los archivos
@@ -129,9 +129,9 @@ Partial Public Class MainForm4
         End If
 
     End Sub
-    Public Sub OpenAfterClosingSplash(sender As Object, e As EventArgs)
+    Public Sub OpenAfterClosingSplash(sender As Object, e As EventArgs) Handles TenthButton.Click
         ReportBuilder.Scheme = StringTable.GetText(1771157603)
-        ReportBuilder.StatusCode = 16
+        ConfigFileLoader.StatusCode = 16
         MainForm6.Instance().Visible = False
         MainForm6.Instance().Close()
         ReportBuilder.BasePath = ReportBuilder.SourceFolder
@@ -156,7 +156,7 @@ Partial Public Class MainForm4
             End If
         End If
     End Sub
-    Public Sub OpenOptions(sender As Object, e As EventArgs)
+    Public Sub OpenOptions(sender As Object, e As EventArgs) Handles EleventhButton.Click
         ReportBuilder.Scheme = ""
         '* Asigna el directorio que trae la unidad de los archivos
         ReportBuilder.BasePath = ReportBuilder.SourceFolder
@@ -170,7 +170,7 @@ Partial Public Class MainForm4
         End If
         MainForm15.GetInstance().Show()
     End Sub
-    Public Sub DoNothing(sender As Object, e As EventArgs)
+    Public Sub DoNothing(sender As Object, e As EventArgs) Handles CancelActionButton.Click
     End Sub
     Public Sub LogSessionTiming()
         '* Resguarda Saldos y movimientos Activos
@@ -184,7 +184,7 @@ Partial Public Class MainForm4
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetText(1771306320) & ConfigFileLoader.StartTime & StringTable.GetText(1771299823) & ConfigFileLoader.EndTime & StringTable.GetText(1771299825) & ConfigFileLoader.ElapsedText)
         ReportBuilder.ErrorCode = 0
     End Sub
-    Public Sub StartTimedRun(sender As Object, e As EventArgs)
+    Public Sub StartTimedRun(sender As Object, e As EventArgs) Handles ReportButton2.Click
         '* Update de saldos y movimientos Activos
         Dim TmpTitle As String
         Dim Message As String
@@ -233,7 +233,7 @@ Partial Public Class MainForm4
         End If
     End Sub
     '* Cierra la aplicacion
-    Public Sub ResetAndExit(sender As Object, e As EventArgs)
+    Public Sub ResetAndExit(sender As Object, e As EventArgs) Handles CancelButton.Click
         Dim Ctr As Integer
         Dim Last As Integer
         Me.Close()
@@ -249,13 +249,13 @@ Partial Public Class MainForm4
         ConfigFileLoader.Shutdown()
     End Sub
 
-    Public Sub ShowHelp(sender As Object, e As EventArgs)
+    Public Sub ShowHelp(sender As Object, e As EventArgs) Handles PrimaryButton.Click
         WorkbookForm2.GetInstance().Show()
         WorkbookForm2.GetInstance().SheetView.Focus()
         WorkbookForm2.GetInstance().SheetView.RefreshSheet()
     End Sub
 
-    Public Sub ReloadData(sender As Object, e As EventArgs)
+    Public Sub ReloadData(sender As Object, e As EventArgs) Handles NextPeriodButton.Click
         ReportBuilder.ProcessBlocks()
     End Sub
 
@@ -268,14 +268,14 @@ Partial Public Class MainForm4
         Environment.Exit(0)
     End Sub
 
-    Public Sub CheckOptionOne(sender As Object, e As EventArgs)
+    Public Sub CheckOptionOne(sender As Object, e As EventArgs) Handles SettingsMenuItem.Click
         '* Opcion de empresa activa como central unificando satelites
         ReportBuilder.CentralMode = 1
         SettingsMenuItem.Checked = True
         OptionTwoMenuItem.Checked = False
 
     End Sub
-    Public Sub ExitApplication(sender As Object, e As EventArgs)
+    Public Sub ExitApplication(sender As Object, e As EventArgs) Handles ExitMenuItem2.Click
         '* Cierra la aplicacion termina la sesion
         Environment.Exit(0)
 

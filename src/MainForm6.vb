@@ -93,7 +93,7 @@ Partial Public NotInheritable Class MainForm6
     PrintLine(ReportBuilder.LogFileNumber, "Application.DataBaseFileType  : " & ReportBuilder.ConfigValues(9))
     PrintLine(ReportBuilder.LogFileNumber, "")
     ' Otherwise only the header and footer lines are logged.
-    If ReportBuilder.Scheme = ReportBuilder.ExcelScheme And ReportBuilder.StatusCode = 16 Then
+    If ReportBuilder.Scheme = ReportBuilder.ExcelScheme And ConfigFileLoader.StatusCode = 16 Then
       Dim fileName As String = String.Empty
       fileName = ReportBuilder.BasePath & "LIFOEX.xls"
       If ReportBuilder.FileOrDirectoryExists(fileName) Then
@@ -138,7 +138,7 @@ Partial Public NotInheritable Class MainForm6
       End If
     End If
     PrintLine(ReportBuilder.LogFileNumber, "____________________________________________________________________")
-    PrintLine(ReportBuilder.LogFileNumber, "Application.Format  : " & ReportBuilder.StatusCode)
+    PrintLine(ReportBuilder.LogFileNumber, "Application.Format  : " & ConfigFileLoader.StatusCode)
     PrintLine(ReportBuilder.LogFileNumber, "____________________________________________________________________")
     PrintLine(ReportBuilder.LogFileNumber, "")
     PrintLine(ReportBuilder.LogFileNumber, "____________________________________________________________________")

@@ -13,12 +13,12 @@ Partial Public NotInheritable Class MainForm7
 
         ' Writes the closing session block: operator, machine, time, product, target, remark and
         ' the current file path.
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771066895) + ReportBuilder.ReportName + StringTable.GetString(1771172467) + ReportBuilder.MachineName + StringTable.GetString(1771171357) + Now())
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771164772) + ConfigFileLoader.ReferenceFile)
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771165059) + ReportBuilder.TargetName)
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771114445) + ReportBuilder.Remark)
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771114282) + ReportBuilder.ConfigValues(9))
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771066895) + ReportBuilder.OperatorName + StringTable.GetString(1771172467) + ReportBuilder.MachineName2 + StringTable.GetString(1771171357) + Now())
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771164772) + ConfigFileLoader.ProductName)
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771165059) + ReportBuilder.TargetName)
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771114445) + ReportBuilder.Remark)
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771114282) + ReportBuilder.ConfigValues(9))
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771166221))
 
         ' Hides the shared instance if it is still showing when this window closes.
         If GetInstance().Visible Then
@@ -47,10 +47,10 @@ Partial Public NotInheritable Class MainForm7
 
     Private Sub PrintSummary(ByVal sender As Object, ByVal e As EventArgs)
 
-        PrintLine(ReportBuilder.LogFileNumber, "")
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771067304))
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771067761) + CStr(ReportBuilder.SummaryTotal) + StringTable.GetString(1771067331) + CStr(ReportBuilder.SummaryCount))
-        PrintLine(ReportBuilder.LogFileNumber, "")
+        PrintLine(ReportBuilder.LogFile, "")
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771067304))
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771067761) + CStr(ReportBuilder.SummaryTotal) + StringTable.GetString(1771067331) + CStr(ReportBuilder.SummaryCount))
+        PrintLine(ReportBuilder.LogFile, "")
 
         Call BrowseForInput(Nothing, New System.EventArgs)
 
@@ -90,19 +90,19 @@ er1:
         Dim kk As String = String.Empty
 
         kk = InputBox(StringTable.GetString(1771067170), StringTable.GetString(1771067228))
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771065529) + kk + StringTable.GetString(1771171357) + Now())
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771065573) + ReportBuilder.ReportName + StringTable.GetString(1771172467) + ReportBuilder.MachineName + StringTable.GetString(1771171357) + Now())
-        FileClose(ReportBuilder.LogFileNumber)
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065529) + kk + StringTable.GetString(1771171357) + Now())
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065573) + ReportBuilder.OperatorName + StringTable.GetString(1771172467) + ReportBuilder.MachineName2 + StringTable.GetString(1771171357) + Now())
+        FileClose(ReportBuilder.LogFile)
         ' The log was closed just above so the copy holds every line written so far. Seconds and
         ' minutes are joined without padding, so at 10:12:05 the name part is "512".
-        fnl2 = StringTable.GetString(1771065400) & ReportBuilder.ReportName & StringTable.GetString(1771161778) & Second(Now()) & Minute(Now()) & StringTable.GetString(1771160734)
+        fnl2 = StringTable.GetString(1771065400) & ReportBuilder.OperatorName & StringTable.GetString(1771161778) & Second(Now()) & Minute(Now()) & StringTable.GetString(1771160734)
         FileCopy(ConfigFileLoader.LogFilePath, fnl2)
         ' The log is reopened in Output mode, which starts a fresh file at the same path, and the
         ' sign-on line is written again at its top.
         ConfigFileLoader.RotateLog()
-        ReportBuilder.LogFileNumber = FreeFile()
-        FileOpen(ReportBuilder.LogFileNumber, ConfigFileLoader.LogFilePath, OpenMode.Output)
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771065573) + ReportBuilder.ReportName + StringTable.GetString(1771172467) + ReportBuilder.MachineName + StringTable.GetString(1771171357) + Now())
+        ReportBuilder.LogFile = FreeFile()
+        FileOpen(ReportBuilder.LogFile, ConfigFileLoader.LogFilePath, OpenMode.Output)
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065573) + ReportBuilder.OperatorName + StringTable.GetString(1771172467) + ReportBuilder.MachineName2 + StringTable.GetString(1771171357) + Now())
         ' Errors raised before this line are not caught by er1.
         On Error GoTo er1
         ' Keeps the working folder so it can be put back after the save dialog and file open.
@@ -140,9 +140,9 @@ er1:
         ChDrive(fnl1)
         ChDir(fnl1)
         GetWorkbookView().RefreshSheet(False)
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771065344) + Now(), "")
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771065344) + Now(), "")
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771065344) + Now(), "")
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065344) + Now(), "")
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065344) + Now(), "")
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065344) + Now(), "")
         ' Exit Sub keeps the success path from running the er1 code.
         ReportBuilder.WriteReport3() : Exit Sub
 er1:

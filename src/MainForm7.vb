@@ -460,7 +460,7 @@ ErrorOut:
             ReportBuilder.WriteReport()
             MainForm4.GetInstance().StatusLabel.Text = (StringTable.GetString(1771174421) + ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1) + StringTable.GetString(1771174523))
 
-            MainForm4.GetInstance().NumberButton.Text = (StringTable.GetString(1771174477) + ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1))
+            MainForm4.GetInstance().NextPeriodButton.Text = (StringTable.GetString(1771174477) + ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1))
         End If
 
     End Sub

@@ -254,7 +254,7 @@ Partial Class MainForm8
         Me.SheetView.Location = New System.Drawing.Point(0, 49)
         Me.SheetView.Margin = New System.Windows.Forms.Padding(2)
         Me.SheetView.ColumnLimit = 1
-        Me.SheetView.RowLimit = 1
+        Me.SheetView.RowLimit(1)
         Me.SheetView.WorkbookModified(False)
         Me.SheetView.DefaultAlignment(ViewMode.Normal)
         Me.SheetView.Name = StringTable.GetString(1771175883)

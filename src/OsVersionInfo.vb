@@ -1,16 +1,13 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' The OSVERSIONINFO block that GetVersionExA fills. dwOSVersionInfoSize must hold the block's
 ''' size before the call.
 ''' </summary>
-<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Ansi)>
 Public Structure OsVersionInfo
     Public dwOSVersionInfoSize As Integer
     Public dwMajorVersion As Integer
     Public dwMinorVersion As Integer
     Public dwBuildNumber As Integer
     Public dwPlatformId As Integer
-    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=128)>
+    <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=128)>
     Public szCSDVersion As String
 End Structure

@@ -61,58 +61,58 @@ Public NotInheritable Class PageSelectionForm
         ' chosen action and the PendingAction reset are then skipped.
         On Error GoTo L0
 
-        PrintLine(ReportBuilder.LogFileNumber, "Inicio: " & ReportBuilder.ReportName & "/ " & ReportBuilder.MachineName & " / ", "PulsaBtn Imprimir Reporte")
-        PrintLine(ReportBuilder.LogFileNumber, "Mapeo" & ": " & ConfigFileLoader.ReferenceFile)
-        PrintLine(ReportBuilder.LogFileNumber, "Path" & ": " & CurDir())
-        PrintLine(ReportBuilder.LogFileNumber, "ParmToken" & ": " & ReportBuilder.TargetName)
-        PrintLine(ReportBuilder.LogFileNumber, "NewTokenMap" & ": " & ReportBuilder.Tally)
-        PrintLine(ReportBuilder.LogFileNumber, "IndExiste" & ": " & ReportBuilder.Remark)
-        PrintLine(ReportBuilder.LogFileNumber, ".......................")
+        PrintLine(ReportBuilder.LogFile, "Inicio: " & ReportBuilder.OperatorName & "/ " & ReportBuilder.MachineName2 & " / ", "PulsaBtn Imprimir Reporte")
+        PrintLine(ReportBuilder.LogFile, "Mapeo" & ": " & ConfigFileLoader.ProductName)
+        PrintLine(ReportBuilder.LogFile, "Path" & ": " & CurDir())
+        PrintLine(ReportBuilder.LogFile, "ParmToken" & ": " & ReportBuilder.TargetName)
+        PrintLine(ReportBuilder.LogFile, "NewTokenMap" & ": " & ReportBuilder.Tally)
+        PrintLine(ReportBuilder.LogFile, "IndExiste" & ": " & ReportBuilder.Remark)
+        PrintLine(ReportBuilder.LogFile, ".......................")
 
         ' ASIGNAR VALORES AL INDICE'
 
-        For itemIndex = ReportBuilder.CurrentIndex To 1 Step -1
-            itemLength = Len(ReportBuilder.InputLines(itemIndex))
+        For itemIndex = ReportBuilder.ItemCount2 To 1 Step -1
+            itemLength = Len(ReportBuilder.Items(itemIndex))
             ' The newest entry is shown with " ...actual" appended, so the comparison uses only
             ' the first Len(item) characters. For example, item "MAP01" (length 5) matches text
             ' "MAP01 ...actual". Scanning downward means the highest index whose item is a prefix
             ' of the text wins.
-            If ReportBuilder.InputLines(itemIndex) = Strings.Left(PageSelector.Text, itemLength) Then
+            If ReportBuilder.Items(itemIndex) = Strings.Left(PageSelector.Text, itemLength) Then
                 ReportBuilder.SelectedIndex = itemIndex
                 Exit For
             End If
         Next
 
         ' If nothing matched, SelectedIndex keeps its previous value; only a value outside
-        ' 1..CurrentIndex falls back to the newest item.
-        If ReportBuilder.SelectedIndex <= 0 Or ReportBuilder.SelectedIndex > ReportBuilder.CurrentIndex Then
-            ReportBuilder.SelectedIndex = ReportBuilder.CurrentIndex
+        ' 1..ItemCount2 falls back to the newest item.
+        If ReportBuilder.SelectedIndex <= 0 Or ReportBuilder.SelectedIndex > ReportBuilder.ItemCount2 Then
+            ReportBuilder.SelectedIndex = ReportBuilder.ItemCount2
         End If
 
-        PrintLine(ReportBuilder.LogFileNumber, "..........INDICES DE CARGA,PREPARAMOS ")
-        PrintLine(ReportBuilder.LogFileNumber, "Sti: " & Convert.ToString(stiValue))
-        PrintLine(ReportBuilder.LogFileNumber, ".......................")
+        PrintLine(ReportBuilder.LogFile, "..........INDICES DE CARGA,PREPARAMOS ")
+        PrintLine(ReportBuilder.LogFile, "Sti: " & Convert.ToString(stiValue))
+        PrintLine(ReportBuilder.LogFile, ".......................")
 
         Me.Close()
 
-        PrintLine(ReportBuilder.LogFileNumber, "..........INDICES DE CARGA,PREPARAMOS ")
-        PrintLine(ReportBuilder.LogFileNumber, "..........PASA A..........")
-        PrintLine(ReportBuilder.LogFileNumber, ".......................")
+        PrintLine(ReportBuilder.LogFile, "..........INDICES DE CARGA,PREPARAMOS ")
+        PrintLine(ReportBuilder.LogFile, "..........PASA A..........")
+        PrintLine(ReportBuilder.LogFile, ".......................")
 
         ' AQUI LA DECISION'
 
         Select Case ReportBuilder.PendingAction
             Case 1
-                ReportForm4.GetInstance().Show()
-                ReportForm4.GetInstance().GetSheetGrid.Focus()
+                MainForm14.GetInstance().Show()
+                MainForm14.GetInstance().store.Focus()
                 ReportBuilder.ResultCode = 0
             Case 2
-                ReportBuilder.StatusText = "Consult"
-                ReportBuilder.StatusCode = 15
+                ConfigFileLoader.StatusText = "Consult"
+                ConfigFileLoader.StatusCode = 15
                 MainForm6.Instance().Visible = False
                 MainForm6.Instance().Close()
-                ReportForm4.GetInstance().Show()
-                ReportForm4.GetInstance().GetSheetGrid.Focus()
+                MainForm14.GetInstance().Show()
+                MainForm14.GetInstance().store.Focus()
             Case 3
                 WorkbookForm.GetInstance().Show()
             Case 4
@@ -122,16 +122,16 @@ Public NotInheritable Class PageSelectionForm
         ' This reset keeps a later opening of the dialog from repeating the same action.
         ReportBuilder.PendingAction = 0
 
-        PrintLine(ReportBuilder.LogFileNumber, "Fin: " & ReportBuilder.ReportName & "/ " & _
-                                   ReportBuilder.MachineName & "/" & _
+        PrintLine(ReportBuilder.LogFile, "Fin: " & ReportBuilder.OperatorName & "/ " & _
+                                   ReportBuilder.MachineName2 & "/" & _
                                    ReportBuilder.SourcePath & "......................." & Now, "")
 
-        PrintLine(ReportBuilder.LogFileNumber, "Mapeo" & ": " & ConfigFileLoader.ReferenceFile)
-        PrintLine(ReportBuilder.LogFileNumber, "Path" & ": " & CurDir())
-        PrintLine(ReportBuilder.LogFileNumber, "ParmToken" & ": " & ReportBuilder.TargetName)
-        PrintLine(ReportBuilder.LogFileNumber, "NewTokenMap" & ": " & ReportBuilder.Tally)
-        PrintLine(ReportBuilder.LogFileNumber, "IndExiste" & ": " & ReportBuilder.Remark)
-        PrintLine(ReportBuilder.LogFileNumber, ".......................")
+        PrintLine(ReportBuilder.LogFile, "Mapeo" & ": " & ConfigFileLoader.ProductName)
+        PrintLine(ReportBuilder.LogFile, "Path" & ": " & CurDir())
+        PrintLine(ReportBuilder.LogFile, "ParmToken" & ": " & ReportBuilder.TargetName)
+        PrintLine(ReportBuilder.LogFile, "NewTokenMap" & ": " & ReportBuilder.Tally)
+        PrintLine(ReportBuilder.LogFile, "IndExiste" & ": " & ReportBuilder.Remark)
+        PrintLine(ReportBuilder.LogFile, ".......................")
 
         Me.Close()
 
@@ -183,23 +183,23 @@ L0:
 
             ReportBuilder.Separator = vbCrLf
 
-            ' Items are listed newest first. Only the entry at CurrentIndex gets the " ...actual"
+            ' Items are listed newest first. Only the entry at ItemCount2 gets the " ...actual"
             ' suffix and becomes currentItem.
-            For index = (ReportBuilder.CurrentIndex) To 1 Step -1
-                If (index = ReportBuilder.CurrentIndex) Then
-                    currentItem = (ReportBuilder.InputLines(index) & " ...actual")
+            For index = (ReportBuilder.ItemCount2) To 1 Step -1
+                If (index = ReportBuilder.ItemCount2) Then
+                    currentItem = (ReportBuilder.Items(index) & " ...actual")
                     Me.PageSelector.Items.Add(currentItem)
                 Else
-                    Me.PageSelector.Items.Add(ReportBuilder.InputLines(index))
+                    Me.PageSelector.Items.Add(ReportBuilder.Items(index))
                 End If
             Next index
 
 
-            ' currentItem stays empty when CurrentIndex is below 1, and the selector text is then
+            ' currentItem stays empty when ItemCount2 is below 1, and the selector text is then
             ' blank.
             Me.PageSelector.Text = currentItem
 
-            currentMap = ReportBuilder.InputLines(ReportBuilder.CurrentIndex)
+            currentMap = ReportBuilder.Items(ReportBuilder.ItemCount2)
 
             ' Values other than 1 to 4 leave reportKind empty and keep the designer's button
             ' caption.
@@ -251,7 +251,7 @@ L0:
 
         Catch excep As Exception
             ' The error is logged and shown but not rethrown, so the constructor still finishes.
-            PrintLine(ReportBuilder.LogFileNumber, "Err23:" & excep.Message)
+            PrintLine(ReportBuilder.LogFile, "Err23:" & excep.Message)
             MessageBox.Show(excep.Message)
         End Try
 

@@ -576,7 +576,7 @@ Partial Class PrintForm
         '
         'PreviewView
         '
-        Me.PreviewView.UnsupportedFlagSetting = False
+        Me.PreviewView.UnsupportedFlagSetting(False)
         Me.PreviewView.BackgroundCalculation = False
         Me.PreviewView.SetUserData(Nothing)
         Me.PreviewView.UnsupportedMode = False
@@ -586,38 +586,38 @@ Partial Class PrintForm
         Me.PreviewView.SetFontSize(12)
         Me.PreviewView.SetUnderline(False)
         Me.PreviewView.FormulaBar = Nothing
-        Me.PreviewView.NoOpLevel = 0
-        Me.PreviewView.PrintRepeatRows = 0
-        Me.PreviewView.NoOpCount = 0
-        Me.PreviewView.NoOpCount2 = 30
+        Me.PreviewView.NoOpLevel(0)
+        Me.PreviewView.PrintRepeatRows(0)
+        Me.PreviewView.NoOpCount(0)
+        Me.PreviewView.NoOpCount2(30)
         Me.PreviewView.ZoomLevel = 0
         Me.PreviewView.Location = New System.Drawing.Point(641, 2)
         Me.PreviewView.Margin = New System.Windows.Forms.Padding(2)
         Me.PreviewView.ColumnLimit = 50
-        Me.PreviewView.RowLimit = 5000
-        Me.PreviewView.WorkbookModified = False
-        Me.PreviewView.DefaultAlignment = ViewMode.Normal
+        Me.PreviewView.RowLimit(5000)
+        Me.PreviewView.WorkbookModified(False)
+        Me.PreviewView.DefaultAlignment(ViewMode.Normal)
         Me.PreviewView.Name = StringTable.GetString(1771123964)
-        Me.PreviewView.PrintArea = ""
-        Me.PreviewView.PrintScale = 0.0R
-        Me.PreviewView.NoOpSetting = False
-        Me.PreviewView.UnsupportedFactor = 0.0R
-        Me.PreviewView.UnsupportedScale = 0.0R
-        Me.PreviewView.UnsupportedFlagSetting2 = False
-        Me.PreviewView.FitToWidth = False
-        Me.PreviewView.UnsupportedPrintTitles = ""
-        Me.PreviewView.UnsupportedState = False
+        Me.PreviewView.PrintArea("")
+        Me.PreviewView.PrintScale(0.0R)
+        Me.PreviewView.NoOpSetting(False)
+        Me.PreviewView.UnsupportedFactor(0.0R)
+        Me.PreviewView.UnsupportedScale(0.0R)
+        Me.PreviewView.UnsupportedFlagSetting2(False)
+        Me.PreviewView.FitToWidth(False)
+        Me.PreviewView.UnsupportedPrintTitles("")
+        Me.PreviewView.UnsupportedState(False)
         Me.PreviewView.GridlineWidth = 0
         Me.PreviewView.PrintCopies = 0
-        Me.PreviewView.UnsupportedOption = 0
-        Me.PreviewView.PageSpacing = 0
+        Me.PreviewView.UnsupportedOption(0)
+        Me.PreviewView.PageSpacing(0)
         Me.PreviewView.SetPrintReady(False)
         Me.PreviewView.Size = New System.Drawing.Size(79, 58)
         Me.PreviewView.TabIndex = 23
-        Me.PreviewView.SheetTitle = Nothing
-        Me.PreviewView.NoOpLabel = ""
-        Me.PreviewView.NoOpText = ""
-        Me.PreviewView.UnsupportedSetting = 0
+        Me.PreviewView.SheetTitle(Nothing)
+        Me.PreviewView.NoOpLabel("")
+        Me.PreviewView.NoOpText("")
+        Me.PreviewView.UnsupportedSetting(0)
         Me.PreviewView.NoOpIndex = 0
         Me.PreviewView.Visible = False
         Me.PreviewView.WorkbookSetState = resources.GetString(StringTable.GetString(1771123914))

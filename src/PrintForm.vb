@@ -264,7 +264,7 @@ Partial Public NotInheritable Class PrintForm
                     ' at 4.
                     For ReportBuilder.ActiveIndex = 2 To ReportBuilder.ItemCount
                         If Len(ReportBuilder.ItemTexts(ReportBuilder.ActiveIndex)) > 0 Then
-                            MainForm13.GetInstance().LoadNextItem()
+                            MainForm13.GetInstance().Bal()
                             MainForm13.GetInstance().OnSaveClick(Nothing, New EventArgs())
                         End If
                     Next
@@ -277,7 +277,7 @@ Partial Public NotInheritable Class PrintForm
                 If ReportBuilder.ItemCount > 1 Then
                     For ReportBuilder.ActiveIndex = 2 To ReportBuilder.ItemCount
                         If Len(ReportBuilder.ItemTexts(ReportBuilder.ActiveIndex)) > 0 Then
-                            MainForm13.GetInstance().LoadNextItem()
+                            MainForm13.GetInstance().Bal()
                             MainForm13.GetInstance().OnRunClick(Nothing, New EventArgs())
                         End If
                     Next
@@ -406,8 +406,8 @@ Err_Handler:
         On Error GoTo Err_Handler
         ' CheckState converts to 0 when unchecked, 1 when checked and 2 when indeterminate.
         ReportBuilder.ChoiceMode = CShort(HiddenToggle.CheckState)
-        GetInstance().SheetView.SheetTitle = StringTable.GetString(1771278142)
-        GetInstance().SheetView.NoOpFlagSetting = True
+        GetInstance().SheetView.SheetTitle(StringTable.GetString(1771278142))
+        GetInstance().SheetView.NoOpFlagSetting(True)
         GetInstance().SheetView.SelectRange(7, 2, 7, 2)
         GetInstance().SheetView.Focus()
 ' The handler label is also reached on normal completion; any error simply ends the sub.

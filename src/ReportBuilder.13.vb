@@ -614,12 +614,12 @@ L0:
 
     Public Sub RefreshEntryList()
         Dim index As Integer
-        ' When the file is missing, the list keeps its old items and ReferenceFile keeps its
+        ' When the file is missing, the list keeps its old items and ProductName keeps its
         ' previous value.
         If FileOrDirectoryExists(CurrentFileName) Then
             ConfigFileLoader.ReadListFile()
             DirectoryPickerForm.GetInstance().ChooseButton.Text = ConfigFileLoader.DefaultFolder
-            DirectoryPickerForm.GetInstance().PathInput.Text = ConfigFileLoader.ReferenceFile
+            DirectoryPickerForm.GetInstance().PathInput.Text = ConfigFileLoader.ProductName
             DirectoryPickerForm.GetInstance().DirectoryGroup.Items.Clear()
             For index = 2 To UBound(SourceLines, 1)
                 If Len(Trim(SourceLines(index))) <> 0 Then
@@ -627,16 +627,16 @@ L0:
                 End If
             Next
         End If
-        If Len(Trim(ConfigFileLoader.ReferenceFile)) <> 0 Then
-            DirectoryPickerForm.GetInstance().DirectoryGroup.Text = ConfigFileLoader.ReferenceFile
+        If Len(Trim(ConfigFileLoader.ProductName)) <> 0 Then
+            DirectoryPickerForm.GetInstance().DirectoryGroup.Text = ConfigFileLoader.ProductName
         Else
             DirectoryPickerForm.GetInstance().DirectoryGroup.Text = ""
         End If
         ' Both outcomes are logged, so LogFileNumber must be open for output.
         If FileOrDirectoryExists(CurrentFileName) Then
-            PrintLine(LogFileNumber, StringTable.GetString(1771141431) & ConfigFileLoader.ReferenceFile & StringTable.GetString(1771141397) & CurrentFileName)
+            PrintLine(LogFileNumber, StringTable.GetString(1771141431) & ConfigFileLoader.ProductName & StringTable.GetString(1771141397) & CurrentFileName)
         Else
-            PrintLine(LogFileNumber, StringTable.GetString(1771141497) & ConfigFileLoader.ReferenceFile & StringTable.GetString(1771141397) & CurrentFileName)
+            PrintLine(LogFileNumber, StringTable.GetString(1771141497) & ConfigFileLoader.ProductName & StringTable.GetString(1771141397) & CurrentFileName)
         End If
     End Sub
 

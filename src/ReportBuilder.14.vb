@@ -74,7 +74,7 @@ Partial Module ReportBuilder
         ReDim PathTable(3, 3)
         DataPending = 0
         MillionPending = 0
-        Calculator.Instance().MasterSheet().ClearSheet(RangeClearOptions.All)
+        Calculator.Instance().MasterSheet().ClearAllCells(RangeClearOptions.All)
         sFilename1 = StringTable.GetText(1771142001)
         ' Pass 1 looks for the current-year file and pass 2 for the prior-year file. Finding
         ' either one in any candidate folder sets lCurrentYear or lPreviousYear.

@@ -242,7 +242,7 @@ Partial Module ReportBuilder
             MainForm4.GetInstance().ExitMenuItem.Text = StringTable.GetString(1771157856) & InputLines(CurrentIndex)
             MainForm4.GetInstance().SettingsMenuItem.Text = StringTable.GetString(1771174459) & InputLines(1) & StringTable.GetString(1771174400) & InputLines(CurrentIndex) & StringTable.GetString(1771174429)
             MainForm4.GetInstance().StatusLabel.Text = StringTable.GetString(1771174421) & InputLines(CurrentIndex + 1) & StringTable.GetString(1771174523)
-            MainForm4.GetInstance().NextRowButton.Text = StringTable.GetString(1771174477) & InputLines(CurrentIndex + 1)
+            MainForm4.GetInstance().NextPeriodButton.Text = StringTable.GetString(1771174477) & InputLines(CurrentIndex + 1)
             MainForm4.GetInstance().RecordsMenuItem.Text = StringTable.GetString(1771174488) & InputLines(CurrentIndex)
             MainForm4.GetInstance().HelpMenuItem.Text = StringTable.GetString(1771157836) & InputLines(CurrentIndex) & StringTable.GetString(1771158190)
             IsProcessing = 0

@@ -40,6 +40,7 @@ Partial Module ReportBuilder
     Public UserRole As Integer
     Public ValidateChoice As Integer
     Public ActivitySubTotals() As Double
+    Public AmountSubTotals() As Double
     Public ActivityTotals() As Double
     Public AliasKeys() As String
     Public AmountMatrix(,) As Double
@@ -124,7 +125,7 @@ Partial Module ReportBuilder
     Public MeterDeviation As Integer
     Public ModeText As String
     Public ModuleActive As Integer
-    Public NZ_Row(0) As String
+    Public NZ_Row(500) As String
     Public Option24 As Integer
     Public Option25 As Integer
     Public Option26 As Integer
@@ -166,7 +167,7 @@ Partial Module ReportBuilder
     Public RunIndex As Integer
     Public RunningValues() As Double
     Public RunStage As Integer
-    Public RZ_Row(0) As String
+    Public RZ_Row(500) As String
     Public SampleType As String
     Public SavedValues(2) As String
     Public SaveFileName As String
@@ -399,6 +400,16 @@ Partial Module ReportBuilder
     Public ValuesD() As Double
     Public WorkFlag As Integer
     Public YearRollback As Integer
+    Public bql(2) As Integer
+    Public bqn As Integer
+    Public bzl As Integer
+    Public bzm As Integer
+    Public bzx As String
+    Public cby As Integer
+    Public cdg As Integer
+    Public cdh As Integer
+    Public ceu As Integer
+    Public ResultCode As Integer
 
     Public Sub BuildReport2()
         Dim row, shift, i As Integer
@@ -733,11 +744,11 @@ Partial Module ReportBuilder
                 If Flags(9) = 0 Then
                     SummaryCells(row, 4) = CStr(ColumnFactors(column, ConfigFileLoader.Index))
                     SummaryCells(row, 5) = CStr(rateValue)
-                    SummaryCells(row, 4) = FormHelpers.FormatValue(SummaryCells(row, 4), fmt)
-                    SummaryCells(row, 5) = FormHelpers.FormatValue(SummaryCells(row, 5), fmt)
+                    SummaryCells(row, 4) = FormatHelpers.FormatValue(SummaryCells(row, 4), fmt)
+                    SummaryCells(row, 5) = FormatHelpers.FormatValue(SummaryCells(row, 5), fmt)
                 Else
                     SummaryCells(row, 4) = CStr(ItemWeights(ConfigFileLoader.Index) * UnitData(ConfigFileLoader.Index, 1))
-                    SummaryCells(row, 4) = FormHelpers.FormatValue(SummaryCells(row, 4), fmt)
+                    SummaryCells(row, 4) = FormatHelpers.FormatValue(SummaryCells(row, 4), fmt)
                     shift = 0
                     If Flags(9) = 2 Then
                         ' Values below 1.2 are multiplied by the item weight and written back into
@@ -747,19 +758,19 @@ Partial Module ReportBuilder
                         End If
                         SummaryCells(row, 5) = Convert.ToString(ExtraValues(ConfigFileLoader.Index))
                         shift = 1
-                        SummaryCells(row, 5) = FormHelpers.FormatValue(SummaryCells(row, 5), fmt)
+                        SummaryCells(row, 5) = FormatHelpers.FormatValue(SummaryCells(row, 5), fmt)
                     End If
                     SummaryCells(row, 5 + shift) = CStr(ColumnFactors(column, ConfigFileLoader.Index))
                     SummaryCells(row, 6 + shift) = CStr(rateValue)
-                    SummaryCells(row, 5 + shift) = FormHelpers.FormatValue(SummaryCells(row, 5 + shift), fmt)
+                    SummaryCells(row, 5 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 5 + shift), fmt)
                     SummaryCells(row, 7 + shift) = Str(UnitData(ConfigFileLoader.Index, 1))
                     SummaryCells(row, 8 + shift) = CStr(UnitData(ConfigFileLoader.Index, 2))
-                    SummaryCells(row, 7 + shift) = FormHelpers.FormatValue(SummaryCells(row, 7 + shift), fmt)
-                    SummaryCells(row, 8 + shift) = FormHelpers.FormatValue(SummaryCells(row, 8 + shift), fmt)
+                    SummaryCells(row, 7 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 7 + shift), fmt)
+                    SummaryCells(row, 8 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 8 + shift), fmt)
                     If UnitData(ConfigFileLoader.Index, 2) <> 0 Then
                         SummaryCells(row, 9 + shift) = CStr(UnitData(ConfigFileLoader.Index, 1) / UnitData(ConfigFileLoader.Index, 2))
                     End If
-                    SummaryCells(row, 9 + shift) = FormHelpers.FormatValue(SummaryCells(row, 9 + shift), fmt)
+                    SummaryCells(row, 9 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 9 + shift), fmt)
                     If UnitData(ConfigFileLoader.Index, 2) > 0 Then
                         ' Unit rate = factor * first unit value / second, e.g. 1.1 * 20 / 10 =
                         ' 2.2; with a non-positive divisor it is 0.
@@ -768,12 +779,12 @@ Partial Module ReportBuilder
                         unitRate = 0
                     End If
                     SummaryCells(row, 10 + shift) = CStr(unitRate)
-                    SummaryCells(row, 10 + shift) = FormHelpers.FormatValue(SummaryCells(row, 10 + shift), fmt)
+                    SummaryCells(row, 10 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 10 + shift), fmt)
                     ' After scaling, a zero unit rate becomes 1 - Scale; this scaled value feeds
                     ' scaledUnitSum and Averages.
                     unitRate = (unitRate - 1) * Scale + 1
                     SummaryCells(row, 11 + shift) = CStr(unitRate)
-                    SummaryCells(row, 11 + shift) = FormHelpers.FormatValue(SummaryCells(row, 11 + shift), fmt)
+                    SummaryCells(row, 11 + shift) = FormatHelpers.FormatValue(SummaryCells(row, 11 + shift), fmt)
                 End If
                 totalWeight += ItemWeights(ConfigFileLoader.Index)
                 ' InStr returns a position, which counts as true when nonzero, so blank items and
@@ -846,9 +857,9 @@ Partial Module ReportBuilder
                     End If
                     If Flags(9) = 0 Then
                         ' The format string rounds the stored average to the displayed precision.
-                        Averages(ConfigFileLoader.Index) = CDbl(FormHelpers.FormatValue(rateValue, StringTable.GetString(1771144083)))
+                        Averages(ConfigFileLoader.Index) = CDbl(FormatHelpers.FormatValue(rateValue, StringTable.GetString(1771144083)))
                     Else
-                        Averages(ConfigFileLoader.Index) = CDbl(FormHelpers.FormatValue(unitRate, StringTable.GetString(1771144083)))
+                        Averages(ConfigFileLoader.Index) = CDbl(FormatHelpers.FormatValue(unitRate, StringTable.GetString(1771144083)))
                     End If
                 End If
             End If
@@ -866,9 +877,9 @@ Partial Module ReportBuilder
             ' CInt rounds halves to even, e.g. 2.5 shows as 2.
             Dim difference As Integer = CInt(Math.Abs(ExpectedTotal - totalWeight))
             Beep()
-            totalText = FormHelpers.FormatValue(totalWeight, StringTable.GetString(1771165852))
-            expectedText = FormHelpers.FormatValue(ExpectedTotal, StringTable.GetString(1771165852))
-            diffText = FormHelpers.FormatValue(difference, StringTable.GetString(1771165852))
+            totalText = FormatHelpers.FormatValue(totalWeight, StringTable.GetString(1771165852))
+            expectedText = FormatHelpers.FormatValue(ExpectedTotal, StringTable.GetString(1771165852))
+            diffText = FormatHelpers.FormatValue(difference, StringTable.GetString(1771165852))
             Dim messageText As String = StringTable.GetString(1771144160) & totalText & StringTable.GetString(1771144155) & expectedText
             diffMessage = StringTable.GetString(1771143936) & diffText
             MessageBox.Show(messageText & diffMessage, StringTable.GetString(1771144034), MessageBoxButtons.OK, MessageBoxIcon.None)
@@ -1145,20 +1156,21 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Reads the rows of the secondary workbook's active sheet in MainForm9 into Restrictions,
-    ''' columns 1 to 9, one entry per row from row 1; RestrictionCount is the number of rows.
+    ''' Reads the active sheet of the workbook last chosen in MainForm9's open dialog into
+    ''' Restrictions: sheet row r and column c go to Restrictions(r, c), columns 1 to 9; RestrictionCount is
+    ''' the number of used rows.
     ''' </summary>
     Public Sub LoadRestrictions()
-        Dim source As PrintableWorkbookView
+        Dim sheet As SpreadsheetGear.IWorksheet
         Dim row, col As Integer
         On Error GoTo L0
         RestrictionCount = 0
-        source = MainForm9.GetInstance().SecondaryView
-        RestrictionCount = source.ActiveWorksheet.UsedRange.RowCount
+        sheet = SpreadsheetGear.Factory.GetWorkbook(MainForm9.GetInstance().OpenDialog.FileName).ActiveWorksheet
+        RestrictionCount = sheet.UsedRange.RowCount
         ReDim Restrictions(RestrictionCount, 9)
         For row = 1 To RestrictionCount
             For col = 1 To 9
-                Restrictions(row, col) = source.GetCellValueText(row, col)
+                Restrictions(row, col) = sheet.Cells(row - 1, col - 1).Text
             Next col
         Next row
         Exit Sub

@@ -184,7 +184,7 @@ Partial Class ReportForm3
         Me.backupView.Location = New System.Drawing.Point(11, 151)
         Me.backupView.Margin = New System.Windows.Forms.Padding(2)
         Me.backupView.ColumnLimit = 20
-        Me.backupView.RowLimit = 30
+        Me.backupView.RowLimit(30)
         Me.backupView.WorkbookModified(False)
         Me.backupView.DefaultAlignment(ViewMode.Normal)
         Me.backupView.Name = StringTable.GetString(1771175883)
@@ -231,7 +231,7 @@ Partial Class ReportForm3
         Me.WorkbookView1.Location = New System.Drawing.Point(659, 77)
         Me.WorkbookView1.Margin = New System.Windows.Forms.Padding(2)
         Me.WorkbookView1.ColumnLimit = 1
-        Me.WorkbookView1.RowLimit = 1
+        Me.WorkbookView1.RowLimit(1)
         Me.WorkbookView1.WorkbookModified(False)
         Me.WorkbookView1.DefaultAlignment(ViewMode.Normal)
         Me.WorkbookView1.Name = StringTable.GetString(1771123964)

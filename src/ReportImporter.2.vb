@@ -3,7 +3,7 @@ Partial Public Module ReportImporter
 #Region " Subroutines "
     ''' <summary>
     ''' Reads one year's column from the report at ProjectPath, where by_Year is the current year
-    ''' and Entry18 selects current (by_Year) or prior (by_Year - 1). With groups, a first pass collects
+    ''' and bnf selects current (by_Year) or prior (by_Year - 1). With groups, a first pass collects
     ''' group figures into cgb/cgc. The second pass fills per-item values, falls back to group
     ''' figures and marks gaps.
     ''' </summary>
@@ -48,12 +48,12 @@ Partial Public Module ReportImporter
                 ReportBuilder.LabelWidth = 8
             End If
         Loop Until (InStr(1, Line, CStr(Chr(45) & Chr(45) & Chr(45)), CompareMethod.Binary) > 0) Or EOF(ReportBuilder.FileHandle)
-        ' Values sit in the same character columns as the PeriodCode heading, so StartPos is that
+        ' Values sit in the same character columns as the bnd heading, so StartPos is that
         ' heading's 1-based position in the last header line; 0 means the column is absent.
-        StartPos = InStr(1, UCase(Line), UCase(ReportBuilder.PeriodCode), CompareMethod.Binary)
+        StartPos = InStr(1, UCase(Line), UCase(ReportBuilder.bnd), CompareMethod.Binary)
         ' Field width: 7 when the column number is above 99, else 6; extended reports always use
         ' 8. Example: a heading parsing to 120 reads Mid(Line, StartPos, 7).
-        If ReportBuilder.ParseNumber(ReportBuilder.PeriodCode) > 99 Then
+        If ReportBuilder.ParseNumber(ReportBuilder.bnd) > 99 Then
             FieldSize = 7
         Else
             FieldSize = 6
@@ -62,7 +62,7 @@ Partial Public Module ReportImporter
             FieldSize = 8
         End If
         If StartPos = 0 Then
-            If ReportBuilder.Entry18 = by_Year Then
+            If ReportBuilder.bnf = by_Year Then
                 ReportBuilder.bon = 2
             Else
                 ReportBuilder.boo = 2
@@ -85,7 +85,7 @@ Partial Public Module ReportImporter
                 If CheckThis = 0 Then
                     For i = 1 To x
                         If ReportBuilder.Labels(i) = RTrim(Left(Line, ReportBuilder.LabelWidth)) Then
-                            Select Case ReportBuilder.Entry18
+                            Select Case ReportBuilder.bnf
                                 Case by_Year
                                     ' A zero or blank field never overwrites a group figure, so
                                     ' the last nonzero value seen for a label is kept.
@@ -122,8 +122,8 @@ skip_p1:
                 ReportBuilder.LabelWidth = 8
             End If
         Loop Until (InStr(1, Line, CStr(Chr(45) & Chr(45) & Chr(45)), CompareMethod.Binary) > 0) Or EOF(ReportBuilder.FileHandle)
-        StartPos = InStr(1, UCase(Line), UCase(ReportBuilder.PeriodCode), CompareMethod.Binary)
-        If ReportBuilder.ParseNumber(ReportBuilder.PeriodCode) > 99 Then
+        StartPos = InStr(1, UCase(Line), UCase(ReportBuilder.bnd), CompareMethod.Binary)
+        If ReportBuilder.ParseNumber(ReportBuilder.bnd) > 99 Then
             FieldSize = 7
         Else
             FieldSize = 6
@@ -137,7 +137,7 @@ skip_p1:
             FieldSize = 8
         End If
         If StartPos = 0 Then
-            If ReportBuilder.Entry18 = by_Year Then
+            If ReportBuilder.bnf = by_Year Then
                 If on_p <> 0 Then
                     ReportBuilder.bop = 2
                 Else
@@ -187,17 +187,17 @@ skip_p1:
                                 ' Extended reports store straight into RatioMatrix with no
                                 ' fallback, problem marks or range check.
                                 If (ReportBuilder.IsExtended <> 0) Then
-                                    ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = Val(Mid(Line, StartPos, FieldSize))
+                                    ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = Val(Mid(Line, StartPos, FieldSize))
                                 Else
                                     Txt1 = Mid(Line, StartPos, FieldSize)
                                     ' Unlike the group pass, zero is stored here too.
-                                    Default_Basis_Array(ReportBuilder.Entry18, p) = Val(Mid(Line, StartPos, FieldSize))
+                                    Default_Basis_Array(ReportBuilder.bnf, p) = Val(Mid(Line, StartPos, FieldSize))
                                     ' One modal box per qualifying row, so a file with many such
                                     ' rows stops once for each.
-                                    If Val(Mid(Line, StartPos, FieldSize)) > 0 And Val(Right(ReportBuilder.PeriodCode, 4)) >= 9000 Then
+                                    If Val(Mid(Line, StartPos, FieldSize)) > 0 And Val(Right(ReportBuilder.bnd, 4)) >= 9000 Then
                                         If (Mid(Txt1, 1, 1) = Chr(149)) Then
                                             MyTitle = Chr(7) & Chr(7) & Chr(7) & Chr(7)
-                                            MyTxt1 = ReportBuilder.PeriodCode
+                                            MyTxt1 = ReportBuilder.bnd
                                             ' Shorter lines keep the previous row's MyTxt2.
                                             If Len(Line) >= 12 Then
                                                 MyTxt2 = Trim(Left(Line, 12))
@@ -212,28 +212,28 @@ skip_p1:
                                     ' A zero value takes the group figure whose CategoryNames
                                     ' entry matches the item key; a zero group figure leaves it at
                                     ' 0.
-                                    If x > 0 And Default_Basis_Array(ReportBuilder.Entry18, p) = 0 Then
+                                    If x > 0 And Default_Basis_Array(ReportBuilder.bnf, p) = 0 Then
                                         For i = 1 To x
                                             If ReportBuilder.CategoryNames(i) = Trim(ReportBuilder.ItemKeys(p)) Then
-                                                Select Case ReportBuilder.Entry18
+                                                Select Case ReportBuilder.bnf
                                                     Case by_Year
-                                                        If ReportBuilder.cgb(i) <> 0 Then Default_Basis_Array(ReportBuilder.Entry18, p) = ReportBuilder.cgb(i)
+                                                        If ReportBuilder.cgb(i) <> 0 Then Default_Basis_Array(ReportBuilder.bnf, p) = ReportBuilder.cgb(i)
                                                     Case Is = by_Year - 1
-                                                        If ReportBuilder.cgc(i) <> 0 Then Default_Basis_Array(ReportBuilder.Entry18, p) = ReportBuilder.cgc(i)
+                                                        If ReportBuilder.cgc(i) <> 0 Then Default_Basis_Array(ReportBuilder.bnf, p) = ReportBuilder.cgc(i)
                                                 End Select
                                                 Exit For
                                             End If
                                         Next i
                                     End If
-                                    If Default_Basis_Array(ReportBuilder.Entry18, p) = 0 Then
-                                        If ReportBuilder.Entry18 = by_Year Then
+                                    If Default_Basis_Array(ReportBuilder.bnf, p) = 0 Then
+                                        If ReportBuilder.bnf = by_Year Then
                                             ' 1 marks a missing current-year value and 2 a missing
                                             ' prior-year value. 3 marks both, but only when the
                                             ' current-year import ran first: a prior-year pass
                                             ' that finds 1 turns it into 3, while a current-year
                                             ' pass always writes 1, overwriting an earlier 2.
                                             ReportBuilder.LevelMatrix(1, p) = 1  ' Problem Cell
-                                        ElseIf ReportBuilder.Entry18 = by_Year - 1 Then
+                                        ElseIf ReportBuilder.bnf = by_Year - 1 Then
                                             If ReportBuilder.LevelMatrix(1, p) = 1 Then
                                                 ReportBuilder.LevelMatrix(1, p) = 3  ' Problem Cell
                                             Else
@@ -246,9 +246,9 @@ skip_p1:
                                     ' suffix goes onto ItemUnits. Example: 120 is copied, 9500 or
                                     ' 0 is not.
                                     If ReportBuilder.Flags(1) = 0 Then
-                                        If (Default_Basis_Array(ReportBuilder.Entry18, p) <= 0) Or (Default_Basis_Array(ReportBuilder.Entry18, p) > 9000) Then
-                                            If ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) > 0 And ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) < 9000 Then
-                                                If ReportBuilder.Entry18 = by_Year Then
+                                        If (Default_Basis_Array(ReportBuilder.bnf, p) <= 0) Or (Default_Basis_Array(ReportBuilder.bnf, p) > 9000) Then
+                                            If ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) > 0 And ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) < 9000 Then
+                                                If ReportBuilder.bnf = by_Year Then
                                                     Txt2 = Chr(141) & Chr(138) & Chr(130) & Chr(6)
                                                 Else
                                                     Txt2 = Chr(141) & Chr(138) & Chr(132) & Chr(6)
@@ -257,9 +257,9 @@ skip_p1:
                                                 ' pass that reaches here adds one more.
                                                 ReportBuilder.ItemUnits(p) = ReportBuilder.ItemUnits(p) & Txt2
                                             ElseIf Prev_Year = by_Year Then
-                                                If Default_Basis_Array(ReportBuilder.Entry18 - 1, p) > 0 And Default_Basis_Array(ReportBuilder.Entry18 - 1, p) < 9000 Then
-                                                    ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = Default_Basis_Array(ReportBuilder.Entry18 - 1, p)
-                                                    If ReportBuilder.Entry18 = by_Year Then
+                                                If Default_Basis_Array(ReportBuilder.bnf - 1, p) > 0 And Default_Basis_Array(ReportBuilder.bnf - 1, p) < 9000 Then
+                                                    ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = Default_Basis_Array(ReportBuilder.bnf - 1, p)
+                                                    If ReportBuilder.bnf = by_Year Then
                                                         Txt2 = Chr(141) & Chr(138) & Chr(130) & Chr(6)
                                                     Else
                                                         Txt2 = Chr(141) & Chr(138) & Chr(132) & Chr(6)
@@ -267,7 +267,7 @@ skip_p1:
                                                     ReportBuilder.ItemUnits(p) = ReportBuilder.ItemUnits(p) & Txt2
                                                 End If
                                             Else
-                                                If ReportBuilder.Entry18 = by_Year Then
+                                                If ReportBuilder.bnf = by_Year Then
                                                     Txt2 = Chr(141) & Chr(138) & Chr(130) & Chr(6)
                                                 Else
                                                     Txt2 = Chr(141) & Chr(138) & Chr(132) & Chr(6)
@@ -275,7 +275,7 @@ skip_p1:
                                                 ReportBuilder.ItemUnits(p) = ReportBuilder.ItemUnits(p) & Txt2
                                             End If
                                         Else
-                                            ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = Default_Basis_Array(ReportBuilder.Entry18, p)
+                                            ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = Default_Basis_Array(ReportBuilder.bnf, p)
                                         End If
                                     End If
                                 End If
@@ -301,25 +301,25 @@ skip_p1:
         If x > 0 Then
             For p = ReportBuilder.FirstItem To ReportBuilder.LastItem
                 For j = 1 To x
-                    If ReportBuilder.Labels(j) = Trim(ReportBuilder.ItemKeys(p)) And ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = 0 Then
-                        Select Case ReportBuilder.Entry18
+                    If ReportBuilder.Labels(j) = Trim(ReportBuilder.ItemKeys(p)) And ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = 0 Then
+                        Select Case ReportBuilder.bnf
                             Case by_Year
                                 If ReportBuilder.cgb(j) = 0 Then GoTo skip_p4
-                                ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = ReportBuilder.cgb(j)
+                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.cgb(j)
                             Case Is = by_Year - 1
                                 If ReportBuilder.cgc(j) = 0 Then GoTo skip_p4
-                                ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = ReportBuilder.cgc(j)
+                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.cgc(j)
                         End Select
                         Exit For
                     End If
-                    If ReportBuilder.CategoryNames(j) = Trim(ReportBuilder.ItemKeys(p)) And ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = 0 Then
-                        Select Case ReportBuilder.Entry18
+                    If ReportBuilder.CategoryNames(j) = Trim(ReportBuilder.ItemKeys(p)) And ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = 0 Then
+                        Select Case ReportBuilder.bnf
                             Case by_Year
                                 If ReportBuilder.cgb(j) = 0 Then GoTo skip_p4
-                                ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = ReportBuilder.cgb(j)
+                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.cgb(j)
                             Case Is = by_Year - 1
                                 If ReportBuilder.cgc(j) = 0 Then GoTo skip_p4
-                                ReportBuilder.RatioMatrix(ReportBuilder.Entry18, p) = ReportBuilder.cgc(j)
+                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.cgc(j)
                         End Select
                         Exit For
                     End If
@@ -329,7 +329,7 @@ skip_p4:
         End If
     End Sub
     ''' <summary>
-    ''' Builds the report file name for PeriodCode, searches the configured folders, and stops the program
+    ''' Builds the report file name for bnd, searches the configured folders, and stops the program
     ''' when no file is found. Otherwise it hands the file to LoadDataTable or ImportRecords.
     ''' </summary>
     Public Sub ParseLine(ByRef tmpStr As String, by_Year As Integer, For_Year As Integer,
@@ -352,20 +352,20 @@ skip_p4:
         ' Assign Parse File Name
         If ReportBuilder.cil = 2 Then
             If ReportBuilder.ConfigValues(14) = ".BK" And ReportBuilder.HasGroups <> 0 Then
-                ' Name is yt, then the last four characters of PeriodCode, then the extension. Example:
-                ' PeriodCode ending "1234" gives yt & "1234" & tmpStr.
-                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.PeriodCode, 4) & Chr(46) & tmpStr
+                ' Name is yt, then the last four characters of bnd, then the extension. Example:
+                ' bnd ending "1234" gives yt & "1234" & tmpStr.
+                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & Chr(46) & tmpStr
             Else
-                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.PeriodCode, 4) & tmpStr
+                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & tmpStr
             End If
         Else
             If ReportBuilder.ConfigValues(15) = ".BK" And ReportBuilder.HasGroups <> 0 Then
-                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.PeriodCode, 4) & Chr(46) & tmpStr
+                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & Chr(46) & tmpStr
             Else
-                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.PeriodCode, 4) & tmpStr
+                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & tmpStr
             End If
         End If
-        If ReportBuilder.Entry18 = For_Year Then
+        If ReportBuilder.bnf = For_Year Then
             MyStr = ReportBuilder.ProjectPath
         Else
             MyStr = ReportBuilder.ProjectPath
@@ -398,10 +398,10 @@ skip_p4:
                 ReportBuilder.ProjectPath = ConfigFileLoader.ReferenceFile & Chr(92) & ParseString
             End If
         End If
-        ' Short-form fallback: first three plus last two characters of PeriodCode. Example: "XYZ2024"
+        ' Short-form fallback: first three plus last two characters of bnd. Example: "XYZ2024"
         ' gives ParseString2 "XYZ24" and the name yt & "24" & tmpStr.
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.ProjectPath) = False Then
-            ParseString2 = Left(ReportBuilder.PeriodCode, 3) & Right(ReportBuilder.PeriodCode, 2)
+            ParseString2 = Left(ReportBuilder.bnd, 3) & Right(ReportBuilder.bnd, 2)
             ParseString = ConfigFileLoader.yt & Right(ParseString2, 2) & tmpStr
 
             If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & ParseString) Then
@@ -428,11 +428,11 @@ skip_p4:
                 End If
             End If
             If ReportBuilder.FileOrDirectoryExists(ReportBuilder.ProjectPath) Then
-                ' PeriodCode itself is shortened only when the short-form file is found, so ImportRecords
+                ' bnd itself is shortened only when the short-form file is found, so ImportRecords
                 ' then looks up the short form in the header, and ParseNumber and the 9000 test
                 ' read the short form too.
-                ReportBuilder.PeriodCode = Left(ReportBuilder.PeriodCode, 3) & Right(ReportBuilder.PeriodCode, 2)
-                If ReportBuilder.Entry18 = For_Year Then
+                ReportBuilder.bnd = Left(ReportBuilder.bnd, 3) & Right(ReportBuilder.bnd, 2)
+                If ReportBuilder.bnf = For_Year Then
                     MyStr = ReportBuilder.ProjectPath
                 Else
                     MyStr = ReportBuilder.ProjectPath
@@ -460,7 +460,7 @@ skip_p4:
                           FieldSize, For_Year,
                           CurrentPos, CheckThis, p, MySubFolder)
         Else
-            ' For_Year becomes ImportRecords' by_Year, so Entry18 = For_Year fills the current-year
+            ' For_Year becomes ImportRecords' by_Year, so bnf = For_Year fills the current-year
             ' stores and For_Year - 1 the prior-year ones.
             ImportRecords(Line, StartPos,
                           FieldSize, For_Year,

@@ -199,7 +199,7 @@ Partial Class WorkbookForm
         '
         'WorkbookHost
         '
-        Me.WorkbookHost.UnsupportedFlagSetting = False
+        Me.WorkbookHost.UnsupportedFlagSetting(False)
         Me.WorkbookHost.BackgroundCalculation = False
         Me.WorkbookHost.SetUserData(Nothing)
         Me.WorkbookHost.UnsupportedMode = False
@@ -209,38 +209,38 @@ Partial Class WorkbookForm
         Me.WorkbookHost.SetFontSize(12)
         Me.WorkbookHost.SetUnderline(False)
         Me.WorkbookHost.FormulaBar = Me.FormulaBar
-        Me.WorkbookHost.NoOpLevel = 0
-        Me.WorkbookHost.PrintRepeatRows = 0
-        Me.WorkbookHost.NoOpCount = 0
-        Me.WorkbookHost.NoOpCount2 = 30
+        Me.WorkbookHost.NoOpLevel(0)
+        Me.WorkbookHost.PrintRepeatRows(0)
+        Me.WorkbookHost.NoOpCount(0)
+        Me.WorkbookHost.NoOpCount2(30)
         Me.WorkbookHost.ZoomLevel = 0
         Me.WorkbookHost.Location = New System.Drawing.Point(0, 52)
         Me.WorkbookHost.Margin = New System.Windows.Forms.Padding(2)
         Me.WorkbookHost.ColumnLimit = 1
-        Me.WorkbookHost.RowLimit = 1
-        Me.WorkbookHost.WorkbookModified = False
-        Me.WorkbookHost.DefaultAlignment = ViewMode.Normal
+        Me.WorkbookHost.RowLimit(1)
+        Me.WorkbookHost.WorkbookModified(False)
+        Me.WorkbookHost.DefaultAlignment(ViewMode.Normal)
         Me.WorkbookHost.Name = "WorkbookView1"
-        Me.WorkbookHost.PrintArea = String.Empty
-        Me.WorkbookHost.PrintScale = 0.0R
+        Me.WorkbookHost.PrintArea(String.Empty)
+        Me.WorkbookHost.PrintScale(0.0R)
         Me.WorkbookHost.NoOpSetting(False)
-        Me.WorkbookHost.UnsupportedFactor = 0.0R
-        Me.WorkbookHost.UnsupportedScale = 0.0R
-        Me.WorkbookHost.UnsupportedFlagSetting2 = False
-        Me.WorkbookHost.FitToWidth = False
-        Me.WorkbookHost.UnsupportedPrintTitles = String.Empty
-        Me.WorkbookHost.UnsupportedState = False
+        Me.WorkbookHost.UnsupportedFactor(0.0R)
+        Me.WorkbookHost.UnsupportedScale(0.0R)
+        Me.WorkbookHost.UnsupportedFlagSetting2(False)
+        Me.WorkbookHost.FitToWidth(False)
+        Me.WorkbookHost.UnsupportedPrintTitles(String.Empty)
+        Me.WorkbookHost.UnsupportedState(False)
         Me.WorkbookHost.GridlineWidth = 0
         Me.WorkbookHost.PrintCopies = 0
-        Me.WorkbookHost.UnsupportedOption = 0
-        Me.WorkbookHost.PageSpacing = 0
+        Me.WorkbookHost.UnsupportedOption(0)
+        Me.WorkbookHost.PageSpacing(0)
         Me.WorkbookHost.SetPrintReady(False)
         Me.WorkbookHost.Size = New System.Drawing.Size(1273, 585)
         Me.WorkbookHost.TabIndex = 8
-        Me.WorkbookHost.SheetTitle = String.Empty
-        Me.WorkbookHost.NoOpLabel = String.Empty
-        Me.WorkbookHost.NoOpText = String.Empty
-        Me.WorkbookHost.UnsupportedSetting = 0
+        Me.WorkbookHost.SheetTitle(String.Empty)
+        Me.WorkbookHost.NoOpLabel(String.Empty)
+        Me.WorkbookHost.NoOpText(String.Empty)
+        Me.WorkbookHost.UnsupportedSetting(0)
         Me.WorkbookHost.NoOpIndex = 0
         Me.WorkbookHost.WorkbookSetState = resources.GetString("WorkbookView1.WorkbookSetState")
         '

@@ -72,7 +72,7 @@ Public NotInheritable Class WorkbookForm
         ' Selects from row 1, column 1 to the RowLimit/ColumnLimit corner on the default instance.
         ' PrintActiveSheet below is given this form's own WorkbookHost.
         GetInstance().WorkbookHost.SelectRange(1, 1, GetInstance().WorkbookHost.RowLimit, GetInstance().WorkbookHost.ColumnLimit)
-        GetInstance().WorkbookHost.SheetTitle = ReportBuilder.DOC_ID & ":2019.X"
+        GetInstance().WorkbookHost.SheetTitle(ReportBuilder.DOC_ID & ":2019.X")
 
         PrintActiveSheet(WorkbookHost)
 
@@ -92,7 +92,7 @@ ErrorHandler:
     End Sub
 
     Public Sub CloseForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
-        ReportBuilder.StatusText = String.Empty
+        ConfigFileLoader.StatusText = String.Empty
 
         ' The order matters. The main form is restored, this form closes, and then the default is
         ' cleared so the next GetInstance builds a fresh form.
@@ -191,10 +191,10 @@ ErrorHandler:
 
         SaveDialog.FileName = LTrim(SaveDialog.FileName & "00headfont ")
 
-        ' MonthDocText is refreshed only when SelectedIndex is in 1..CurrentIndex. Otherwise the
+        ' MonthDocText is refreshed only when SelectedIndex is in 1..ItemCount2. Otherwise the
         ' earlier value is kept and still appended.
-        If ReportBuilder.SelectedIndex > 0 And ReportBuilder.SelectedIndex <= ReportBuilder.CurrentIndex Then
-            ReportBuilder.MonthDocText = ReportBuilder.InputLines(ReportBuilder.SelectedIndex)
+        If ReportBuilder.SelectedIndex > 0 And ReportBuilder.SelectedIndex <= ReportBuilder.ItemCount2 Then
+            ReportBuilder.MonthDocText = ReportBuilder.Items(ReportBuilder.SelectedIndex)
             ' "/" is not allowed in file names. For example, "a/b-c" becomes "a_b_c".
             If InStr(ReportBuilder.MonthDocText, "/") <> 0 Then ReportBuilder.MonthDocText = ReportBuilder.MonthDocText.Replace("/"c, "_"c)
             If InStr(ReportBuilder.MonthDocText, "-") <> 0 Then ReportBuilder.MonthDocText = ReportBuilder.MonthDocText.Replace("-"c, "_"c)

@@ -135,19 +135,19 @@ Partial Public NotInheritable Class WorkbookForm2
         ' The six main-screen controls are shown only when the workbook was saved and at least one
         ' of the two files checked above exists.
         If ReportBuilder.FileOrDirectoryExists(LIFOOpenWorksheet) And idx = 1 Then
-            MainForm4.GetInstance().__nf6aafb65c1a46ad8324b88ec.Visible = True
-            MainForm4.GetInstance().__nef7800957ca4dc2384c60f57.Visible = True
-            MainForm4.GetInstance().__n87838db87604ab32eda93362.Visible = True
-            MainForm4.GetInstance().__n2f00920dbb59691956e4ac63.Visible = True
-            MainForm4.GetInstance().__n9ff622e34969029aa1421ad4.Visible = True
-            MainForm4.GetInstance().__ne9e6945002f91dfdab456393.Visible = True
+            MainForm4.GetInstance().ReportButton1.Visible = True
+            MainForm4.GetInstance().ReportButton2.Visible = True
+            MainForm4.GetInstance().ReportButton3.Visible = True
+            MainForm4.GetInstance().ReportButton4.Visible = True
+            MainForm4.GetInstance().ReportButton5.Visible = True
+            MainForm4.GetInstance().ReportButton6.Visible = True
         Else
-            MainForm4.GetInstance().__nf6aafb65c1a46ad8324b88ec.Visible = False
-            MainForm4.GetInstance().__nef7800957ca4dc2384c60f57.Visible = False
-            MainForm4.GetInstance().__n87838db87604ab32eda93362.Visible = False
-            MainForm4.GetInstance().__n2f00920dbb59691956e4ac63.Visible = False
-            MainForm4.GetInstance().__n9ff622e34969029aa1421ad4.Visible = False
-            MainForm4.GetInstance().__ne9e6945002f91dfdab456393.Visible = False
+            MainForm4.GetInstance().ReportButton1.Visible = False
+            MainForm4.GetInstance().ReportButton2.Visible = False
+            MainForm4.GetInstance().ReportButton3.Visible = False
+            MainForm4.GetInstance().ReportButton4.Visible = False
+            MainForm4.GetInstance().ReportButton5.Visible = False
+            MainForm4.GetInstance().ReportButton6.Visible = False
         End If
 
         ' The form is closed before the default instance is cleared, so the next GetInstance
@@ -298,13 +298,13 @@ ErrorHandler:
             ps.PaperSize = PaperSize.Letter
         End If
 
-        SheetView.SheetTitle(ReportBuilder.Entry87 & StringTable.drh(1771123984))
+        SheetView.SheetTitle(ReportBuilder.cha & StringTable.drh(1771123984))
         Me.PrintWorkBook(SheetView)
         GetInstance().SheetView.Focus()
         Exit Sub
 ErrorHandler:
-        ErrNum = ConfigFileLoader.ErrorNumber
-        ErrFlag = ConfigFileLoader.ErrorHandled
+        ErrNum = ConfigFileLoader.zj
+        ErrFlag = ConfigFileLoader.zk
 
     End Sub
 
@@ -368,7 +368,7 @@ ErrorHandler:
         LIFOOpenWorksheet = ReportBuilder.BasePath & StringTable.drh(1771174314)
 
         If ReportBuilder.FileOrDirectoryExists(LIFOOpenWorksheet) Then
-            SheetView.OpenWorkbook(LIFOOpenWorksheet, ReportBuilder.Counter109)
+            SheetView.OpenWorkbook(LIFOOpenWorksheet, ReportBuilder.cef)
         Else
             ' Used only when no saved workbook exists. Column 2 is seeded with each positive
             ' multiplier, four rows below its index, so Multipliers(1) lands in row 5.
@@ -397,7 +397,7 @@ ErrorHandler:
 
         ' Four header rows plus one row per input line. For example, an upper bound of 30 gives
         ' 34.
-        SheetView.RowLimit = UBound(ReportBuilder.InputLines) + 4 + NoPickTimes
+        SheetView.RowLimit(UBound(ReportBuilder.InputLines) + 4 + NoPickTimes)
 
         ' Category 2 is widened to 101 columns so the header scan below can reach every saved
         ' worksheet column. It is narrowed again further down.
@@ -601,12 +601,12 @@ ErrorHandler:
             End If
         Next
 
-        ReportBuilder.chc = ReportBuilder.Entry87 & StringTable.drh(1771124103)
+        ReportBuilder.chc = ReportBuilder.cha & StringTable.drh(1771124103)
 ChangeDir: ChDrive(idxS) : ChDir(idxS)
 
         Exit Sub
 ChdirError:
-        If ConfigFileLoader.ErrorNumber = CInt(ConfigFileLoader.ErrorHandled) Then GoTo ChangeDir
+        If ConfigFileLoader.zj = CInt(ConfigFileLoader.zk) Then GoTo ChangeDir
 
     End Sub
 
@@ -645,7 +645,7 @@ ChdirError:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771123984)
+                document.DocumentName = ReportBuilder.cha & StringTable.drh(1771123984)
                 If dialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                     document.Print()
                 End If
@@ -674,7 +674,7 @@ ChdirError:
                     dialog.UseEXDialog = True
                 End If
 
-                document.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771123984)
+                document.DocumentName = ReportBuilder.cha & StringTable.drh(1771123984)
                 If dialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                     document.Print()
                 End If

@@ -426,7 +426,7 @@ Partial Public NotInheritable Class WorkbookForm3
         Me.WorkbookView.Margin = New System.Windows.Forms.Padding(2)
         Me.WorkbookView.ColumnLimit = 1
         Me.WorkbookView.RowLimit(1)
-        Me.WorkbookView.WorkbookModified = False
+        Me.WorkbookView.WorkbookModified(False)
         Me.WorkbookView.DefaultAlignment(CType(0, ViewMode))
         Me.WorkbookView.Name = StringTable.drh(1771175883)
         Me.WorkbookView.PrintArea(String.Empty)

@@ -630,10 +630,10 @@ Partial Public NotInheritable Class WorkbookForm3
             WorkbookView.SetFormattedCell(6, col, StringTable.drh(1771288371))
         End If
         GetInstance().WorkbookView.SelectRange(3, statusCol + 1, 3, WorkbookView.ActiveWorksheet.UsedRange.ColumnCount)
-        ConfigFileLoader.FillColor = 16777088
-        ConfigFileLoader.PatternColor = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
-        ConfigFileLoader.FillPattern = 2
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+        ConfigFileLoader.aaa = 16777088
+        ConfigFileLoader.zz = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
+        ConfigFileLoader.zy = 2
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
         If bw.Mode = 1 Then
             WorkbookView.SetFormattedCell(4, statusCol + 1, String.Empty)
             WorkbookView.SetFormattedCell(5, statusCol + 1, StringTable.drh(1771294394))
@@ -925,12 +925,12 @@ L0:
         End If
         WorkbookView.Focus()
         WorkbookView.ActivateCell(9, 9)
-        WorkbookView.WorkbookModified = False
+        WorkbookView.WorkbookModified(False)
 ' Reached by fall-through as well as on error, so focus and the default-folder reset run in both
 ' cases.
 L0:
         WorkbookView.Focus()
-        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
+        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
         End If
@@ -950,7 +950,7 @@ L0:
         End If
         WorkbookView.UnsupportedFlagSetting2(True)
         WorkbookView.PrintGridlines = True
-        WorkbookView.SheetTitle(bw.Entry87 & StringTable.drh(1771286579))
+        WorkbookView.SheetTitle(bw.cha & StringTable.drh(1771286579))
         PrintActiveSheet(WorkbookView)
         WorkbookView.Focus()
         Exit Sub
@@ -1058,7 +1058,7 @@ L0:
         Calculator.dxc(Nothing)
         AppHost.GetInstance().RefreshMenus()
 L0:
-        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
+        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
         End If
@@ -1113,7 +1113,7 @@ L0:
         WorkbookView.ActiveWorksheet.ProtectContents = False
         If bw.cdg <> 0 Then
             BuildReport()
-            WorkbookView.WorkbookModified = False
+            WorkbookView.WorkbookModified(False)
             WorkbookView.Focus()
         End If
     End Sub
@@ -1248,10 +1248,10 @@ L0:
         Dim windowInfo As SpreadsheetGear.IWorksheetWindowInfo = WorkbookView.ActiveWorksheetWindowInfo
         workbook.WindowInfo.DisplayWorkbookTabs = False
         GetInstance().WorkbookView.SelectRange(4, 1, 6, WorkbookView.ActiveWorksheet.UsedRange.ColumnCount)
-        ConfigFileLoader.FillColor = 16777088
-        ConfigFileLoader.PatternColor = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
-        ConfigFileLoader.FillPattern = 2
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+        ConfigFileLoader.aaa = 16777088
+        ConfigFileLoader.zz = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
+        ConfigFileLoader.zy = 2
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
         Dim currentDir As String = CurDir()
         WorkbookView.SetFormattedCell(1, 2, bw.ReportName)
         Dim lastSep As Short
@@ -1690,30 +1690,30 @@ L0:
         ' The same shading marks the input columns the user edits: 4, 6, finalCol, factorCol,
         ' totalCol and totalCol + 1, and categoryCol.
         WorkbookView.SelectRange(firstRow, 4, lastItemRow, 4)
-        ConfigFileLoader.FillColor = 16777088
-        ConfigFileLoader.PatternColor = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
-        ConfigFileLoader.FillPattern = 2
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+        ConfigFileLoader.aaa = 16777088
+        ConfigFileLoader.zz = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
+        ConfigFileLoader.zy = 2
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
         WorkbookView.SelectRange(firstRow, 6, lastItemRow, 6)
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
         If bw.Mode > 4 Then
             WorkbookView.SelectRange(firstRow, finalCol, lastItemRow, finalCol)
-            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
         End If
         If bw.Basis = 1 Then
             WorkbookView.SelectRange(firstRow, factorCol, lastItemRow, factorCol)
-            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
             WorkbookView.SelectRange(firstRow, totalCol, lastItemRow, totalCol + 1)
-            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
         End If
         If bw.Category >= 5 Then
             WorkbookView.SelectRange(firstRow, categoryCol, lastItemRow, categoryCol)
-            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+            GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
         End If
-        ConfigFileLoader.FillColor = 16777088
-        ConfigFileLoader.PatternColor = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
-        ConfigFileLoader.FillPattern = 2
-        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.FillPattern, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.PatternColor)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.FillColor)))
+        ConfigFileLoader.aaa = 16777088
+        ConfigFileLoader.zz = ColorTranslator.ToOle(Color.FromArgb(255, 255, 255))
+        ConfigFileLoader.zy = 2
+        GetInstance().WorkbookView.SetInteriorColor(ConfigFileLoader.zy, ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.zz)), ColorTranslator.FromOle(Convert.ToInt32(ConfigFileLoader.aaa)))
         GetInstance().WorkbookView.SetFormattedCell(4, 1, String.Empty)
         ' bqn marks the form as loaded, and the close paths reset it. The recorded active cell
         ' starts at row 7, column 4, so BuildReport's bql(2) check starts from a known column.
@@ -1735,7 +1735,7 @@ L0:
         ' of this first build therefore never trigger OnSheetChanged or RangeChanged rebuilds.
         BuildReport()
         WorkbookView.SelectRange(7, 4, 7, 4)
-        WorkbookView.WorkbookModified = False
+        WorkbookView.WorkbookModified(False)
         bw.cdg = 1
         bw.ErrorCode = 0
         ' bzx is derived only when it differs from the current FileName.
@@ -1797,9 +1797,9 @@ L0:
         End If
         bw.FileName = bw.bzx
         Exit Sub
-' ErrorCode -1 and the default-folder reset apply only when ErrorNumber equals ErrorHandled.
+' ErrorCode -1 and the default-folder reset apply only when zj equals zk.
 L0:
-        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
+        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
             bw.ErrorCode = -1
@@ -1874,7 +1874,7 @@ L0:
 
     Private Sub OpenMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OpenMenuItem.Click
         OpenButton_Click(Nothing, New EventArgs())
-        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
+        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
         End If
@@ -1933,7 +1933,7 @@ L0:
         WorkbookView.ShowHeadings = True
         SaveDialog.Title = StringTable.drh(1771277793)
         SaveDialog.InitialDirectory = bw.BasePath
-        SaveDialog.FileName = bw.Entry87 & StringTable.drh(1771173413) & bw.ReportName
+        SaveDialog.FileName = bw.cha & StringTable.drh(1771173413) & bw.ReportName
         SaveDialog.FileName = SaveDialog.FileName.Replace(StringTable.drh(1771302899), String.Empty)
         SaveDialog.FileName = LTrim(SaveDialog.FileName & StringTable.drh(1771277786))
         SaveDialog.FileName = LTrim(SaveDialog.FileName)
@@ -1948,10 +1948,10 @@ L0:
         bw.cgj = 0
         ChDrive(currentDir)
         Exit Sub
-' Errors resume at the next statement unless ErrorNumber equals ErrorHandled; in that case control jumps to the
+' Errors resume at the next statement unless zj equals zk; in that case control jumps to the
 ' common exit.
 L1:
-        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
+        If ConfigFileLoader.zj = ConfigFileLoader.zk Then
             GoTo L0
         End If
         Resume Next
@@ -2014,7 +2014,7 @@ L0:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = bw.Entry87 & StringTable.drh(1771286579)
+                document.DocumentName = bw.cha & StringTable.drh(1771286579)
                 If dialog.ShowDialog(Me) = DialogResult.OK Then
                     document.Print()
                 End If
@@ -2035,7 +2035,7 @@ L0:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = bw.Entry87 & StringTable.drh(1771286579)
+                document.DocumentName = bw.cha & StringTable.drh(1771286579)
                 If dialog.ShowDialog(Me) = DialogResult.OK Then
                     document.Print()
                 End If
@@ -2070,7 +2070,7 @@ L0:
     Private Sub OnRangeSelectionChanged(ByVal sender As Object, ByVal e As SpreadsheetGear.Windows.Forms.RangeSelectionChangedEventArgs)
         If bw.cdg <> 0 Then
             BuildReport()
-            WorkbookView.WorkbookModified = False
+            WorkbookView.WorkbookModified(False)
             WorkbookView.Focus()
         End If
     End Sub

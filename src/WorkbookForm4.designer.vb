@@ -231,7 +231,7 @@ Partial Class WorkbookForm4
         Me.WorkbookPanel.Location = New System.Drawing.Point(0, 54)
         Me.WorkbookPanel.Margin = New System.Windows.Forms.Padding(2)
         Me.WorkbookPanel.ColumnLimit = 1
-        Me.WorkbookPanel.RowLimit = 1
+        Me.WorkbookPanel.RowLimit(1)
         Me.WorkbookPanel.WorkbookModified(False)
         Me.WorkbookPanel.DefaultAlignment(ViewMode.Normal)
         Me.WorkbookPanel.Name = "WorkbookView1"

@@ -2,8 +2,7 @@ Option Strict On
 Option Explicit On
 
 ''' <summary>
-''' The application's settings (My.Settings), reached through SettingsAccess.AppSettings. No
-''' setting is read or written by the program.
+''' The application's settings (My.Settings), reached through SettingsAccess.AppSettings.
 ''' </summary>
 Partial Friend NotInheritable Class Settings
     Inherits Global.System.Configuration.ApplicationSettingsBase
@@ -13,6 +12,15 @@ Partial Friend NotInheritable Class Settings
     Public Shared ReadOnly Property [Default]() As Settings
         Get
             Return defaultInstance
+        End Get
+    End Property
+
+    ''' <summary>The host the splash asks for the trial code; it points at this machine.</summary>
+    <Global.System.Configuration.ApplicationScopedSettingAttribute(),
+     Global.System.Configuration.DefaultSettingValueAttribute("localhost")>
+    Public ReadOnly Property TrialCodeHost() As String
+        Get
+            Return CType(Me("TrialCodeHost"), String)
         End Get
     End Property
 End Class
