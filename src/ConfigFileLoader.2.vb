@@ -263,8 +263,8 @@ Partial Public Module ConfigFileLoader
         If Len(ReportBuilder.SampleType) <> 0 Then
             PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771165928), TAB(TabPos), ReportBuilder.SampleType)
         End If
-        If Len(ReportBuilder.LoadFile) > 0 Then
-            PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771165899), TAB(TabPos), Trim(ReportBuilder.LoadFile))
+        If Len(ReportBuilder.LoadFileName) > 0 Then
+            PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771165899), TAB(TabPos), Trim(ReportBuilder.LoadFileName))
         Else
             PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771165899))
         End If

@@ -105,9 +105,9 @@ Partial Public NotInheritable Class MainForm11
         End If
         GetInstance().Workbook.SetFormattedCell(3, col, "")
         GetInstance().Workbook.SetFormattedCell(2, 7, Convert.ToString(DateAdd("", ReportBuilder.DayOffset, Now)))
-        If ReportBuilder.ReportKind(0) = 1 Then
+        If ReportBuilder.ReportKind = 1 Then
             GetInstance().Workbook.SetFormattedCell(4, 4, "")
-        ElseIf ReportBuilder.ReportKind(0) = 2 Then
+        ElseIf ReportBuilder.ReportKind = 2 Then
             GetInstance().Workbook.SetFormattedCell(4, 4, "")
             If GetInstance().Workbook.ActiveSheetIndex = 1 Then
                 ConfigFileLoader.ErrorMessage = ""

@@ -9,7 +9,7 @@ Partial Public NotInheritable Class MainForm14
     ''' ReportBuilder arrays and runs Calculate for incomplete rows. The fourth writes all years
     ''' back with formats.
     ''' </summary>
-    Private Sub RecalculateRows(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub RecalculateRows(ByVal sender As Object, ByVal e As EventArgs) Handles CutItem.Click
         Dim rowbg As Integer
         Dim dg As Integer
         Dim tr As Integer

@@ -10,7 +10,7 @@ Partial Public NotInheritable Class MainForm14
     ''' <summary>
     ''' MaxW is the widest column count among active sheets. It stays 0 when no sheet is active.
     ''' </summary>
-    Public Sub LoadWorkbookView(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub LoadWorkbookView(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles actionButton.Click
         Dim MaxW As Integer = 0
         Dim CntW As Integer = 0
         Dim i As Integer = 0
@@ -40,7 +40,7 @@ Partial Public NotInheritable Class MainForm14
         End Try
     End Sub
 
-    Public Sub OnPrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub OnPrintClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintItem.Click
         PrintWorkbook(False, String.Empty)
     End Sub
 
@@ -156,7 +156,7 @@ Partial Public NotInheritable Class MainForm14
     ''' question is not repeated. Answering No closes this form without restoring the main window or
     ''' clearing the instance.
     ''' </summary>
-    Public Sub ShutdownMainForm(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub ShutdownMainForm(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Dim flagMailBox As Integer = 0
         If CopyItem.Enabled = True Then
             CopyItem.Enabled = False
@@ -197,11 +197,11 @@ Partial Public NotInheritable Class MainForm14
 
     End Sub
 
-    Private Sub OnZoomInClick(sender As Object, e As EventArgs)
+    Private Sub OnZoomInClick(sender As Object, e As EventArgs) Handles GK12结算ToolStripMenuItem1.Click
         GetInstance().grdFV.CopySelection()
     End Sub
 
-    Private Sub OnZoomOutClick(sender As Object, e As EventArgs)
+    Private Sub OnZoomOutClick(sender As Object, e As EventArgs) Handles ZoomOutItem.Click
         GetInstance().grdFV.CutSelection()
     End Sub
 
@@ -209,7 +209,7 @@ Partial Public NotInheritable Class MainForm14
 
     End Sub
 
-    Private Sub OnViewModeChecked(sender As Object, e As EventArgs)
+    Private Sub OnViewModeChecked(sender As Object, e As EventArgs) Handles EditMenu.Click
         ' For this one scheme the check states stay as they were. Shutdown resets Scheme to empty.
         If ReportBuilder.Scheme = StringTable.GetString(1771157603) Then
             MessageBox.Show(StringTable.GetString(1771297931), String.Empty, MessageBoxButtons.OK)

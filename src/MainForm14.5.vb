@@ -270,7 +270,7 @@ Partial Public NotInheritable Class MainForm14
                             MainForm4.GetInstance().FileMenuItem.Text = StringTable.GetString(1771297842) & Str(lineNumber) & StringTable.GetString(1771093426) & ReportBuilder.ItemCount & StringTable.GetString(1771297798)
                         End If
                     End If
-                    MainForm4.GetInstance().FileMenuItem.Refresh()
+                    MainForm4.GetInstance().FileMenuItem.Invalidate()
 
                     ConfigFileLoader.ColumnLimit = ReportView.ColumnCount()
                     ConfigFileLoader.RowLimit = ReportBuilder.CurrentIndex + 6

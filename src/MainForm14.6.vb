@@ -7,11 +7,11 @@ Partial Public NotInheritable Class MainForm14
         _navigator.ReportFormName(Me)
     End Sub
 
-    Private Sub LaunchHelp(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LaunchHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aboutItem.Click
         Shell("C:\Program Files (x86)\Microsoft Office\root\Office16\EXCEL.EXE", vbNormalFocus)
     End Sub
 
-    Public Sub ExportWorkbook(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub ExportWorkbook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveItem.Click
 
         Dim k As Integer = 0
         Dim j As Integer = 0
@@ -137,7 +137,7 @@ L1:
     End Sub
 
 
-    Private Sub ConfirmReset(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ConfirmReset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
 
         Dim dox As Integer = 0
 
@@ -196,7 +196,7 @@ L0:
 
     End Sub
 
-    Private Sub PasteValues(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PasteValues(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PasteItem.Click
 
         ' Any error ends the sub without a message.
         On Error GoTo L0
@@ -217,7 +217,7 @@ L0:
 
     End Sub
 
-    Private Sub OnRangeChanged(ByVal sender As Object, ByVal e As SpreadsheetGear.Windows.Forms.RangeChangedEventArgs)
+    Private Sub OnRangeChanged(ByVal sender As Object, ByVal e As SpreadsheetGear.Windows.Forms.RangeChangedEventArgs) Handles store.RangeChanged
         Dim ts As Integer = 0
         CutItem.Enabled = True
 
@@ -336,7 +336,7 @@ L0:
         ReportBuilder.Precision = 0
     End Sub
 
-    Private Sub ShowDefaultView(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowDefaultView(ByVal sender As Object, ByVal e As System.EventArgs) Handles UndoItem.Click
         UndoItem.Checked = True
         EditMenu.Checked = False
         CutItem.Enabled = False
@@ -367,7 +367,7 @@ L0:
         ConfigFileLoader.ErrorFlag = 1
     End Sub
 
-    Private Sub ApplyZoomOnChange(sender As Object, e As EventArgs)
+    Private Sub ApplyZoomOnChange(sender As Object, e As EventArgs) Handles pageCounter.ValueChanged
         SheetView.ActiveWorksheetWindowInfo.Zoom = Convert.ToInt32(ZoomSelector.Value)
     End Sub
 
@@ -377,7 +377,7 @@ L0:
     Private Sub HandleEmptyChange(sender As Object, e As EventArgs)
     End Sub
 
-    Private Sub ReadActiveRange(sender As Object, e As SpreadsheetGear.Windows.Forms.RangeSelectionChangedEventArgs)
+    Private Sub ReadActiveRange(sender As Object, e As SpreadsheetGear.Windows.Forms.RangeSelectionChangedEventArgs) Handles store.RangeSelectionChanged
         Dim selectrow As Integer = 0
         Dim selectcol As Integer = 0
 

@@ -126,7 +126,7 @@ Partial Public NotInheritable Class MainForm7
 
     End Sub
 
-    Public Sub OnReturnClicked(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnReturnClicked(ByVal sender As Object, ByVal e As EventArgs) Handles CloseButton.Click
 
         On Error GoTo ErrorHandler
 
@@ -171,7 +171,7 @@ ErrorHandler:
         'end of from Cardial_bu_button2_click_edit
     End Sub
 
-    Private Sub SetupPrintLayout(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SetupPrintLayout(ByVal sender As Object, ByVal e As EventArgs) Handles PrintButton.Click
 
         Dim lastColumnLetter As String = String.Empty
         Dim rowIndex As Integer

@@ -467,7 +467,7 @@ ErrorHandler:
         SheetView.Focus()
     End Sub
 
-    Private Sub HandleRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub HandleRefreshClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles OpenButton.Click
         GetInstance().SheetView.OpenWorkbook() 'build a spreadsheet to open
         Exit Sub
     End Sub

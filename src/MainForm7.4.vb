@@ -191,17 +191,17 @@ Partial Public NotInheritable Class MainForm7
             Dim worksheets As SpreadsheetGear.IWorksheets = workbook.Worksheets
             Dim windowInfo As SpreadsheetGear.IWindowInfo = SheetView.ActiveWorksheetWindowInfo
             ' Sheet 2 is left current for the reads below.
-            SheetView.CurrentSheet = 1
-            SheetView.SetSheetMode(SheetView.CurrentSheet, 1)
-            SheetView.CurrentSheet = 2
-            SheetView.SetSheetMode(SheetView.CurrentSheet, 1)
+            SheetView.ActiveSheetNumber = 1
+            SheetView.SetSheetMode(SheetView.ActiveSheetNumber, 1)
+            SheetView.ActiveSheetNumber = 2
+            SheetView.SetSheetMode(SheetView.ActiveSheetNumber, 1)
             If worksheets.Count > 1 Then
-                SheetView.CurrentSheet = 2
-                SheetView.SetSheetMode(SheetView.CurrentSheet, 1)
+                SheetView.ActiveSheetNumber = 2
+                SheetView.SetSheetMode(SheetView.ActiveSheetNumber, 1)
             End If
             If worksheets.Count > 1 Then
-                SheetView.CurrentSheet = 2
-                SheetView.SetSheetMode(SheetView.CurrentSheet, 1)
+                SheetView.ActiveSheetNumber = 2
+                SheetView.SetSheetMode(SheetView.ActiveSheetNumber, 1)
             End If
 
             ' The text "56" in row 7 column 3 selects the layout. With it, values come from column
@@ -340,7 +340,7 @@ NEXTLINETOTEST2:
             ' This clears the sheet the data was just read from. Everything the summary needs must
             ' already be in the arrays and ConfigValues, so keep all reads above this line.
             SheetView.ClearRange(RangeClearOptions.All)
-            SheetView.CurrentSheet = 1
+            SheetView.ActiveSheetNumber = 1
             SheetView.ActiveWorksheet = worksheets(0)
             GetInstance().SheetView.SetSheetName(1, "Support_Formulas")
             workbook.WindowInfo.DisplayWorkbookTabs = False
@@ -455,13 +455,13 @@ EXITOKTOCONTROK:
         SheetView.SetDisplayWidth(1100)
         SheetView.NeedsRefresh = True
 
-        Dim activeSheet As Integer = SheetView.CurrentSheet
+        Dim activeSheet As Integer = SheetView.ActiveSheetNumber
         ' A CurrentSheet of 0 is treated as sheet 1, and only that sheet is left selected.
-        If SheetView.CurrentSheet = 0 Then
-            SheetView.CurrentSheet = 1
+        If SheetView.ActiveSheetNumber = 0 Then
+            SheetView.ActiveSheetNumber = 1
         End If
         For monthIndex = 1 To SheetView.SheetCount
-            If SheetView.CurrentSheet = monthIndex Then
+            If SheetView.ActiveSheetNumber = monthIndex Then
                 SheetView.SetSheetSelected(monthIndex, True)
             Else
                 SheetView.SetSheetSelected(monthIndex, False)

@@ -33,7 +33,7 @@ Partial Public NotInheritable Class MainForm7
 
     End Sub
 
-    Private Sub ResetGrid(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ResetGrid(ByVal sender As Object, ByVal e As EventArgs) Handles ClearButton.Click
 
         GetWorkbookView().ClearGrid()
 
@@ -236,7 +236,7 @@ er:
 
     End Sub
 
-    Public Sub SaveWorkbookAs(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub SaveWorkbookAs(ByVal sender As Object, ByVal e As EventArgs) Handles SaveButton.Click
 
         ' Commits any pending cell edit so it is included in the saved file.
         GetWorkbookView().CommitEdit(1)
@@ -321,7 +321,7 @@ er:
 
     End Sub
 
-    Private Sub ApplyZoomFromTrackBar(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ApplyZoomFromTrackBar(ByVal sender As Object, ByVal e As EventArgs) Handles NumericInput.ValueChanged
 
         ' CInt rounds a fractional value to the nearest whole zoom percent.
         GetWorkbookView().ActiveWorksheetWindowInfo.Zoom = CInt(GetNumericInput().Value)
@@ -374,7 +374,7 @@ er:
 
     End Sub
 
-    Private Sub CopyActiveRows(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub CopyActiveRows(ByVal sender As Object, ByVal e As EventArgs) Handles ExportButton.Click
 
         ' Runs only when the active cell holds a nonzero number. Text values count as 0.
         If Val(GetWorkbookView().ActiveCell.Value) <> 0 Then

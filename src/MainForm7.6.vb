@@ -6,7 +6,7 @@ Partial Public NotInheritable Class MainForm7
     ''' 4-15 name the target. Names and codes go to a scratch sheet to be sorted, then are matched
     ''' by name and written back to the target rows.
     ''' </summary>
-    Private Sub MergeButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MergeButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ImportMenuItem.Click
         ' Any runtime error sets ErrorFlag2 and resumes at the next statement, so a failed lookup
         ' leaves zeros or blanks and the run carries on. This is also why ReleaseLock is still
         ' reached after an error inside the locked loop.

@@ -3,7 +3,7 @@ Imports SpreadsheetGear
 Partial Public NotInheritable Class MainForm7
     Inherits System.Windows.Forms.Form
 
-    Private Sub GenerateReport2(sender As Object, e As EventArgs)
+    Private Sub GenerateReport2(sender As Object, e As EventArgs) Handles ReportMenuItem.Click
         ' Any runtime error sets ErrorFlag and resumes at the following statement, so a failure
         ' does not stop the report.
         On Error GoTo err_button4_Click

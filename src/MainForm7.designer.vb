@@ -31,16 +31,16 @@ Partial Public NotInheritable Class MainForm7
     Public WithEvents EditMenu As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents CopyMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents PasteMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents UndoMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents CutMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents RedoMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents HelpMenu As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents AboutMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents SettingsMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents PreviewMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents ReportMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents ToolsMenu As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents FormatMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents InsertMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Public WithEvents DataMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents OptionsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents FilterMenuItem As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents SortMenuItem As System.Windows.Forms.ToolStripMenuItem
     Private _host As ControlLayoutRecorder = New ControlLayoutRecorder()

@@ -1,27 +1,27 @@
 Partial Public NotInheritable Class MainForm7
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents _openFileDialog As System.Windows.Forms.OpenFileDialog
-    Friend WithEvents _saveFileDialog As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents _progressBar As System.Windows.Forms.ProgressBar
-    Friend WithEvents _copiesUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents _browseButton As System.Windows.Forms.Button
-    Friend WithEvents _runButton As System.Windows.Forms.Button
-    Friend WithEvents PathBox As System.Windows.Forms.TextBox
-    Friend WithEvents SearchBox As System.Windows.Forms.TextBox
-    Friend WithEvents ResultBox As System.Windows.Forms.TextBox
-    Friend WithEvents _reader As PrintableWorkbookView
-    Friend WithEvents _resizer As LarcomAndYoung.Windows.Forms.ReSize
-    Friend WithEvents ViewMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents WindowMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _convertButton As System.Windows.Forms.Button
-    Friend WithEvents LanguageMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents _toolPanel As PrintableWorkbookView
-    Friend WithEvents HistoryMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents BookmarkMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents GridLinesCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents _formulaBar As SpreadsheetGear.Windows.Forms.FormulaBar
-    Friend WithEvents _secondFormulaBar As SpreadsheetGear.Windows.Forms.FormulaBar
+    Friend WithEvents OpenDialog As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveDialog As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ProgressBar As System.Windows.Forms.ProgressBar
+    Friend WithEvents NumericInput As System.Windows.Forms.NumericUpDown
+    Friend WithEvents BrowseButton As System.Windows.Forms.Button
+    Friend WithEvents RunButton As System.Windows.Forms.Button
+    Friend WithEvents PathTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents StatusTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents InputTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents Reader As PrintableWorkbookView
+    Friend WithEvents Resizer As LarcomAndYoung.Windows.Forms.ReSize
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConvertButton As System.Windows.Forms.Button
+    Friend WithEvents ImportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Viewer As PrintableWorkbookView
+    Friend WithEvents ExportMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutoCorrectCheck As System.Windows.Forms.CheckBox
+    Friend WithEvents FormulaBar As SpreadsheetGear.Windows.Forms.FormulaBar
+    Friend WithEvents SecondFormulaBar As SpreadsheetGear.Windows.Forms.FormulaBar
 
 #Region "Loading Events"
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -50,7 +50,7 @@ Partial Public NotInheritable Class MainForm7
 #End Region
 
 #Region "Transfer Files"
-    Private Sub ProcessFile(sender As Object, e As EventArgs)
+    Private Sub ProcessFile(sender As Object, e As EventArgs) Handles ConvertButton.Click
 
         Dim txt As String = String.Empty
         Dim iFileNum As Integer = 0
@@ -320,7 +320,7 @@ ErrorOut:
 
     End Sub
 
-    Private Sub BrowseForInput(sender As Object, e As EventArgs)
+    Private Sub BrowseForInput(sender As Object, e As EventArgs) Handles BrowseButton.Click
 
         GetInstance()._openFileDialog.Title = StringTable.GetString(1771065104)
 
@@ -402,7 +402,7 @@ ErrorOut:
 #End Region
 
 #Region "BasicMessageBoxes"
-    Public Sub FixDecemberRollover()
+    Public Sub FixDecemberRollover(Optional ByVal sender As Object = Nothing, Optional ByVal e As System.EventArgs = Nothing)
 
         ' A January date with a day from 1 to 12 becomes December of the previous year when
         ' Flags(10) is 12. For example, 1/5/2021 becomes 12/5/2020, and the day is kept.

@@ -20,16 +20,16 @@ Partial Public NotInheritable Class MainForm9
     Private WithEvents FormulaInput As SpreadsheetGear.Windows.Forms.FormulaBar
     Private WithEvents PrimaryView As PrintableWorkbookView
     Private WithEvents SecondaryView As PrintableWorkbookView
-    Friend WithEvents PreviewView As PrintableWorkbookView
+    Friend WithEvents DetailView As PrintableWorkbookView
     Friend WithEvents ExportView As PrintableWorkbookView
     Friend WithEvents MainView As PrintableWorkbookView
     Friend WithEvents ScaleTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents PathTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents IdTextBox As System.Windows.Forms.TextBox
     Friend WithEvents StatusBar As System.Windows.Forms.StatusStrip
     Friend WithEvents ProgressIndicator As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents StatusLabel As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents LimitTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents OpenMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OptionsMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AboutMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents InfoLabel As System.Windows.Forms.Label
@@ -59,7 +59,7 @@ Partial Public NotInheritable Class MainForm9
     End Sub
 #End Region
 
-    Private Sub LoadDefaults(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LoadDefaults(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         _dataStore.RecordControlLayout(Me)
         Me.ScaleTextBox.Text = 0.7
         Me.LimitTextBox.Text = 100000
@@ -254,7 +254,7 @@ Partial Public NotInheritable Class MainForm9
         Me.PrimaryView.DeleteColumns2(7, 8, 7, 9, Me.Left)
     End Sub
 
-    Private Sub OpenHelpUrl(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OpenHelpUrl(ByVal sender As Object, ByVal e As System.EventArgs) Handles AboutMenuItem.Click
         Dim ssProgram As String = StringTable.drh(1771153578)
         System.Diagnostics.Process.Start(ssProgram)
     End Sub

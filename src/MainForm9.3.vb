@@ -19,7 +19,7 @@ Partial Public NotInheritable Class MainForm9
     ''' the exceptions report to MainView. ProgressIndicator steps through 20, 40, 50, 60, 80 and
     ''' 100.
     ''' </summary>
-    Private Sub GenerateReports(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GenerateReports(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunButton.Click
 
         ' Nothing assigned to a numeric type gives 0, so counters and totals start at zero. The
         ' arrays stay Nothing until the ReDim statements below.

@@ -302,8 +302,9 @@ Public NotInheritable Class PrintableWorkbookView
 	Public Function UnsupportedFlag2() As Boolean
 		Return False
 	End Function
-	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Overloads Property CellText() As String
+	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Overloads Property CellText(Optional ByVal Row As Integer = 0, Optional ByVal Col As Integer = 0) As String
 		Get
+			If Row > 0 Then Return CurrentSheet.Cells(Row - 1, Col - 1).Text
 			Return SelectedRange.Text
 		End Get
 		Set(ByVal Value As String)
@@ -566,7 +567,7 @@ Public NotInheritable Class PrintableWorkbookView
 
 	End Sub
 	Public Function DefaultAlignment() As ViewMode
-		Return ViewMode.Normal
+		Return Global.ViewMode.Normal
 	End Function
 	''' <summary>
 	''' Row and Col are 1-based. A read returns 0 for any value IsNumeric rejects, so a text cell
@@ -1099,5 +1100,538 @@ Public NotInheritable Class PrintableWorkbookView
 			Dim remaining As EventHandler = CType([Delegate].Remove(previous, handler), EventHandler)
 			current = Threading.Interlocked.CompareExchange(savingHandlers, remaining, previous)
 		Loop While current IsNot previous
+	End Sub
+	' The members below are the names the forms call this view by. Rows, columns and sheet
+	' numbers are 1-based, as in the methods above; the formatting calls act on SelectedRange.
+	Public Sub SetCell(ByVal Row As Integer, ByVal Col As Integer, ByVal Value As Object)
+		CurrentSheet.Cells(Row - 1, Col - 1).Value = Value
+	End Sub
+	Public Sub SetCell(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer)
+		SelectBlock(StartRow, StartColumn, EndRow, EndColumn)
+	End Sub
+	Public Sub putdata(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer)
+		SelectBlock(StartRow, StartColumn, EndRow, EndColumn)
+	End Sub
+	Public Sub OpenWorkbook()
+		MyBase.ActiveWorkbook = Factory.GetWorkbook()
+	End Sub
+	Public Shadows Property ActiveSheet() As ISheet
+		Get
+			Return MyBase.ActiveSheet
+		End Get
+		Set(ByVal Value As ISheet)
+			Value.Select()
+		End Set
+	End Property
+	Public Function GetCell(ByVal Row As Integer, ByVal Col As Integer) As String
+		Return CurrentSheet.Cells(Row - 1, Col - 1).Text
+	End Function
+	Public Sub SetCellValue(ByVal Row As Integer, ByVal Col As Integer, ByVal Value As Object)
+		SetCell(Row, Col, Value)
+	End Sub
+	Public Function GetCellValue(ByVal Row As Integer, ByVal Col As Integer) As Object
+		Return CurrentSheet.Cells(Row - 1, Col - 1).Value
+	End Function
+	Public Sub SetValue(ByVal Row As Integer, ByVal Col As Integer, ByVal Value As Object)
+		SetCell(Row, Col, Value)
+	End Sub
+	Public Function GetValue(ByVal Row As Integer, ByVal Col As Integer) As Object
+		Return GetCellValue(Row, Col)
+	End Function
+	Public Sub putdata(ByVal Row As Integer, ByVal Col As Integer, ByVal Value As Object)
+		SetCell(Row, Col, Value)
+	End Sub
+	Public Sub WriteText(ByVal Row As Integer, ByVal Col As Integer, ByVal Value As Object)
+		SetCell(Row, Col, Value)
+	End Sub
+	Public Sub WriteLabel(ByVal Row As Integer, ByVal Col As Integer, ByVal Value As Object)
+		SetCell(Row, Col, Value)
+	End Sub
+	Public Function cell_text(ByVal Row As Integer, ByVal Col As Integer) As String
+		Return GetCell(Row, Col)
+	End Function
+	Public Function Cell_value_F(ByVal Row As Integer, ByVal Col As Integer) As String
+		Return GetCell(Row, Col)
+	End Function
+	Public Function eob(ByVal Row As Integer, ByVal Col As Integer) As String
+		Return GetCell(Row, Col)
+	End Function
+	Public Sub eeo(ByVal Row As Integer, ByVal Col As Integer, ByVal Value As String)
+		SetCell(Row, Col, Value)
+	End Sub
+	Public Sub eeo(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer)
+		SelectRange(StartRow, StartColumn, EndRow, EndColumn)
+	End Sub
+	Public Sub SetNumberFormat(ByVal Row As Integer, ByVal Col As Integer, ByVal Format As String)
+		CurrentSheet.Cells(Row - 1, Col - 1).NumberFormat = Format
+	End Sub
+	Public Function TextAt(ByVal Address As String) As String
+		Return CurrentSheet.Cells(Address).Text
+	End Function
+	Public ReadOnly Property ActiveCellAddress() As String
+		Get
+			Return ActiveCell.Address
+		End Get
+	End Property
+	Public Function ActiveRow() As Integer
+		Return ActiveCell.Row + 1
+	End Function
+	Public Function ActiveColumn() As Integer
+		Return ActiveCell.Column + 1
+	End Function
+	Public ReadOnly Property SelectedRow() As Integer
+		Get
+			Return ActiveRow()
+		End Get
+	End Property
+	Public Sub SelectCell(ByVal Row As Integer, ByVal Col As Integer)
+		CurrentSheet.Cells(Row - 1, Col - 1).Select()
+	End Sub
+	Public Sub SelectBlock(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer)
+		SelectRange(StartRow, StartColumn, EndRow, EndColumn)
+		SelectedRange.Select()
+	End Sub
+	Public Sub FormatRows(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer)
+		SelectRange(StartRow, StartColumn, EndRow, EndColumn)
+	End Sub
+	Public Sub SetRangeStyle(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer, ByVal action As ColumnAnchor)
+		SelectRange(StartRow, StartColumn, EndRow, EndColumn)
+	End Sub
+	Public Sub FormatRange(ByVal StartColumn As Integer, ByVal StartRow As Integer, ByVal EndColumn As Integer, ByVal EndRow As Integer, ByVal action As Integer)
+		SelectRange(StartRow, StartColumn, EndRow, EndColumn)
+	End Sub
+	Public Sub ClearSelection()
+		SelectedRange.Clear()
+	End Sub
+	Public Sub ClearRange(ByVal DataType As RangeClearOptions)
+		SelectedRange.Clear()
+	End Sub
+	Public Sub ClearGrid()
+		ClearAllCells(RangeClearOptions.All)
+	End Sub
+	Public Sub DeleteCells(ByVal Row As Integer, ByVal Count As Integer)
+		CurrentSheet.Cells(Row - 1, 0, Row + Count - 2, 0).EntireRow.Delete()
+	End Sub
+	Public Sub DeleteRowsFrom(ByVal Row As Integer)
+		RowLimit(Row)
+	End Sub
+	Public Sub PasteFormulas()
+		PasteSelection()
+	End Sub
+
+	Public Function RowCount() As Integer
+		Return RowLimit()
+	End Function
+	Public Function GetRowCount() As Integer
+		Return RowLimit()
+	End Function
+	Public Sub SetRowCount(ByVal Rows As Integer)
+		RowLimit(Rows)
+	End Sub
+	Public Function ColumnCount() As Integer
+		Return ColumnLimit
+	End Function
+	Public Function ena() As Integer
+		Return ColumnLimit
+	End Function
+	Public Sub SetColumnCount(ByVal Cols As Integer)
+		ColumnLimit = Cols
+	End Sub
+	Public Function LastRow() As Integer
+		Return CurrentSheet.UsedRange.Row + CurrentSheet.UsedRange.RowCount
+	End Function
+	Public Function LastColumn() As Integer
+		Return CurrentSheet.UsedRange.Column + CurrentSheet.UsedRange.ColumnCount
+	End Function
+	Public Function LastUsedRow() As Integer
+		Return LastRow()
+	End Function
+	Public Function LastUsedColumn() As Integer
+		Return LastColumn()
+	End Function
+	Public Function ColumnWidth(ByVal Col As Integer) As Integer
+		Return GetColumnWidth(Col)
+	End Function
+	Public Sub set_column_width(ByVal Col As Integer, ByVal Cwidth As Integer)
+		SetColumnWidth(Col, Cwidth)
+	End Sub
+	Public Function een(ByVal Col As Integer) As Integer
+		Return GetColumnWidth(Col) * 221
+	End Function
+	Public Sub een(ByVal Col As Integer, ByVal Cwidth As Integer)
+		SetColumnWidth(Col, Cwidth)
+	End Sub
+	Public Sub een(ByVal Col1 As Integer, ByVal Col2 As Integer, ByVal Cwidth As Integer, ByVal lock As Boolean)
+		For Col As Integer = Col1 To Col2
+			SetColumnWidth(Col, Cwidth)
+		Next
+	End Sub
+	Public Sub een(ByVal Horizontal As HAlign, ByVal Wrap As Boolean, ByVal Vertical As VAlign, ByVal Indent As Integer)
+		SetAlignment(Horizontal, Wrap, Vertical, Indent)
+	End Sub
+	Public Sub FitColumns(ByVal Cwidth As Integer)
+		CurrentSheet.UsedRange.Columns.AutoFit()
+	End Sub
+	Public Sub SetDisplayWidth(ByVal val As Integer)
+		Width = val
+	End Sub
+
+	' Sheets: the count, the 1-based number of the active one, and selection by number.
+	Public Property SheetCount() As Integer
+		Get
+			Return MyBase.ActiveWorkbook.Worksheets.Count
+		End Get
+		Set(ByVal Value As Integer)
+			While MyBase.ActiveWorkbook.Worksheets.Count < Value
+				MyBase.ActiveWorkbook.Worksheets.Add()
+			End While
+		End Set
+	End Property
+	Public Property nbr_of_shts() As Integer
+		Get
+			Return SheetCount
+		End Get
+		Set(ByVal Value As Integer)
+			SheetCount = Value
+		End Set
+	End Property
+	Public Property eea() As Integer
+		Get
+			Return SheetCount
+		End Get
+		Set(ByVal Value As Integer)
+			SheetCount = Value
+		End Set
+	End Property
+	Public Property LastSheetIndex() As Integer
+		Get
+			Return SheetCount - 1
+		End Get
+		Set(ByVal Value As Integer)
+			SheetCount = Value + 1
+		End Set
+	End Property
+	Public Property SheetIndex() As Integer
+		Get
+			Return CurrentSheet.Index + 1
+		End Get
+		Set(ByVal Value As Integer)
+			ActiveSheetIndex = Value
+		End Set
+	End Property
+	Public Property ActiveSheetNumber() As Integer
+		Get
+			Return SheetIndex
+		End Get
+		Set(ByVal Value As Integer)
+			SheetIndex = Value
+		End Set
+	End Property
+	Public Property ActiveSheetNo() As Integer
+		Get
+			Return SheetIndex
+		End Get
+		Set(ByVal Value As Integer)
+			SheetIndex = Value
+		End Set
+	End Property
+	Public Function SheetNumber(ByVal Index As Integer) As Integer
+		Return Index
+	End Function
+	Public Sub SelectSheet(ByVal Index As Integer, ByVal Active As Boolean)
+		SheetIndex = Index
+	End Sub
+	Public Sub SetSheetSelected(ByVal Index As Integer, ByVal Selected As Boolean)
+		If Selected Then SheetIndex = Index
+	End Sub
+	Public Function GetSheet(ByVal Index As Integer) As ISheet
+		Return GetSheetByIndex(Index)
+	End Function
+	Public Function CurrentWorkbook() As IWorkbook
+		Return MyBase.ActiveWorkbook
+	End Function
+	Public Sub eep(ByVal Index As Integer, ByVal Name As String)
+		GetSheetByIndex(Index).Name = Name
+	End Sub
+	Public Sub RenameSheet(ByVal Index As Integer, ByVal Name As String)
+		MyBase.ActiveWorkbook.Worksheets(Index).Name = Name
+	End Sub
+	Public Sub ren_sheet(ByVal Index As Integer, ByVal Name As String)
+		RenameSheet(Index, Name)
+	End Sub
+	Public Sub CloseSheet(ByVal Index As Integer, ByVal val As Integer)
+		DeleteSheet(Index, val)
+	End Sub
+	Public Sub SetSheetMode(ByVal Index As Integer, ByVal Mode As Integer)
+	End Sub
+	Public Property ShowTabs() As Boolean
+		Get
+			Return MyBase.ActiveWorkbook.WindowInfo.DisplayWorkbookTabs
+		End Get
+		Set(ByVal Value As Boolean)
+			MyBase.ActiveWorkbook.WindowInfo.DisplayWorkbookTabs = Value
+		End Set
+	End Property
+
+	' Formatting of the selection.
+	Public Sub SetAlignment(ByVal Horizontal As HAlign, ByVal Wrap As Boolean, ByVal Vertical As VAlign, ByVal Indent As Integer)
+		SelectedRange.HorizontalAlignment = Horizontal
+		SelectedRange.WrapText = Wrap
+		SelectedRange.VerticalAlignment = Vertical
+	End Sub
+	Public Sub SetWrapText(ByVal Wrap As Boolean)
+		SelectedRange.WrapText = Wrap
+	End Sub
+	Public Sub SetBold(ByVal Bold As Boolean)
+		SetFontBold(Bold)
+	End Sub
+	Public Sub ApplyRowStyle(ByVal Size As Integer)
+		SetFontSize(Size)
+	End Sub
+	Public Sub ApplyFormatting(ByVal Size As Integer)
+		SetFontSize(Size)
+	End Sub
+	Public Property SelectionText() As String
+		Get
+			Return NumberFormat
+		End Get
+		Set(ByVal Value As String)
+			NumberFormat = Value
+		End Set
+	End Property
+	Public Property egb() As String
+		Get
+			Return NumberFormat
+		End Get
+		Set(ByVal Value As String)
+			NumberFormat = Value
+		End Set
+	End Property
+	Public Sub SetBackColor(ByVal BackColor As System.Drawing.Color)
+		SelectedRange.Interior.Color = SpreadsheetGear.Color.FromArgb(BackColor.R, BackColor.G, BackColor.B)
+	End Sub
+	Public Sub SetPattern(ByVal Pattern As Integer, ByVal ForeColor As System.Drawing.Color, ByVal BackColor As System.Drawing.Color)
+		SetBackColor(BackColor)
+	End Sub
+	Public Sub SetBorder(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer, ByVal action As ColumnAnchor)
+		GetRange(StartRow, StartColumn, EndRow, EndColumn).Borders.LineStyle = LineStyle.Continuous
+	End Sub
+	Public Sub DrawLine(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer, ByVal action As ColumnAnchor)
+		SetBorder(StartRow, StartColumn, EndRow, EndColumn, action)
+	End Sub
+	Public Sub HideRange(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer)
+		If StartRow = -1 And EndRow = -1 Then
+			GetRange(StartRow, StartColumn, EndRow, EndColumn).EntireColumn.Hidden = True
+		Else
+			GetRange(StartRow, StartColumn, EndRow, EndColumn).EntireRow.Hidden = True
+		End If
+	End Sub
+
+	' Page setup of the active sheet. Margins are given in inches.
+	Public Sub FitToPages(ByVal Scale As Integer, ByVal Fit As Boolean, ByVal Wide As Integer, ByVal Tall As Integer)
+		CurrentPageSetup.FitToPages = Fit
+		CurrentPageSetup.FitToPagesWide = Wide
+		CurrentPageSetup.FitToPagesTall = Tall
+	End Sub
+	Public Sub FormatSelection(ByVal Scale As Integer, ByVal Fit As Boolean, ByVal Wide As Integer, ByVal Tall As Integer)
+		FitToPages(Scale, Fit, Wide, Tall)
+	End Sub
+	Public Sub VLine(ByVal Scale As Integer, ByVal Fit As Boolean, ByVal Wide As Integer, ByVal Tall As Integer)
+		FitToPages(Scale, Fit, Wide, Tall)
+	End Sub
+	Public Sub VLine(ByVal Gridlines As Boolean)
+		CurrentPageSetup.PrintGridlines = Gridlines
+	End Sub
+	Public Sub SetFitToPage(ByVal Fit As Boolean)
+		CurrentPageSetup.FitToPages = Fit
+	End Sub
+	Public Property PrintHeadings() As Boolean
+		Get
+			Return CurrentPageSetup.PrintHeadings
+		End Get
+		Set(ByVal Value As Boolean)
+			CurrentPageSetup.PrintHeadings = Value
+		End Set
+	End Property
+	Public Property PrintLandscape() As Boolean
+		Get
+			Return CurrentPageSetup.Orientation = PageOrientation.Landscape
+		End Get
+		Set(ByVal Value As Boolean)
+			CurrentPageSetup.Orientation = IIf(Value, PageOrientation.Landscape, PageOrientation.Portrait)
+		End Set
+	End Property
+	Public Property PrintHeader() As String
+		Get
+			Return CurrentPageSetup.CenterHeader
+		End Get
+		Set(ByVal Value As String)
+			CurrentPageSetup.CenterHeader = Value
+		End Set
+	End Property
+	Public Property PrintFooter() As String
+		Get
+			Return CurrentPageSetup.CenterFooter
+		End Get
+		Set(ByVal Value As String)
+			CurrentPageSetup.CenterFooter = Value
+		End Set
+	End Property
+	Public Property LeftHeader() As String
+		Get
+			Return CurrentPageSetup.CenterHeader
+		End Get
+		Set(ByVal Value As String)
+			CurrentPageSetup.CenterHeader = Value
+		End Set
+	End Property
+	Public Property LeftFooter() As String
+		Get
+			Return CurrentPageSetup.LeftFooter
+		End Get
+		Set(ByVal Value As String)
+			CurrentPageSetup.LeftFooter = Value
+		End Set
+	End Property
+	Public Sub SetRightHeader(ByVal Value As String)
+		CurrentPageSetup.CenterHeader = Value
+	End Sub
+	Public Property CenterVertically() As Boolean
+	Public Property TitleRowStart() As Integer
+	Public Property TitleRowEnd() As Integer
+		Get
+			Return titleRowEndValue
+		End Get
+		Set(ByVal Value As Integer)
+			titleRowEndValue = Value
+			SetPrintTitleRows(Value)
+		End Set
+	End Property
+	Private titleRowEndValue As Integer
+	Public Sub SetLeftMargin(ByVal Inches As Double)
+		CurrentPageSetup.LeftMargin = ToPoints(Inches)
+	End Sub
+	Public Sub SetRightMargin(ByVal Inches As Double)
+		CurrentPageSetup.RightMargin = ToPoints(Inches)
+	End Sub
+	Public Sub SetFooterMargin(ByVal Inches As Double)
+		CurrentPageSetup.FooterMargin = ToPoints(Inches)
+	End Sub
+	Public Property BottomMargin() As Double
+		Get
+			Return CurrentPageSetup.BottomMargin / 72
+		End Get
+		Set(ByVal Value As Double)
+			CurrentPageSetup.BottomMargin = ToPoints(Value)
+		End Set
+	End Property
+	Public Property HeaderMargin() As Double
+	Public Sub SetPrintArea(ByVal Area As String)
+		PrintArea(Area)
+	End Sub
+	Public Sub SetPrintOptions(ByVal Gridlines As Boolean, ByVal Headings As Boolean)
+		CurrentPageSetup.PrintGridlines = Gridlines
+		CurrentPageSetup.PrintHeadings = Headings
+	End Sub
+	Public Sub SetPrintQuality(ByVal val As Integer)
+	End Sub
+	Public Property TitleText() As String
+		Get
+			Return SheetTitle()
+		End Get
+		Set(ByVal Value As String)
+			SheetTitle(Value)
+		End Set
+	End Property
+
+	' Workbook files, refresh and recalculation.
+	Public Sub SaveWorkbook()
+		MyBase.ActiveWorkbook.Save()
+	End Sub
+	Public Sub OpenFile(ByVal FileName As String, ByVal OpenOption As Integer)
+		MyBase.ActiveWorkbook = Factory.GetWorkbook(FileName)
+	End Sub
+	Public Sub ReloadWorkbook()
+		MyBase.ActiveWorkbook = Factory.GetWorkbook(MyBase.ActiveWorkbook.FullName)
+	End Sub
+	Public Sub Unlock(ByVal FileName As String, ByVal val As Object)
+		OpenFile(FileName, 0)
+	End Sub
+	Public Sub Recalculate(Optional ByVal val As Boolean = True)
+		Refresh()
+	End Sub
+	Public Sub RefreshSheet(Optional ByVal val As Boolean = True)
+		Refresh()
+	End Sub
+	Public Sub RefreshView()
+		Refresh()
+	End Sub
+	Public Sub RefreshRange(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal EndRow As Integer, ByVal EndColumn As Integer, ByVal val As Boolean)
+		Refresh()
+	End Sub
+	Public Sub Pause(ByVal Milliseconds As Integer)
+		Threading.Thread.Sleep(Milliseconds)
+	End Sub
+
+	' Settings the forms keep on the view; the view itself does not act on them.
+	Public Property IsRefreshing() As Boolean
+	Public Property IsStarting() As Boolean
+	Public Property IsReady() As Boolean
+	Public Property NeedsRefresh() As Boolean
+	Public Property ActionHours() As Boolean
+	Public Property HoursToSeconds() As Boolean
+	Public Property FG_print() As Boolean
+	Public Property FG_header() As Boolean
+	Public Property SelectionMode() As Integer
+	Public Property ViewMode() As Integer
+	Public Property CurrentStep() As Integer
+	Public Property egc() As Integer
+	Public Property efo() As Integer
+	Public Property egd() As Boolean
+	Public Property efy() As Boolean
+	Public Property efp() As Boolean
+	Public Sub SetViewMode(ByVal Mode As ViewMode)
+		Me.ViewMode = Mode
+	End Sub
+	Public Sub GoToStep(ByVal StepNumber As Integer, ByVal val As Integer)
+		CurrentStep = StepNumber
+	End Sub
+	Public Sub SetUpdating(ByVal val As Boolean)
+	End Sub
+	Public Sub UpdateToolbar(ByVal val As Boolean)
+	End Sub
+	Public Sub EnableRecalc(ByVal val As Boolean)
+	End Sub
+	Public Sub enable_sheet_changed(ByVal val As Boolean)
+	End Sub
+	Public Sub Clear_Condition_AF(ByVal val As Boolean)
+	End Sub
+	Public Sub CommitEdit(ByVal val As Integer)
+	End Sub
+	Public Sub ApplyEdits()
+	End Sub
+	Public Sub LoadStatus(ByVal FileName As String, ByVal val As Object)
+	End Sub
+	Public Sub OpenFormat(ByVal Area As Object, ByVal FileNumber As Integer)
+	End Sub
+	Public Sub SetSortDescending(ByVal val As Boolean)
+	End Sub
+	Public Sub SetSortOrderChanged(ByVal val As Boolean)
+	End Sub
+	Public Sub SetCheckColumn(ByVal Col As Integer)
+	End Sub
+	Public Sub SetCommandColumn(ByVal Col As Integer)
+	End Sub
+	Public Sub SetTypeColumn(ByVal Col As Integer)
+	End Sub
+	Public Sub SetDescriptionColumn(ByVal Col As Integer)
+	End Sub
+	Public Sub efd(ByVal val As Boolean)
+	End Sub
+	Public Sub efe(ByVal val As Integer)
+	End Sub
+	Public Sub eey(ByVal val As Integer)
+	End Sub
+	Public Sub [end](ByVal val As Integer)
 	End Sub
 End Class

@@ -620,10 +620,10 @@ L0:
             ConfigFileLoader.ReadListFile()
             DirectoryPickerForm.GetInstance().ChooseButton.Text = ConfigFileLoader.DefaultFolder
             DirectoryPickerForm.GetInstance().PathInput.Text = ConfigFileLoader.ProductName
-            DirectoryPickerForm.GetInstance().DirectoryGroup.Items.Clear()
+            DirectoryPickerForm.GetInstance().PathComboBox.Items.Clear()
             For index = 2 To UBound(SourceLines, 1)
                 If Len(Trim(SourceLines(index))) <> 0 Then
-                    DirectoryPickerForm.GetInstance().DirectoryGroup.Items.Add(SourceLines(index))
+                    DirectoryPickerForm.GetInstance().PathComboBox.Items.Add(SourceLines(index))
                 End If
             Next
         End If

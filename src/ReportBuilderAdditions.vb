@@ -105,6 +105,7 @@ Partial Module ReportBuilder
     Public FeeTotals() As Double
     Public FileNameSuffix As String
     Public FileSuffix As String
+    Public LoadFileName As String
     Public GridMode As Integer
     Public GroupValues(,) As Double
     Public HiddenMode As Integer
@@ -183,7 +184,8 @@ Partial Module ReportBuilder
     Public SourceValues(,) As Double
     Public StatusColumnIndex As Integer
     Public StatusFilePath As String
-    Public sThisApp As String
+    ' The trial expiry date the splash shows; no trial date is known until one is recorded.
+    Public sThisApp As String = CStr(Date.MinValue)
     Public SuppressCheckEvents As Integer
     Public SwitchA As String
     Public SwitchB As String

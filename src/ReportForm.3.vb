@@ -547,8 +547,9 @@ L1:
 				Next
 				' row and col hold their values after the loops: one past the last summary row,
 				' and 11.
-				WriteReportSheet(totalRowIndex, row, col, showCalc, outRow:=resetFlagPlaceholder(0), hideColumns:=0)
+				WriteReportSheet(totalRowIndex, row, col, showCalc, resetFlagPlaceholder(0), 0)
 			End If
 		End If
+L10:
 	End Sub
 End Class

@@ -21,7 +21,7 @@ Partial Public NotInheritable Class ReportForm
 
     End Sub
 
-    Private Sub OpenNotesClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenNotesClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpButton.Click
         Shell(StringTable.drh(1771171977), AppWinStyle.NormalFocus, False, -1)
     End Sub
 
@@ -33,11 +33,11 @@ Partial Public NotInheritable Class ReportForm
         PrintSheet(Nothing, New System.EventArgs)
     End Sub
 
-    Private Sub ZoomApplyClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ZoomApplyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomButton.Click
         WorkbookView.ActiveWorksheetWindowInfo.Zoom = Convert.ToInt32(ZoomSelector.Value)
     End Sub
 
-    Private Sub BackToWorkbook(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BackToWorkbook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseButton.Click, exitMenuItem.Click
         ' Closes the calculator screen and this form, then shows WorkbookForm3. The calculator
         ' reference is cleared only after its Close.
         ReportBuilder.cig = 0
@@ -74,7 +74,7 @@ Partial Public NotInheritable Class ReportForm
 
 #Region "PrintPreview"
 
-    Public Sub PrintSheet(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub PrintSheet(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
         On Error GoTo L0
         Dim workbook As IWorkbook = WorkbookView.ActiveWorkbook
         Dim wss As IWorksheets = workbook.Worksheets
@@ -530,7 +530,7 @@ L4:
         Return New WorkbookPrintDocument(printables)
     End Function
 
-    Private Sub ZoomValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ZoomValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomSelector.ValueChanged
         WorkbookView.ActiveWorksheetWindowInfo.Zoom = Convert.ToInt32(ZoomSelector.Value)
     End Sub
 
@@ -538,7 +538,7 @@ L4:
         PrintSheet(sender, e)
     End Sub
 
-    Public Sub SaveWorkbookClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub SaveWorkbookClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles saveMenuItem.Click
 
         Dim iPosSlash As Short
         Dim lWorksheetInx As Integer
@@ -643,15 +643,15 @@ L0:
 
     End Sub
 
-    Private Sub CopyClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles copyMenuItem.Click
         WorkbookView.CopySelection()
     End Sub
 
-    Private Sub CutClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CutClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cutMenuItem.Click
         WorkbookView.CutSelection()
     End Sub
 
-    Private Sub PasteClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PasteClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ninthMenuItem.Click
         WorkbookView.PasteSelection()
     End Sub
 
@@ -659,7 +659,7 @@ L0:
         GetInstance().PrintSheet(Nothing, New System.EventArgs())
     End Sub
 
-    Private Sub AcceptClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AcceptClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditButton.Click
         AcceptValues(sender, e)
     End Sub
 

@@ -40,7 +40,7 @@ Partial Public NotInheritable Class ReportForm3
             Call ВыбратьОтчёты(Nothing, Nothing)
         End If
 
-        AddHandler ButtonX3.Click, AddressOf ButtonX3_Click
+        AddHandler ButtonX3.Click, AddressOf ButtonX2_Click
     End Sub
 
     Public Shared Function GetInstance() As ReportForm3

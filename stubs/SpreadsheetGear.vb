@@ -352,7 +352,7 @@ Namespace SpreadsheetGear
         End Sub
     End Class
 
-    Public Class IWorksheetWindowInfo
+    Public Class IWorksheetWindowInfo : Inherits IWindowInfo
         Private ReadOnly sheet As IWorksheet
         Friend Sub New(ByVal ws As IWorksheet)
             sheet = ws
