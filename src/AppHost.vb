@@ -18,6 +18,11 @@ Public NotInheritable Class AppHost
     Public Shared Sub SetInstance(ByVal value As AppHost)
         _defaultInstance = value
     End Sub
+
+    ''' <summary>The host under the name the folder picker and the licence dialog use.</summary>
+    Public Shared Function aje() As AppHost
+        Return GetInstance()
+    End Function
 #End Region
 
     Public Sub New()
@@ -56,6 +61,8 @@ Public NotInheritable Class AppHost
             End If
             If InStr(line, StringTable.GetString(1771155405)) > 0 Then
                 ReportBuilder.SeparatorPosition = InStr(1, MStr, StringTable.GetString(1771160615), CompareMethod.Binary)
+                ' The value follows the whole separator; with none, the whole line is the value.
+                If ReportBuilder.SeparatorPosition > 0 Then ReportBuilder.SeparatorPosition += Len(StringTable.GetString(1771160615)) - 1
                 If Len(MStr) > ReportBuilder.SeparatorPosition Then ReportBuilder.ProxyHost = Trim(Mid(MStr, ReportBuilder.SeparatorPosition + 1))
             End If
         Next
@@ -86,6 +93,16 @@ Public NotInheritable Class AppHost
 
     Public Sub WriteINIfile()
         ConfigFileLoader.SaveSettings()
+    End Sub
+
+    ''' <summary>
+    ''' After a new data folder was applied (and before the licence dialog ends the program): saves
+    ''' the settings and rebuilds the open home screen's tree from the new scan.
+    ''' </summary>
+    Public Sub ajg()
+        WriteINIfile()
+        Dim home As MainForm12 = MdiChildren.OfType(Of MainForm12)().FirstOrDefault()
+        If home IsNot Nothing Then home.RefreshPageTree()
     End Sub
 
     Public Sub CloseAccessLog()

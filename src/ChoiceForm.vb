@@ -21,7 +21,7 @@ Public NotInheritable Class ChoiceForm
     Public Sub New()
         InitializeComponent()
         MdiParent = AppHost.GetInstance()
-        If defaultInstance Is Nothing Then
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
             If creatingInstance Then
                 ' Set only while GetInstance is constructing, so the GetInstance calls made during
                 ' PrepareForm return this form instead of recursing into a new one.

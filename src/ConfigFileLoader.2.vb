@@ -54,7 +54,6 @@ Partial Public Module ConfigFileLoader
     Public PathWarning As Integer
     Public PendingFlag As Integer
     Public CalculatorOpened As Integer
-    Public ConfigLoaded As Integer
     Public ViewInitialized As Integer
     Public AlternateTitle As Boolean
     Public SelectionFlag As Integer
@@ -680,6 +679,16 @@ WriteListFile_Error:
             End If
             ' Folders that cannot be read are left out of the scan.
             Try
+                ' A company whose files are named BasePath & file, BasePath being the entry and the
+                ' separator 1771165662 (as StartButton builds it), is listed under that entry too.
+                For Each namedFile As String In Directory.GetFiles(folder, "*" & StringTable.GetString(1771165662) & vCh)
+                    If I >= UBound(ReportBuilder.FileNames) Then Exit For
+                    ReportBuilder.FileNames(I) = Left(namedFile, Len(namedFile) - Len(StringTable.GetString(1771165662) & vCh))
+                    ReportBuilder.GetBuffer()(I) = ReportBuilder.FileNames(I)
+                    If Len(ReportBuilder.FileNames(I)) > MaxStringLen Then MaxStringLen = Len(ReportBuilder.FileNames(I))
+                    MaxI = I
+                    I = I + 1
+                Next
                 subFolders = Directory.GetDirectories(folder)
             Catch
                 subFolders = New String() {}

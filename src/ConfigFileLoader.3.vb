@@ -112,21 +112,21 @@ Partial Public Module ConfigFileLoader
                 lineText = LineInput(ReportBuilder.FileHandle)
                 If InStr(1, UCase(lineText), StringTable.GetText(1771164930)) > 0 Then
                     ' The value is everything after the first separator. With the separator at
-                    ' position 5 of an 8-character line, Mid returns characters 6 to 8. If there
-                    ' is no separator, InStr gives 0 and the whole line is returned.
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    ' position 5 of an 8-character line and a one-character separator, Mid returns characters 6 to 8.
+                    ' If there is no separator, InStr gives 0 and the line from the separator length on is returned.
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.ReportName = LTrim(RTrim(valueText))
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771164951)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.GroupCounter = Val(valueText)
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165052)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.CurrentIndex = Val(valueText)
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165019)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.Mode = Val(valueText)
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165359)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.Category = Val(valueText)
                     ' Folds the code into the range 0 to 2: 3 goes to 1, 5 and above go to 2, and
                     ' 4 goes to 0. Each result is below the values tested after it, so the order
@@ -135,7 +135,7 @@ Partial Public Module ConfigFileLoader
                     If ReportBuilder.Category >= 5 Then ReportBuilder.Category = 2
                     If ReportBuilder.Category = 4 Then ReportBuilder.Category = 0
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165361)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ' Once this key is present, Basis is always 1 or 2.
                     If InStr(1, valueText, StringTable.GetText(1771174292)) > 0 Then
                         ReportBuilder.Basis = 1
@@ -143,14 +143,14 @@ Partial Public Module ConfigFileLoader
                         ReportBuilder.Basis = 2
                     End If
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165316)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.Annotation = Trim(valueText)
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165420)) > 0 Then
                     ReportBuilder.LayoutCode = 4
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165403)) > 0 Then
                     ReportBuilder.ExtendedFlag = 1
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165241)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     If InStr(1, valueText, StringTable.GetText(1771174005)) > 0 Then
                         ReportBuilder.CompactFlag = 1
                     Else
@@ -159,31 +159,31 @@ Partial Public Module ConfigFileLoader
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165208)) > 0 Then
                     ReportBuilder.SkipFlag = 1
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165299)) > 0 And InStr(1, UCase(lineText), StringTable.GetText(1771165263)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     If InStr(1, valueText, StringTable.GetText(1771174005)) > 0 Then
                         ReportBuilder.Precision = -3
                     Else
                         ReportBuilder.Precision = 0
                     End If
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165299)) > 0 And InStr(1, UCase(lineText), StringTable.GetText(1771165272)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.ConvertMode = Val(valueText)
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165269)) > 0 And InStr(1, UCase(lineText), StringTable.GetText(1771165602)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     If InStr(1, valueText, StringTable.GetText(1771174005)) > 0 Then
                         ReportBuilder.AlternateFlag = 1
                     Else
                         ReportBuilder.AlternateFlag = 0
                     End If
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165616)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     If InStr(1, valueText, StringTable.GetText(1771174005)) > 0 Then
                         Continue Do
                     End If
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165693)) > 0 And InStr(1, lineText, StringTable.GetText(1771160615)) > 0 Then
                     ' Keeps only the part after the last path separator. The name is kept only if
                     ' that file exists under BasePath; otherwise it is blank.
-                    valueText = LTrim(Mid(lineText, InStr(1, UCase(lineText), StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, UCase(lineText), StringTable.GetText(1771160615))))
+                    valueText = LTrim(Mid(lineText, InStr(1, UCase(lineText), StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, UCase(lineText), StringTable.GetText(1771160615))))
                     valueText = Trim(valueText)
                     If Len(valueText) <> 0 Then
                         ReportBuilder.FileName = valueText
@@ -196,21 +196,21 @@ Partial Public Module ConfigFileLoader
                         ReportBuilder.FileName = ""
                     End If
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165654)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.PrimaryContact = Trim(valueText)
                     ReportBuilder.PrimaryContactFlag = 1
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165488)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.SecondaryContact = Trim(valueText)
                     ReportBuilder.SecondaryContactFlag = 1
                 ElseIf InStr(1, UCase(lineText), UCase(StringTable.GetText(1771165443))) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.TertiaryContact = Trim(valueText)
                 ElseIf InStr(1, UCase(lineText), UCase(StringTable.GetText(1771165549))) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     ReportBuilder.QuaternaryContact = Trim(valueText)
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165556)) > 0 Then
-                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + 1, Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
+                    valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     If InStr(1, valueText, StringTable.GetText(1771162994)) > 0 Then
                         ReportBuilder.Option01 = 1
                     Else

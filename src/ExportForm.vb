@@ -19,7 +19,7 @@ Public NotInheritable Class ExportForm
 
         ' A form becomes the default while GetInstance is building it, or when its type declares
         ' the assembly entry point. Any failure in that check is ignored.
-        If defaultInstance Is Nothing Then
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
             If initializingDefault Then
                 defaultInstance = Me
             Else

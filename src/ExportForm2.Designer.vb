@@ -93,7 +93,7 @@ Partial Public NotInheritable Class ExportForm2
         MyBase.New()
         InitializeComponent()
         MdiParent = AppHost.GetInstance()
-        If _activeInstance Is Nothing Then
+        If _activeInstance Is Nothing OrElse _activeInstance.IsDisposed Then
             If _creatingInstance Then
                 _activeInstance = Me
             Else

@@ -23,7 +23,7 @@ Public NotInheritable Class MainForm
         MdiParent = AppHost.GetInstance()
         ' Only a form built by GetInstance, or one whose type declares the entry point, registers
         ' itself. Any exception in the entry point check leaves ModInstance unset.
-        If ModInstance Is Nothing Then
+        If ModInstance Is Nothing OrElse ModInstance.IsDisposed Then
             If m_InitializingDefInstance Then
                 ModInstance = Me
             Else

@@ -43,10 +43,10 @@ Public NotInheritable Class MainForm12
         ' during construction.
         MdiParent = AppHost.GetInstance()
 
-        ' This form registers itself as the default instance only when none exists. That happens
+        ' This form registers itself as the default instance only when none exists or the old one is disposed. That happens
         ' either because GetInstance is constructing it or because this form's type declares the
         ' program entry point. Any failure in that check leaves the default instance unset.
-        If _defaultInstance Is Nothing Then
+        If _defaultInstance Is Nothing OrElse _defaultInstance.IsDisposed Then
             If _IsCreatingDefaultInstance Then
                 _defaultInstance = Me
             Else

@@ -22,7 +22,7 @@ Partial Public NotInheritable Class MainForm13
         Me.MdiParent = AppHost.GetInstance()
         ' Defensively initialize Instance if constructor is called by 
         ' InitializeComponent or some other method.
-        If MainForm13.pCq Is Nothing Then
+        If MainForm13.pCq Is Nothing OrElse MainForm13.pCq.IsDisposed Then
             If MainForm13.pCqIsCreating Then
                 ' Here we know that the Instance property was used to get us to this point
                 MainForm13.pCq = Me

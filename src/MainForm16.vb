@@ -23,7 +23,7 @@ Partial Public NotInheritable Class MainForm16
 
         ' A form becomes the default while GetInstance is building it, or when its type declares
         ' the assembly entry point. Any failure in that check is ignored.
-        If defaultInstance Is Nothing Then
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
             If initializingDefault Then
                 defaultInstance = Me
             Else

@@ -16,7 +16,7 @@ Partial Public NotInheritable Class MainForm18
         Me.MdiParent = AppHost.GetInstance()
         ' Only a form built by getDefInstance, or the entry-point form, becomes the default
         ' instance. Any other New leaves DefInstance unchanged.
-        If DefInstance Is Nothing Then
+        If DefInstance Is Nothing OrElse DefInstance.IsDisposed Then
             If m_InitializingDefInstance Then
                 DefInstance = Me
             Else

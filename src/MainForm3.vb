@@ -10,7 +10,7 @@ Public NotInheritable Class MainForm3
         MdiParent = AppHost.GetInstance()
         ' A form built with a plain New claims the default slot only when none exists and it is
         ' either being built by GetInstance or is the startup form.
-        If defaultInstance Is Nothing Then
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
             If isCreatingInstance Then
                 defaultInstance = Me
             Else

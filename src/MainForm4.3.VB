@@ -310,7 +310,7 @@ Partial Public Class MainForm4
                 ChDrive(ConfigFileLoader.DefaultFolder)
                 ChDir(ConfigFileLoader.DefaultFolder)
             End If
-            If ConfigFileLoader.ConfigLoaded = 0 Then
+            If ConfigFileLoader.LoadedFlag = 0 Then
                 ConfigFileLoader.LoadDataFile()
             End If
         End If

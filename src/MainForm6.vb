@@ -30,7 +30,7 @@ Partial Public NotInheritable Class MainForm6
     Me.MdiParent = AppHost.GetInstance()
 
     ' set the instance of the object to the current instantiated object.
-    If singleInstance Is Nothing Then
+    If singleInstance Is Nothing OrElse singleInstance.IsDisposed Then
       If initializing Then
         singleInstance = Me
       Else

@@ -15,7 +15,7 @@ Public NotInheritable Class MainForm8
         MyBase.New()
         InitializeComponent()
         MdiParent = AppHost.GetInstance()
-        If defaultInstance Is Nothing Then
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
             If initializingDefaultInstance Then
                 defaultInstance = Me
             Else

@@ -15,7 +15,7 @@ Partial Public NotInheritable Class PrintForm
         InitializeComponent()
         ' Register as the default instance either when GetInstance is building it, or when this
         ' form type is the start-up entry point.
-        If m_vb6FormDefInstance Is Nothing Then
+        If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
             If m_InitializingDefInstance Then
                 m_vb6FormDefInstance = Me
             Else

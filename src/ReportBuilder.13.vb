@@ -674,8 +674,8 @@ L0:
             ' separator is the 7th character, position becomes 7. position is left unchanged when
             ' the test above fails.
             Do
-                If Mid(ProjectPath, index, 1) = StringTable.GetString(1771165662) Then
-                    position = index
+                If Mid(ProjectPath, index, Len(StringTable.GetString(1771165662))) = StringTable.GetString(1771165662) Then
+                    position = index + Len(StringTable.GetString(1771165662)) - 1
                 Else
                     index -= 1
                 End If

@@ -290,7 +290,7 @@ ErrorHandler:
                     If Not EOF(FileHandle) Then sDescription = LineInput(FileHandle)
                     iTest2 += 1
                     If Len(sDescription) Then
-                        If Not UCase(Left(sDescription, 1)) = StringTable.GetString(1771171190) Then
+                        If Not UCase(Left(sDescription, Len(StringTable.GetString(1771171190)))) = StringTable.GetString(1771171190) Then
                             iTest = 1 : Exit Do
                         Else
                             GoTo Skip8
@@ -308,7 +308,7 @@ Skip8:
                     ' This keeps the text after the first separator. For example, with a
                     ' 12-character line and the separator at 5, it takes characters 6 to 12.
                     ' Captions runs one slot ahead of Titles.
-                    Captions(I + 1) = Mid(sDescription, InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary) + 1, Len(sDescription) - InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary))
+                    Captions(I + 1) = Mid(sDescription, InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary) + Len(StringTable.GetString(1771160615)), Len(sDescription) - InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary))
                     Captions(I + 1) = Trim(Captions(I + 1))
                     Exit Do
                 End If
@@ -329,10 +329,10 @@ Skip8:
                     If Not EOF(FileHandle) Then sDescription = LineInput(FileHandle)
                     sDescription = UCase(sDescription)
                     If InStr(1, UCase(sDescription), StringTable.GetString(1771165616), CompareMethod.Binary) > 0 Then
-                        sModuleDescription = Mid(sDescription, InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary) + 1, Len(sDescription) - InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary))
+                        sModuleDescription = Mid(sDescription, InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary) + Len(StringTable.GetString(1771160615)), Len(sDescription) - InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary))
                     End If
                     If InStr(1, sDescription, StringTable.GetString(1771164930), CompareMethod.Binary) > 0 Then
-                        k = 1 : Titles(I) = Mid(sDescription, InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary) + 1, Len(sDescription) - InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary))
+                        k = 1 : Titles(I) = Mid(sDescription, InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary) + Len(StringTable.GetString(1771160615)), Len(sDescription) - InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary))
                         PrintLine(LogFileNumber, StringTable.GetString(1771166221))
                         PrintLine(LogFileNumber, StringTable.GetString(1771157206), StringTable.GetString(1771171357), CurrentFileName, StringTable.GetString(1771171357), Titles(I), StringTable.GetString(1771157089), I)
                         PrintLine(LogFileNumber, StringTable.GetString(1771166221))
@@ -347,7 +347,7 @@ Skip8:
 
                     ' A description line ends this file's scan and moves to the next slot.
                     If InStr(1, sDescription, StringTable.GetString(1771157440), CompareMethod.Binary) > 0 Or InStr(1, UCase(sDescription), StringTable.GetString(1771157307), CompareMethod.Binary) > 0 Then
-                        sModuleDescription = Mid(sDescription, InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary) + 1, Len(sDescription) - InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary))
+                        sModuleDescription = Mid(sDescription, InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary) + Len(StringTable.GetString(1771160615)), Len(sDescription) - InStr(1, sDescription, StringTable.GetString(1771160615), CompareMethod.Binary))
                         Descriptions(I) = Trim(sModuleDescription)
                         I = I + 1
                         i1 = 1

@@ -1023,7 +1023,15 @@ L0:
     Public MonthDocText As String = String.Empty
     Public PendingFileName As String = String.Empty
     Public PeriodText As String = String.Empty
-    Public SelectedFolder As String = String.Empty
+    ' The open company's folder: the work panel's actions take it as BasePath (MainForm12's Start sets it as CurrentFolder).
+    Public Property SelectedFolder As String
+        Get
+            Return CurrentFolder
+        End Get
+        Set(value As String)
+            CurrentFolder = value
+        End Set
+    End Property
     Public SheetTitle As String = String.Empty
     Public WarehouseName As String = String.Empty
     Public CurrentPeriod As String = String.Empty

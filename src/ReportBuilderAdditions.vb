@@ -29,7 +29,15 @@ Partial Module ReportBuilder
     Public RunMode As Integer
     Public SheetReady As Integer
     Public shts As Integer
-    Public SourceFolder As String
+    ' The open company's folder under the name MainForm4's report actions read.
+    Public Property SourceFolder As String
+        Get
+            Return CurrentFolder
+        End Get
+        Set(value As String)
+            CurrentFolder = value
+        End Set
+    End Property
     Public SourceMode As String
     Public SyncChoice As Integer
     Public TaskNumber As Integer
@@ -174,13 +182,29 @@ Partial Module ReportBuilder
     Public SaveFileName As String
     Public SaveFlag As Integer
     Public SecondaryContactFlag As Integer
-    Public SelectedPrefixes() As String
+    ' The companies chosen in MainForm (step 1) are the entries MainForm17 (step 2) lists.
+    Public Property SelectedPrefixes() As String()
+        Get
+            Return EntryNames
+        End Get
+        Set(value As String())
+            EntryNames = value
+        End Set
+    End Property
     Public sEncodedCodeTrial As String
     Public sEncodedTrialStart As String
     Public SettingsChanged As Integer
     Public SibsFile As String
     Public SibsFileType As String
-    Public SourcePath As String
+    ' The open company's folder under the name the pool grid (MainForm14) loads records from.
+    Public Property SourcePath As String
+        Get
+            Return CurrentFolder
+        End Get
+        Set(value As String)
+            CurrentFolder = value
+        End Set
+    End Property
     Public SourceValues(,) As Double
     Public StatusColumnIndex As Integer
     Public StatusFilePath As String
@@ -277,7 +301,7 @@ Partial Module ReportBuilder
     Public EndYear As String
     Public ErrorState As Integer
     Public ExcelFile As String
-    Public ExcelScheme As String
+    Public ExcelScheme As String = StringTable.GetString(1771157603)
     Public ExecCheckState As Integer
     Public ExtendedPromptMode As Integer
     Public ExtraOption As Integer

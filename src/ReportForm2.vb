@@ -23,7 +23,7 @@ Public NotInheritable Class ReportForm2
 
         ' A form becomes the default while GetInstance is building it, or when its type declares
         ' the assembly entry point. Any failure in that check is ignored.
-        If defaultInstance Is Nothing Then
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
             If initializingDefault Then
                 defaultInstance = Me
             Else
@@ -94,7 +94,6 @@ ErrorHandler:
             SaveDialog.InitialDirectory = ReportBuilder.BasePath
         End If
         SaveDialog.FileName = ReportBuilder.ReportName
-        SaveDialog.Filter = StringTable.GetString(1771124008)
         If SaveDialog.ShowDialog() = DialogResult.OK Then
             ReportView.ActiveWorkbook.SaveAs(SaveDialog.FileName, SpreadsheetGear.FileFormat.OpenXMLWorkbook)
         End If

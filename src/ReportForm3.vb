@@ -22,7 +22,7 @@ Partial Public NotInheritable Class ReportForm3
         ' A default instance is stored only when none exists. It is either the one GetInstance is
         ' building or, for the start-up form, the first one created. Any failure in the entry
         ' point lookup leaves it unset.
-        If m_vb6FormDefInstance Is Nothing Then
+        If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
             If m_InitializingDefInstance Then
                 m_vb6FormDefInstance = Me
             Else

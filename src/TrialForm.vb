@@ -151,7 +151,7 @@ Partial Public NotInheritable Class TrialForm
         If ReportBuilder.cjz = 0 Then
             PrintLine(ReportBuilder.LogFileNumber, StringTable.drh(1771306646) & ReportBuilder.ReportName & StringTable.drh(1771172467) & ReportBuilder.MachineName & StringTable.drh(1771171357) & Now)
             MessageBox.Show(StringTable.drh(1771259780), EdID)
-            AppHost.GetInstance().WriteINIfile()
+            AppHost.aje().ajg()
             Environment.Exit(0)
         End If
 

@@ -22,7 +22,7 @@ Partial Public NotInheritable Class WorkbookForm2
         ' Add any initialization after the InitializeComponent() call.
         MdiParent = AppHost.GetInstance()
 
-        If m_DefaultInstance Is Nothing Then
+        If m_DefaultInstance Is Nothing OrElse m_DefaultInstance.IsDisposed Then
             If m_InitializingInstance Then
                 ' When GetInstance is building the form, the new form becomes the default
                 ' instance. Otherwise it does so only when this class is the program's entry

@@ -13,7 +13,7 @@ Partial Public NotInheritable Class WorkbookForm3
         MdiParent = AppHost.GetInstance()
         ' ViewChild is set here, before LoadReport runs. GetInstance calls made during loading
         ' therefore return this form and do not construct another one.
-        If ViewChild Is Nothing Then
+        If ViewChild Is Nothing OrElse ViewChild.IsDisposed Then
             If reuseViewChild Then
                 ViewChild = Me
             Else

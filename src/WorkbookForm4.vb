@@ -40,7 +40,7 @@ Partial Public NotInheritable Class WorkbookForm4
         InitializeComponent()
         ' Set after InitializeComponent. form_activate relies on MdiParent being set.
         MdiParent = AppHost.GetInstance()
-        If m_vb6FormDefInstance Is Nothing Then
+        If m_vb6FormDefInstance Is Nothing OrElse m_vb6FormDefInstance.IsDisposed Then
             If m_InitializingDefInstance Then
                 m_vb6FormDefInstance = Me
             Else

@@ -165,6 +165,9 @@ Public Class WorkbookViewerForm
         wb1.WorkbookSet.GetLock()
         Try
             Dim my_wb As IWorkbook = Factory.GetWorkbook()
+            ' The new workbook's first sheet takes the name the lines below look it up by (an Italian
+            ' Excel's default name), whatever the library names it.
+            my_wb.Worksheets(0).Name = "FOGLIO1"
             ' The copy must come before the delete, because a workbook cannot be left with no
             ' sheets.
             ws_output.CopyAfter(my_wb.Worksheets("FOGLIO1")).Name = "PROVA"

@@ -1,0 +1,78 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>Job J21: the batch "print / save all reports" run, in its two variants (PrintForm and ExportForm3),
+''' and the company report ReportForm2 that both run.</summary>
+Public Class BatchPrintTests
+    Implements IDisposable
+
+    Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "lifo" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly closer As New DialogCloser() With {.AcceptDialogs = True}
+    Private ReadOnly basePath As String
+
+    Public Sub New()
+        Directory.CreateDirectory(root)
+        ChDir(root)
+        basePath = CompanyData.Create(root)
+        closer.SaveFolder = root
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is AppHost).ToList()
+            f.Dispose()
+        Next
+        AppHost.GetInstance().Dispose()
+        closer.Dispose()
+    End Sub
+
+    Private Shared Function Box(ByVal form As Form, ByVal name As String) As CheckBox
+        Return CType(form.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), CheckBox)
+    End Function
+
+    ' ReportForm2: one row per item with its number, name and the balance of the current period.
+    <Fact>
+    Public Sub ReportForm2_ListsEachItemWithItsCurrentBalance()
+        Dim report As ReportForm2 = ReportForm2.GetInstance()
+        For item As Integer = 1 To 3
+            Assert.Equal(CDbl(item), report.ReportView.ActiveWorksheet.Cells(item, 0).Value)
+            Assert.Equal("POOL " & item, report.ReportView.ActiveWorksheet.Cells(item, 1).Text)
+            Assert.Equal(CompanyData.Balance(item, 4), report.ReportView.ActiveWorksheet.Cells(item, 3).Value)
+        Next
+        Assert.Equal(CompanyData.CompanyName, report.ReportView.ActiveWorksheet.Cells(0, 0).Text)
+    End Sub
+
+    ' J21, PrintForm (host menu): a save run with the company report chosen saves it, then closes and shows the panel.
+    <Fact>
+    Public Sub PrintForm_SaveRunSavesTheChosenReportAndReturnsToThePanel()
+        AppHost.GetInstance().PrintMenuItem.PerformClick()
+        Dim batch As PrintForm = PrintForm.GetInstance()
+        For Each toggle As CheckBox In {batch.SyncToggle, batch.LogToggle, batch.MailToggle, batch.ValidateToggle, batch.BackupToggle, batch.ArchiveToggle, batch.ConfirmToggle}
+            toggle.Checked = False
+        Next
+        batch.ReportToggle.Checked = True
+        batch.CompactToggle.Checked = True
+        batch.RunButton.PerformClick()
+        Assert.True(File.Exists(Path.Combine(root, CompanyData.CompanyName)), String.Join("|", closer.Texts))
+        Assert.True(batch.IsDisposed)
+        Assert.True(MainForm4.GetInstance().Visible)
+    End Sub
+
+    ' J21, ExportForm3 (panel menu Start): a save run saves the chosen report and stores the choice in the company file.
+    <Fact>
+    Public Sub ExportForm3_SaveRunSavesTheChosenReportAndStoresTheChoice()
+        MainForm4.GetInstance().StartMenuItem.PerformClick()
+        Dim batch As ExportForm3 = ExportForm3.GetInstance()
+        Assert.True(batch.Visible)
+        For Each option1 As CheckBox In batch.OptionsGroup.Controls.OfType(Of CheckBox)()
+            option1.Checked = False
+        Next
+        batch.UnderlineCheck.Checked = True
+        Box(batch, "GetVerbose").Checked = True
+        batch.RunButton.PerformClick()
+        Assert.True(File.Exists(Path.Combine(root, CompanyData.CompanyName)), String.Join("|", closer.Texts))
+        Assert.True(batch.IsDisposed)
+        Dim definition() As String = File.ReadAllLines(basePath & StringTable.GetString(1771166345))
+        Assert.Contains(StringTable.GetString(1771151837), definition)        ' option 9 (the company report) on
+        Assert.DoesNotContain(StringTable.GetString(1771151493), definition)  ' option 1 (the balance report) off
+    End Sub
+End Class

@@ -1,0 +1,109 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>Jobs J16-J20: the multi-company LIFO report, the final report's multi-pass run, the company status
+''' report, the multi-company selection ("Dispatch Selections") and the report preview.</summary>
+Public Class MultiCompanyReportTests
+    Implements IDisposable
+
+    Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "lifo" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly closer As New DialogCloser()
+    Private ReadOnly basePath As String
+
+    Public Sub New()
+        Directory.CreateDirectory(root)
+        ChDir(root)
+        basePath = CompanyData.Create(root)
+        ReportBuilder.PrinterName = "PDF"   ' the PDF queue of this machine's CUPS
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is AppHost).ToList()
+            f.Dispose()
+        Next
+        AppHost.GetInstance().Dispose()
+        closer.Dispose()
+        ReportBuilder.UserRole = 0
+    End Sub
+
+    ' J16: the work panel's report button lists every company; Save writes the sheet as an xlsx file.
+    <Fact>
+    Public Sub J16_TheBalanceReportListsEveryCompanyAndSavesItsSheet()
+        closer.AcceptDialogs = True
+        closer.SaveFolder = root
+        MainForm4.GetInstance().OpenReports(Nothing, EventArgs.Empty)
+        Dim report As MainForm13 = MainForm13.GetInstance()
+        Assert.True(report.Visible)
+        Assert.Equal({"Company: 1 - POOL 1", "Company: 2 - POOL 2", "Company: 3 - POOL 3"}, report.SheetList.Items.Cast(Of String)().ToArray())
+        report.SaveMenuItem.PerformClick()
+        Dim saved As String = Path.Combine(root, "- " & CompanyData.CompanyName & " EXCEL Report Data Save File.xlsx")
+        Assert.True(File.Exists(saved), String.Join("|", closer.Texts))
+        Assert.True(New FileInfo(saved).Length > 0)
+    End Sub
+
+    ' J16 (batch path): ExportSheets(True, folder) prints the companies' sheets to files in the folder, without a dialog.
+    <Fact>
+    Public Sub J16_ExportSheetsPrintsToFilesInTheFolder()
+        Dim folder As String = Path.Combine(root, "pdf")
+        Directory.CreateDirectory(folder)
+        MainForm4.GetInstance().OpenReports(Nothing, EventArgs.Empty)
+        MainForm13.GetInstance().ExportSheets(True, folder)
+        Dim files() As String = Directory.GetFiles(folder, "*.pdf")
+        Assert.NotEmpty(files)
+        Assert.True(New FileInfo(files(0)).Length > 0)
+        Assert.Empty(closer.Texts)
+    End Sub
+
+    ' J17: the multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
+    <Fact>
+    Public Sub J17_TheMultiPassRunRunsEveryPassAndLogsItsEnd()
+        Dim final As ReportForm3 = ReportForm3.GetInstance()
+        final.Show()
+        final.countTextBox.Text = "2"
+        final.ButtonX1.PerformClick()
+        Assert.Empty(closer.Texts)
+        Assert.Equal(3, ReportBuilder.RunIndex)
+        AppHost.GetInstance().CloseAccessLog()   ' flush the access log to read it
+        Assert.Contains(StringTable.GetString(1771124411), File.ReadAllText(ConfigFileLoader.LogFilePath))
+    End Sub
+
+    ' J18: the status report opens only when the company's record file exists.
+    <Fact>
+    Public Sub J18_TheStatusReportOpensOnlyWithTheRecordFile()
+        MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, EventArgs.Empty)
+        Assert.DoesNotContain(AppHost.GetInstance().MdiChildren, Function(f) TypeOf f Is ReportForm)
+        File.WriteAllText(basePath & StringTable.GetText(1771059286), String.Empty)
+        MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, EventArgs.Empty)
+        Assert.True(ReportForm.GetInstance().Visible)
+    End Sub
+
+    ' J19: the companies chosen in step 1 (MainForm) are listed by step 2 (MainForm17), one row each.
+    <Fact>
+    Public Sub J19_DispatchSelectionsListsTheCompaniesChosenInStepOne()
+        MainForm12.GetInstance().ContinueMenuItem.PerformClick()
+        Assert.True(MainForm.GetInstance().Visible)
+        ReDim ReportBuilder.SelectedPrefixes(200)   ' as MainForm's Next does, then one chosen company
+        ReportBuilder.SelectedPrefixes(0) = basePath
+        Dim selections As MainForm17 = MainForm17.GetInstance()
+        Assert.Equal(CompanyData.CompanyName, selections.SheetView.GetCellText(2, 1))
+        Assert.Equal("STILL_REMAINS", selections.SheetView.GetCellText(2, 7))
+        Assert.True(String.IsNullOrEmpty(selections.SheetView.GetCellText(3, 1)))
+        Assert.Equal(4, ReportBuilder.PageIndexes(0))
+    End Sub
+
+    ' J20 (and the other branch of J19's Home): role 0 goes to the report preview, any other role to ReportForm2.
+    <Fact>
+    Public Sub J20_HomeOpensThePreviewForRoleZeroAndTheCompanyReportOtherwise()
+        ReportBuilder.SelectedPrefixes(0) = basePath
+        ReportBuilder.UserRole = 0
+        MainForm17.GetInstance().Show()
+        MainForm17.GetInstance().HomeButton.PerformClick()
+        Assert.True(MainForm11.GetInstance().Visible)
+        MainForm11.GetInstance().Close()
+        ReportBuilder.UserRole = 1
+        MainForm17.GetInstance().Show()
+        MainForm17.GetInstance().HomeButton.PerformClick()
+        Assert.True(ReportForm2.GetInstance().Visible)
+        Assert.DoesNotContain(AppHost.GetInstance().MdiChildren, Function(f) TypeOf f Is MainForm11 AndAlso f.Visible)
+    End Sub
+End Class
