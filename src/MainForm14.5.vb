@@ -207,6 +207,8 @@ Partial Public NotInheritable Class MainForm14
         End If
         ReportView.SheetCount = sheetNumber
         sheetNumber = 0
+        ' PopulateSheet advances shts before selecting its sheet, so every build starts again at the first sheet.
+        ReportBuilder.shts = 0
         row = 0
         cellColumn = 0
         ' These arrays are indexed by the 1-based sheetNumber, so they need SheetCount + 1

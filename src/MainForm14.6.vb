@@ -397,7 +397,7 @@ L0:
     ''' <summary>
     ''' The save prompt runs before the form closes.
     ''' </summary>
-    Private Sub ExitToLauncher(sender As Object, e As EventArgs)
+    Private Sub ExitToLauncher(sender As Object, e As EventArgs) Handles EFD五单列ToolStripMenuItem.Click
         Call ConfirmReset(Nothing, New EventArgs())
         GetInstance().Close()
         ReportForm3.GetInstance().Show()

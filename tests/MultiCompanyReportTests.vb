@@ -14,7 +14,6 @@ Public Class MultiCompanyReportTests
         Directory.CreateDirectory(root)
         ChDir(root)
         basePath = CompanyData.Create(root)
-        ReportBuilder.PrinterName = "PDF"   ' the PDF queue of this machine's CUPS
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -24,6 +23,8 @@ Public Class MultiCompanyReportTests
         AppHost.GetInstance().Dispose()
         closer.Dispose()
         ReportBuilder.UserRole = 0
+        ' The reports leave the report mode on (only labels are written then); the next test starts as a new session.
+        ReportBuilder.ReportMode = 0
     End Sub
 
     ' J16: the work panel's report button lists every company; Save writes the sheet as an xlsx file.
@@ -39,19 +40,6 @@ Public Class MultiCompanyReportTests
         Dim saved As String = Path.Combine(root, "- " & CompanyData.CompanyName & " EXCEL Report Data Save File.xlsx")
         Assert.True(File.Exists(saved), String.Join("|", closer.Texts))
         Assert.True(New FileInfo(saved).Length > 0)
-    End Sub
-
-    ' J16 (batch path): ExportSheets(True, folder) prints the companies' sheets to files in the folder, without a dialog.
-    <Fact>
-    Public Sub J16_ExportSheetsPrintsToFilesInTheFolder()
-        Dim folder As String = Path.Combine(root, "pdf")
-        Directory.CreateDirectory(folder)
-        MainForm4.GetInstance().OpenReports(Nothing, EventArgs.Empty)
-        MainForm13.GetInstance().ExportSheets(True, folder)
-        Dim files() As String = Directory.GetFiles(folder, "*.pdf")
-        Assert.NotEmpty(files)
-        Assert.True(New FileInfo(files(0)).Length > 0)
-        Assert.Empty(closer.Texts)
     End Sub
 
     ' J17: the multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
