@@ -74,10 +74,10 @@ Partial Public NotInheritable Class ExportForm2
     Private Sub OnToggleCheckClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If GetThirdMenuItem().CheckState = CheckState.Checked Then
             GetThirdMenuItem().CheckState = CheckState.Unchecked
-            ReportBuilder.cas = 0
+            ReportBuilder.Marker43 = 0
         Else
             GetThirdMenuItem().CheckState = CheckState.Checked
-            ReportBuilder.cas = 1
+            ReportBuilder.Marker43 = 1
         End If
 
 
@@ -120,7 +120,7 @@ Partial Public NotInheritable Class ExportForm2
                     Dim Extension As String
                     Dim newFileName As String
 
-                    OrigName = ReportBuilder.cav
+                    OrigName = ReportBuilder.Entry73
 
                     DirName = Path.GetDirectoryName(OrigName)
                     FileName = Path.GetFileNameWithoutExtension(OrigName)
@@ -261,7 +261,7 @@ Partial Public NotInheritable Class ExportForm2
 
             ' The source file is reopened from disk, so the copy reflects its saved contents, not
             ' unsaved edits in the open sheet.
-            wb = Factory.GetWorkbook(ReportBuilder.cav)
+            wb = Factory.GetWorkbook(ReportBuilder.Entry73)
             buwb = wb.Worksheets(drh(1771093352))
 
             ws.WorkbookSet.GetLock()
@@ -305,7 +305,7 @@ Partial Public NotInheritable Class ExportForm2
 
     Private Sub ApplySourcePath(ByVal wbFile As String)
         GetTextBox14().Text = wbFile
-        ReportBuilder.cav = wbFile
+        ReportBuilder.Entry73 = wbFile
         ConfigFileLoader.WriteReportFile()
     End Sub
 
@@ -321,7 +321,7 @@ Partial Public NotInheritable Class ExportForm2
 
             ' This needs the stored name to be at least 3 characters long. For example, a trailing
             ' "007" gives an index of 8, and a non-numeric ending restarts at 1.
-            Dim lastChar As String = ReportBuilder.cav.Substring(ReportBuilder.cav.Length - 3, 3)
+            Dim lastChar As String = ReportBuilder.Entry73.Substring(ReportBuilder.Entry73.Length - 3, 3)
 
             If IsNumeric(lastChar) Then
                 _selectedIndex = Short.Parse(lastChar) + 1
@@ -329,10 +329,10 @@ Partial Public NotInheritable Class ExportForm2
                 _selectedIndex = 1
             End If
 
-            _versionedName = ReportBuilder.cav & _selectedIndex.ToString
+            _versionedName = ReportBuilder.Entry73 & _selectedIndex.ToString
         End If
 
-        ReportBuilder.cax = GetAutoVersionCheck().Checked
+        ReportBuilder.Switch1 = GetAutoVersionCheck().Checked
 
     End Sub
 
@@ -340,7 +340,7 @@ Partial Public NotInheritable Class ExportForm2
     ''' This restores the saved auto-version choice when the form opens.
     ''' </summary>
     Private Sub RestoreCheckedState(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If ReportBuilder.cax Then
+        If ReportBuilder.Switch1 Then
             GetAutoVersionCheck().Checked = True
         Else
             GetAutoVersionCheck().Checked = False
@@ -356,7 +356,7 @@ Partial Public NotInheritable Class ExportForm2
             GetAutoVersionCheck().Checked = True
         End If
 
-        ReportBuilder.cax = GetAutoVersionCheck().Checked
+        ReportBuilder.Switch1 = GetAutoVersionCheck().Checked
 
     End Sub
 

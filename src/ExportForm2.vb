@@ -51,64 +51,64 @@ Partial Public NotInheritable Class ExportForm2
         ' keeps this blank or default instead of carrying over from an earlier session.
         ReportBuilder.bxo = 0
         ReportBuilder.bzc = 0
-        ReportBuilder.byk = 0.0
-        ReportBuilder.byj = 0
+        ReportBuilder.Factor2 = 0.0
+        ReportBuilder.Counter96 = 0
 
-        ReportBuilder.bxl = String.Empty
-        ReportBuilder.caq = 0
+        ReportBuilder.Entry46 = String.Empty
+        ReportBuilder.Marker41 = 0
         ReportBuilder.car = 0
 
-        ReportBuilder.bxh = String.Empty
-        ReportBuilder.bxm = String.Empty
-        ReportBuilder.bxn = String.Empty
-        ReportBuilder.bxf = String.Empty
-        ReportBuilder.bxg = String.Empty
+        ReportBuilder.Entry42 = String.Empty
+        ReportBuilder.Entry47 = String.Empty
+        ReportBuilder.Entry48 = String.Empty
+        ReportBuilder.Entry40 = String.Empty
+        ReportBuilder.Entry41 = String.Empty
 
-        ReportBuilder.bxi = String.Empty
-        ReportBuilder.bxj = String.Empty
-        ReportBuilder.bxk = String.Empty
-        ReportBuilder.bxl = String.Empty
+        ReportBuilder.Entry43 = String.Empty
+        ReportBuilder.Entry44 = String.Empty
+        ReportBuilder.Entry45 = String.Empty
+        ReportBuilder.Entry46 = String.Empty
 
-        ReportBuilder.byf = String.Empty
-        ReportBuilder.bzo = 0
+        ReportBuilder.Entry54 = String.Empty
+        ReportBuilder.LongValue1 = 0
         ReportBuilder.bzd = String.Empty
         ReportBuilder.bzk = String.Empty
 
-        ReportBuilder.byx = StringTable.drh(1771172869)
-        ReportBuilder.cbu = StringTable.drh(1771086871)
+        ReportBuilder.Entry62 = StringTable.drh(1771172869)
+        ReportBuilder.Entry77 = StringTable.drh(1771086871)
 
-        ReportBuilder.byj = 0
-        ReportBuilder.byk = 0.0
+        ReportBuilder.Counter96 = 0
+        ReportBuilder.Factor2 = 0.0
         ReportBuilder.cbt = 1
-        ReportBuilder.cas = 0
+        ReportBuilder.Marker43 = 0
 
         ReportBuilder.byv = String.Empty
-        ReportBuilder.byj = 0
-        ReportBuilder.byk = 0.0
+        ReportBuilder.Counter96 = 0
+        ReportBuilder.Factor2 = 0.0
 
         ReportBuilder.bxz = String.Empty
 
         ConfigFileLoader.LoadSettings()
-        ' If no nonzero bzo was loaded, cbu goes back to its default whatever the settings held.
-        If ReportBuilder.bzo = 0 Then ReportBuilder.cbu = StringTable.drh(1771086871)
+        ' If no nonzero LongValue1 was loaded, Entry77 goes back to its default whatever the settings held.
+        If ReportBuilder.LongValue1 = 0 Then ReportBuilder.Entry77 = StringTable.drh(1771086871)
 
-        If ReportBuilder.cas = 1 Then
+        If ReportBuilder.Marker43 = 1 Then
             ThirdMenuItem.CheckState = CheckState.Checked
         Else
             ThirdMenuItem.CheckState = CheckState.Unchecked
         End If
         ' The second path is tried only when the first does not exist. If neither exists, no
-        ' workbook is opened and byr stays 0.
+        ' workbook is opened and Counter97 stays 0.
         Dim sheetPath As String = ReportBuilder.BasePath + StringTable.drh(1771086958)
         If Not ReportBuilder.FileOrDirectoryExists(sheetPath) Then
             If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath + StringTable.drh(1771086925)) Then sheetPath = ReportBuilder.BasePath + StringTable.drh(1771086925)
         End If
 
         If ReportBuilder.FileOrDirectoryExists(sheetPath) Then
-            ' byr stays 0 unless a column from 1 to 20 on row 5 contains either marker text.
+            ' Counter97 stays 0 unless a column from 1 to 20 on row 5 contains either marker text.
             ReDim ReportBuilder.byo(250, 20)
-            ReportBuilder.byr = 0
-            Spreadsheet.OpenWorkbook(sheetPath, ReportBuilder.cef)
+            ReportBuilder.Counter97 = 0
+            Spreadsheet.OpenWorkbook(sheetPath, ReportBuilder.Counter109)
             ' When the active sheet has this name, sheet index 1 is used instead, for the scan,
             ' the print setup and the footer name.
             If UCase(Spreadsheet.ActiveSheet.Name) = StringTable.drh(1771087273) Then Spreadsheet.ActiveSheetIndex = 1
@@ -117,7 +117,7 @@ Partial Public NotInheritable Class ExportForm2
                 ' Both sides are uppercased, so the marker match does not depend on the cell's
                 ' case.
                 If InStr(UCase(Spreadsheet.GetCellValueText(5, i)), StringTable.drh(1771087269)) > 0 Or InStr(UCase(Spreadsheet.GetCellValueText(5, i)), StringTable.drh(1771087241)) > 0 Then
-                    ReportBuilder.byr = 1
+                    ReportBuilder.Counter97 = 1
                     Exit For
                 End If
             Next
@@ -145,26 +145,26 @@ Partial Public NotInheritable Class ExportForm2
             GetCheckBox4.Text = StringTable.drh(1771087547)
         End If
 
-        If ReportBuilder.caw <> StringTable.drh(1771172869) Then
+        If ReportBuilder.Entry74 <> StringTable.drh(1771172869) Then
             GetLabel14.Text = StringTable.drh(1771087379)
             GetTextBox14.Text = ReportBuilder.BasePath
         End If
 
         ReplaceCheckBox.Visible = False
-        ' The replace option is shown only when byd or bye is set and bzo is nonzero. If cbu
+        ' The replace option is shown only when Counter92 or bye is set and LongValue1 is nonzero. If Entry77
         ' matches neither value, the designer's check state is kept.
-        If ReportBuilder.byd Or ReportBuilder.bye Then
-            If ReportBuilder.bzo <> 0 Then
+        If ReportBuilder.Counter92 Or ReportBuilder.bye Then
+            If ReportBuilder.LongValue1 <> 0 Then
                 ReplaceCheckBox.Visible = True
-                If ReportBuilder.cbu = StringTable.drh(1771087484) Then
+                If ReportBuilder.Entry77 = StringTable.drh(1771087484) Then
                     ReplaceCheckBox.Checked = True
-                ElseIf ReportBuilder.cbu = StringTable.drh(1771086871) Then
+                ElseIf ReportBuilder.Entry77 = StringTable.drh(1771086871) Then
                     ReplaceCheckBox.Checked = False
                 End If
             End If
         End If
 
-        If ReportBuilder.caq = 1 Then
+        If ReportBuilder.Marker41 = 1 Then
             FlagCheckBox.Checked = True
         Else
             FlagCheckBox.Checked = False
@@ -201,8 +201,8 @@ Partial Public NotInheritable Class ExportForm2
         ' A nonzero Len counts as True. An empty value leaves the control's existing text, unlike
         ' the fields that are cleared in an Else branch.
         If Len(ReportBuilder.bxp) Then GetTextBox11.Text = ReportBuilder.bxp
-        If ReportBuilder.byd > 0 Then GetTextBox15.Text = Convert.ToString(ReportBuilder.byd)
-        If ReportBuilder.bxl <> String.Empty Then GetTextBox10.Text = ReportBuilder.bxl
+        If ReportBuilder.Counter92 > 0 Then GetTextBox15.Text = Convert.ToString(ReportBuilder.Counter92)
+        If ReportBuilder.Entry46 <> String.Empty Then GetTextBox10.Text = ReportBuilder.Entry46
 
         GetComboBox4.Items.Add(StringTable.drh(1771160052))
         GetComboBox4.Items.Add(StringTable.drh(1771160002))
@@ -217,28 +217,28 @@ Partial Public NotInheritable Class ExportForm2
         GetComboBox3.Items.Add(StringTable.drh(1771087831))
 
 
-        ' Only these four byw/byx pairs choose a GetComboBox3 entry; any other pair leaves its
+        ' Only these four byw/Entry62 pairs choose a GetComboBox3 entry; any other pair leaves its
         ' text unchanged.
         If ReportBuilder.byw = StringTable.drh(1771172895) Then
-            If ReportBuilder.byx = StringTable.drh(1771172895) Then
+            If ReportBuilder.Entry62 = StringTable.drh(1771172895) Then
                 GetComboBox3.Text = StringTable.drh(1771087831)
-            ElseIf ReportBuilder.byx = StringTable.drh(1771172869) Then
+            ElseIf ReportBuilder.Entry62 = StringTable.drh(1771172869) Then
                 GetComboBox3.Text = StringTable.drh(1771087765)
             End If
         ElseIf ReportBuilder.byw = StringTable.drh(1771172869) Then
-            If ReportBuilder.byx = StringTable.drh(1771172895) Then
+            If ReportBuilder.Entry62 = StringTable.drh(1771172895) Then
                 GetComboBox3.Text = StringTable.drh(1771087817)
-            ElseIf ReportBuilder.byx = StringTable.drh(1771172869) Then
+            ElseIf ReportBuilder.Entry62 = StringTable.drh(1771172869) Then
                 GetComboBox3.Text = StringTable.drh(1771087799)
             End If
         End If
 
-        ' The entry depends on caq, and for caq 1 also on car. Values outside the listed cases
+        ' The entry depends on Marker41, and for Marker41 1 also on car. Values outside the listed cases
         ' leave GetComboBox4's text unchanged.
-        If UCase(ReportBuilder.byf) = StringTable.drh(1771160648) Then
-            If ReportBuilder.caq = 0 Then
+        If UCase(ReportBuilder.Entry54) = StringTable.drh(1771160648) Then
+            If ReportBuilder.Marker41 = 0 Then
                 GetComboBox4.Text = StringTable.drh(1771160052)
-            ElseIf ReportBuilder.caq = 1 Then
+            ElseIf ReportBuilder.Marker41 = 1 Then
                 Select Case ReportBuilder.car
                     Case 0
                         GetComboBox4.Text = StringTable.drh(1771160016)
@@ -247,62 +247,62 @@ Partial Public NotInheritable Class ExportForm2
                     Case 2
                         GetComboBox4.Text = StringTable.drh(1771160166)
                 End Select
-            ElseIf ReportBuilder.caq = 2 Then
+            ElseIf ReportBuilder.Marker41 = 2 Then
                 GetComboBox4.Text = StringTable.drh(1771160528)
             End If
-        ElseIf UCase(ReportBuilder.byf) = StringTable.drh(1771160698) Then
+        ElseIf UCase(ReportBuilder.Entry54) = StringTable.drh(1771160698) Then
             GetComboBox4.Text = StringTable.drh(1771160002)
         End If
 
-        If ReportBuilder.caw = StringTable.drh(1771172869) Then
+        If ReportBuilder.Entry74 = StringTable.drh(1771172869) Then
             GetCheckBox3.Checked = True
             ToggleMenuItem.Enabled = True
-            ToggleMenuItem.Checked = ReportBuilder.cax
+            ToggleMenuItem.Checked = ReportBuilder.Switch1
         Else
             GetCheckBox3.Checked = False
             ToggleMenuItem.Enabled = False
             ToggleMenuItem.Checked = False
         End If
 
-        If Len(ReportBuilder.bxh) > 0 Then
-            DescriptionTextBox.Text = ReportBuilder.bxh
+        If Len(ReportBuilder.Entry42) > 0 Then
+            DescriptionTextBox.Text = ReportBuilder.Entry42
         Else
             DescriptionTextBox.Text = String.Empty
         End If
 
         If Len(ReportBuilder.bxe) Then TextBox8.Text = ReportBuilder.bxe
-        If Len(ReportBuilder.bxj) > 0 Then
-            TextBox6.Text = ReportBuilder.bxj
+        If Len(ReportBuilder.Entry44) > 0 Then
+            TextBox6.Text = ReportBuilder.Entry44
         Else
             TextBox6.Text = String.Empty
         End If
-        If Len(ReportBuilder.bxk) > 0 Then
-            TextBox5.Text = ReportBuilder.bxk
+        If Len(ReportBuilder.Entry45) > 0 Then
+            TextBox5.Text = ReportBuilder.Entry45
         Else
             TextBox5.Text = String.Empty
         End If
-        If Len(ReportBuilder.bxf) Then TextBox4.Text = ReportBuilder.bxf
-        If Len(ReportBuilder.bxg) Then TextBox3.Text = ReportBuilder.bxg
+        If Len(ReportBuilder.Entry40) Then TextBox4.Text = ReportBuilder.Entry40
+        If Len(ReportBuilder.Entry41) Then TextBox3.Text = ReportBuilder.Entry41
 
-        If Len(ReportBuilder.bxi) > 0 Then
-            TextBox2.Text = ReportBuilder.bxi
+        If Len(ReportBuilder.Entry43) > 0 Then
+            TextBox2.Text = ReportBuilder.Entry43
         Else
             TextBox2.Text = String.Empty
         End If
 
-        If Len(ReportBuilder.bxm) > 0 Then
-            GetTextBox16.Text = ReportBuilder.bxm
+        If Len(ReportBuilder.Entry47) > 0 Then
+            GetTextBox16.Text = ReportBuilder.Entry47
         Else
             GetTextBox16.Text = String.Empty
         End If
-        If Len(ReportBuilder.bxn) > 0 Then
-            TitleTextBox.Text = ReportBuilder.bxn
+        If Len(ReportBuilder.Entry48) > 0 Then
+            TitleTextBox.Text = ReportBuilder.Entry48
         Else
             TitleTextBox.Text = String.Empty
         End If
-        If ReportBuilder.bzo <> 0 Then
+        If ReportBuilder.LongValue1 <> 0 Then
             Dim formattedCount As String
-            formattedCount = Format(ReportBuilder.bzo, StringTable.drh(1771165852))
+            formattedCount = Format(ReportBuilder.LongValue1, StringTable.drh(1771165852))
             GetTextBox17.Text = formattedCount
         Else
             GetTextBox17.Text = String.Empty
@@ -318,11 +318,11 @@ Partial Public NotInheritable Class ExportForm2
         Else
             FirstMenuItem.CheckState = CheckState.Unchecked
         End If
-        ' byj and byk are shown only when the template scan found no marker column, and only when
+        ' Counter96 and Factor2 are shown only when the template scan found no marker column, and only when
         ' their value is above zero.
-        If ReportBuilder.byr = 0 Then
-            If Val(ReportBuilder.byj) > 0 Then TextBox1.Text = Convert.ToString(ReportBuilder.byj)
-            If Val(ReportBuilder.byk) > 0 Then GetTextBox13.Text = Convert.ToString(ReportBuilder.byk)
+        If ReportBuilder.Counter97 = 0 Then
+            If Val(ReportBuilder.Counter96) > 0 Then TextBox1.Text = Convert.ToString(ReportBuilder.Counter96)
+            If Val(ReportBuilder.Factor2) > 0 Then GetTextBox13.Text = Convert.ToString(ReportBuilder.Factor2)
         End If
 
         GetTextBox1.Text = ReportBuilder.byv
@@ -332,10 +332,10 @@ Partial Public NotInheritable Class ExportForm2
         GetTextBox9.Text = ReportBuilder.bzd
         If Len(GetTextBox9.Text) > 70 Then GetTextBox9.Font = New System.Drawing.Font(StringTable.drh(1771171762), 6, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
 
-        ' The saved path is used only when it is non-empty and caw matches; otherwise BasePath is
+        ' The saved path is used only when it is non-empty and Entry74 matches; otherwise BasePath is
         ' shown. This replaces any text set earlier in this routine.
-        If Len(ReportBuilder.cav) And (ReportBuilder.caw = StringTable.drh(1771172869)) Then
-            GetTextBox14.Text = ReportBuilder.cav
+        If Len(ReportBuilder.Entry73) And (ReportBuilder.Entry74 = StringTable.drh(1771172869)) Then
+            GetTextBox14.Text = ReportBuilder.Entry73
         Else
             GetTextBox14.Text = ReportBuilder.BasePath
         End If
@@ -386,12 +386,12 @@ Partial Public NotInheritable Class ExportForm2
             GetCheckBox2.Checked = False
         End If
         GetMenuItem4.Visible = False
-        If Len(ReportBuilder.bza(1)) Then GetTextBox7.Text = Trim(ReportBuilder.bza(1))
-        If Len(ReportBuilder.bza(2)) Then GetTextBox5.Text = Trim(ReportBuilder.bza(2))
-        If Len(ReportBuilder.bza(3)) Then ExtraTextBox.Text = Trim(ReportBuilder.bza(3))
-        If Len(ReportBuilder.bza(4)) Then GetTextBox4.Text = Trim(ReportBuilder.bza(4))
-        If Len(ReportBuilder.bza(5)) Then GetTextBox2.Text = Trim(ReportBuilder.bza(5))
-        If Len(ReportBuilder.bza(6)) Then GetTextBox3.Text = Trim(ReportBuilder.bza(6))
+        If Len(ReportBuilder.TextList10(1)) Then GetTextBox7.Text = Trim(ReportBuilder.TextList10(1))
+        If Len(ReportBuilder.TextList10(2)) Then GetTextBox5.Text = Trim(ReportBuilder.TextList10(2))
+        If Len(ReportBuilder.TextList10(3)) Then ExtraTextBox.Text = Trim(ReportBuilder.TextList10(3))
+        If Len(ReportBuilder.TextList10(4)) Then GetTextBox4.Text = Trim(ReportBuilder.TextList10(4))
+        If Len(ReportBuilder.TextList10(5)) Then GetTextBox2.Text = Trim(ReportBuilder.TextList10(5))
+        If Len(ReportBuilder.TextList10(6)) Then GetTextBox3.Text = Trim(ReportBuilder.TextList10(6))
         Dim itemIndex As Int16
         ' Entries 1 through 100 are added and index 0 is skipped, so InputLines needs at least 101
         ' elements. This matches the CurrentIndex + 1 offset used for the selected text.

@@ -67,7 +67,7 @@ Public NotInheritable Class MainForm10
 
     ''' <summary>
     ''' Closes the related forms and clears the shared instance, so GetInstance builds a new form
-    ''' next time. It also zeroes btm and bub.
+    ''' next time. It also zeroes Figure20 and Counter47.
     ''' </summary>
     Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseButton.Click
         Calculator.dxc().Close()
@@ -76,8 +76,8 @@ Public NotInheritable Class MainForm10
         SetInstance(Nothing)
         FormType17.dip().Close()
         FormType17.dip(Nothing)
-        ReportBuilder.btm = 0
-        ReportBuilder.bub = 0
+        ReportBuilder.Figure20 = 0
+        ReportBuilder.Counter47 = 0
 
         AppHost.GetInstance().RefreshScreen()
     End Sub
@@ -218,7 +218,7 @@ Public NotInheritable Class MainForm10
         Else
             pageSetup.PaperSize = SpreadsheetGear.PaperSize.Letter
         End If
-        ReportView.SheetTitle(ReportBuilder.cha & StringTable.drh(1771304721))
+        ReportView.SheetTitle(ReportBuilder.Entry87 & StringTable.drh(1771304721))
         PrintActiveSheet(ReportView)
 
         GetInstance().ReportView.Focus()
@@ -281,7 +281,7 @@ ErrorHandler:
         ' The loops and ranges below use ColumnLimit, so it must be set first.
         ReportView.ColumnLimit = 10
 
-        If ReportBuilder.btm = 1 Then
+        If ReportBuilder.Figure20 = 1 Then
             Me.MdiParent.Text = StringTable.drh(1771304804)
             BuildButton.Text = StringTable.drh(1771304768)
             AllRowsCheckBox.Text = StringTable.drh(1771303087)
@@ -294,7 +294,7 @@ ErrorHandler:
             ReportView.ShowHeadings = False
         End If
 
-        If ReportBuilder.btm = 2 Then
+        If ReportBuilder.Figure20 = 2 Then
             BuildButton.Text = StringTable.drh(1771303061)
             AllRowsCheckBox.Visible = False
 
@@ -306,7 +306,7 @@ ErrorHandler:
             ReportView.HeadingsVisible = False
             ReportView.ShowHeadings = False
 
-            ReportBuilder.bts = FormType17.dip().__n5e1eacc25ff07373711d03ba.Text
+            ReportBuilder.Entry24 = FormType17.dip().__n5e1eacc25ff07373711d03ba.Text
         End If
 
         ReportView.ShowWorkbookTabs(1)
@@ -374,7 +374,7 @@ ErrorHandler:
         ReportView.ActivateCell(5 + rowOffset + ReportBuilder.CurrentIndex, 2)
         ReportView.NoOpSelection()
         ' Resets the build counter that BuildButton_Click reads, allowing one build on this form.
-        ReportBuilder.buo = 0
+        ReportBuilder.Counter58 = 0
         Exit Sub
 
 ErrorHandler:
@@ -437,7 +437,7 @@ ErrorHandler:
         For col = col To 3 Step -1
             If Len(ReportView.GetCellValueText(3, col)) <> 0 Then Exit For
         Next
-        ReportBuilder.chc = ReportBuilder.cha & StringTable.drh(1771124103)
+        ReportBuilder.chc = ReportBuilder.Entry87 & StringTable.drh(1771124103)
 
 RestoreDirectory:
         ChDrive(currentDirectory)
@@ -452,7 +452,7 @@ ErrorHandler:
         SaveDialog.Title = StringTable.drh(1771303126)
         SaveDialog.InitialDirectory = ReportBuilder.BasePath
 
-        If ReportBuilder.btm = 1 Then
+        If ReportBuilder.Figure20 = 1 Then
             SaveDialog.FileName = StringTable.drh(1771302966)
         Else
             SaveDialog.FileName = StringTable.drh(1771302928) & CStr(ReportBuilder.Flags(11)) & StringTable.drh(1771303024)
@@ -478,7 +478,7 @@ ErrorHandler:
                 dialog.Document = doc
                 'use modern print dialog if using 64-bit Windows
                 If IntPtr.Size > 4 Then dialog.UseEXDialog = True
-                doc.DocumentName = ReportBuilder.cha & StringTable.drh(1771304721)
+                doc.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771304721)
                 If (dialog.ShowDialog(Me) = DialogResult.OK) Then
                     doc.Print()
                 End If
@@ -498,7 +498,7 @@ ErrorHandler:
                 dialog.Document = doc
                 'use modern print dialog if using 64-bit Windows
                 If IntPtr.Size > 4 Then dialog.UseEXDialog = True
-                doc.DocumentName = ReportBuilder.cha & StringTable.drh(1771304721)
+                doc.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771304721)
                 If (dialog.ShowDialog(Me) = DialogResult.OK) Then
                     doc.Print()
                 End If
@@ -537,7 +537,7 @@ ErrorHandler:
 
     ''' <summary>
     ''' Fills the report sheet. With AllRowsCheckBox cleared, one period goes in column 2; when it
-    ''' is checked, each data row gets its own column. In btm 2 the work is handed to
+    ''' is checked, each data row gets its own column. In Figure20 2 the work is handed to
     ''' RunAllButton_Click instead. Errors set ErrorFlag and resume at the next statement.
     ''' </summary>
     Private Sub BuildButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BuildButton.Click
@@ -554,12 +554,12 @@ ErrorHandler:
         Dim cells As IRange
         Dim interior As IInterior
 
-        If ReportBuilder.btm = 2 Then
-            ' Clearing bul makes the first BuildMonthSummary pass take the dxh branch, which then
-            ' sets bul to 1.
-            ReportBuilder.bul = 0
+        If ReportBuilder.Figure20 = 2 Then
+            ' Clearing Counter55 makes the first BuildMonthSummary pass take the dxh branch, which then
+            ' sets Counter55 to 1.
+            ReportBuilder.Counter55 = 0
             RunAllButton_Click(Nothing, Nothing)
-            If ReportBuilder.bts <> StringTable.drh(1771054976) Then
+            If ReportBuilder.Entry24 <> StringTable.drh(1771054976) Then
                 MsgBox(StringTable.drh(1771293790))
             Else
                 ReportBuilder.PurgeStatus = CStr(1)
@@ -568,17 +568,17 @@ ErrorHandler:
         End If
 
         On Error GoTo ErrorHandler
-        ' buo counts builds for this form instance, and the second press closes the form instead
+        ' Counter58 counts builds for this form instance, and the second press closes the form instead
         ' of building again. InitializeView resets it to 0, so each new form allows one build.
-        ReportBuilder.buo = ReportBuilder.buo + 1
-        If ReportBuilder.buo > 1 Then
+        ReportBuilder.Counter58 = ReportBuilder.Counter58 + 1
+        If ReportBuilder.Counter58 > 1 Then
             GetInstance().Close()
             Exit Sub
         End If
 
-        ' bun marks that the extra-block column was found. Clearing it here means the block shows
+        ' Counter57 marks that the extra-block column was found. Clearing it here means the block shows
         ' only if this build finds it.
-        ReportBuilder.bun = 0
+        ReportBuilder.Counter57 = 0
 
         ' Flags(10) becomes the number of the first month whose MonthName (current culture)
         ' appears in ConfigValues(5), ignoring case. With no match it keeps its earlier value.
@@ -609,7 +609,7 @@ ErrorHandler:
         fileName = ReportBuilder.BasePath & fileName
 
         If ReportBuilder.FileOrDirectoryExists(fileName) Then
-            HelperView.OpenWorkbook(fileName, ReportBuilder.cef)
+            HelperView.OpenWorkbook(fileName, ReportBuilder.Counter109)
             ReportBuilder.bvr = fileName
         End If
 
@@ -625,27 +625,27 @@ ErrorHandler:
 
             ' Scans from DefaultSpacing up to row 1, so the lowest matching line is the one used.
             ' Fields are cut at fixed 1-based positions: characters 21-28, 30-32 and 34-39. For
-            ' bvo, 8 characters are taken from position 53, 59 or 60, depending on the markers. On
+            ' Entry35, 8 characters are taken from position 53, 59 or 60, depending on the markers. On
             ' a short line Mid returns a shorter or empty string instead of failing.
             For lineIndex = HelperView.DefaultSpacing To 1 Step -1
                 If InStr(1, HelperView.GetCellValueText(lineIndex, 1), StringTable.drh(1771114979)) > 0 Then
-                    ReportBuilder.bvl = Mid(HelperView.GetCellValueText(lineIndex, 1), 21, 8)
-                    ReportBuilder.bvn = Mid(HelperView.GetCellValueText(lineIndex, 1), 30, 3)
-                    ReportBuilder.bvm = Mid(HelperView.GetCellValueText(lineIndex, 1), 34, 6)
+                    ReportBuilder.Entry32 = Mid(HelperView.GetCellValueText(lineIndex, 1), 21, 8)
+                    ReportBuilder.Entry34 = Mid(HelperView.GetCellValueText(lineIndex, 1), 30, 3)
+                    ReportBuilder.Entry33 = Mid(HelperView.GetCellValueText(lineIndex, 1), 34, 6)
                     If InStr(HelperView.GetCellValueText(lineIndex, 1), StringTable.drh(1771144363)) > 0 Then
-                        ReportBuilder.bvo = Mid(HelperView.GetCellValueText(lineIndex, 1), 53, 8)
+                        ReportBuilder.Entry35 = Mid(HelperView.GetCellValueText(lineIndex, 1), 53, 8)
                     Else
-                        ReportBuilder.bvo = Mid(HelperView.GetCellValueText(lineIndex, 1), 60, 8)
+                        ReportBuilder.Entry35 = Mid(HelperView.GetCellValueText(lineIndex, 1), 60, 8)
                         If InStr(HelperView.GetCellValueText(lineIndex, 1), StringTable.drh(1771150472)) > 0 Then
-                            ReportBuilder.bvo = Mid(HelperView.GetCellValueText(lineIndex, 1), 59, 8)
-                            ReportBuilder.bvm = StringTable.drh(1771150472)
+                            ReportBuilder.Entry35 = Mid(HelperView.GetCellValueText(lineIndex, 1), 59, 8)
+                            ReportBuilder.Entry33 = StringTable.drh(1771150472)
                         End If
                     End If
-                    ReportBuilder.bvq = ReportBuilder.bvn
-                    If ReportBuilder.bvm = StringTable.drh(1771114957) Then
-                        ReportBuilder.bvm = StringTable.drh(1771150468)
-                        ReportBuilder.bvo = Mid(HelperView.GetCellValueText(lineIndex, 1), 53, 8)
-                        ReportBuilder.bvq = ReportBuilder.bvn
+                    ReportBuilder.bvq = ReportBuilder.Entry34
+                    If ReportBuilder.Entry33 = StringTable.drh(1771114957) Then
+                        ReportBuilder.Entry33 = StringTable.drh(1771150468)
+                        ReportBuilder.Entry35 = Mid(HelperView.GetCellValueText(lineIndex, 1), 53, 8)
+                        ReportBuilder.bvq = ReportBuilder.Entry34
                         Exit For
                     End If
                     Exit For
@@ -656,7 +656,7 @@ ErrorHandler:
         ConfigFileLoader.LoadSettingsFile()
 
         ' Single-period layout: labels in column 1 and values in column 2, rows 5 to 14, plus rows
-        ' 17 to 20 when bun > 0.
+        ' 17 to 20 when Counter57 > 0.
         If Not AllRowsCheckBox.Checked Then
 
             ReportView.ActiveSheetIndex = 0
@@ -698,9 +698,9 @@ ErrorHandler:
 
             ' These are cleared so that a sheet without those columns does not carry figures over
             ' from the last build.
-            ReportBuilder.btg = 0.0R
-            ReportBuilder.bth = 0.0R
-            ReportBuilder.bti = 0.0R
+            ReportBuilder.Figure14 = 0.0R
+            ReportBuilder.Figure15 = 0.0R
+            ReportBuilder.Figure16 = 0.0R
 
             MainForm5.GetInstance().WorkbookHost.ActiveSheetIndex = 3
             ' After this loop, row is the first matching row, or ItemCount + 9 when none matches.
@@ -717,10 +717,10 @@ ErrorHandler:
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
                         InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) Then
                     ' Reads from row as the search loop above left it.
-                    ReportBuilder.btd = MainForm5.GetInstance().WorkbookHost(row, col)
+                    ReportBuilder.Figure11 = MainForm5.GetInstance().WorkbookHost(row, col)
                 End If
 
-                ReportBuilder.bta = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, 3)
+                ReportBuilder.Figure8 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, 3)
             Next
 
             MainForm5.GetInstance().WorkbookHost.ActiveSheetIndex = 2
@@ -734,62 +734,62 @@ ErrorHandler:
             Next
 
             For col = 1 To MainForm5.GetInstance().WorkbookHost.ActiveWorksheet.UsedRange.ColumnCount
-                ReportBuilder.bsz = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, 3)
+                ReportBuilder.Figure7 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, 3)
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303422)) And
                         Not InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(5, col), StringTable.drh(1771303375)) Then
 
-                    ReportBuilder.btb = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure9 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
 
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) Then
-                    ReportBuilder.btc = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure10 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
 
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303386)) Then
-                    ReportBuilder.bte = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure12 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
 
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771136316)) Then
-                    ReportBuilder.btj = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure17 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771302137)) Then
-                    ReportBuilder.btk = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure18 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
                     InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771046178)) Then
-                    ReportBuilder.btl = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure19 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
 
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303211)) Then
-                    ReportBuilder.btf = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure13 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303224)) Then
-                    ReportBuilder.btg = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure14 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                     ' Only this header turns on the extra block rows and the alternate labels in
                     ' rows 8 and 9.
-                    ReportBuilder.bun = 1
+                    ReportBuilder.Counter57 = 1
                 End If
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303179)) Then
-                    ReportBuilder.bth = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure15 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(5, col), StringTable.drh(1771303224)) Then
-                    ReportBuilder.bti = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
+                    ReportBuilder.Figure16 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
 
             Next col
-            ReportView(5, 2) = ReportBuilder.bsz
+            ReportView(5, 2) = ReportBuilder.Figure7
             ' The value is reformatted in place, so the cell ends up holding FormatValue's result.
             ReportView(5, 2) = FormHelpers.FormatValue(ReportView(5, 2), StringTable.drh(1771303194))
 
-            ReportView(6, 2) = ReportBuilder.bta
-            ReportView(8, 2) = ReportBuilder.btc
-            ReportView(9, 2) = ReportBuilder.btd
-            ReportView(10, 2) = ReportBuilder.bte
-            ReportView(11, 2) = ReportBuilder.btf
-            ReportView(12, 2) = ReportBuilder.btj
-            ReportView(13, 2) = ReportBuilder.btk
-            ReportView(14, 2) = ReportBuilder.btl
+            ReportView(6, 2) = ReportBuilder.Figure8
+            ReportView(8, 2) = ReportBuilder.Figure10
+            ReportView(9, 2) = ReportBuilder.Figure11
+            ReportView(10, 2) = ReportBuilder.Figure12
+            ReportView(11, 2) = ReportBuilder.Figure13
+            ReportView(12, 2) = ReportBuilder.Figure17
+            ReportView(13, 2) = ReportBuilder.Figure18
+            ReportView(14, 2) = ReportBuilder.Figure19
 
             If ReportBuilder.PrimaryContact = StringTable.drh(1771168764) Then
                 ReportView.SetFormattedCell(15, 2, StringTable.drh(1771303269))
@@ -798,19 +798,19 @@ ErrorHandler:
 
             ReportView.SelectRange(7, 2, 7, 2)
             ReportView.NumberFormat = StringTable.drh(1771122823)
-            ' Row 7 gets its number format before the value is written. The value is btb less 1.
-            ReportView(7, 2) = ReportBuilder.btb - 1
+            ' Row 7 gets its number format before the value is written. The value is Figure9 less 1.
+            ReportView(7, 2) = ReportBuilder.Figure9 - 1
 
             ReportView.SetFormattedCell(5, 1, StringTable.drh(1771303240))
             ReportView.SetFormattedCell(6, 1, StringTable.drh(1771303591))
             ReportView.SetFormattedCell(7, 1, StringTable.drh(1771303568))
 
-            If ReportBuilder.bun > 0 Then
+            If ReportBuilder.Counter57 > 0 Then
                 ReportView.SetFormattedCell(8, 1, StringTable.drh(1771303624))
             Else
                 ReportView.SetFormattedCell(8, 1, StringTable.drh(1771303462))
             End If
-            If ReportBuilder.bun > 0 Then
+            If ReportBuilder.Counter57 > 0 Then
                 ReportView.SetFormattedCell(9, 1, StringTable.drh(1771303440))
             Else
                 ReportView.SetFormattedCell(9, 1, StringTable.drh(1771303500))
@@ -825,16 +825,16 @@ ErrorHandler:
             If ReportBuilder.Option18 = 1 And ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.drh(1771165146)) Then
                 ReportView.SetFormattedCell(15, 1, StringTable.drh(1771303803))
                 ReportView.SetFormattedCell(16, 1, StringTable.drh(1771303774))
-                ReportView.SetFormattedCell(15, 2, ReportBuilder.bvl)
-                ReportView.SetFormattedCell(16, 2, ReportBuilder.bvo)
+                ReportView.SetFormattedCell(15, 2, ReportBuilder.Entry32)
+                ReportView.SetFormattedCell(16, 2, ReportBuilder.Entry35)
             End If
 
             cells = ReportView.ActiveWorksheet.Cells
             ' The interior of row 17 (0-based 16) is fetched for both branches but coloured only
-            ' when bun > 0.
+            ' when Counter57 > 0.
             interior = cells(16, 0, 16, 1).Interior
 
-            If ReportBuilder.bun > 0 Then
+            If ReportBuilder.Counter57 > 0 Then
                 ReportView.ActiveWorksheet.Cells(16, 0, 19, 1).Borders.Weight = BorderWeight.Thin
 
                 interior.Color = Colors.LightSteelBlue
@@ -842,11 +842,11 @@ ErrorHandler:
 
                 ReportView.SetFormattedCell(17, 1, StringTable.drh(1771293875))
                 ReportView.SetFormattedCell(18, 1, StringTable.drh(1771293828))
-                ReportView(18, 2) = ReportBuilder.btg
+                ReportView(18, 2) = ReportBuilder.Figure14
                 ReportView.SetFormattedCell(19, 1, StringTable.drh(1771293924))
-                ReportView(19, 2) = ReportBuilder.bth
+                ReportView(19, 2) = ReportBuilder.Figure15
                 ReportView.SetFormattedCell(20, 1, StringTable.drh(1771293890))
-                ReportView(20, 2) = ReportBuilder.bti
+                ReportView(20, 2) = ReportBuilder.Figure16
             Else
                 ReportView.SetFormattedCell(17, 1, String.Empty)
                 ReportView.SetFormattedCell(18, 1, String.Empty)
@@ -880,18 +880,18 @@ ErrorHandler:
             Next
 
             mismatchShown = 0
-            ReportBuilder.btn = 1
+            ReportBuilder.Counter42 = 1
 
-            ' Each data row from 8 to ItemCount + 8 becomes one report column. btn starts at 1 and
+            ' Each data row from 8 to ItemCount + 8 becomes one report column. Counter42 starts at 1 and
             ' is raised before writing, so the first row lands in column 2. With ItemCount 3, rows
-            ' 8 to 11 fill columns 2 to 5 and btn ends at 5.
+            ' 8 to 11 fill columns 2 to 5 and Counter42 ends at 5.
             For dataRow = 8 To ReportBuilder.ItemCount + 8
                 MainForm5.GetInstance().WorkbookHost.ActiveSheetIndex = 3
                 For col = 1 To MainForm5.GetInstance().WorkbookHost.ActiveWorksheet.UsedRange.ColumnCount
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
                         InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) Then
-                        ReportBuilder.btd = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
-                        ReportBuilder.bta = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, 3)
+                        ReportBuilder.Figure11 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure8 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, 3)
                         ' CInt throws on blank or non-numeric text. The handler then resumes at
                         ' the next statement, and the variable keeps its earlier value.
                         refYear = CInt(MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, 1))
@@ -909,49 +909,49 @@ ErrorHandler:
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771293704)) And
                         InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771144067)) Then
 
-                        ReportBuilder.bsz = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, 3)
+                        ReportBuilder.Figure7 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, 3)
 
                     End If
 
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303422)) And
                             Not InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(5, col), StringTable.drh(1771303375)) Then
 
-                        ReportBuilder.btb = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure9 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
 
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
                            InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) Then
-                        ReportBuilder.btc = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure10 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
 
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303386)) Then
-                        ReportBuilder.bte = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure12 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
 
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771136316)) Then
-                        ReportBuilder.btj = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure17 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771302137)) Then
-                        ReportBuilder.btk = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure18 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
                         InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771046178)) Then
-                        ReportBuilder.btl = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure19 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
 
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303211)) Then
-                        ReportBuilder.btf = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure13 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303224)) Then
-                        ReportBuilder.btg = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
-                        ReportBuilder.bun = 1
+                        ReportBuilder.Figure14 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Counter57 = 1
                     End If
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303179)) Then
-                        ReportBuilder.bth = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure15 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
 
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(5, col), StringTable.drh(1771303224)) Then
-                        ReportBuilder.bti = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
+                        ReportBuilder.Figure16 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
                     If ReportBuilder.PrimaryContact = StringTable.drh(1771168764) Then
                         ReportView.SetFormattedCell(15, 2, StringTable.drh(1771303269))
@@ -970,34 +970,34 @@ ErrorHandler:
 
                     End If
                 Next
-                ReportBuilder.btn = ReportBuilder.btn + 1
-                ReportView.SetFormattedCell(5, ReportBuilder.btn, rowPeriod)
-                ReportView(6, ReportBuilder.btn) = ReportBuilder.bsz
-                ReportView(6, ReportBuilder.btn) = FormHelpers.FormatValue(ReportView(6, ReportBuilder.btn), StringTable.drh(1771303194))
+                ReportBuilder.Counter42 = ReportBuilder.Counter42 + 1
+                ReportView.SetFormattedCell(5, ReportBuilder.Counter42, rowPeriod)
+                ReportView(6, ReportBuilder.Counter42) = ReportBuilder.Figure7
+                ReportView(6, ReportBuilder.Counter42) = FormHelpers.FormatValue(ReportView(6, ReportBuilder.Counter42), StringTable.drh(1771303194))
 
-                ReportView(7, ReportBuilder.btn) = ReportBuilder.bta
-                ReportView(9, ReportBuilder.btn) = ReportBuilder.btc
-                ReportView(10, ReportBuilder.btn) = ReportBuilder.btd
-                ReportView(11, ReportBuilder.btn) = ReportBuilder.bte
-                ReportView(12, ReportBuilder.btn) = ReportBuilder.btf
-                ReportView(13, ReportBuilder.btn) = ReportBuilder.btj
-                ReportView(14, ReportBuilder.btn) = ReportBuilder.btk
-                ReportView(15, ReportBuilder.btn) = ReportBuilder.btl
+                ReportView(7, ReportBuilder.Counter42) = ReportBuilder.Figure8
+                ReportView(9, ReportBuilder.Counter42) = ReportBuilder.Figure10
+                ReportView(10, ReportBuilder.Counter42) = ReportBuilder.Figure11
+                ReportView(11, ReportBuilder.Counter42) = ReportBuilder.Figure12
+                ReportView(12, ReportBuilder.Counter42) = ReportBuilder.Figure13
+                ReportView(13, ReportBuilder.Counter42) = ReportBuilder.Figure17
+                ReportView(14, ReportBuilder.Counter42) = ReportBuilder.Figure18
+                ReportView(15, ReportBuilder.Counter42) = ReportBuilder.Figure19
 
-                ReportView.SelectRange(8, ReportBuilder.btn, 8, ReportBuilder.btn)
+                ReportView.SelectRange(8, ReportBuilder.Counter42, 8, ReportBuilder.Counter42)
                 ReportView.NumberFormat = StringTable.drh(1771122823)
-                ReportView(8, ReportBuilder.btn) = ReportBuilder.btb - 1
+                ReportView(8, ReportBuilder.Counter42) = ReportBuilder.Figure9 - 1
 
                 ReportView.SetFormattedCell(5, 1, StringTable.drh(1771302996))
                 ReportView.SetFormattedCell(6, 1, StringTable.drh(1771303240))
                 ReportView.SetFormattedCell(7, 1, StringTable.drh(1771303591))
                 ReportView.SetFormattedCell(8, 1, StringTable.drh(1771303568))
-                If ReportBuilder.bun > 0 Then
+                If ReportBuilder.Counter57 > 0 Then
                     ReportView.SetFormattedCell(9, 1, StringTable.drh(1771303624))
                 Else
                     ReportView.SetFormattedCell(9, 1, StringTable.drh(1771303462))
                 End If
-                If ReportBuilder.bun > 0 Then
+                If ReportBuilder.Counter57 > 0 Then
                     ReportView.SetFormattedCell(10, 1, StringTable.drh(1771303440))
                 Else
                     ReportView.SetFormattedCell(10, 1, StringTable.drh(1771303500))
@@ -1013,70 +1013,70 @@ ErrorHandler:
                     ReportView.SetFormattedCell(16, 1, StringTable.drh(1771303803))
                     ReportView.SetFormattedCell(17, 1, StringTable.drh(1771303774))
 
-                    ReportView.SetFormattedCell(16, ReportBuilder.btn, ReportBuilder.bvl)
-                    ReportView.SetFormattedCell(17, ReportBuilder.btn, ReportBuilder.bvo)
+                    ReportView.SetFormattedCell(16, ReportBuilder.Counter42, ReportBuilder.Entry32)
+                    ReportView.SetFormattedCell(17, ReportBuilder.Counter42, ReportBuilder.Entry35)
                 End If
 
                 cells = ReportView.ActiveWorksheet.Cells
-                interior = cells(17, 0, 17, ReportBuilder.btn - 1).Interior
+                interior = cells(17, 0, 17, ReportBuilder.Counter42 - 1).Interior
 
-                If ReportBuilder.bun > 0 Then
-                    ReportView.ActiveWorksheet.Cells(18, 0, 20, ReportBuilder.btn - 1).Borders.Weight = BorderWeight.Thin
+                If ReportBuilder.Counter57 > 0 Then
+                    ReportView.ActiveWorksheet.Cells(18, 0, 20, ReportBuilder.Counter42 - 1).Borders.Weight = BorderWeight.Thin
                     interior.Color = Colors.LightSteelBlue
                     ReportView.ActiveWorksheet.Cells(17, 0, 17, 0).HorizontalAlignment = HAlign.Center
 
                     ReportView.SetFormattedCell(18, 1, StringTable.drh(1771293875))
                     ReportView.SetFormattedCell(19, 1, StringTable.drh(1771293828))
-                    ReportView(19, ReportBuilder.btn) = ReportBuilder.btg
+                    ReportView(19, ReportBuilder.Counter42) = ReportBuilder.Figure14
                     ReportView.SetFormattedCell(20, 1, StringTable.drh(1771293924))
-                    ReportView(20, ReportBuilder.btn) = ReportBuilder.bth
+                    ReportView(20, ReportBuilder.Counter42) = ReportBuilder.Figure15
                     ReportView.SetFormattedCell(21, 1, StringTable.drh(1771293890))
-                    ReportView(21, ReportBuilder.btn) = ReportBuilder.bti
+                    ReportView(21, ReportBuilder.Counter42) = ReportBuilder.Figure16
                 Else
                     ReportView.SetFormattedCell(18, 1, String.Empty)
                     ReportView.SetFormattedCell(19, 1, String.Empty)
                     ReportView.SetFormattedCell(20, 1, String.Empty)
-                    ReportView.SetFormattedCell(18, ReportBuilder.btn, String.Empty)
-                    ReportView.SetFormattedCell(19, ReportBuilder.btn, String.Empty)
-                    ReportView.SetFormattedCell(20, ReportBuilder.btn, String.Empty)
-                    ReportView.SetFormattedCell(21, ReportBuilder.btn, String.Empty)
+                    ReportView.SetFormattedCell(18, ReportBuilder.Counter42, String.Empty)
+                    ReportView.SetFormattedCell(19, ReportBuilder.Counter42, String.Empty)
+                    ReportView.SetFormattedCell(20, ReportBuilder.Counter42, String.Empty)
+                    ReportView.SetFormattedCell(21, ReportBuilder.Counter42, String.Empty)
                 End If
             Next dataRow
 
             ' Because of EntireRow, the column span does not matter; rows 5 to 14 are fitted.
             ReportView.ActiveWorksheet.Cells(4, 1, 13, MainForm5.GetInstance().WorkbookHost.ActiveWorksheet.UsedRange.ColumnCount + 3).EntireRow.AutoFit()
-            ReportView.ActiveWorksheet.Cells(4, 0, 16, ReportBuilder.btn - 1).Borders.Weight = BorderWeight.Thin
+            ReportView.ActiveWorksheet.Cells(4, 0, 16, ReportBuilder.Counter42 - 1).Borders.Weight = BorderWeight.Thin
 
             ReportView.SetPrintReady(True)
-            ' The title merges come after the loop because their width, 0 to btn - 1, depends on
+            ' The title merges come after the loop because their width, 0 to Counter42 - 1, depends on
             ' how many columns were filled.
-            ReportView.ActiveWorksheet.Cells(0, 0, 0, ReportBuilder.btn - 1).Merge()
+            ReportView.ActiveWorksheet.Cells(0, 0, 0, ReportBuilder.Counter42 - 1).Merge()
             ReportView.SetFormattedCell(1, 1, StringTable.drh(1771302977))
-            ReportView.ActiveWorksheet.Cells(1, 0, 1, ReportBuilder.btn - 1).Merge()
+            ReportView.ActiveWorksheet.Cells(1, 0, 1, ReportBuilder.Counter42 - 1).Merge()
             ReportView.SetFormattedCell(2, 1, ReportBuilder.ReportName)
-            ReportView.ActiveWorksheet.Cells(2, 0, 2, ReportBuilder.btn - 1).Merge()
+            ReportView.ActiveWorksheet.Cells(2, 0, 2, ReportBuilder.Counter42 - 1).Merge()
             ReportView.SetFormattedCell(3, 1, StringTable.drh(1771114852) & ReportBuilder.InputLines(ReportBuilder.CurrentIndex))
 
-            For col = 1 To ReportBuilder.btn
+            For col = 1 To ReportBuilder.Counter42
                 ReportView.GetCellText(col, 3000)
             Next col
             ReportView.GetCellText(1, 10000)
-            ReportView.SetFormattedCell(16, ReportBuilder.btn, ReportBuilder.bvl)
-            ReportView.SetFormattedCell(17, ReportBuilder.btn, ReportBuilder.bvo)
+            ReportView.SetFormattedCell(16, ReportBuilder.Counter42, ReportBuilder.Entry32)
+            ReportView.SetFormattedCell(17, ReportBuilder.Counter42, ReportBuilder.Entry35)
 
             cells = ReportView.ActiveWorksheet.Cells
-            interior = cells(4, 0, 4, ReportBuilder.btn - 1).Interior
+            interior = cells(4, 0, 4, ReportBuilder.Counter42 - 1).Interior
             interior.Color = Colors.LightGray
-            interior = cells(10, 0, 10, ReportBuilder.btn - 1).Interior
+            interior = cells(10, 0, 10, ReportBuilder.Counter42 - 1).Interior
             interior.Color = Colors.BlanchedAlmond
-            interior = cells(14, 0, 14, ReportBuilder.btn - 1).Interior
+            interior = cells(14, 0, 14, ReportBuilder.Counter42 - 1).Interior
             interior.Color = Colors.LimeGreen
-            ReportView.ActiveWorksheet.Cells(4, 0, 4, ReportBuilder.btn - 1).WrapText = True
-            ReportView.ActiveWorksheet.Cells(4, 0, 4, ReportBuilder.btn - 1).HorizontalAlignment = HAlign.Center
+            ReportView.ActiveWorksheet.Cells(4, 0, 4, ReportBuilder.Counter42 - 1).WrapText = True
+            ReportView.ActiveWorksheet.Cells(4, 0, 4, ReportBuilder.Counter42 - 1).HorizontalAlignment = HAlign.Center
 
         End If
 
-        ' In single-period mode this call leaves btn at 2.
+        ' In single-period mode this call leaves Counter42 at 2.
         CopyReportImage(ReportView)
         Exit Sub
 
@@ -1086,7 +1086,7 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' One pass of the all-months run. The first pass after bul was cleared calls dxh and sets bul
+    ''' One pass of the all-months run. The first pass after Counter55 was cleared calls dxh and sets Counter55
     ''' to 1, and later passes call dxd. DoEvents lets each form's queued work be processed before
     ''' the next call.
     ''' </summary>
@@ -1107,9 +1107,9 @@ ErrorHandler:
         ReportView.SetFormattedCell(1, 2, StringTable.drh(1771293984) & ReportBuilder.ReportName)
         ReportView.SetFormattedCell(3, 1, StringTable.drh(1771293958))
         ReportView.SetFormattedCell(4, 1, StringTable.drh(1771294054))
-        ReportView.SetFormattedCell(2, 4, ReportBuilder.btv & StringTable.drh(1771294021))
+        ReportView.SetFormattedCell(2, 4, ReportBuilder.Entry27 & StringTable.drh(1771294021))
         ReportView.SetFormattedCell(2, 5, ReportBuilder.btw & StringTable.drh(1771294021))
-        ReportView.SetFormattedCell(2, 6, ReportBuilder.btv & StringTable.drh(1771294021))
+        ReportView.SetFormattedCell(2, 6, ReportBuilder.Entry27 & StringTable.drh(1771294021))
         ReportView.SetFormattedCell(3, 2, StringTable.drh(1771294047))
         ReportView.SetFormattedCell(3, 3, StringTable.drh(1771100281))
         ReportView.SetFormattedCell(3, 4, StringTable.drh(1771082183))
@@ -1121,14 +1121,14 @@ ErrorHandler:
         ReportView.SetFormattedCell(4, 5, StringTable.drh(1771294380))
         ReportView.SetFormattedCell(4, 6, StringTable.drh(1771294380))
         ReportBuilder.PurgeStatus = CStr(1)
-        ReportBuilder.bub = 0
+        ReportBuilder.Counter47 = 0
         ReportBuilder.ConfigValues(23) = FormType17.dip().__n5e1eacc25ff07373711d03ba.Text
         FormType17.dip().diu(Nothing, Nothing)
         Application.DoEvents()
-        If ReportBuilder.bul = 0 Then
+        If ReportBuilder.Counter55 = 0 Then
             Calculator.dxc().dxh(Nothing, Nothing)
             Application.DoEvents()
-            ReportBuilder.bul = 1
+            ReportBuilder.Counter55 = 1
         Else
             Calculator.dxc().dxd(Nothing, Nothing)
             Application.DoEvents()
@@ -1140,27 +1140,27 @@ ErrorHandler:
 
     ''' <summary>
     ''' Copies the report block to the clipboard as a bitmap. Rows run 0 to 15 for one period or 0
-    ''' to 16 for all rows. They run to 19 or 20 when bun &gt; 0 added the extra block. The lock is
+    ''' to 16 for all rows. They run to 19 or 20 when Counter57 &gt; 0 added the extra block. The lock is
     ''' released in Finally even if rendering fails.
     ''' </summary>
     Private Sub CopyReportImage(ByRef view As WorkbookView)
         view.GetLock()
         Try
             If Not AllRowsCheckBox.Checked Then
-                ' In single-period mode btn is forced to 2 here, so after a build it no longer
+                ' In single-period mode Counter42 is forced to 2 here, so after a build it no longer
                 ' holds the multi-column count. The copied block is then always the first two
                 ' columns.
-                ReportBuilder.btn = 2
-                view.RangeSelection = view.ActiveWorksheet.Cells(0, 0, 15, ReportBuilder.btn - 1)
+                ReportBuilder.Counter42 = 2
+                view.RangeSelection = view.ActiveWorksheet.Cells(0, 0, 15, ReportBuilder.Counter42 - 1)
             Else
-                view.RangeSelection = view.ActiveWorksheet.Cells(0, 0, 16, ReportBuilder.btn - 1)
+                view.RangeSelection = view.ActiveWorksheet.Cells(0, 0, 16, ReportBuilder.Counter42 - 1)
             End If
-            If ReportBuilder.bun > 0 Then
+            If ReportBuilder.Counter57 > 0 Then
                 If Not AllRowsCheckBox.Checked Then
-                    ReportBuilder.btn = 2
-                    view.RangeSelection = view.ActiveWorksheet.Cells(0, 0, 19, ReportBuilder.btn - 1)
+                    ReportBuilder.Counter42 = 2
+                    view.RangeSelection = view.ActiveWorksheet.Cells(0, 0, 19, ReportBuilder.Counter42 - 1)
                 Else
-                    view.RangeSelection = view.ActiveWorksheet.Cells(0, 0, 20, ReportBuilder.btn - 1)
+                    view.RangeSelection = view.ActiveWorksheet.Cells(0, 0, 20, ReportBuilder.Counter42 - 1)
                 End If
             End If
             Using bitmap As System.Drawing.Bitmap = New SpreadsheetGear.Drawing.Image(view.RangeSelection).GetBitmap()
@@ -1172,35 +1172,35 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' In btm 2, every activation after the first appends one row at bto. btp counts activations,
+    ''' In Figure20 2, every activation after the first appends one row at Counter43. Counter44 counts activations,
     ''' so the first one only writes headers.
     ''' </summary>
     Private Sub MainForm10_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
-        If ReportBuilder.btm = 2 Then
-            If ReportBuilder.btp > 0 Then
-                ReportBuilder.bto = ReportBuilder.bto + 1
-                ReportView.SetFormattedCell(ReportBuilder.bto, 1, ReportBuilder.btz)
+        If ReportBuilder.Figure20 = 2 Then
+            If ReportBuilder.Counter44 > 0 Then
+                ReportBuilder.Counter43 = ReportBuilder.Counter43 + 1
+                ReportView.SetFormattedCell(ReportBuilder.Counter43, 1, ReportBuilder.btz)
                 ' DateDiff with Month counts month boundaries crossed, not full months. The last
                 ' day of one month to the first of the next gives 1.
-                ReportView(ReportBuilder.bto, 2) = DateDiff(DateInterval.Month, ReportBuilder.bty, ReportBuilder.btx)
-                ReportView.SelectRange(ReportBuilder.bto, 3, ReportBuilder.bto, 3)
-                FormHelpers.FormatValue(ReportView(ReportBuilder.bto, 3), StringTable.drh(1771294363))
-                ReportView(ReportBuilder.bto, 3) = ReportBuilder.btb - 1
-                ReportView.SelectRange(ReportBuilder.bto, 3, ReportBuilder.bto, 3)
+                ReportView(ReportBuilder.Counter43, 2) = DateDiff(DateInterval.Month, ReportBuilder.bty, ReportBuilder.btx)
+                ReportView.SelectRange(ReportBuilder.Counter43, 3, ReportBuilder.Counter43, 3)
+                FormHelpers.FormatValue(ReportView(ReportBuilder.Counter43, 3), StringTable.drh(1771294363))
+                ReportView(ReportBuilder.Counter43, 3) = ReportBuilder.Figure9 - 1
+                ReportView.SelectRange(ReportBuilder.Counter43, 3, ReportBuilder.Counter43, 3)
                 ReportView.NumberFormat = StringTable.drh(1771122823)
-                ReportView(ReportBuilder.bto, 4) = ReportBuilder.btl
-                ' Column 5 holds bte minus btl, placed between the two figures in columns 4 and 6.
-                ReportView(ReportBuilder.bto, 5) = ReportBuilder.bte - ReportBuilder.btl
-                ReportView(ReportBuilder.bto, 6) = ReportBuilder.bte
+                ReportView(ReportBuilder.Counter43, 4) = ReportBuilder.Figure19
+                ' Column 5 holds Figure12 minus Figure19, placed between the two figures in columns 4 and 6.
+                ReportView(ReportBuilder.Counter43, 5) = ReportBuilder.Figure12 - ReportBuilder.Figure19
+                ReportView(ReportBuilder.Counter43, 6) = ReportBuilder.Figure12
             End If
-            ReportBuilder.btp = ReportBuilder.btp + 1
+            ReportBuilder.Counter44 = ReportBuilder.Counter44 + 1
             ReportView.ActiveWorksheet.Cells(5, 2, 12, 6).EntireRow.AutoFit()
             ReportView.SetFormattedCell(1, 2, StringTable.drh(1771293984) & ReportBuilder.ReportName)
             ReportView.SetFormattedCell(3, 1, StringTable.drh(1771293958))
             ReportView.SetFormattedCell(4, 1, StringTable.drh(1771294054))
-            ReportView.SetFormattedCell(2, 4, ReportBuilder.btv & StringTable.drh(1771294021))
+            ReportView.SetFormattedCell(2, 4, ReportBuilder.Entry27 & StringTable.drh(1771294021))
             ReportView.SetFormattedCell(2, 5, ReportBuilder.btw & StringTable.drh(1771294021))
-            ReportView.SetFormattedCell(2, 6, ReportBuilder.btv & StringTable.drh(1771294021))
+            ReportView.SetFormattedCell(2, 6, ReportBuilder.Entry27 & StringTable.drh(1771294021))
             ReportView.SetFormattedCell(3, 2, StringTable.drh(1771294047))
             ReportView.SetFormattedCell(3, 3, StringTable.drh(1771294394))
             ReportView.SetFormattedCell(3, 4, StringTable.drh(1771082183))
@@ -1213,16 +1213,16 @@ ErrorHandler:
             ReportView.SetFormattedCell(4, 6, StringTable.drh(1771294380))
         End If
         ReportView.ActivateCell(5, 1)
-        ' Borders are drawn only once bto > 0, since bto - 1 is the last 0-based row and 0 would
+        ' Borders are drawn only once Counter43 > 0, since Counter43 - 1 is the last 0-based row and 0 would
         ' give a negative end.
-        If ReportBuilder.bto > 0 Then
-            ReportView.ActiveWorksheet.Cells(1, 3, ReportBuilder.bto - 1, 5).Borders.Weight = BorderWeight.Thin
-            ReportView.ActiveWorksheet.Cells(2, 0, ReportBuilder.bto - 1, 5).Borders.Weight = BorderWeight.Thin
+        If ReportBuilder.Counter43 > 0 Then
+            ReportView.ActiveWorksheet.Cells(1, 3, ReportBuilder.Counter43 - 1, 5).Borders.Weight = BorderWeight.Thin
+            ReportView.ActiveWorksheet.Cells(2, 0, ReportBuilder.Counter43 - 1, 5).Borders.Weight = BorderWeight.Thin
         End If
     End Sub
 
     Private Sub RunAllButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RunAllButton.Click
-        If ReportBuilder.bts <> StringTable.drh(1771054976) Then
+        If ReportBuilder.Entry24 <> StringTable.drh(1771054976) Then
             MsgBox(StringTable.drh(1771293790))
             Exit Sub
         End If
@@ -1231,17 +1231,17 @@ ErrorHandler:
         ' 4 and btq 5 gives 2 (from 2.4). CInt rounds halves to even, so 2.5 gives 2. btq 0 gives
         ' an infinite quotient and CInt throws OverflowException, and this method has no error
         ' handler.
-        ReportBuilder.bue = CInt(12 / ReportBuilder.btq)
-        ReportBuilder.bue = CInt(Val(ReportBuilder.FormatNumber(ReportBuilder.bue, 2)))
+        ReportBuilder.Counter50 = CInt(12 / ReportBuilder.btq)
+        ReportBuilder.Counter50 = CInt(Val(ReportBuilder.FormatNumber(ReportBuilder.Counter50, 2)))
         ReportBuilder.SetOsCodeFromName(ReportBuilder.ConfigValues(5))
 
-        ' Starts bue months before buf. Each step first wraps values of 12 or more down by 12 and
-        ' then adds 1. With buf 10 and bue 4 the steps are 7, 8, 9 and 10, and a value of 12
+        ' Starts Counter50 months before buf. Each step first wraps values of 12 or more down by 12 and
+        ' then adds 1. With buf 10 and Counter50 4 the steps are 7, 8, 9 and 10, and a value of 12
         ' becomes 1 on the next step. A negative start is passed to MapNegativeCode and replaced
         ' by buf.
-        Dim monthIndex As Integer = ReportBuilder.buf - ReportBuilder.bue
+        Dim monthIndex As Integer = ReportBuilder.buf - ReportBuilder.Counter50
         ReportBuilder.SetMessageForCode(monthIndex)
-        Dim stepCount As Integer = ReportBuilder.bue
+        Dim stepCount As Integer = ReportBuilder.Counter50
 
         ' The loop counter is the shared field ReportBuilder.buk, so the code each step calls can
         ' see its current value.

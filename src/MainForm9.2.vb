@@ -79,7 +79,7 @@ Partial Public NotInheritable Class MainForm9
                 'Call UseEXDialog to use the new Vista printdialog that fixes this bug.
                 If System.IntPtr.Size > 4 Then dialog.UseEXDialog = True
                 ' Assign a document name which will show up in the pending print jobs.
-                document.DocumentName = ReportBuilder.cha & Me.PrimaryView.ActiveWorksheet.Name
+                document.DocumentName = ReportBuilder.Entry87 & Me.PrimaryView.ActiveWorksheet.Name
                 ' Show the dialog
                 If dialog.ShowDialog(Me) = DialogResult.OK Then
                     ' Print the workbook using workbook settings.
@@ -133,7 +133,7 @@ Partial Public NotInheritable Class MainForm9
                 'Call UseEXDialog to use the new Vista printdialog that fixes this bug.
                 If System.IntPtr.Size > 4 Then dialog.UseEXDialog = True
                 ' Assign a document name which will show up in the pending print jobs.
-                document.DocumentName = ReportBuilder.cha & StringTable.drh(1771300677)
+                document.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771300677)
                 ' Show the dialog
                 If dialog.ShowDialog(Me) = DialogResult.OK Then
                     ' Print the workbook using workbook settings.
@@ -198,19 +198,19 @@ Partial Public NotInheritable Class MainForm9
         ' Mostra o SaveFileDialog.
         Me.SaveDialog.Title = StringTable.drh(1771282012)
         Me.SaveDialog.InitialDirectory = ReportBuilder.BasePath
-        Me.SaveDialog.FileName = ReportBuilder.cha & StringTable.drh(1771173413) & ReportBuilder.ReportName
+        Me.SaveDialog.FileName = ReportBuilder.Entry87 & StringTable.drh(1771173413) & ReportBuilder.ReportName
         Me.SaveDialog.FileName = Me.SaveDialog.FileName.Replace(StringTable.drh(1771302899), String.Empty)
         Me.SaveDialog.FileName = LTrim(Me.SaveDialog.FileName & StringTable.drh(1771282325))
-        If (Len(ReportBuilder.bzu) <> 0) Then
-            Me.SaveDialog.FileName = Me.SaveDialog.FileName & StringTable.drh(1771147208) & ReportBuilder.bzu & StringTable.drh(1771302698)
+        If (Len(ReportBuilder.Entry69) <> 0) Then
+            Me.SaveDialog.FileName = Me.SaveDialog.FileName & StringTable.drh(1771147208) & ReportBuilder.Entry69 & StringTable.drh(1771302698)
         End If
         Me.SaveDialog.FileName = Me.SaveDialog.FileName & StringTable.drh(1771094246)
         Me.SaveDialog.Filter = StringTable.drh(1771124008)
         If Me.SaveDialog.ShowDialog() = DialogResult.OK Then
             Me.MainView.ActiveWorkbook.SaveAs(Me.SaveDialog.FileName, CType(2, SpreadsheetGear.FileFormat))
-            ReportBuilder.bzt = Microsoft.VisualBasic.Left(Me.SaveDialog.FileName, InStrRev(Me.SaveDialog.FileName, StringTable.drh(1771165662), -1))
-            If (Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.bzt)) Then
-                ReportBuilder.bzt = String.Empty
+            ReportBuilder.Entry68 = Microsoft.VisualBasic.Left(Me.SaveDialog.FileName, InStrRev(Me.SaveDialog.FileName, StringTable.drh(1771165662), -1))
+            If (Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.Entry68)) Then
+                ReportBuilder.Entry68 = String.Empty
             End If
         End If
     End Sub

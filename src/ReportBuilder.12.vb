@@ -61,9 +61,9 @@ Partial Module ReportBuilder
             For ConfigFileLoader.Index = 1 To ItemTotal
                 For col = FirstItem To LastItem
                     ' Only columns whose key equals the table key, or starts with the
-                    ' two-character table prefix, get their active flag recomputed from bpb.
+                    ' two-character table prefix, get their active flag recomputed from NumberGrid1.
                     If GridCounts(ConfigFileLoader.Index, col) > 0 AndAlso (ItemKeys(col) = StringTable.drh(1771150058) Or Left(ItemKeys(col), 2) = StringTable.drh(1771147007)) Then
-                        If Math.Abs(bpb(ConfigFileLoader.Index, col)) > 1.0E-05 Then
+                        If Math.Abs(NumberGrid1(ConfigFileLoader.Index, col)) > 1.0E-05 Then
                             ActiveFlags(ConfigFileLoader.Index, col) = 1
                         Else
                             ActiveFlags(ConfigFileLoader.Index, col) = 0
@@ -74,13 +74,13 @@ Partial Module ReportBuilder
         End If
 
         For ConfigFileLoader.Index = 1 To ItemTotal
-            ' A group with no GroupCounts entry under these flags keeps only columns whose bpb is
+            ' A group with no GroupCounts entry under these flags keeps only columns whose NumberGrid1 is
             ' away from zero (above 1.0E-05).
             If HasGroups And GroupCounts(ConfigFileLoader.Index) = 0 And Flags(19) = 0 And Flags(18) > 0 Then
                 For col = FirstItem To LastItem
                     If GridCounts(ConfigFileLoader.Index, col) > 0 And ActiveFlags(ConfigFileLoader.Index, col) > 0 Then
                         ActiveFlags(ConfigFileLoader.Index, col) = 0
-                        If Math.Abs(bpb(ConfigFileLoader.Index, col)) > 1.0E-05 Then
+                        If Math.Abs(NumberGrid1(ConfigFileLoader.Index, col)) > 1.0E-05 Then
                             ActiveFlags(ConfigFileLoader.Index, col) = 1
                             If Len(ExcludeNames(col)) <> 0 Then
                                 excludeName = ExcludeNames(col)
@@ -109,7 +109,7 @@ Partial Module ReportBuilder
                 For col = FirstItem To LastItem
                     If GridCounts(ConfigFileLoader.Index, col) > 0 And ActiveFlags(ConfigFileLoader.Index, col) > 0 Then
                         ActiveFlags(ConfigFileLoader.Index, col) = 0
-                        If Math.Abs(bpb(ConfigFileLoader.Index, col)) > 1.0E-05 Then
+                        If Math.Abs(NumberGrid1(ConfigFileLoader.Index, col)) > 1.0E-05 Then
                             ActiveFlags(ConfigFileLoader.Index, col) = 1
                         End If
                     End If
@@ -147,7 +147,7 @@ Partial Module ReportBuilder
                 groupTotal = 0
                 hasMarked = 0
                 If Flags(2) = 0 Then
-                    baseTotal = bpf
+                    baseTotal = Figure5
                 Else
                     baseTotal = ItemWeights(ConfigFileLoader.Index)
                 End If
@@ -243,12 +243,12 @@ Partial Module ReportBuilder
                         End If
 
                         warningText = String.Empty
-                        If box(ConfigFileLoader.Index, col) = 0 And SignMatrix(ConfigFileLoader.Index, col) = 0 And Math.Abs(bpb(ConfigFileLoader.Index, col)) <= 1.0E-05 And Len(LabelMatrix(ConfigFileLoader.Index, col)) = 0 And bph(ConfigFileLoader.Index, col) = 0 Then
+                        If box(ConfigFileLoader.Index, col) = 0 And SignMatrix(ConfigFileLoader.Index, col) = 0 And Math.Abs(NumberGrid1(ConfigFileLoader.Index, col)) <= 1.0E-05 And Len(LabelMatrix(ConfigFileLoader.Index, col)) = 0 And NumberGrid2(ConfigFileLoader.Index, col) = 0 Then
                             If bpj(col) <> 0 And GroupCounts(GridCounts(ConfigFileLoader.Index, col)) > 0 Then
                                 ' A value stored as exactly 1.0E-05 passes the near-zero test
                                 ' above but is handled as a case of its own, distinct from a true
                                 ' zero.
-                                If bpb(ConfigFileLoader.Index, col) = 1.0E-05 Then
+                                If NumberGrid1(ConfigFileLoader.Index, col) = 1.0E-05 Then
                                     HeaderCells(rowIndex, 3) = StringTable.drh(1771149825)
                                     If CodeTable(ConfigFileLoader.Index, col) = 1 Then
                                         HeaderCells(rowIndex, 3) = HeaderCells(rowIndex, 3) & StringTable.drh(1771147204)
@@ -265,7 +265,7 @@ Partial Module ReportBuilder
                                     ' key. The first column without that key ends the scan.
                                     For j = col + 1 To LastItem
                                         If InStr(1, ItemKeys(j), ItemKeys(col)) > 0 Then
-                                            If Math.Abs(bpb(ConfigFileLoader.Index, j)) > 1.0E-05 Then
+                                            If Math.Abs(NumberGrid1(ConfigFileLoader.Index, j)) > 1.0E-05 Then
                                                 hasNonZeroChild = 1
                                                 Exit For
                                             End If
@@ -297,7 +297,7 @@ Partial Module ReportBuilder
                                     End If
                                 End If
                             Else
-                                If bpj(col) = 0 And bpb(ConfigFileLoader.Index, col) = 0 Then
+                                If bpj(col) = 0 And NumberGrid1(ConfigFileLoader.Index, col) = 0 Then
                                     hasChild = 0
                                     ' Children here are the following columns up to the next
                                     ' non-blank key whose bpd is at most this column's. Blank keys
@@ -333,10 +333,10 @@ Partial Module ReportBuilder
                         End If
 
                         If SignMatrix(ConfigFileLoader.Index, col) <> 0 Then
-                            If bpp(ConfigFileLoader.Index, col) <> 0 And bph(ConfigFileLoader.Index, col) <> 0 Then
-                                ' The row is filled only when bph/bpp lies between 0.01 and 100.
+                            If NumberGrid5(ConfigFileLoader.Index, col) <> 0 And NumberGrid2(ConfigFileLoader.Index, col) <> 0 Then
+                                ' The row is filled only when NumberGrid2/NumberGrid5 lies between 0.01 and 100.
                                 ' For example, 50/1000 = 0.05 passes and 5/1000 = 0.005 does not.
-                                If bpp(ConfigFileLoader.Index, col) = 0 OrElse Not (Math.Abs(bph(ConfigFileLoader.Index, col) / bpp(ConfigFileLoader.Index, col)) > 100.0# Or Math.Abs(bph(ConfigFileLoader.Index, col) / bpp(ConfigFileLoader.Index, col)) < 0.01) Then
+                                If NumberGrid5(ConfigFileLoader.Index, col) = 0 OrElse Not (Math.Abs(NumberGrid2(ConfigFileLoader.Index, col) / NumberGrid5(ConfigFileLoader.Index, col)) > 100.0# Or Math.Abs(NumberGrid2(ConfigFileLoader.Index, col) / NumberGrid5(ConfigFileLoader.Index, col)) < 0.01) Then
                                     If SignMatrix(ConfigFileLoader.Index, col) < 0 Then
                                         ' The ratio is the current RatioMatrix column over the
                                         ' previous one, e.g. 110/100 = 1.1. It is rounded to 6
@@ -357,53 +357,53 @@ Partial Module ReportBuilder
                                             If bpm And Val(Left(ItemKeys(col), 2)) > 15 And Val(Left(ItemKeys(col), 2)) < 40 Then
                                                 HeaderCells(rowIndex, 3) = StringTable.drh(1771149911)
                                             Else
-                                                HeaderCells(rowIndex, 3) = FormHelpers.FormatValue(bpn(ConfigFileLoader.Index, col), StringTable.drh(1771150243)) & StringTable.drh(1771150270)
+                                                HeaderCells(rowIndex, 3) = FormHelpers.FormatValue(NumberGrid3(ConfigFileLoader.Index, col), StringTable.drh(1771150243)) & StringTable.drh(1771150270)
                                             End If
                                         End If
-                                        If bpn(ConfigFileLoader.Index, col) > 0 Then ratioValue = CSng(FormatNumber(CDbl(Convert.ToString(bpo(ConfigFileLoader.Index, col))) / CDbl(Convert.ToString(bpn(ConfigFileLoader.Index, col))), 6))
+                                        If NumberGrid3(ConfigFileLoader.Index, col) > 0 Then ratioValue = CSng(FormatNumber(CDbl(Convert.ToString(bpo(ConfigFileLoader.Index, col))) / CDbl(Convert.ToString(NumberGrid3(ConfigFileLoader.Index, col))), 6))
                                     End If
-                                    If Math.Abs(bpb(ConfigFileLoader.Index, col)) > 1.0E-05 And LinkTable(ConfigFileLoader.Index, col) = 0 Then HeaderCells(rowIndex, 5) = Convert.ToString(bpb(ConfigFileLoader.Index, col))
+                                    If Math.Abs(NumberGrid1(ConfigFileLoader.Index, col)) > 1.0E-05 And LinkTable(ConfigFileLoader.Index, col) = 0 Then HeaderCells(rowIndex, 5) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col))
                                     ' The share is the amount over baseTotal in percent, e.g. 250
                                     ' of 1000 gives 25.
-                                    HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(bph(ConfigFileLoader.Index, col) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
-                                    If SignMatrix(ConfigFileLoader.Index, col) > 0 And LinkTable(ConfigFileLoader.Index, col) > 0 AndAlso bph(ConfigFileLoader.Index, col) / baseTotal < 0.1 Then
+                                    HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(NumberGrid2(ConfigFileLoader.Index, col) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
+                                    If SignMatrix(ConfigFileLoader.Index, col) > 0 And LinkTable(ConfigFileLoader.Index, col) > 0 AndAlso NumberGrid2(ConfigFileLoader.Index, col) / baseTotal < 0.1 Then
                                         Options(15) = 1
                                         ItemKeys(col) = ItemKeys(col) & StringTable.drh(1771150226)
                                     End If
-                                    HeaderCells(rowIndex, 7) = Convert.ToString(bph(ConfigFileLoader.Index, col))
-                                    groupTotal = groupTotal + bph(ConfigFileLoader.Index, col)
+                                    HeaderCells(rowIndex, 7) = Convert.ToString(NumberGrid2(ConfigFileLoader.Index, col))
+                                    groupTotal = groupTotal + NumberGrid2(ConfigFileLoader.Index, col)
                                     If cel(ConfigFileLoader.Index, col) <> 0 Then HeaderCells(rowIndex, 8) = StringTable.drh(1771172251)
                                     If ParseNumber(HeaderCells(rowIndex, 3)) > 0 Then HeaderCells(rowIndex, 9) = FormHelpers.FormatValue(bpo(ConfigFileLoader.Index, col), StringTable.drh(1771150314))
                                     HeaderCells(rowIndex, 10) = Convert.ToString(ratioValue)
-                                    HeaderCells(rowIndex, 11) = Convert.ToString(bpp(ConfigFileLoader.Index, col))
+                                    HeaderCells(rowIndex, 11) = Convert.ToString(NumberGrid5(ConfigFileLoader.Index, col))
                                 End If
                             End If
                             ' A linked column with GroupCounts(0) > 0 gets a second row that
-                            ' copies the label and carries the bpb amount. That amount is added to
-                            ' groupTotal on top of the bph amount already added.
+                            ' copies the label and carries the NumberGrid1 amount. That amount is added to
+                            ' groupTotal on top of the NumberGrid2 amount already added.
                             If LinkTable(ConfigFileLoader.Index, col) And GroupCounts(0) > 0 Then
                                 rowIndex = rowIndex + 1
                                 HeaderCells(rowIndex, 1) = HeaderCells(rowIndex - 1, 1)
                                 HeaderCells(rowIndex, 2) = HeaderCells(rowIndex - 1, 2) & StringTable.drh(1771150331)
-                                If SignMatrix(ConfigFileLoader.Index, col) > 0 And LinkTable(ConfigFileLoader.Index, col) > 0 AndAlso bph(ConfigFileLoader.Index, col) / baseTotal < 0.1 Then
+                                If SignMatrix(ConfigFileLoader.Index, col) > 0 And LinkTable(ConfigFileLoader.Index, col) > 0 AndAlso NumberGrid2(ConfigFileLoader.Index, col) / baseTotal < 0.1 Then
                                     Options(15) = 1
                                     HeaderCells(rowIndex - 1, 2) = HeaderCells(rowIndex - 1, 2) & StringTable.drh(1771150226)
                                 End If
                                 ratioValue = CSng(FormatNumber(CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))), 6))
                                 HeaderCells(rowIndex, 4) = Convert.ToString(ratioValue)
                                 HeaderCells(rowIndex, 10) = Convert.ToString(ratioValue)
-                                HeaderCells(rowIndex, 5) = Convert.ToString(bpb(ConfigFileLoader.Index, col))
-                                groupTotal = groupTotal + bpb(ConfigFileLoader.Index, col)
-                                HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(bpb(ConfigFileLoader.Index, col) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
-                                HeaderCells(rowIndex, 7) = Convert.ToString(bpb(ConfigFileLoader.Index, col))
+                                HeaderCells(rowIndex, 5) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col))
+                                groupTotal = groupTotal + NumberGrid1(ConfigFileLoader.Index, col)
+                                HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(NumberGrid1(ConfigFileLoader.Index, col) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
+                                HeaderCells(rowIndex, 7) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col))
                                 HeaderCells(rowIndex, 8) = LabelMatrix(ConfigFileLoader.Index, col)
                                 If Flags(17) <> 0 Then
                                     ' With Flags(17) set the amount is divided by the ratio,
-                                    ' otherwise multiplied. For example, bpb 200 with ratio 1.25
+                                    ' otherwise multiplied. For example, NumberGrid1 200 with ratio 1.25
                                     ' gives 160 or 250.
-                                    HeaderCells(rowIndex, 11) = Convert.ToString(bpb(ConfigFileLoader.Index, col) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))))))
+                                    HeaderCells(rowIndex, 11) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))))))
                                 Else
-                                    HeaderCells(rowIndex, 11) = Convert.ToString(CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))) * bpb(ConfigFileLoader.Index, col))
+                                    HeaderCells(rowIndex, 11) = Convert.ToString(CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))) * NumberGrid1(ConfigFileLoader.Index, col))
                                 End If
                             End If
                         Else
@@ -411,10 +411,10 @@ Partial Module ReportBuilder
                                 If RatioMatrix(CurrentColumn - 1, col) > 0 Then
                                     ratioValue = CSng(FormatNumber(CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))), 6))
                                 End If
-                                HeaderCells(rowIndex, 5) = Convert.ToString(bpb(ConfigFileLoader.Index, col))
-                                groupTotal = groupTotal + bph(ConfigFileLoader.Index, col)
+                                HeaderCells(rowIndex, 5) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col))
+                                groupTotal = groupTotal + NumberGrid2(ConfigFileLoader.Index, col)
                                 If baseTotal <> 0 Then
-                                    HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(bpb(ConfigFileLoader.Index, col) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
+                                    HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(NumberGrid1(ConfigFileLoader.Index, col) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
                                 End If
                                 hasLevel = 0
                                 ' This is a bitwise And of the trimmed unit length with -1 or 0,
@@ -429,7 +429,7 @@ Partial Module ReportBuilder
                                 End If
                                 If hasLevel = 0 Then
                                     HeaderCells(rowIndex, 4) = Convert.ToString(ratioValue)
-                                    HeaderCells(rowIndex, 7) = Convert.ToString(bpb(ConfigFileLoader.Index, col))
+                                    HeaderCells(rowIndex, 7) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col))
                                     HeaderCells(rowIndex, 8) = LabelMatrix(ConfigFileLoader.Index, col)
                                     If Flags(18) <> 0 AndAlso Len(ExcludeNames(col)) > 0 AndAlso Len(HeaderCells(rowIndex, 4)) <> 0 Then HeaderCells(rowIndex, 8) = LabelMatrix(ConfigFileLoader.Index, col) & StringTable.drh(1771150138)
                                     If RatioMatrix(CurrentColumn - 1, col) > 0 Then HeaderCells(rowIndex, 10) = FormatNumber(CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))), 6)
@@ -441,20 +441,20 @@ Partial Module ReportBuilder
                                             ' ratio is recomputed only when the previous-period
                                             ' value is positive, which the enclosing test already
                                             ' ensures.
-                                            HeaderCells(rowIndex, 11) = Convert.ToString(bpb(ConfigFileLoader.Index, col) / ratio)
+                                            HeaderCells(rowIndex, 11) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col) / ratio)
                                         End If
-                                        If bpb(ConfigFileLoader.Index, col) < 1 AndAlso RatioMatrix(CurrentColumn - 1, col) > 0 Then
+                                        If NumberGrid1(ConfigFileLoader.Index, col) < 1 AndAlso RatioMatrix(CurrentColumn - 1, col) > 0 Then
                                             If RatioMatrix(CurrentColumn - 1, col) > 0 Then
                                                 ratio = CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col)))
                                             End If
-                                            HeaderCells(rowIndex, 11) = Convert.ToString(bpb(ConfigFileLoader.Index, col) / ratio)
+                                            HeaderCells(rowIndex, 11) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col) / ratio)
                                         End If
                                     Else
                                         If RatioMatrix(CurrentColumn - 1, col) > 0 Then
                                             If RatioMatrix(CurrentColumn - 1, col) > 0 Then
                                                 ratio = CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col)))
                                             End If
-                                            HeaderCells(rowIndex, 11) = Convert.ToString(ratio * bpb(ConfigFileLoader.Index, col))
+                                            HeaderCells(rowIndex, 11) = Convert.ToString(ratio * NumberGrid1(ConfigFileLoader.Index, col))
                                         End If
                                     End If
                                 End If
@@ -485,10 +485,10 @@ Partial Module ReportBuilder
                                     End If
                                     HeaderCells(rowIndex, 4) = Convert.ToString(ratioValue)
                                 End If
-                                If Math.Abs(bpb(ConfigFileLoader.Index, col)) > 1.0E-05 Then
-                                    HeaderCells(rowIndex, 5) = Convert.ToString(bpb(ConfigFileLoader.Index, col))
+                                If Math.Abs(NumberGrid1(ConfigFileLoader.Index, col)) > 1.0E-05 Then
+                                    HeaderCells(rowIndex, 5) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col))
                                     If baseTotal <> 0 Then
-                                        HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(bpb(ConfigFileLoader.Index, col) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
+                                        HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(NumberGrid1(ConfigFileLoader.Index, col) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
                                     End If
                                 End If
                                 If Len(LabelMatrix(ConfigFileLoader.Index, col)) <> 0 Then
@@ -500,7 +500,7 @@ Partial Module ReportBuilder
                                 End If
                             End If
                         End If
-                        If (LevelMatrix(1, col) >= 10 Or LevelMatrix(2, col) >= 10) AndAlso Math.Abs(bpb(ConfigFileLoader.Index, col)) > 1.0E-05 Then
+                        If (LevelMatrix(1, col) >= 10 Or LevelMatrix(2, col) >= 10) AndAlso Math.Abs(NumberGrid1(ConfigFileLoader.Index, col)) > 1.0E-05 Then
                             warningText = StringTable.drh(1771150105)
                             If LevelMatrix(1, col) >= 10 Then
                                 If Flags(18) = 0 Then warningText = warningText & StringTable.drh(1771150193)
@@ -526,18 +526,18 @@ Partial Module ReportBuilder
                     End If
                 Next col
 
-                If bps(ConfigFileLoader.Index) <> 0 Then
+                If NumberList10(ConfigFileLoader.Index) <> 0 Then
                     rowIndex = rowIndex + 1
                     HeaderCells(rowIndex, 1) = StringTable.drh(1771148443)
-                    If GroupCounts(ConfigFileLoader.Index) > 0 Then HeaderCells(rowIndex, 3) = FormHelpers.FormatValue(bpu(ConfigFileLoader.Index), StringTable.drh(1771148518))
-                    If baseTotal <> 0 Then HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(bps(ConfigFileLoader.Index) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
-                    HeaderCells(rowIndex, 7) = Convert.ToString(bps(ConfigFileLoader.Index))
-                    groupTotal = groupTotal + bps(ConfigFileLoader.Index)
+                    If GroupCounts(ConfigFileLoader.Index) > 0 Then HeaderCells(rowIndex, 3) = FormHelpers.FormatValue(NumberList12(ConfigFileLoader.Index), StringTable.drh(1771148518))
+                    If baseTotal <> 0 Then HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(NumberList10(ConfigFileLoader.Index) / baseTotal * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
+                    HeaderCells(rowIndex, 7) = Convert.ToString(NumberList10(ConfigFileLoader.Index))
+                    groupTotal = groupTotal + NumberList10(ConfigFileLoader.Index)
                     If hasMarked <> 0 Then HeaderCells(rowIndex, 8) = StringTable.drh(1771172251)
                     HeaderCells(rowIndex, 9) = FormHelpers.FormatValue(bpv(ConfigFileLoader.Index), StringTable.drh(1771148533))
-                    If bpu(ConfigFileLoader.Index) > 0 Then
-                        ' Column 10 is bpv over bpu, or table text when bpu is zero or less.
-                        HeaderCells(rowIndex, 10) = Convert.ToString(bpv(ConfigFileLoader.Index) / bpu(ConfigFileLoader.Index))
+                    If NumberList12(ConfigFileLoader.Index) > 0 Then
+                        ' Column 10 is bpv over NumberList12, or table text when NumberList12 is zero or less.
+                        HeaderCells(rowIndex, 10) = Convert.ToString(bpv(ConfigFileLoader.Index) / NumberList12(ConfigFileLoader.Index))
                     Else
                         HeaderCells(rowIndex, 10) = StringTable.drh(1771148482)
                     End If
@@ -551,7 +551,7 @@ Partial Module ReportBuilder
                     If ItemWeights(ConfigFileLoader.Index) <> 0 Then percentTotal = 100
                 Else
                     ' The group share of the overall total, e.g. 450 of 1800 gives 25.
-                    If ItemWeights(ConfigFileLoader.Index) <> 0 Then percentTotal = groupTotal / bpf * 100
+                    If ItemWeights(ConfigFileLoader.Index) <> 0 Then percentTotal = groupTotal / Figure5 * 100
                 End If
                 HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(percentTotal, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
                 For col = firstRow To rowIndex - 1
@@ -606,18 +606,18 @@ Partial Module ReportBuilder
             skipItem = 0
         Next
 
-        ' When bpx differs from bpf, a line shows bpx as a share of bpf, e.g. 900 of 1200 gives
+        ' When Figure6 differs from Figure5, a line shows Figure6 as a share of Figure5, e.g. 900 of 1200 gives
         ' 75.
-        If bpf <> bpx Then
+        If Figure5 <> Figure6 Then
             rowIndex = rowIndex + 1
             HeaderCells(rowIndex, 1) = StringTable.drh(1771148568)
-            HeaderCells(rowIndex, 5) = Convert.ToString(bpx)
-            percentTotal = CDbl(CStr(bpx / bpf * 100))
-            HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(bpx / bpf * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
+            HeaderCells(rowIndex, 5) = Convert.ToString(Figure6)
+            percentTotal = CDbl(CStr(Figure6 / Figure5 * 100))
+            HeaderCells(rowIndex, 6) = FormHelpers.FormatValue(Figure6 / Figure5 * 100, StringTable.drh(1771150223)) & StringTable.drh(1771150234)
         End If
         rowIndex = rowIndex + 1
         HeaderCells(rowIndex, 1) = StringTable.drh(1771148669)
-        HeaderCells(rowIndex, 5) = Convert.ToString(bpf)
+        HeaderCells(rowIndex, 5) = Convert.ToString(Figure5)
         If Flags(2) = 0 Then HeaderCells(rowIndex, 6) = StringTable.drh(1771148625)
         If IsExtended <> 0 Then
             periodSuffix = StringTable.drh(1771150498)

@@ -190,29 +190,29 @@ Partial Public Module ReportBuilder
     Public SignMatrix(,) As Integer
     Public LabelMatrix(,) As String
     Public ActiveFlags(,) As Integer
-    Public bpb(,) As Double
+    Public NumberGrid1(,) As Double
     Public ScoreTable(,) As Double
     Public IntList3() As Integer = Nothing
     Public ItemKeys() As String = Nothing
-    Public bpf As Double = 0
+    Public Figure5 As Double = 0
     Public ItemLabels() As String = Nothing
-    Public bph(,) As Double
+    Public NumberGrid2(,) As Double
     Public NumberList9() As Double = Nothing
     Public IntList4() As Integer = Nothing
     Public CodeTable(,) As Integer
     Public RatioMatrix(,) As Single
     Public Counter20 As Integer = 0
-    Public bpn(,) As Double
+    Public NumberGrid3(,) As Double
     Public NumberGrid4(,) As Double
-    Public bpp(,) As Double
+    Public NumberGrid5(,) As Double
     Public ItemValues() As Single = Nothing
     Public SingleList1() As Single = Nothing
-    Public bps() As Double = Nothing
+    Public NumberList10() As Double = Nothing
     Public NumberList11() As Double = Nothing
-    Public bpu() As Double = Nothing
+    Public NumberList12() As Double = Nothing
     Public NumberList13() As Double = Nothing
     Public NumberList14() As Double = Nothing
-    Public bpx As Double = 0
+    Public Figure6 As Double = 0
     Public ItemUnits() As String = Nothing
     Public SingleCube1(,,) As Single
     Public HasGroups As Integer = 0
@@ -298,48 +298,48 @@ Partial Public Module ReportBuilder
     Public ExtraNote As String = String.Empty
     Public Entry23 As String = "OUB"
     Public Counter41 As Integer = 0
-    Public bsz As Double = 0
-    Public bta As Double = 0
-    Public btb As Double = 0
-    Public btc As Double = 0
-    Public btd As Double = 0
-    Public bte As Double = 0
-    Public btf As Double = 0
-    Public btg As Double = 0
-    Public bth As Double = 0
-    Public bti As Double = 0
-    Public btj As Double = 0
-    Public btk As Double = 0
-    Public btl As Double = 0
-    Public btm As Double = 0
-    Public btn As Integer
-    Public bto As Integer
-    Public btp As Integer = 0
+    Public Figure7 As Double = 0
+    Public Figure8 As Double = 0
+    Public Figure9 As Double = 0
+    Public Figure10 As Double = 0
+    Public Figure11 As Double = 0
+    Public Figure12 As Double = 0
+    Public Figure13 As Double = 0
+    Public Figure14 As Double = 0
+    Public Figure15 As Double = 0
+    Public Figure16 As Double = 0
+    Public Figure17 As Double = 0
+    Public Figure18 As Double = 0
+    Public Figure19 As Double = 0
+    Public Figure20 As Double = 0
+    Public Counter42 As Integer
+    Public Counter43 As Integer
+    Public Counter44 As Integer = 0
     Public Figure21 As Double = 0
     Public Counter45 As Integer = 0
-    Public bts As String
+    Public Entry24 As String
     Public Entry25 As String
     Public Entry26 As String
-    Public btv As String
+    Public Entry27 As String
     Public Entry28 As String
     Public Timestamp1 As Date
     Public Timestamp2 As Date
     Public Entry29 As String
     Public Counter46 As Integer
-    Public bub As Integer
+    Public Counter47 As Integer
     Public Counter48 As Integer
     Public Counter49 As Integer
-    Public bue As Integer
+    Public Counter50 As Integer
     Public Counter51 As Integer
     Public StatusMessage As String
     Public Counter52 As Integer
     Public Entry30 As String
     Public Counter53 As Integer
     Public Counter54 As Integer
-    Public bul As Integer
+    Public Counter55 As Integer
     Public Counter56 As Integer
-    Public bun As Integer
-    Public buo As Integer
+    Public Counter57 As Integer
+    Public Counter58 As Integer
     Public Text0 As String = "SIZ"
     Public Text1 As String
     Public Text2 As String
@@ -362,10 +362,10 @@ Partial Public Module ReportBuilder
     Public Text18 As String = "OBS"
     Public Text19 As String = "INS"
     Public Entry31 As String
-    Public bvl As String
-    Public bvm As String
-    Public bvn As String
-    Public bvo As String
+    Public Entry32 As String
+    Public Entry33 As String
+    Public Entry34 As String
+    Public Entry35 As String
     Public Entry36 As String
     Public Entry37 As String
     Public Entry38 As String
@@ -408,15 +408,15 @@ Partial Public Module ReportBuilder
     Public Counter82 As Integer = 0
     Public Counter83 As Integer = 0
     Public Entry39 As String = String.Empty
-    Public bxf As String = String.Empty
-    Public bxg As String = String.Empty
-    Public bxh As String = String.Empty
-    Public bxi As String = String.Empty
-    Public bxj As String = String.Empty
-    Public bxk As String = String.Empty
-    Public bxl As String = String.Empty
-    Public bxm As String = String.Empty
-    Public bxn As String = String.Empty
+    Public Entry40 As String = String.Empty
+    Public Entry41 As String = String.Empty
+    Public Entry42 As String = String.Empty
+    Public Entry43 As String = String.Empty
+    Public Entry44 As String = String.Empty
+    Public Entry45 As String = String.Empty
+    Public Entry46 As String = String.Empty
+    Public Entry47 As String = String.Empty
+    Public Entry48 As String = String.Empty
     Public Marker10 As Short
     Public Entry49 As String = String.Empty
     Public Counter84 As Integer = 0
@@ -432,30 +432,30 @@ Partial Public Module ReportBuilder
     Public Entry52 As String = String.Empty
     Public ObjectValue1 As Object = String.Empty
     Public Entry53 As String = String.Empty
-    Public byd As Integer = 0
+    Public Counter92 As Integer = 0
     Public Counter93 As Integer = 0
-    Public byf As String = String.Empty
+    Public Entry54 As String = String.Empty
     Public Counter94 As Integer = 0
     Public Entry55 As String = String.Empty
     Public Counter95 As Integer = 0
-    Public byj As Integer = 0
-    Public byk As Single = 0
+    Public Counter96 As Integer = 0
+    Public Factor2 As Single = 0
     Public Entry56 As String = String.Empty
     Public Entry57 As String = String.Empty
     Public Marker11 As Short = 0
     Public TextGrid1(0, 0) As String
     Public Marker12 As Short = 0
     Public IntList9(20) As Integer
-    Public byr As Integer = 0
+    Public Counter97 As Integer = 0
     Public Counter98 As Integer = 0
     Public Entry58 As String = String.Empty
     Public Entry59 As String = String.Empty
     Public Entry60 As String = String.Empty
     Public Entry61 As String = String.Empty
-    Public byx As String = String.Empty
+    Public Entry62 As String = String.Empty
     Public Marker13 As Short
     Public Marker14 As Short = 0
-    Public bza(10) As String
+    Public TextList10(10) As String
     Public Marker15 As Short = 0
     Public Marker16 As Short = 0
     Public Entry63 As String
@@ -469,13 +469,13 @@ Partial Public Module ReportBuilder
     Public Marker19 As Short = 0
     Public Marker20 As Short = 0
     Public Marker21 As Short = 0
-    Public bzo As Long = 0
+    Public LongValue1 As Long = 0
     Public SingleGrid3(0, 0) As Single
     Public Marker22 As Short = 0
     Public Marker23 As Short = 0
     Public Marker24 As Short
-    Public bzt As String
-    Public bzu As String
+    Public Entry68 As String
+    Public Entry69 As String
     Public Entry70 As String
     Public Figure22 As Double
     Public Entry71 As String = String.Empty
@@ -497,14 +497,14 @@ Partial Public Module ReportBuilder
     Public Marker38 As Short
     Public Marker39 As Short
     Public Marker40 As Short
-    Public caq As Short
+    Public Marker41 As Short
     Public Marker42 As Short
-    Public cas As Short
+    Public Marker43 As Short
     Public Entry72 As String
     Public Marker44 As Short
-    Public cav As String
-    Public caw As String
-    Public cax As Boolean
+    Public Entry73 As String
+    Public Entry74 As String
+    Public Switch1 As Boolean
     Public Marker45 As Short = 0
     Public TextList11(500) As String
     Public TextList12(500) As String
@@ -527,7 +527,7 @@ Partial Public Module ReportBuilder
     Public NumberList22(2) As Double
     Public NumberList23(1) As Double
     Public Marker49 As Short
-    Public cbu As String = String.Empty
+    Public Entry77 As String = String.Empty
     Public Marker50 As Short = 0
     Public Entry78 As String
     Public Entry79 As String
@@ -583,14 +583,14 @@ Partial Public Module ReportBuilder
     Public Override As Integer = 0
     Public Entry82 As String = String.Empty
     Public BaseName As String = String.Empty
-    Public cdy As Integer = 0
+    Public Counter107 As Integer = 0
     Public Entry83 As String = String.Empty
     Public IntList12() As Integer = Nothing
     Public IntList13() As Integer = Nothing
     Public Counter108 As Integer = 0
     Public IntList14(3) As Integer
     Public IntList15() As Integer = Nothing
-    Public cef As Integer = 0
+    Public Counter109 As Integer = 0
     Public Counter110 As Integer = 0
     Public SourceLines(61) As String
     Public Counter111 As Integer = 0
@@ -638,8 +638,8 @@ Partial Public Module ReportBuilder
     Public IntList18() As Integer = Nothing
     Public IntList19() As Integer = Nothing
     Public Labels() As String = Nothing
-    Public cgb() As Single = Nothing
-    Public cgc() As Single = Nothing
+    Public SingleList2() As Single = Nothing
+    Public SingleList3() As Single = Nothing
     Public LabelValues() As Single = Nothing
     Public CategoryNames() As String = Nothing
     Public TextList21() As String = Nothing
@@ -663,7 +663,7 @@ Partial Public Module ReportBuilder
     Public Counter134 As Integer = 0
     Public ErrorCode2 As Integer = 0
     Public LinkedMatrix(,) As Integer
-    Public cha As String = String.Empty
+    Public Entry87 As String = String.Empty
     Public Marker57 As Short = 0
     Public Entry88 As String = String.Empty
     Public Entry89 As String = String.Empty

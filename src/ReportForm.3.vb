@@ -128,15 +128,15 @@ L0:
 
 		If ReportBuilder.Flags(15) Then
 			If ReportBuilder.ErrorCode Then
-				If ReportBuilder.cdy > (ReportBuilder.CurrentIndex + 1) Then
+				If ReportBuilder.Counter107 > (ReportBuilder.CurrentIndex + 1) Then
 					ReportBuilder.Flags(15) = -1
 					showIndex = 0
 				End If
 			End If
 		End If
-		' The index view is only kept when cdy is exactly the period after CurrentIndex.
+		' The index view is only kept when Counter107 is exactly the period after CurrentIndex.
 		If ReportBuilder.ErrorCode Then
-			If ReportBuilder.cdy <> (ReportBuilder.CurrentIndex + 1) Then
+			If ReportBuilder.Counter107 <> (ReportBuilder.CurrentIndex + 1) Then
 				ReportBuilder.Flags(15) = 0
 				showIndex = 0
 			End If
@@ -190,10 +190,10 @@ L0:
 			Next
 
 			showCalc = 0
-			' Recalculated columns appear only when a prior file exists and cdy is the next
+			' Recalculated columns appear only when a prior file exists and Counter107 is the next
 			' period. Basis 2 always qualifies. Basis 1 also needs Override with Flags(21) clear,
 			' or the basis file present.
-			If ReportBuilder.FileOrDirectoryExists(priorFile) And ReportBuilder.cdy = (ReportBuilder.CurrentIndex + 1) Then
+			If ReportBuilder.FileOrDirectoryExists(priorFile) And ReportBuilder.Counter107 = (ReportBuilder.CurrentIndex + 1) Then
 				If ReportBuilder.Basis = 2 Then
 					showCalc = 1
 				End If
@@ -392,8 +392,8 @@ L1:
 						ReportBuilder.ActiveIndex = CInt(WorkbookView(row, 1))
 						If Len(ReportBuilder.ItemTexts(ReportBuilder.ActiveIndex)) Then
 							ReportBuilder.LoadRecords()
-							If ReportBuilder.cdy - 1 > 0 Then
-								WorkbookView(row, 5) = CDbl(FormHelpers.FormatValue(ReportBuilder.FallbackPrices(ReportBuilder.cdy - 1), formatText))
+							If ReportBuilder.Counter107 - 1 > 0 Then
+								WorkbookView(row, 5) = CDbl(FormHelpers.FormatValue(ReportBuilder.FallbackPrices(ReportBuilder.Counter107 - 1), formatText))
 							End If
 							WorkbookView(row, 4) = ((WorkbookView(row, 5) - 1) / ReportBuilder.Scale) + 1
 							WorkbookView(row, 4) = ((WorkbookView(row, 5) - 1) / ReportBuilder.Scale) + 1
@@ -416,7 +416,7 @@ L1:
 
 							' The calculation reruns only for the period that follows
 							' CurrentIndex. Other periods keep the rescaled values alone.
-							If ReportBuilder.cdy = (ReportBuilder.CurrentIndex + 1) Then
+							If ReportBuilder.Counter107 = (ReportBuilder.CurrentIndex + 1) Then
 								tmpValue = ReportBuilder.BaseAmounts(ReportBuilder.ActiveIndex)
 								ReportBuilder.Amount = 0
 								' A zero amount or rate is kept as 0 instead of going through
@@ -498,8 +498,8 @@ L1:
 						WorkbookView.eeo(row, 2, StringTable.drh(1771046323))
 						totalRow = row
 						WorkbookView(row, 3) = columnTotals(3)
-						' When btm is 2 and the total falls on row 9, bua points one row above it.
-						If ReportBuilder.btm = 2 And row = 9 Then
+						' When Figure20 is 2 and the total falls on row 9, bua points one row above it.
+						If ReportBuilder.Figure20 = 2 And row = 9 Then
 							ReportBuilder.bua = row - 1
 						Else
 							ReportBuilder.bua = row

@@ -109,7 +109,7 @@ L0:
                     pdlg.UseEXDialog = True
                 End If
 
-                printDoc.DocumentName = ReportBuilder.cha + workbookView.ActiveSheet.Name
+                printDoc.DocumentName = ReportBuilder.Entry87 + workbookView.ActiveSheet.Name
                 ' When the dialog is cancelled nothing prints, and Using still disposes the
                 ' document.
                 If pdlg.ShowDialog(Me) = DialogResult.OK Then
@@ -143,7 +143,7 @@ L0:
                     pdlg.UseEXDialog = True
                 End If
 
-                printDoc.DocumentName = ReportBuilder.cha + StringTable.drh(1771302468)
+                printDoc.DocumentName = ReportBuilder.Entry87 + StringTable.drh(1771302468)
                 If pdlg.ShowDialog(Me) = DialogResult.OK Then
                     printDoc.Print()
                 End If
@@ -172,26 +172,26 @@ L0:
 
         Dim iRowFirstPostColumnA As Integer
         ' Scans rows 8 through 25 of column 2 for the marker text. When no row matches, the loop
-        ' leaves the counter at 26, which the btm = 2 branch maps back to row 8.
+        ' leaves the counter at 26, which the Figure20 = 2 branch maps back to row 8.
         For iRowFirstPostColumnA = 8 To 25
             If InStr(1, WorkbookView.GetCellValueText(iRowFirstPostColumnA, 2), StringTable.drh(1771302380), CompareMethod.Binary) > 0 Then Exit For
         Next iRowFirstPostColumnA
 
-        If ReportBuilder.btm = 2 Then
+        If ReportBuilder.Figure20 = 2 Then
             If iRowFirstPostColumnA = 26 Then
                 iRowFirstPostColumnA = 8
             End If
 
-            ReportBuilder.btb = WorkbookView(iRowFirstPostColumnA, 6)
+            ReportBuilder.Figure9 = WorkbookView(iRowFirstPostColumnA, 6)
             ' CDbl raises an error on text it cannot parse, and this sub has no error handler, so
             ' these cells must hold numeric text.
-            ReportBuilder.bsz = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 3))
-            ReportBuilder.btl = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 7))
-            ReportBuilder.btc = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 8))
-            ReportBuilder.bte = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 9))
+            ReportBuilder.Figure7 = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 3))
+            ReportBuilder.Figure19 = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 7))
+            ReportBuilder.Figure10 = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 8))
+            ReportBuilder.Figure12 = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 9))
             ' A zero in column 8 sets btr to 1; otherwise btr keeps its earlier value.
-            If ReportBuilder.btc = 0 Then ReportBuilder.btr = 1
-            ReportBuilder.bub = 1
+            If ReportBuilder.Figure10 = 0 Then ReportBuilder.btr = 1
+            ReportBuilder.Counter47 = 1
 
         End If
 
@@ -577,20 +577,20 @@ L4:
         WorkbookView.ActiveWorksheet = wss.Item(iActiveIndex)
 
         SaveDialog.Title = StringTable.drh(1771302798)
-        If Len(ReportBuilder.bzt) <> 0 Then
-            SaveDialog.InitialDirectory = ReportBuilder.bzt
+        If Len(ReportBuilder.Entry68) <> 0 Then
+            SaveDialog.InitialDirectory = ReportBuilder.Entry68
         Else
             SaveDialog.InitialDirectory = ReportBuilder.BasePath
         End If
 
-        SaveDialog.FileName = ReportBuilder.cha & StringTable.drh(1771173413) & ReportBuilder.ReportName
+        SaveDialog.FileName = ReportBuilder.Entry87 & StringTable.drh(1771173413) & ReportBuilder.ReportName
         SaveDialog.FileName = SaveDialog.FileName.Replace(StringTable.drh(1771302899), String.Empty)
         SaveDialog.FileName = LTrim(SaveDialog.FileName & StringTable.drh(1771302863))
 
         ' Builds the period text from Flags(10) and ErrorCode when both are positive. A period
         ' parsed from the opened file name below replaces it.
         If ReportBuilder.Flags(10) > 0 And ReportBuilder.ErrorCode > 0 Then
-            ReportBuilder.bzu = Trim(Str(ReportBuilder.Flags(10))) & StringTable.drh(1771152581) & Trim(Str(ReportBuilder.ErrorCode))
+            ReportBuilder.Entry69 = Trim(Str(ReportBuilder.Flags(10))) & StringTable.drh(1771152581) & Trim(Str(ReportBuilder.ErrorCode))
         End If
 
         If Len(OpenDialog.FileName) <> 0 AndAlso ReportBuilder.FileOrDirectoryExists(OpenDialog.FileName) Then
@@ -607,13 +607,13 @@ L4:
                     iYear = CInt(Mid(OpenDialog.FileName, iPosSlash + 10, 4))
                 End If
                 If iMonth > 0 And iYear > 0 Then
-                    ReportBuilder.bzu = Trim(CStr(iMonth)) & StringTable.drh(1771152581) & Trim(CStr(iYear))
+                    ReportBuilder.Entry69 = Trim(CStr(iMonth)) & StringTable.drh(1771152581) & Trim(CStr(iYear))
                 End If
             End If
         End If
 
-        If Len(ReportBuilder.bzu) <> 0 Then
-            SaveDialog.FileName = SaveDialog.FileName & StringTable.drh(1771147208) & ReportBuilder.bzu & StringTable.drh(1771302698)
+        If Len(ReportBuilder.Entry69) <> 0 Then
+            SaveDialog.FileName = SaveDialog.FileName & StringTable.drh(1771147208) & ReportBuilder.Entry69 & StringTable.drh(1771302698)
         End If
 
         SaveDialog.FileName = SaveDialog.FileName & StringTable.drh(1771094246)
@@ -624,9 +624,9 @@ L4:
             WorkbookView.ActiveWorkbook.SaveAs(SaveDialog.FileName, FileFormat.OpenXMLWorkbook)
             ' Remembers the folder, trailing separator included, as the next initial directory. A
             ' folder that does not exist is dropped, so BasePath is used instead.
-            ReportBuilder.bzt = Strings.Left(SaveDialog.FileName, InStrRev(SaveDialog.FileName, StringTable.drh(1771165662), -1, CompareMethod.Binary))
-            If Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.bzt) Then
-                ReportBuilder.bzt = String.Empty
+            ReportBuilder.Entry68 = Strings.Left(SaveDialog.FileName, InStrRev(SaveDialog.FileName, StringTable.drh(1771165662), -1, CompareMethod.Binary))
+            If Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.Entry68) Then
+                ReportBuilder.Entry68 = String.Empty
             End If
         End If
 

@@ -4,7 +4,7 @@ Partial Public Module ReportImporter
     ''' <summary>
     ''' Reads one year's column from the report at ProjectPath, where by_Year is the current year
     ''' and bnf selects current (by_Year) or prior (by_Year - 1). With groups, a first pass collects
-    ''' group figures into cgb/cgc. The second pass fills per-item values, falls back to group
+    ''' group figures into SingleList2/SingleList3. The second pass fills per-item values, falls back to group
     ''' figures and marks gaps.
     ''' </summary>
     Public Sub ImportRecords(ByRef Line As String, ByRef StartPos As Integer, ByRef FieldSize As Integer, By_Year As Integer,
@@ -91,12 +91,12 @@ Partial Public Module ReportImporter
                                     ' the last nonzero value seen for a label is kept.
                                     If Val(Mid(Line, StartPos, FieldSize)) = 0 Then
                                     Else
-                                        ReportBuilder.cgb(i) = Val(Mid(Line, StartPos, FieldSize))
+                                        ReportBuilder.SingleList2(i) = Val(Mid(Line, StartPos, FieldSize))
                                     End If
                                 Case Is = by_Year - 1
                                     If Val(Mid(Line, StartPos, FieldSize)) = 0 Then
                                     Else
-                                        ReportBuilder.cgc(i) = Val(Mid(Line, StartPos, FieldSize))
+                                        ReportBuilder.SingleList3(i) = Val(Mid(Line, StartPos, FieldSize))
                                     End If
                             End Select
                             Exit For
@@ -217,9 +217,9 @@ skip_p1:
                                             If ReportBuilder.CategoryNames(i) = Trim(ReportBuilder.ItemKeys(p)) Then
                                                 Select Case ReportBuilder.bnf
                                                     Case by_Year
-                                                        If ReportBuilder.cgb(i) <> 0 Then Default_Basis_Array(ReportBuilder.bnf, p) = ReportBuilder.cgb(i)
+                                                        If ReportBuilder.SingleList2(i) <> 0 Then Default_Basis_Array(ReportBuilder.bnf, p) = ReportBuilder.SingleList2(i)
                                                     Case Is = by_Year - 1
-                                                        If ReportBuilder.cgc(i) <> 0 Then Default_Basis_Array(ReportBuilder.bnf, p) = ReportBuilder.cgc(i)
+                                                        If ReportBuilder.SingleList3(i) <> 0 Then Default_Basis_Array(ReportBuilder.bnf, p) = ReportBuilder.SingleList3(i)
                                                 End Select
                                                 Exit For
                                             End If
@@ -304,22 +304,22 @@ skip_p1:
                     If ReportBuilder.Labels(j) = Trim(ReportBuilder.ItemKeys(p)) And ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = 0 Then
                         Select Case ReportBuilder.bnf
                             Case by_Year
-                                If ReportBuilder.cgb(j) = 0 Then GoTo skip_p4
-                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.cgb(j)
+                                If ReportBuilder.SingleList2(j) = 0 Then GoTo skip_p4
+                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.SingleList2(j)
                             Case Is = by_Year - 1
-                                If ReportBuilder.cgc(j) = 0 Then GoTo skip_p4
-                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.cgc(j)
+                                If ReportBuilder.SingleList3(j) = 0 Then GoTo skip_p4
+                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.SingleList3(j)
                         End Select
                         Exit For
                     End If
                     If ReportBuilder.CategoryNames(j) = Trim(ReportBuilder.ItemKeys(p)) And ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = 0 Then
                         Select Case ReportBuilder.bnf
                             Case by_Year
-                                If ReportBuilder.cgb(j) = 0 Then GoTo skip_p4
-                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.cgb(j)
+                                If ReportBuilder.SingleList2(j) = 0 Then GoTo skip_p4
+                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.SingleList2(j)
                             Case Is = by_Year - 1
-                                If ReportBuilder.cgc(j) = 0 Then GoTo skip_p4
-                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.cgc(j)
+                                If ReportBuilder.SingleList3(j) = 0 Then GoTo skip_p4
+                                ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = ReportBuilder.SingleList3(j)
                         End Select
                         Exit For
                     End If

@@ -298,7 +298,7 @@ ErrorHandler:
             ps.PaperSize = PaperSize.Letter
         End If
 
-        SheetView.SheetTitle(ReportBuilder.cha & StringTable.drh(1771123984))
+        SheetView.SheetTitle(ReportBuilder.Entry87 & StringTable.drh(1771123984))
         Me.PrintWorkBook(SheetView)
         GetInstance().SheetView.Focus()
         Exit Sub
@@ -368,7 +368,7 @@ ErrorHandler:
         LIFOOpenWorksheet = ReportBuilder.BasePath & StringTable.drh(1771174314)
 
         If ReportBuilder.FileOrDirectoryExists(LIFOOpenWorksheet) Then
-            SheetView.OpenWorkbook(LIFOOpenWorksheet, ReportBuilder.cef)
+            SheetView.OpenWorkbook(LIFOOpenWorksheet, ReportBuilder.Counter109)
         Else
             ' Used only when no saved workbook exists. Column 2 is seeded with each positive
             ' multiplier, four rows below its index, so Multipliers(1) lands in row 5.
@@ -601,7 +601,7 @@ ErrorHandler:
             End If
         Next
 
-        ReportBuilder.chc = ReportBuilder.cha & StringTable.drh(1771124103)
+        ReportBuilder.chc = ReportBuilder.Entry87 & StringTable.drh(1771124103)
 ChangeDir: ChDrive(idxS) : ChDir(idxS)
 
         Exit Sub
@@ -645,7 +645,7 @@ ChdirError:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = ReportBuilder.cha & StringTable.drh(1771123984)
+                document.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771123984)
                 If dialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                     document.Print()
                 End If
@@ -674,7 +674,7 @@ ChdirError:
                     dialog.UseEXDialog = True
                 End If
 
-                document.DocumentName = ReportBuilder.cha & StringTable.drh(1771123984)
+                document.DocumentName = ReportBuilder.Entry87 & StringTable.drh(1771123984)
                 If dialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                     document.Print()
                 End If

@@ -950,7 +950,7 @@ L0:
         End If
         WorkbookView.UnsupportedFlagSetting2(True)
         WorkbookView.PrintGridlines = True
-        WorkbookView.SheetTitle(bw.cha & StringTable.drh(1771286579))
+        WorkbookView.SheetTitle(bw.Entry87 & StringTable.drh(1771286579))
         PrintActiveSheet(WorkbookView)
         WorkbookView.Focus()
         Exit Sub
@@ -1933,7 +1933,7 @@ L0:
         WorkbookView.ShowHeadings = True
         SaveDialog.Title = StringTable.drh(1771277793)
         SaveDialog.InitialDirectory = bw.BasePath
-        SaveDialog.FileName = bw.cha & StringTable.drh(1771173413) & bw.ReportName
+        SaveDialog.FileName = bw.Entry87 & StringTable.drh(1771173413) & bw.ReportName
         SaveDialog.FileName = SaveDialog.FileName.Replace(StringTable.drh(1771302899), String.Empty)
         SaveDialog.FileName = LTrim(SaveDialog.FileName & StringTable.drh(1771277786))
         SaveDialog.FileName = LTrim(SaveDialog.FileName)
@@ -2014,7 +2014,7 @@ L0:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = bw.cha & StringTable.drh(1771286579)
+                document.DocumentName = bw.Entry87 & StringTable.drh(1771286579)
                 If dialog.ShowDialog(Me) = DialogResult.OK Then
                     document.Print()
                 End If
@@ -2035,7 +2035,7 @@ L0:
                 If IntPtr.Size > 4 Then
                     dialog.UseEXDialog = True
                 End If
-                document.DocumentName = bw.cha & StringTable.drh(1771286579)
+                document.DocumentName = bw.Entry87 & StringTable.drh(1771286579)
                 If dialog.ShowDialog(Me) = DialogResult.OK Then
                     document.Print()
                 End If
