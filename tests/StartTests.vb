@@ -201,6 +201,40 @@ Public Class StartTests
         End Using
     End Sub
 
+    ' The settings file the shutdown writes reads back into the same settings at the next load.
+    <Fact>
+    Public Sub SavedSettingsReadBackTheSame()
+        Using data As New DataFolder("CompanyA")
+            ReportBuilder.BasePath = Path.Combine(data.Root, "CompanyA") & Path.DirectorySeparatorChar
+            ReportBuilder.PrintChoice = StringTable.GetString(1771160698)
+            ReportBuilder.OptionB = 1
+            ReportBuilder.FirstLevel = 2
+            ReportBuilder.LastLevel = 5
+            ReportBuilder.LayoutKind = 1
+            ReportBuilder.LayoutVariant = 2
+            ConfigFileLoader.SaveSettings()
+            ReportBuilder.PrintChoice = ""
+            ReportBuilder.OptionB = 0
+            ReportBuilder.FirstLevel = 0
+            ReportBuilder.LastLevel = 0
+            ReportBuilder.LayoutKind = 0
+            ReportBuilder.LayoutVariant = 0
+            ConfigFileLoader.LoadSettings()
+            Assert.Equal(StringTable.GetString(1771160698), ReportBuilder.PrintChoice)
+            Assert.Equal(1, ReportBuilder.OptionB)
+            Assert.Equal(2, ReportBuilder.FirstLevel)
+            Assert.Equal(5, ReportBuilder.LastLevel)
+            Assert.Equal(1, ReportBuilder.LayoutKind)
+            Assert.Equal(2, ReportBuilder.LayoutVariant)
+            ReportBuilder.PrintChoice = ""
+            ReportBuilder.OptionB = 0
+            ReportBuilder.FirstLevel = 0
+            ReportBuilder.LastLevel = 0
+            ReportBuilder.LayoutKind = 0
+            ReportBuilder.LayoutVariant = 0
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CloseMenuLeavesTheHomeScreenForTheMenu()
         Using data As New DataFolder("CompanyA"), closer As New DialogCloser()
