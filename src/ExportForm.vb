@@ -2,7 +2,7 @@
 ''' Shown after a calculation run that found no price-index folder: the folder the study files go
 ''' to (ReportBuilder.PathTable(0, 0)) is shown and may be changed.
 ''' </summary>
-Public NotInheritable Class ExportForm
+Public Class ExportForm
     Private Shared defaultInstance As ExportForm
     Private Shared initializingDefault As Boolean
 
@@ -46,8 +46,23 @@ Public NotInheritable Class ExportForm
         defaultInstance = value
     End Sub
 
+    ''' <summary>The folder this dialog shows and changes.</summary>
+    Protected Overridable Property Folder As String
+        Get
+            Return ReportBuilder.PathTable(0, 0)
+        End Get
+        Set(ByVal value As String)
+            ReportBuilder.PathTable(0, 0) = value
+        End Set
+    End Property
+
+    ''' <summary>Lets the next GetInstance build a new dialog.</summary>
+    Protected Overridable Sub ClearInstance()
+        SetInstance(Nothing)
+    End Sub
+
     Private Sub ExportForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        PathTextBox.Text = ReportBuilder.PathTable(0, 0)
+        PathTextBox.Text = Folder
     End Sub
 
     Private Sub BrowseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BrowseButton.Click
@@ -58,14 +73,14 @@ Public NotInheritable Class ExportForm
     End Sub
 
     Private Sub OkButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OkButton.Click
-        ReportBuilder.PathTable(0, 0) = Trim(PathTextBox.Text)
+        Folder = Trim(PathTextBox.Text)
         Me.Close()
-        SetInstance(Nothing)
+        ClearInstance()
     End Sub
 
     Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseButton.Click
         Me.Close()
-        SetInstance(Nothing)
+        ClearInstance()
     End Sub
 
 End Class

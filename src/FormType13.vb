@@ -1,21 +1,18 @@
 ''' <summary>
 ''' LIFO report location: the folder the report windows offer first when saving
-''' (ReportBuilder.LastSaveFolder; BasePath when empty).
+''' (ReportBuilder.LastSaveFolder; BasePath when empty). The same dialog as ExportForm, on another folder.
 ''' </summary>
 Public NotInheritable Class FormType13
+    Inherits ExportForm
+
     Private Shared defaultInstance As FormType13
     Private Shared initializingDefault As Boolean
-
-    Private alreadyDisposed As Boolean = False
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Sub New()
         MyBase.New()
-
-        ' This call is required by the Windows Form Designer.
-        InitializeComponent()
-
-        MdiParent = AppHost.GetInstance()
+        Name = "FormType13"
+        Text = "FormType13"
 
         ' A form becomes the default while GetInstance is building it, or when its type declares
         ' the assembly entry point. Any failure in that check is ignored.
@@ -33,7 +30,7 @@ Public NotInheritable Class FormType13
         End If
     End Sub
 
-    Public Shared Function GetInstance() As FormType13
+    Public Shared Shadows Function GetInstance() As FormType13
         If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
             initializingDefault = True
             defaultInstance = New FormType13()
@@ -42,30 +39,20 @@ Public NotInheritable Class FormType13
         Return defaultInstance
     End Function
 
-    Public Shared Sub SetInstance(ByVal value As FormType13)
+    Public Shared Shadows Sub SetInstance(ByVal value As FormType13)
         defaultInstance = value
     End Sub
 
-    Private Sub FormType13_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
-        PathTextBox.Text = ReportBuilder.LastSaveFolder
-    End Sub
+    Protected Overrides Property Folder As String
+        Get
+            Return ReportBuilder.LastSaveFolder
+        End Get
+        Set(ByVal value As String)
+            ReportBuilder.LastSaveFolder = value
+        End Set
+    End Property
 
-    Private Sub BrowseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BrowseButton.Click
-        FolderDialog.SelectedPath = PathTextBox.Text
-        If FolderDialog.ShowDialog() = DialogResult.OK Then
-            PathTextBox.Text = FolderDialog.SelectedPath
-        End If
-    End Sub
-
-    Private Sub OkButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles OkButton.Click
-        ReportBuilder.LastSaveFolder = Trim(PathTextBox.Text)
-        Me.Close()
+    Protected Overrides Sub ClearInstance()
         SetInstance(Nothing)
     End Sub
-
-    Private Sub CloseButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseButton.Click
-        Me.Close()
-        SetInstance(Nothing)
-    End Sub
-
 End Class
