@@ -726,7 +726,7 @@ WriteListFile_Error:
     End Sub
 
     ''' <summary>
-    ''' Back from the home screen to the menu, as MainForm4.ReturnToMenu does from a company: the
+    ''' Back to the menu, from the home screen or (after its Close) from a company's work panel: the
     ''' last folder, or the first scanned folder when none is open, becomes the selected folder.
     ''' </summary>
     Public Sub ReturnToMenu()

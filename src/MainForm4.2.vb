@@ -341,14 +341,7 @@ Partial Public NotInheritable Class MainForm4
         ' Close does not end this method. The state changes and MainForm display below still run
         ' after this form closes.
         Close()
-        ReportBuilder.Strict = 1
-        ReportBuilder.Scheme = StringTable.GetString(1771157603)
-        ReportBuilder.Remark = ReportBuilder.BasePath
-        If Len(Trim(ReportBuilder.Remark)) = 0 AndAlso Len(Trim(ReportBuilder.GetBuffer()(0))) <> 0 Then
-            ReportBuilder.Remark = ReportBuilder.GetBuffer()(0) & StringTable.GetString(1771165662)
-        End If
-        ReportBuilder.SelectedFolder = ReportBuilder.Remark
-        MainForm.GetInstance().Show()
+        ConfigFileLoader.ReturnToMenu()
     End Sub
 
     Public Sub ExitToLobby(sender As Object, e As EventArgs) Handles SeventhButton.Click
