@@ -1,4 +1,5 @@
 Imports System.IO
+Imports SpreadsheetGear
 Imports Xunit
 
 Public Class ReportWindowTests
@@ -16,10 +17,11 @@ Public Class ReportWindowTests
         ReportBuilder.LastPath = data.Root & Path.DirectorySeparatorChar
     End Sub
 
-    ' J12: the report mode window opens from the panel and its Save menu writes the workbook "<customer>.<company>..xlsx".
-    ' Its sheet builder (MainForm5_Load) is not in the first commit, so the workbook and MainForm10's report stay empty.
+    ' J12: the report mode window opens from the panel with the items' figures of the current period on sheet 2;
+    ' MainForm10's Build (its PDF menu) picks the total balance from there, and the Save menu writes the workbook
+    ' "<customer>.<company>..xlsx" holding them.
     <Fact>
-    Public Sub ReportModeWindowSavesItsWorkbook()
+    Public Sub ReportModeWindowShowsTheItemsAndSavesThem()
         Using data As New DataFolder(), closer As New DialogCloser() With {.AcceptDialogs = True}
             Try
                 OpenCompany(data)
@@ -27,11 +29,23 @@ Public Class ReportWindowTests
                 Application.DoEvents()
                 Dim report As MainForm5 = MainForm5.GetInstance()
                 Assert.True(report.Visible)
+                report.WorkbookHost.ActiveSheetIndex = 2
+                Assert.Equal("POOL 2", report.WorkbookHost.GetCellValueText(9, 2))
+                Assert.Equal(CompanyData.Balance(2, 4), report.WorkbookHost(9, 3))
+                report.PrintPreviewPDFToolStripMenuItem.PerformClick()
+                Application.DoEvents()
+                MainForm10.GetInstance().BuildButton.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(CompanyData.Balance(1, 4) + CompanyData.Balance(2, 4) + CompanyData.Balance(3, 4), ReportBuilder.Figure7)
+                Assert.Equal(CompanyData.Balance(1, 3) + CompanyData.Balance(2, 3) + CompanyData.Balance(3, 3), ReportBuilder.Figure8)
                 report.PrintPreviewToolStripMenuItem.PerformClick()
                 Application.DoEvents()
-                Assert.True(File.Exists(Path.Combine(data.Root, "." & CompanyData.CompanyName & "..xlsx")))
+                Dim saved As IWorksheet = Factory.GetWorkbook(Path.Combine(data.Root, "." & CompanyData.CompanyName & "..xlsx")).Worksheets(1)
+                Assert.Equal("POOL 2", saved.Cells(8, 1).Text)
+                Assert.Equal(CompanyData.Balance(2, 4), CDbl(saved.Cells(8, 2).Value))
                 Assert.True(report.IsDisposed)
             Finally
+                ReportBuilder.ReportMode = 0
                 AppHost.GetInstance().Close()
             End Try
         End Using
@@ -58,9 +72,10 @@ Public Class ReportWindowTests
         End Using
     End Sub
 
-    ' J14: the "LIFO" report window opens from the panel's loader button and its Save menu writes "<doc>_<company>….xlsx".
+    ' J14: the "LIFO" report window opens from the panel's loader button with each item's balance of the current
+    ' period, and its Save menu writes "<doc>_<company>….xlsx" holding them.
     <Fact>
-    Public Sub LifoReportWindowSavesItsWorkbook()
+    Public Sub LifoReportWindowShowsTheItemsAndSavesThem()
         Using data As New DataFolder(), closer As New DialogCloser() With {.AcceptDialogs = True}
             Try
                 OpenCompany(data)
@@ -68,9 +83,13 @@ Public Class ReportWindowTests
                 Application.DoEvents()
                 Dim report As WorkbookForm = WorkbookForm.GetInstance()
                 Assert.True(report.Visible)
+                Dim row As Integer = Enumerable.Range(4, 30).First(Function(r) report.WorkbookHost.GetCellValueText(r, 2) = "POOL 2")
+                Assert.Equal(CompanyData.Balance(2, 4), report.WorkbookHost(row, 3))
                 report.SaveMenuItem.PerformClick()
                 Application.DoEvents()
-                Assert.True(File.Exists(Path.Combine(data.Root, "_" & CompanyData.CompanyName & "00headfont .xlsx")))
+                Dim saved As IWorksheet = Factory.GetWorkbook(Path.Combine(data.Root, "_" & CompanyData.CompanyName & "00headfont .xlsx")).Worksheets(0)
+                Assert.Equal("POOL 2", saved.Cells(row - 1, 1).Text)
+                Assert.Equal(CompanyData.Balance(2, 4), CDbl(saved.Cells(row - 1, 2).Value))
                 Assert.True(report.IsDisposed)
             Finally
                 AppHost.GetInstance().Close()
@@ -78,10 +97,11 @@ Public Class ReportWindowTests
         End Using
     End Sub
 
-    ' J15: the trial-balance window, opened for a period through the chooser, rescales every pool's stored layers
-    ' (running totals) to its book balance: totals 550..700 against a balance of 1400 are doubled.
+    ' J15: the trial-balance window, opened for a period through the chooser, shows each pool's book balance and
+    ' stored layer total; its RunButton rescales every pool's stored layers (running totals) to the book balance
+    ' (totals 550..700 against a balance of 1400 are doubled). Its Save menu stops at the dialog's filter, a hidden string.
     <Fact>
-    Public Sub TrialBalanceRunRescalesTheLayersToTheBookBalance()
+    Public Sub TrialBalanceShowsAndRescalesTheLayers()
         Using data As New DataFolder(), closer As New DialogCloser()
             Try
                 OpenCompany(data)
@@ -95,8 +115,12 @@ Public Class ReportWindowTests
                 Application.DoEvents()
                 ChoiceForm.GetInstance().ConfirmButton.PerformClick()
                 Application.DoEvents()
-                Assert.True(WorkbookForm4.GetInstance().Visible)
-                WorkbookForm4.GetInstance().RunButton.PerformClick()
+                Dim report As WorkbookForm4 = WorkbookForm4.GetInstance()
+                Assert.True(report.Visible)
+                Assert.Equal("POOL 1", report.WorkbookPanel.GetCellValueText(5, 2))
+                Assert.Equal(CompanyData.Balance(1, 4), report.WorkbookPanel(5, 3))
+                Assert.Equal(CompanyData.Balance(1, 4) / 2, report.WorkbookPanel(5, 4))
+                report.RunButton.PerformClick()
                 Application.DoEvents()
                 ReportBuilder.ActiveIndex = 1
                 ReportBuilder.LoadRecords()
