@@ -27,9 +27,34 @@ Partial Public NotInheritable Class MainForm13
         End Get
     End Property
 
-    ' Rebuilds the report of company ActiveIndex. The builder of this report is not in the
-    ' source, so the view keeps what it shows.
+    ' Rebuilds the balance sheet of company ActiveIndex from its stored records (LoadRecords): the
+    ' file, period and company titles in rows 1 to 3 (as MainForm14's company sheets), then from row 7
+    ' one row per period from the company's first period to CurrentIndex with its date, balance,
+    ' index and quantity.
     Public Sub Bal()
+        Dim L As Integer
+        Dim R As Integer = 7
+
+        On Error GoTo ErrorCatch
+
+        LoadRecords()
+        ViewHost.ActiveWorksheet.Cells.Clear()
+        ViewHost.SetFormattedCell(1, 1, ReportName)
+        ViewHost.SetFormattedCell(2, 1, StringTable.GetString(1771297890) & InputLines(ItemGroups(ActiveIndex)) & StringTable.GetString(1771297862) & InputLines(CurrentIndex) & StringTable.GetString(1771298208))
+        ViewHost.SetFormattedCell(3, 1, StringTable.GetString(1771079160) & LTrim(Str(ActiveIndex)))
+        ViewHost.SetFormattedCell(3, 2, Trim(ItemTexts(ActiveIndex)))
+        For L = ItemGroups(ActiveIndex) To CurrentIndex
+            ViewHost.SetFormattedCell(R, 1, InputLines(L))
+            ViewHost(R, 2) = Balances(L)
+            ViewHost(R, 3) = RateFactors(L)
+            ViewHost(R, 4) = Denominators(L)
+            R = R + 1
+        Next L
+        Exit Sub
+
+ErrorCatch:
+        ErrorFlag = 1
+
     End Sub
 
     ' The batch save (ExportForm3) refreshes the sheet before each company's save.

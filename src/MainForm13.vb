@@ -177,25 +177,26 @@ ErrorCatch:
 
         Dim CGSt As String
         Dim snoy As Integer
-        ' Only the first 8 characters of the list text are parsed; shorter text is taken whole.
+        ' The company number is read from the 8 characters after "Company: " of the list text (as
+        ' Form_Setup builds it); shorter text is taken whole.
         If Len(SheetList.Text) >= 8 Then
             snoy = 8
         Else
             snoy = Len(SheetList.Text)
         End If
 
-        CGSt = Strings.Left(SheetList.Text, snoy)
+        CGSt = Mid(SheetList.Text, Len("Company: ") + 1, snoy)
 
         ' Choosing a different company clears the four input boxes and flags 1 to 4, while flag 0
         ' is kept.
-        If ActiveIndex > 0 AndAlso ActiveIndex <> ParseNumber(CGSt) Then
+        If ActiveIndex > 0 AndAlso ActiveIndex <> Val(CGSt) Then
             ColumnEndBox.Text = String.Empty : ColumnStartBox.Text = String.Empty : EndRowBox.Text = String.Empty : SheetList.Text = String.Empty
 
             For I = 1 To 4 : bKSel(I) = 0 : Next I
         End If
 
         If Len(CGSt) >= 7 Then CGSt = Strings.Left(CGSt, 7)
-        ActiveIndex = CInt(ParseNumber(CGSt))
+        ActiveIndex = CInt(Val(CGSt))
 
         If pnuFMasterReload = 1 Then bKSel(0) = 1
 
