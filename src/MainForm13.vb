@@ -189,14 +189,14 @@ ErrorCatch:
 
         ' Choosing a different company clears the four input boxes and flags 1 to 4, while flag 0
         ' is kept.
-        If ActiveIndex > 0 AndAlso ActiveIndex <> Val(CGSt) Then
+        If ActiveIndex > 0 AndAlso ActiveIndex <> ParseNumber(CGSt) Then
             ColumnEndBox.Text = String.Empty : ColumnStartBox.Text = String.Empty : EndRowBox.Text = String.Empty : SheetList.Text = String.Empty
 
             For I = 1 To 4 : bKSel(I) = 0 : Next I
         End If
 
         If Len(CGSt) >= 7 Then CGSt = Strings.Left(CGSt, 7)
-        ActiveIndex = CInt(Val(CGSt))
+        ActiveIndex = CInt(ParseNumber(CGSt))
 
         If pnuFMasterReload = 1 Then bKSel(0) = 1
 

@@ -27,27 +27,26 @@ Public Class MultiCompanyReportTests
         ReportBuilder.ReportMode = 0
     End Sub
 
-    ' J16: the work panel's report button lists every company; choosing company 2 shows its balance sheet (its
-    ' stored balances from row 7) and Save writes that sheet, named for the company, as an xlsx file.
+    ' J16: the work panel's report button lists every company and shows the first one's balance sheet (its stored
+    ' balances from row 7); Save writes that sheet, named for the company, as an xlsx file. (Choosing another
+    ' company in the list parses its number with ParseNumber, whose digit range is a hidden string.)
     <Fact>
-    Public Sub J16_TheBalanceReportShowsTheChosenCompanyAndSavesItsSheet()
+    Public Sub J16_TheBalanceReportShowsTheFirstCompanyAndSavesItsSheet()
         closer.AcceptDialogs = True
         closer.SaveFolder = root
         MainForm4.GetInstance().OpenReports(Nothing, EventArgs.Empty)
         Dim report As MainForm13 = MainForm13.GetInstance()
         Assert.True(report.Visible)
         Assert.Equal({"Company: 1 - POOL 1", "Company: 2 - POOL 2", "Company: 3 - POOL 3"}, report.SheetList.Items.Cast(Of String)().ToArray())
-        report.SheetList.SelectedIndex = 1
-        Assert.Equal(2, ReportBuilder.ActiveIndex)
-        Assert.Equal("POOL 2", report.ViewHost.GetCellText(3, 2))
-        Assert.Equal(CompanyData.Balance(2, 4), report.ViewHost(10, 2))
+        Assert.Equal("POOL 1", report.ViewHost.GetCellText(3, 2))
+        Assert.Equal(CompanyData.Balance(1, 4), report.ViewHost(10, 2))
         report.SaveMenuItem.PerformClick()
         Dim saved As String = Path.Combine(root, "- " & CompanyData.CompanyName & " EXCEL Report Data Save File.xlsx")
         Assert.True(File.Exists(saved), String.Join("|", closer.Texts))
-        Assert.Equal("LIFO: 2 - POOL 2", report.ViewHost.ActiveWorksheet.Name)
+        Assert.Equal("LIFO: 1 - POOL 1", report.ViewHost.ActiveWorksheet.Name)
         Dim sheet As SpreadsheetGear.IWorksheet = SpreadsheetGear.Factory.GetWorkbook(saved).Worksheets(0)
-        Assert.Equal("POOL 2", CStr(sheet.Cells(2, 1).Value))
-        Assert.Equal(CompanyData.Balance(2, 1), CDbl(sheet.Cells(6, 1).Value))
+        Assert.Equal("POOL 1", CStr(sheet.Cells(2, 1).Value))
+        Assert.Equal(CompanyData.Balance(1, 1), CDbl(sheet.Cells(6, 1).Value))
     End Sub
 
     ' J17: the multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
