@@ -154,10 +154,11 @@ Namespace SpreadsheetGear.Drawing.Printing
                 nextRow = 0
             End While
             Dim g As Graphics = e.Graphics
-            g.PageUnit = GraphicsUnit.Display          ' 1/100 inch
-            Dim bounds As RectangleF = e.MarginBounds
+            g.PageUnit = GraphicsUnit.Point            ' under Mono, text drawn in GraphicsUnit.Display lands off its cell
+            Dim m As Rectangle = e.MarginBounds        ' 1/100 inch
+            Dim bounds As New RectangleF(m.X * 0.72F, m.Y * 0.72F, m.Width * 0.72F, m.Height * 0.72F)
             Dim setup As SG.IPageSetup = current.Sheet.PageSetup
-            Dim scale As Single = 100.0F / 72.0F
+            Dim scale As Single = 1.0F
             If current.Width * scale > bounds.Width Then scale = bounds.Width / current.Width
             Using f As New Font("Arial", 9)
                 If setup.CenterHeader <> "" Then g.DrawString(setup.CenterHeader, f, Brushes.Black, bounds.Left + bounds.Width / 2 - g.MeasureString(setup.CenterHeader, f).Width / 2, bounds.Top - 40)

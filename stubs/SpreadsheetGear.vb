@@ -478,14 +478,17 @@ Namespace SpreadsheetGear
                 Return Cells
             End Get
         End Property
-        ''' <summary>The block from the first to the last cell holding a value or formula (A1 when the sheet is empty).</summary>
+        ''' <summary>The block from the first to the last cell holding a value, a formula or formatting (A1 when the sheet is empty).</summary>
         Public ReadOnly Property UsedRange As IRange
             Get
                 Dim r1 As Integer = Integer.MaxValue, c1 As Integer = Integer.MaxValue, r2 As Integer = -1, c2 As Integer = -1
                 For Each kv In Cells_
-                    If kv.Value.IsEmpty Then Continue For
+                    If kv.Value.IsEmpty AndAlso kv.Value.F.SameAs(Book.DefaultFmt) Then Continue For
                     Dim r As Integer = CInt(kv.Key \ MaxCols), c As Integer = CInt(kv.Key Mod MaxCols)
                     r1 = Math.Min(r1, r) : r2 = Math.Max(r2, r) : c1 = Math.Min(c1, c) : c2 = Math.Max(c2, c)
+                Next
+                For Each a In AreaFmts
+                    r1 = Math.Min(r1, a.Key.R1) : r2 = Math.Max(r2, a.Key.R2) : c1 = Math.Min(c1, a.Key.C1) : c2 = Math.Max(c2, a.Key.C2)
                 Next
                 If r2 < 0 Then Return New IRange(Me, New Rect(0, 0, 0, 0))
                 Return New IRange(Me, New Rect(r1, c1, r2, c2))
@@ -584,6 +587,9 @@ Namespace SpreadsheetGear
         Public BorderColor As Color = Color.FromArgb(0, 0, 0)
         Public Function Clone() As Fmt
             Return DirectCast(MemberwiseClone(), Fmt)
+        End Function
+        Public Function SameAs(ByVal other As Fmt) As Boolean
+            Return GetType(Fmt).GetFields().All(Function(x) Equals(x.GetValue(Me), x.GetValue(other)))
         End Function
     End Class
 

@@ -104,13 +104,14 @@ Public Class CompanyTests
         Assert.Contains("POOL 3", texts)
     End Sub
 
-    ' J8: the LIFO opening worksheet saves to the company folder and brings up the report buttons.
+    ' J8: the new LIFO opening worksheet shows its entry columns (B-E), saves to the company folder and brings up the report buttons.
     <Fact>
     Public Sub J8_OpeningWorksheetSaveWritesTheWorkbookAndShowsTheReportButtons()
         Dim panel As MainForm4 = OpenCompany()
         panel.ReportButton1.Visible = False
         panel.PrimaryButton.PerformClick()
         Dim sheet As WorkbookForm2 = WorkbookForm2.GetInstance()
+        Assert.False(sheet.SheetView.ActiveWorksheet.Cells(0, 4).EntireColumn.Hidden)
         sheet.SheetView(5, 2) = 1234
         sheet.ExportButton.PerformClick()
         Assert.True(File.Exists(ReportBuilder.BasePath & StringTable.GetString(1771174314)))
