@@ -352,7 +352,6 @@ Partial Public Module ConfigFileLoader
                 Next j
             End If
         End If
-        FileClose(ReportBuilder.FileHandle)
         LoadedFlag = 1
         ' Falls back to the year span when no count was given. GroupCounter 2000 with StartYear
         ' 1995 gives 6.

@@ -69,7 +69,7 @@ Partial Class FtpDownloadForm
         Me.UrlLabel.Name = "Label1"
         Me.UrlLabel.Size = New System.Drawing.Size(52, 13)
         Me.UrlLabel.TabIndex = 0
-        Me.UrlLabel.Text = "Root Path"
+        Me.UrlLabel.Text = "Server_IP"
         '
         'TextBox1
         '
@@ -78,7 +78,7 @@ Partial Class FtpDownloadForm
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.Size = New System.Drawing.Size(497, 20)
         Me.TextBox1.TabIndex = 1
-        Me.TextBox1.Text = "C:\Users\usuario\Desktop\LIFOPRO_FTP\ReportesFTPDescarga\"
+        Me.TextBox1.Text = "ftp://localhost/CeldaF01/Inventario/"
         '
         'LocalFolderLabel
         '
@@ -88,7 +88,7 @@ Partial Class FtpDownloadForm
         Me.LocalFolderLabel.Name = "Label2"
         Me.LocalFolderLabel.Size = New System.Drawing.Size(54, 13)
         Me.LocalFolderLabel.TabIndex = 2
-        Me.LocalFolderLabel.Text = "Server_IP"
+        Me.LocalFolderLabel.Text = "Root Path"
         '
         'LocalFolderTextBox
         '
@@ -97,7 +97,7 @@ Partial Class FtpDownloadForm
         Me.LocalFolderTextBox.Name = "Server"
         Me.LocalFolderTextBox.Size = New System.Drawing.Size(307, 20)
         Me.LocalFolderTextBox.TabIndex = 3
-        Me.LocalFolderTextBox.Text = "ftp://localhost/CeldaF01/Inventario/"
+        Me.LocalFolderTextBox.Text = "C:\Users\usuario\Desktop\LIFOPRO_FTP\ReportesFTPDescarga\"
         '
         'FileNameLabel
         '

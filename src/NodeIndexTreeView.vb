@@ -47,10 +47,11 @@ Public NotInheritable Class NodeIndexTreeView
     Public Function IndexOfNode(ByVal node As TreeNode) As Integer
         Return listaInternaElementi.IndexOf(node)
     End Function
-    Protected Overrides Sub OnNodeMouseClick(ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
-        MyBase.OnNodeMouseClick(e)
-        ' Gets -1 when the clicked node is not in the internal list.
-        indiceSelezionato = IndexOfNode(e.Node)
+    Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+        MyBase.OnMouseDown(e)
+        ' Taken on mouse down, which comes before Click (Mono raises NodeMouseClick only after
+        ' Click). Gets -1 when no node in the internal list is under the mouse.
+        indiceSelezionato = IndexOfNode(MyBase.GetNodeAt(e.Location))
     End Sub
 
     Public Function GetSelectedIndex() As Integer

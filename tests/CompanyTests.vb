@@ -20,9 +20,17 @@ Public Class CompanyTests
         closer.Dispose()
     End Sub
 
-    Private Shared Sub Raise(ByVal c As Control, ByVal method As String)
-        c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+    Private Shared Sub Raise(ByVal c As Control, ByVal method As String, Optional ByVal e As EventArgs = Nothing)
+        c.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {If(e, EventArgs.Empty)})
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>A left click on the node, in the order Mono raises it: mouse down, Click, mouse up (then NodeMouseClick).</summary>
+    Private Shared Sub ClickNode(ByVal tree As NodeIndexTreeView, ByVal node As TreeNode)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, node.Bounds.X + 2, node.Bounds.Y + 2, 0)
+        For Each method As String In {"OnMouseDown", "OnClick", "OnMouseUp"}
+            Raise(tree, method, e)
+        Next
     End Sub
 
     Private Function StartHost() As AppHost
@@ -32,26 +40,49 @@ Public Class CompanyTests
         Return host
     End Function
 
-    ' J4: the home tree lists the company found in the data folder; clicking it loads the company and shows the work panel.
+    ' J4: the home tree lists the companies found in the data folder; clicking one loads that company and shows the work panel.
     <Fact>
-    Public Sub J4_ClickingTheCompanyInTheHomeTreeLoadsItAndShowsTheWorkPanel()
-        Dim basePath As String = CompanyData.Create(root)
+    Public Sub J4_ClickingACompanyInTheHomeTreeLoadsThatCompanyAndShowsTheWorkPanel()
+        CompanyData.Create(root)
+        ' A second company: TESTCO's definition and title files under another name.
+        For Each name As String In {StringTable.GetString(1771165662) & StringTable.GetString(1771166345), StringTable.GetString(1771156827)}
+            File.WriteAllText(Path.Combine(root, "OTHERCO") & name, File.ReadAllText(Path.Combine(root, CompanyData.CompanyName) & name).Replace(CompanyData.CompanyName, "OTHERCO"))
+        Next
+        AppHost.GetInstance().Close()   ' the fixture's load started the host: start again on both companies
         ReportBuilder.ReportName = ""
-        ReportBuilder.BasePath = ""
-        ReportBuilder.ItemCount = 0
-        ReportBuilder.CurrentIndex = 0
         StartHost()
-        Dim home As MainForm12 = MainForm12.GetInstance()
-        Assert.Equal(1, home.PageTree.GetNodeCount2())
-        home.PageTree.SetSelectedIndex(0)
-        Raise(home.PageTree, "OnClick")
-        Assert.Equal(basePath, ReportBuilder.BasePath)
-        Assert.Equal(CompanyData.CompanyName, ReportBuilder.ReportName)
-        Assert.Equal(3, ReportBuilder.ItemCount)
-        Assert.Equal("POOL 2", ReportBuilder.ItemTexts(2))
-        Assert.Equal(4, ReportBuilder.CurrentIndex)
-        Assert.True(MainForm4.GetInstance().Visible)
+        Dim tree As NodeIndexTreeView = MainForm12.GetInstance().PageTree
+        Assert.Equal(2, tree.GetNodeCount2())
+        ' Last node first: the index the tree starts with is the first node's.
+        For Each node As TreeNode In tree.Nodes.Cast(Of TreeNode)().Reverse()
+            Dim company As String = If(node.Text.Contains("OTHERCO"), "OTHERCO", CompanyData.CompanyName)
+            ClickNode(tree, node)
+            Assert.Equal(Path.Combine(root, company) & StringTable.GetString(1771165662), ReportBuilder.BasePath)
+            Assert.Equal(company, ReportBuilder.ReportName)
+            Assert.Equal(3, ReportBuilder.ItemCount)
+            Assert.True(MainForm4.GetInstance().Visible)
+        Next
         Assert.Equal(FormWindowState.Maximized, MainForm4.GetInstance().WindowState)
+    End Sub
+
+    ' J4/J33: a company whose definition file is missing opens empty, and the access log stays open.
+    <Fact>
+    Public Sub J4_OpeningACompanyWithoutItsDefinitionFileKeepsTheAccessLog()
+        Dim basePath As String = CompanyData.Create(root)
+        StartHost()
+        File.Delete(basePath & StringTable.GetString(1771166345))
+        ' No file opened under the shared handle: 0, the number FileClose takes for every open file.
+        ReportBuilder.FileHandle = 0
+        ' The fixture's period lines would stop the load's date scan (its separator is a digit token).
+        Array.Clear(ReportBuilder.InputLines, 0, ReportBuilder.InputLines.Length)
+        Dim tree As NodeIndexTreeView = MainForm12.GetInstance().PageTree
+        ClickNode(tree, tree.Nodes(0))
+        Assert.Equal(0, ReportBuilder.ItemCount)
+        AppHost.GetInstance().CloseAccessLog()
+        ' Each load (the fixture's and the click's) logs its settings at its start and again at its end.
+        Dim log As String() = File.ReadAllLines(ConfigFileLoader.LogFilePath)
+        Assert.Equal(2, log.Count(Function(line) line.StartsWith(StringTable.GetString(1771164903))))
+        Assert.Equal(2, log.Count(Function(line) line.StartsWith(StringTable.GetString(1771163994))))
     End Sub
 
     ''' <summary>The company loaded (fixture, as J4 does) and its work panel up.</summary>

@@ -14,7 +14,7 @@ Public Class FtpDownloadFormTests
     End Function
 
     <Fact>
-    Public Sub DownloadButtonFetchesTheFileFromTheFtpServer()
+    Public Sub DownloadButtonFetchesTheFileIntoTheRootPathFromTheServer()
         Dim root As String = Path.Combine(Path.GetTempPath(), "ftproot" & Guid.NewGuid().ToString("N"))
         Dim local As String = Path.Combine(Path.GetTempPath(), "ftplocal" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(root)
@@ -26,8 +26,10 @@ Public Class FtpDownloadFormTests
             Threading.Thread.Sleep(1500)
             Using form As New FtpDownloadForm(), closer As New DialogCloser()
                 form.Show()
-                form.TextBox1.Text = "ftp://127.0.0.1:" & port & "/"
-                form.LocalFolderTextBox.Text = local & Path.DirectorySeparatorChar
+                ' The two path boxes filled as their labels say: the box on the label's row.
+                Dim beside As Func(Of String, TextBox) = Function(caption) form.Controls.OfType(Of TextBox)().Single(Function(t) Math.Abs(t.Top - form.Controls.OfType(Of Label)().Single(Function(l) l.Text = caption).Top) < 5)
+                beside("Server_IP").Text = "ftp://127.0.0.1:" & port & "/"
+                beside("Root Path").Text = local & Path.DirectorySeparatorChar
                 form.FileNameTextBox.Text = "stock.txt"
                 form.UserNameTextBox.Text = "anonymous"
                 form.PasswordTextBox.Text = "test@"
