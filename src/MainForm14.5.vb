@@ -215,6 +215,7 @@ Partial Public NotInheritable Class MainForm14
         ' elements.
         ReDim ReportBuilder.SheetEmpty(GetInstance().ReportView.SheetCount)
         ReDim ReportBuilder.SheetRowCounts(GetInstance().ReportView.SheetCount)
+        ReDim ReportBuilder.ChangedFlags(GetInstance().ReportView.SheetCount)
 
         ReportBuilder.ErrorCode = 1
         ' shift is reused here as the number of passes, so the summary sheet gets a pass of its

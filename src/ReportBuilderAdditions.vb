@@ -514,6 +514,7 @@ Partial Module ReportBuilder
         ' Any runtime error jumps to L0, which only sets ConfigFileLoader.ErrorFlag; SummaryCells
         ' and the global arrays keep whatever was written up to that point.
         On Error GoTo L0
+        ReDim SummaryCells(200, 12)
 
         If FileOrDirectoryExists(BasePath & StringTable.GetString(1771174335)) Or FileOrDirectoryExists(BasePath & StringTable.GetString(1771174287)) Then
             hasFiles = 1

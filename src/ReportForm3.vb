@@ -38,6 +38,7 @@ Partial Public NotInheritable Class ReportForm3
 
         If Not (Me.DesignMode) Then
             Call ВыбратьОтчёты(Nothing, Nothing)
+            Call BuildChart(backupView)
         End If
 
         AddHandler ButtonX3.Click, AddressOf ButtonX2_Click

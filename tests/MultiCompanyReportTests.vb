@@ -42,11 +42,19 @@ Public Class MultiCompanyReportTests
         Assert.True(New FileInfo(saved).Length > 0)
     End Sub
 
-    ' J17: the multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
+    ' J17: with no cell changed, the pool grid's Backup and its exit item work; the exit opens the final report with
+    ' its chart, whose multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
     <Fact>
-    Public Sub J17_TheMultiPassRunRunsEveryPassAndLogsItsEnd()
+    Public Sub J17_TheGridsExitOpensTheFinalReportWithItsChartAndItsRunRunsEveryPass()
+        MainForm4.GetInstance().Show()
+        MainForm4.GetInstance().EighthButton.PerformClick()
+        ChoiceForm.GetInstance().ConfirmButton.PerformClick()
+        MainForm14.GetInstance().SaveButton.PerformClick()
+        MainForm14.GetInstance().EFD五单列ToolStripMenuItem.PerformClick()
         Dim final As ReportForm3 = ReportForm3.GetInstance()
-        final.Show()
+        Assert.True(final.Visible)
+        Dim shapes As Object = final.backupView.ActiveWorksheet.Shapes
+        Assert.Single(CType(shapes.GetType().GetField("Items", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(shapes), IEnumerable(Of SpreadsheetGear.Shapes.IShape)))
         final.countTextBox.Text = "2"
         final.ButtonX1.PerformClick()
         Assert.Empty(closer.Texts)
@@ -55,14 +63,16 @@ Public Class MultiCompanyReportTests
         Assert.Contains(StringTable.GetString(1771124411), File.ReadAllText(ConfigFileLoader.LogFilePath))
     End Sub
 
-    ' J18: the status report opens only when the company's record file exists.
+    ' J18: the status report opens only when the company's record file exists; it is built from the stored records.
     <Fact>
-    Public Sub J18_TheStatusReportOpensOnlyWithTheRecordFile()
-        MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, EventArgs.Empty)
+    Public Sub J18_TheStatusReportOpensOnlyWithTheRecordFileAndReadsTheRecords()
+        MainForm4.GetInstance().RecordsMenuItem.PerformClick()
         Assert.DoesNotContain(AppHost.GetInstance().MdiChildren, Function(f) TypeOf f Is ReportForm)
         File.WriteAllText(basePath & StringTable.GetText(1771059286), String.Empty)
-        MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, EventArgs.Empty)
+        MainForm4.GetInstance().RecordsMenuItem.PerformClick()
         Assert.True(ReportForm.GetInstance().Visible)
+        Assert.Equal(StringTable.GetString(1771045969), ReportForm.GetInstance().WorkbookView.ActiveWorkbook.Worksheets(0).Name)
+        Assert.Equal(CompanyData.Balance(2, 4), ReportBuilder.BaseAmounts(2))
     End Sub
 
     ' J19: the companies chosen in step 1 (MainForm) are listed by step 2 (MainForm17), one row each.
