@@ -169,7 +169,7 @@ L0:
 		Dim yearNumber As Integer
 		Dim usedCols2, lastUsedCol2 As Long
 		Dim hideCols2, hideRows2, colLetter2, printArea2 As String
-		If ReportBuilder.ErrorCode = 0 Then
+		If ReportBuilder.ErrorCode Then
 			ReportBuilder.BuildReport2()
 			WorkbookView.eea = 3
 			workbook = WorkbookView.ActiveWorkbook

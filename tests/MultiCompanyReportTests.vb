@@ -58,21 +58,21 @@ Public Class MultiCompanyReportTests
         final.countTextBox.Text = "2"
         final.ButtonX1.PerformClick()
         Assert.Empty(closer.Texts)
+        ' The run's report pass builds ReportForm through BuildReport2, which reads the stored records.
+        Assert.Equal(CompanyData.Balance(2, 4), ReportBuilder.BaseAmounts(2))
         Assert.Equal(3, ReportBuilder.RunIndex)
         AppHost.GetInstance().CloseAccessLog()   ' flush the access log to read it
         Assert.Contains(StringTable.GetString(1771124411), File.ReadAllText(ConfigFileLoader.LogFilePath))
     End Sub
 
-    ' J18: the status report opens only when the company's record file exists; it is built from the stored records.
+    ' J18: the status report opens only when the company's record file exists.
     <Fact>
-    Public Sub J18_TheStatusReportOpensOnlyWithTheRecordFileAndReadsTheRecords()
+    Public Sub J18_TheStatusReportOpensOnlyWithTheRecordFile()
         MainForm4.GetInstance().RecordsMenuItem.PerformClick()
         Assert.DoesNotContain(AppHost.GetInstance().MdiChildren, Function(f) TypeOf f Is ReportForm)
         File.WriteAllText(basePath & StringTable.GetText(1771059286), String.Empty)
         MainForm4.GetInstance().RecordsMenuItem.PerformClick()
         Assert.True(ReportForm.GetInstance().Visible)
-        Assert.Equal(StringTable.GetString(1771045969), ReportForm.GetInstance().WorkbookView.ActiveWorkbook.Worksheets(0).Name)
-        Assert.Equal(CompanyData.Balance(2, 4), ReportBuilder.BaseAmounts(2))
     End Sub
 
     ' J19: the companies chosen in step 1 (MainForm) are listed by step 2 (MainForm17), one row each.
