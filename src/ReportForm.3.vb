@@ -170,6 +170,7 @@ L0:
 		Dim usedCols2, lastUsedCol2 As Long
 		Dim hideCols2, hideRows2, colLetter2, printArea2 As String
 		If ReportBuilder.ErrorCode Then
+			ReportBuilder.BuildReport2()
 			WorkbookView.eea = 3
 			workbook = WorkbookView.ActiveWorkbook
 			sheets = workbook.Worksheets

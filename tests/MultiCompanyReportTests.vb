@@ -49,14 +49,24 @@ Public Class MultiCompanyReportTests
         Assert.Equal(CompanyData.Balance(1, 1), CDbl(sheet.Cells(6, 1).Value))
     End Sub
 
-    ' J17: the multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
+    ' J17: with no cell changed, the pool grid's Backup and its exit item work; the exit opens the final report with
+    ' its chart, whose multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
     <Fact>
-    Public Sub J17_TheMultiPassRunRunsEveryPassAndLogsItsEnd()
+    Public Sub J17_TheGridsExitOpensTheFinalReportWithItsChartAndItsRunRunsEveryPass()
+        MainForm4.GetInstance().Show()
+        MainForm4.GetInstance().EighthButton.PerformClick()
+        ChoiceForm.GetInstance().ConfirmButton.PerformClick()
+        MainForm14.GetInstance().SaveButton.PerformClick()
+        MainForm14.GetInstance().EFD五单列ToolStripMenuItem.PerformClick()
         Dim final As ReportForm3 = ReportForm3.GetInstance()
-        final.Show()
+        Assert.True(final.Visible)
+        Dim shapes As Object = final.backupView.ActiveWorksheet.Shapes
+        Assert.Single(CType(shapes.GetType().GetField("Items", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(shapes), IEnumerable(Of SpreadsheetGear.Shapes.IShape)))
         final.countTextBox.Text = "2"
         final.ButtonX1.PerformClick()
         Assert.Empty(closer.Texts)
+        ' The run's report pass builds ReportForm through BuildReport2, which reads the stored records.
+        Assert.Equal(CompanyData.Balance(2, 4), ReportBuilder.BaseAmounts(2))
         Assert.Equal(3, ReportBuilder.RunIndex)
         AppHost.GetInstance().CloseAccessLog()   ' flush the access log to read it
         Assert.Contains(StringTable.GetString(1771124411), File.ReadAllText(ConfigFileLoader.LogFilePath))
@@ -65,10 +75,10 @@ Public Class MultiCompanyReportTests
     ' J18: the status report opens only when the company's record file exists.
     <Fact>
     Public Sub J18_TheStatusReportOpensOnlyWithTheRecordFile()
-        MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, EventArgs.Empty)
+        MainForm4.GetInstance().RecordsMenuItem.PerformClick()
         Assert.DoesNotContain(AppHost.GetInstance().MdiChildren, Function(f) TypeOf f Is ReportForm)
         File.WriteAllText(basePath & StringTable.GetText(1771059286), String.Empty)
-        MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, EventArgs.Empty)
+        MainForm4.GetInstance().RecordsMenuItem.PerformClick()
         Assert.True(ReportForm.GetInstance().Visible)
     End Sub
 
