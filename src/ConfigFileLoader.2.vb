@@ -736,7 +736,7 @@ WriteListFile_Error:
         If Len(Trim(ReportBuilder.Remark)) = 0 AndAlso Len(Trim(ReportBuilder.GetBuffer()(0))) <> 0 Then
             ReportBuilder.Remark = ReportBuilder.GetBuffer()(0) & StringTable.GetString(1771165662)
         End If
-        ReportBuilder.SelectedFolder = ReportBuilder.Remark
+        ReportBuilder.CurrentFolder = ReportBuilder.Remark
         MainForm.GetInstance().Show()
     End Sub
 

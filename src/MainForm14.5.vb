@@ -546,7 +546,7 @@ Partial Public NotInheritable Class MainForm14
                         ReportView.ActiveSheetIndex = sheetNumber
                         FillReportRows()
                     Else
-                        ReportBuilder.BasePath = ReportBuilder.SourcePath
+                        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
                         If lineNumber <= firstLine Or lineNumber = 1 Then
                             ReportBuilder.LoadRecords()
                             checkedFlag = 0

@@ -37,7 +37,7 @@ Partial Public NotInheritable Class MainForm4
         ' StartSession, OpenSettings, OpenLoader and OpenDataEntry clear Scheme. The run, setup,
         ' checkout and menu entry points set it to the same table string instead.
         ReportBuilder.Scheme = String.Empty
-        ReportBuilder.BasePath = ReportBuilder.SelectedFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetString(1771174335)
         ' Either of the two working files is enough. The error only appears when both are missing.
         ' CurrentFileName is set on the line above whether or not the check passes.
@@ -86,7 +86,7 @@ Partial Public NotInheritable Class MainForm4
         ' EndSession also clears it with SetInstance(Nothing).
         MainForm6.Instance().Visible = False
         MainForm6.Instance().Close()
-        ReportBuilder.BasePath = ReportBuilder.SelectedFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetString(1771174335)
         If Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771174287)) AndAlso Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771174335)) Then
             ConfigFileLoader.ErrorMessage = StringTable.GetString(1771299068)
@@ -99,7 +99,7 @@ Partial Public NotInheritable Class MainForm4
 
     Public Sub OpenLoader(sender As Object, e As EventArgs) Handles LoadButton.Click
         ReportBuilder.Scheme = String.Empty
-        ReportBuilder.BasePath = ReportBuilder.SelectedFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetString(1771174335)
         If Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771174287)) AndAlso Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771174335)) Then
             ConfigFileLoader.ErrorMessage = StringTable.GetString(1771298872)
@@ -236,11 +236,11 @@ Partial Public NotInheritable Class MainForm4
         ReportBuilder.Scheme = String.Empty
         ReportBuilder.Remark = ReportBuilder.BasePath
         ' A blank BasePath falls back to buffer entry 0 plus a fixed suffix. If both are blank,
-        ' SelectedFolder becomes blank.
+        ' CurrentFolder becomes blank.
         If Len(Trim(ReportBuilder.Remark)) = 0 AndAlso Len(Trim(ReportBuilder.GetBuffer()(0))) <> 0 Then
             ReportBuilder.Remark = ReportBuilder.GetBuffer()(0) & StringTable.GetString(1771165662)
         End If
-        ReportBuilder.SelectedFolder = ReportBuilder.Remark
+        ReportBuilder.CurrentFolder = ReportBuilder.Remark
         MainForm.GetInstance().Show()
     End Sub
 
@@ -263,14 +263,14 @@ Partial Public NotInheritable Class MainForm4
     End Sub
 
     Public Sub WriteStatusLog(sender As Object, e As EventArgs) Handles EighthButton.Click
-        ReportBuilder.BasePath = ReportBuilder.SelectedFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetString(1771174335)
         ReportBuilder.Strict = 0
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771299658) & ReportBuilder.ReportName & StringTable.GetString(1771172467) & ReportBuilder.MachineName & StringTable.GetString(1771145401) & Now)
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771164772) & ConfigFileLoader.ReferenceFile)
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771164750) & CurDir())
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771165059) & ReportBuilder.BasePath)
-        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771306113) & ReportBuilder.SelectedFolder)
+        PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771306113) & ReportBuilder.CurrentFolder)
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
         ' PendingAction = 2 is set before the branch, so ChoiceForm and EndSession both see it.
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.CurrentFileName) Then
@@ -296,7 +296,7 @@ Partial Public NotInheritable Class MainForm4
         ConfigFileLoader.StatusCode = 16
         MainForm6.Instance().Visible = False
         MainForm6.Instance().Close()
-        ReportBuilder.BasePath = ReportBuilder.SelectedFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetString(1771174335)
         If Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771174287)) AndAlso Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771174335)) Then
             ConfigFileLoader.ErrorMessage = StringTable.GetString(1771298872)
@@ -323,7 +323,7 @@ Partial Public NotInheritable Class MainForm4
         ConfigFileLoader.StatusCode = 16
         MainForm6.Instance().Visible = False
         MainForm6.Instance().Close()
-        ReportBuilder.BasePath = ReportBuilder.SelectedFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetString(1771174335)
         If Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771174287)) AndAlso Not ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetString(1771174335)) Then
             ConfigFileLoader.ErrorMessage = StringTable.GetString(1771298872)

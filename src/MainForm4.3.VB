@@ -104,7 +104,7 @@ Partial Public Class MainForm4
         '* Valida si existe el archivo de empresas
         ReportBuilder.Scheme = ""
         '* Asigna el directorio que trae la unidad de los archivos
-        ReportBuilder.BasePath = ReportBuilder.SourceFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetText(1771174335)
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174287)) = False AndAlso ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174335)) = False Then
             '*  *** Ruta invalida ***
@@ -134,7 +134,7 @@ Partial Public Class MainForm4
         ConfigFileLoader.StatusCode = 16
         MainForm6.Instance().Visible = False
         MainForm6.Instance().Close()
-        ReportBuilder.BasePath = ReportBuilder.SourceFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetText(1771174335)
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174287)) = False AndAlso ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174335)) = False Then
             ConfigFileLoader.ErrorMessage = StringTable.GetText(1771299068)
@@ -159,7 +159,7 @@ Partial Public Class MainForm4
     Public Sub OpenOptions(sender As Object, e As EventArgs) Handles EleventhButton.Click
         ReportBuilder.Scheme = ""
         '* Asigna el directorio que trae la unidad de los archivos
-        ReportBuilder.BasePath = ReportBuilder.SourceFolder
+        ReportBuilder.BasePath = ReportBuilder.CurrentFolder
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetText(1771174335)
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174287)) = False AndAlso ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174335)) = False Then
             '*  *** Ruta invalida ***

@@ -124,7 +124,7 @@ Public NotInheritable Class PageSelectionForm
 
         PrintLine(ReportBuilder.LogFile, "Fin: " & ReportBuilder.OperatorName & "/ " & _
                                    ReportBuilder.MachineName2 & "/" & _
-                                   ReportBuilder.SourcePath & "......................." & Now, "")
+                                   ReportBuilder.CurrentFolder & "......................." & Now, "")
 
         PrintLine(ReportBuilder.LogFile, "Mapeo" & ": " & ConfigFileLoader.ProductName)
         PrintLine(ReportBuilder.LogFile, "Path" & ": " & CurDir())

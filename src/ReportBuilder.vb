@@ -1023,15 +1023,6 @@ L0:
     Public MonthDocText As String = String.Empty
     Public PendingFileName As String = String.Empty
     Public PeriodText As String = String.Empty
-    ' The open company's folder: the work panel's actions take it as BasePath (MainForm12's Start sets it as CurrentFolder).
-    Public Property SelectedFolder As String
-        Get
-            Return CurrentFolder
-        End Get
-        Set(value As String)
-            CurrentFolder = value
-        End Set
-    End Property
     Public SheetTitle As String = String.Empty
     Public WarehouseName As String = String.Empty
     Public CurrentPeriod As String = String.Empty
@@ -1063,6 +1054,7 @@ L0:
     Public ColumnText2 As String = String.Empty
     Public ColumnText3 As String = String.Empty
     Public CompanyName As String = String.Empty
+    ' The open company's folder (MainForm12's Start sets it); the work panel's actions take it as BasePath.
     Public CurrentFolder As String = String.Empty
     Public ExpectedTotal As Double = 0
     Public ExportFolder As String = String.Empty

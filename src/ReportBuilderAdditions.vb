@@ -29,15 +29,6 @@ Partial Module ReportBuilder
     Public RunMode As Integer
     Public SheetReady As Integer
     Public shts As Integer
-    ' The open company's folder under the name MainForm4's report actions read.
-    Public Property SourceFolder As String
-        Get
-            Return CurrentFolder
-        End Get
-        Set(value As String)
-            CurrentFolder = value
-        End Set
-    End Property
     Public SourceMode As String
     Public SyncChoice As Integer
     Public TaskNumber As Integer
@@ -196,15 +187,6 @@ Partial Module ReportBuilder
     Public SettingsChanged As Integer
     Public SibsFile As String
     Public SibsFileType As String
-    ' The open company's folder under the name the pool grid (MainForm14) loads records from.
-    Public Property SourcePath As String
-        Get
-            Return CurrentFolder
-        End Get
-        Set(value As String)
-            CurrentFolder = value
-        End Set
-    End Property
     Public SourceValues(,) As Double
     Public StatusColumnIndex As Integer
     Public StatusFilePath As String

@@ -245,7 +245,7 @@ Public Class StartTests
                 Assert.True(home.IsDisposed)
                 Assert.Equal(1, ReportBuilder.GlobalExit)
                 Assert.True(MainForm.GetInstance().Visible)
-                Assert.Equal(Path.Combine(data.Root, "CompanyA") & StringTable.GetString(1771165662), ReportBuilder.SelectedFolder)
+                Assert.Equal(Path.Combine(data.Root, "CompanyA") & StringTable.GetString(1771165662), ReportBuilder.CurrentFolder)
             Finally
                 host.Close()
             End Try
