@@ -320,7 +320,7 @@ Partial Public NotInheritable Class ExportForm3
 
         If BoldHeadersCheck.CheckState = CheckState.Checked Then
             If GetVerbose.Checked Then
-                ReportForm.GetInstance().SaveReportAs(Nothing, New EventArgs())
+                ReportForm.GetInstance().SaveWorkbookClick(Nothing, New EventArgs())
                 ReportForm.SetInstance(Nothing)
             Else
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
@@ -336,9 +336,9 @@ Partial Public NotInheritable Class ExportForm3
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771094181) & Convert.ToString(CInt(GetNotify.CheckState)))
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
                 MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, New EventArgs())
-                ReportForm.GetInstance().PrintReport(Nothing, New EventArgs())
+                ReportForm.GetInstance().PrintEachSheet(Nothing, New EventArgs())
                 System.Windows.Forms.Application.DoEvents()
-                ReportForm.GetInstance().CloseReport(Nothing, New EventArgs())
+                ReportForm.GetInstance().Close()
             End If
         End If
 

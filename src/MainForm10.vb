@@ -1133,9 +1133,9 @@ ErrorHandler:
             Calculator.dxc().dxd(Nothing, Nothing)
             Application.DoEvents()
         End If
-        MainForm7.GetInstance().ban(Nothing, Nothing)
+        MainForm7.GetInstance().GenerateReport(Nothing, Nothing)
         Application.DoEvents()
-        ReportForm.GetInstance().aey(Nothing, New System.EventArgs())
+        ReportForm.GetInstance().BuildReport(Nothing, New System.EventArgs())
     End Sub
 
     ''' <summary>

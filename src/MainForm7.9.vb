@@ -54,13 +54,4 @@ Partial Public NotInheritable Class MainForm7
         End Get
     End Property
 
-    ' One step of a multi-pass run (ReportForm3, MainForm10): rebuild this form's report.
-    Public Sub ProcessData(ByVal sender As Object, ByVal e As System.EventArgs)
-        GenerateReport(sender, e)
-    End Sub
-
-    Public Sub ban(ByVal sender As Object, ByVal e As System.EventArgs)
-        GenerateReport(sender, e)
-    End Sub
-
 End Class

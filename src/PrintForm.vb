@@ -232,7 +232,7 @@ Partial Public NotInheritable Class PrintForm
 
         If ArchiveToggle.CheckState = System.Windows.Forms.CheckState.Checked Then
             If CompactToggle.Checked Then
-                ReportForm.GetInstance().SaveReport(Nothing, New EventArgs())
+                ReportForm.GetInstance().SaveWorkbookClick(Nothing, New EventArgs())
                 ReportForm.SetInstance(Nothing)
             Else
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
@@ -248,9 +248,9 @@ Partial Public NotInheritable Class PrintForm
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771094181) & Convert.ToString(ExportToggle.CheckState))
                 PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771166221))
                 MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, New EventArgs())
-                ReportForm.GetInstance().PrintReport(Nothing, New EventArgs())
+                ReportForm.GetInstance().PrintEachSheet(Nothing, New EventArgs())
                 System.Windows.Forms.Application.DoEvents()
-                ReportForm.GetInstance().CloseReport(Nothing, New EventArgs())
+                ReportForm.GetInstance().Close()
             End If
         End If
 

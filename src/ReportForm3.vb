@@ -396,8 +396,8 @@ ErrHand:
                 Else
                     Calculator.GetInstance().RunNextPass(Nothing, New System.EventArgs())
                 End If
-                MainForm7.GetInstance().ProcessData(Nothing, New System.EventArgs())
-                ReportForm.GetInstance().CreateReport(Nothing, New System.EventArgs())
+                MainForm7.GetInstance().GenerateReport(Nothing, New System.EventArgs())
+                ReportForm.GetInstance().BuildReport(Nothing, New System.EventArgs())
             Next
             ' The forms are closed and released only when every round succeeds. After an exception
             ' they stay open.
