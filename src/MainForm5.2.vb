@@ -11,13 +11,15 @@ Partial Public NotInheritable Class MainForm5
         Dim item, period As Integer
         WorkbookHost.ActiveSheetIndex = 1
         WorkbookHost.SetFormattedCell(1, 1, ReportBuilder.ReportName)
+        For period = 1 To ReportBuilder.CurrentIndex
+            WorkbookHost.SetFormattedCell(period + 7, 2, ReportBuilder.InputLines(period))
+        Next period
         For item = 1 To ReportBuilder.ItemCount
             If Len(ReportBuilder.ItemTexts(item)) Then
                 ReportBuilder.ActiveIndex = item
                 ReportBuilder.LoadRecords()
                 WorkbookHost.SetFormattedCell(7, item + 2, Trim(ReportBuilder.ItemTexts(item)))
                 For period = 1 To ReportBuilder.CurrentIndex
-                    WorkbookHost.SetFormattedCell(period + 7, 2, ReportBuilder.InputLines(period))
                     WorkbookHost(period + 7, item + 2) = ReportBuilder.Balances(period)
                 Next period
             End If
