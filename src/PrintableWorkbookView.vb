@@ -302,10 +302,11 @@ Public NotInheritable Class PrintableWorkbookView
 	Public Function UnsupportedFlag2() As Boolean
 		Return False
 	End Function
+	' With no cell given: the selection's address, which its callers make the print area.
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Overloads Property CellText(Optional ByVal Row As Integer = 0, Optional ByVal Col As Integer = 0) As String
 		Get
 			If Row > 0 Then Return CurrentSheet.Cells(Row - 1, Col - 1).Text
-			Return SelectedRange.Text
+			Return SelectedRange.Address
 		End Get
 		Set(ByVal Value As String)
 		End Set

@@ -98,7 +98,7 @@ Public Class ReportWindowTests
     End Sub
 
     ' J15: the trial-balance window, opened for a period through the chooser, shows each pool's book balance and
-    ' stored layer total; its RunButton rescales every pool's stored layers (running totals) to the book balance
+    ' stored layer total (a start period of 0 is taken as 1), and its print covers the sheet; its RunButton rescales every pool's stored layers (running totals) to the book balance
     ' (totals 550..700 against a balance of 1400 are doubled). Its Save menu stops at the dialog's filter, a hidden string.
     <Fact>
     Public Sub TrialBalanceShowsAndRescalesTheLayers()
@@ -110,7 +110,9 @@ Public Class ReportWindowTests
                 For p As Integer = 1 To 4
                     ReportBuilder.Denominators(p) = CompanyData.Balance(1, p) / 2
                 Next
+                ReportBuilder.ItemGroups(1) = 0     ' as on the running program (the period section is not read)
                 ReportBuilder.SaveRecords()
+                ReportBuilder.ItemGroups(1) = 0
                 MainForm4.GetInstance().ReportButton4.PerformClick()
                 Application.DoEvents()
                 ChoiceForm.GetInstance().ConfirmButton.PerformClick()
@@ -120,6 +122,14 @@ Public Class ReportWindowTests
                 Assert.Equal("POOL 1", report.WorkbookPanel.GetCellValueText(5, 2))
                 Assert.Equal(CompanyData.Balance(1, 4), report.WorkbookPanel(5, 3))
                 Assert.Equal(CompanyData.Balance(1, 4) / 2, report.WorkbookPanel(5, 4))
+                closer.AcceptDialogs = True
+                report.ReloadButton.PerformClick()
+                Application.DoEvents()
+                Assert.Equal("$A$1:$H$7", report.WorkbookPanel.PrintArea())
+                closer.AcceptDialogs = True
+                report.ReloadButton.PerformClick()
+                Application.DoEvents()
+                Assert.Equal("$A$1:$H$7", report.WorkbookPanel.PrintArea())
                 report.RunButton.PerformClick()
                 Application.DoEvents()
                 ReportBuilder.ActiveIndex = 1
