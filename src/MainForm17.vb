@@ -305,7 +305,7 @@ Public NotInheritable Class MainForm17
         SheetView.CenterHeader = String.Empty
         SheetView.CenterFooter = String.Empty
 
-        SheetView.SelectRange(1, 1, ROW_COUNT, 7)
+        SheetView.SelectRange(1, 1, ROW_COUNT + 1, 7)
         SheetView.PrintArea(SheetView.CellText)
         SheetView.SetFitToPages(400, True, 1, 1)
         SheetView.SelectRange(1, 1, 1, 1)

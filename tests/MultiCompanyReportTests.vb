@@ -82,7 +82,7 @@ Public Class MultiCompanyReportTests
         Assert.True(ReportForm.GetInstance().Visible)
     End Sub
 
-    ' J19: the companies chosen in step 1 (MainForm) are listed by step 2 (MainForm17), one row each.
+    ' J19: the companies chosen in step 1 (MainForm) are listed by step 2 (MainForm17), one row each, all in its print area.
     <Fact>
     Public Sub J19_DispatchSelectionsListsTheCompaniesChosenInStepOne()
         MainForm12.GetInstance().ContinueMenuItem.PerformClick()
@@ -94,6 +94,7 @@ Public Class MultiCompanyReportTests
         Assert.Equal("STILL_REMAINS", selections.SheetView.GetCellText(2, 7))
         Assert.True(String.IsNullOrEmpty(selections.SheetView.GetCellText(3, 1)))
         Assert.Equal(4, ReportBuilder.PageIndexes(0))
+        Assert.Equal("$A$1:$G$2", selections.SheetView.PrintArea())     ' the print covers the header and every company row
     End Sub
 
     ' J20 (and the other branch of J19's Home): role 0 goes to the report preview, any other role to ReportForm2.
