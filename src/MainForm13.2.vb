@@ -38,13 +38,12 @@ Partial Public NotInheritable Class MainForm13
         On Error GoTo ErrorCatch
 
         LoadRecords()
-        Dim first As Integer = If(ItemGroups(ActiveIndex) <= 0 Or ItemGroups(ActiveIndex) > 100, 1, ItemGroups(ActiveIndex))
         ViewHost.ActiveWorksheet.Cells.Clear()
         ViewHost.SetFormattedCell(1, 1, ReportName)
-        ViewHost.SetFormattedCell(2, 1, StringTable.GetString(1771297890) & InputLines(first) & StringTable.GetString(1771297862) & InputLines(CurrentIndex) & StringTable.GetString(1771298208))
+        ViewHost.SetFormattedCell(2, 1, StringTable.GetString(1771297890) & InputLines(FirstPeriod(ActiveIndex)) & StringTable.GetString(1771297862) & InputLines(CurrentIndex) & StringTable.GetString(1771298208))
         ViewHost.SetFormattedCell(3, 1, StringTable.GetString(1771079160) & LTrim(Str(ActiveIndex)))
         ViewHost.SetFormattedCell(3, 2, Trim(ItemTexts(ActiveIndex)))
-        For L = first To CurrentIndex
+        For L = FirstPeriod(ActiveIndex) To CurrentIndex
             ViewHost.SetFormattedCell(R, 1, InputLines(L))
             ViewHost(R, 2) = Balances(L)
             ViewHost(R, 3) = RateFactors(L)

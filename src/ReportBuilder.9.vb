@@ -402,6 +402,15 @@ LoadRecordsError:
 	End Sub
 
 	''' <summary>
+	''' The item's first period for the report builders: its ItemGroups entry, taken as 1 when outside
+	''' 1 to 100 (WriteReport's rule), without writing it back, since LoadRecords and SaveRecords lay the
+	''' records out from ItemGroups.
+	''' </summary>
+	Function FirstPeriod(ByVal item As Integer) As Integer
+		Return If(ItemGroups(item) <= 0 Or ItemGroups(item) > 100, 1, ItemGroups(item))
+	End Function
+
+	''' <summary>
 	''' Builds a format pattern sized to the value and returns the formatted text with a leading "0"
 	''' character and leading spaces removed.
 	''' </summary>

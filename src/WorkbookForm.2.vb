@@ -23,7 +23,7 @@ Partial Public NotInheritable Class WorkbookForm
                 WorkbookHost(row, 3) = ReportBuilder.Balances(period)
                 WorkbookHost(row, 4) = ReportBuilder.RateFactors(period)
                 WorkbookHost(row, 5) = ReportBuilder.Denominators(period)
-                For layer = If(ReportBuilder.ItemGroups(item) <= 0 Or ReportBuilder.ItemGroups(item) > 100, 1, ReportBuilder.ItemGroups(item)) To period
+                For layer = ReportBuilder.FirstPeriod(item) To period
                     row = row + 1
                     WorkbookHost.SetFormattedCell(row, 2, ReportBuilder.InputLines(layer))
                     WorkbookHost(row, 3) = ReportBuilder.Activities(layer)

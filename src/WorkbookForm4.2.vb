@@ -25,7 +25,7 @@ Partial Public NotInheritable Class WorkbookForm4
                 WorkbookPanel.SetFormattedCell(item + 4, 2, Trim(ReportBuilder.ItemTexts(item)))
                 WorkbookPanel(item + 4, 3) = ReportBuilder.Balances(period)
                 WorkbookPanel(item + 4, 4) = ReportBuilder.Denominators(period)
-                For layer = If(ReportBuilder.ItemGroups(item) <= 0 Or ReportBuilder.ItemGroups(item) > 100, 1, ReportBuilder.ItemGroups(item)) To period
+                For layer = ReportBuilder.FirstPeriod(item) To period
                     WorkbookPanel(item + 4, layer + 4) = ReportBuilder.Activities(layer)
                 Next layer
             End If
