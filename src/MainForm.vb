@@ -62,7 +62,7 @@ Public NotInheritable Class MainForm
     Private Sub NextButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles NextButton.Click
         ' Clears the previous selection on every attempt, even one that is rejected. Indexes run
         ' from 0 to 200.
-        ReDim ReportBuilder.SelectedPrefixes(200)
+        ReDim ReportBuilder.EntryNames(200)
         ' Only category nodes (those with children) past index 0 are accepted. A click on a leaf
         ' shows the message instead.
         If ReportTree.GetSelectedIndex() >= 1 AndAlso ReportTree.HasChildNodes(ReportTree.GetSelectedIndex()) Then
@@ -149,7 +149,7 @@ LAT02:
                         C = Len(ReportBuilder.GetBuffer()(A1))
 
                         If Strings.Left(a3, C) = ReportBuilder.GetBuffer()(A1) Then
-                            ReportBuilder.SelectedPrefixes(d) = ReportBuilder.GetBuffer()(A1) & StringTable.GetString(1771165662)
+                            ReportBuilder.EntryNames(d) = ReportBuilder.GetBuffer()(A1) & StringTable.GetString(1771165662)
                             d = d + 1
                             GoTo LAT02
                         End If

@@ -173,15 +173,6 @@ Partial Module ReportBuilder
     Public SaveFileName As String
     Public SaveFlag As Integer
     Public SecondaryContactFlag As Integer
-    ' The companies chosen in MainForm (step 1) are the entries MainForm17 (step 2) lists.
-    Public Property SelectedPrefixes() As String()
-        Get
-            Return EntryNames
-        End Get
-        Set(value As String())
-            EntryNames = value
-        End Set
-    End Property
     Public sEncodedCodeTrial As String
     Public sEncodedTrialStart As String
     Public SettingsChanged As Integer

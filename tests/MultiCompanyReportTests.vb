@@ -87,8 +87,8 @@ Public Class MultiCompanyReportTests
     Public Sub J19_DispatchSelectionsListsTheCompaniesChosenInStepOne()
         MainForm12.GetInstance().ContinueMenuItem.PerformClick()
         Assert.True(MainForm.GetInstance().Visible)
-        ReDim ReportBuilder.SelectedPrefixes(200)   ' as MainForm's Next does, then one chosen company
-        ReportBuilder.SelectedPrefixes(0) = basePath
+        ReDim ReportBuilder.EntryNames(200)   ' as MainForm's Next does, then one chosen company
+        ReportBuilder.EntryNames(0) = basePath
         Dim selections As MainForm17 = MainForm17.GetInstance()
         Assert.Equal(CompanyData.CompanyName, selections.SheetView.GetCellText(2, 1))
         Assert.Equal("STILL_REMAINS", selections.SheetView.GetCellText(2, 7))
@@ -100,7 +100,7 @@ Public Class MultiCompanyReportTests
     ' J20 (and the other branch of J19's Home): role 0 goes to the report preview, any other role to ReportForm2.
     <Fact>
     Public Sub J20_HomeOpensThePreviewForRoleZeroAndTheCompanyReportOtherwise()
-        ReportBuilder.SelectedPrefixes(0) = basePath
+        ReportBuilder.EntryNames(0) = basePath
         ReportBuilder.UserRole = 0
         MainForm17.GetInstance().Show()
         MainForm17.GetInstance().HomeButton.PerformClick()
