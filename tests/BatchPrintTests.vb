@@ -4,25 +4,11 @@ Imports Xunit
 ''' <summary>Job J21: the batch "print / save all reports" run, in its two variants (PrintForm and ExportForm3),
 ''' and the company report ReportForm2 that both run.</summary>
 Public Class BatchPrintTests
-    Implements IDisposable
-
-    Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "lifo" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly closer As New DialogCloser() With {.AcceptDialogs = True}
-    Private ReadOnly basePath As String
+    Inherits CompanyFixture
 
     Public Sub New()
-        Directory.CreateDirectory(root)
-        ChDir(root)
-        basePath = CompanyData.Create(root)
+        closer.AcceptDialogs = True
         closer.SaveFolder = root
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is AppHost).ToList()
-            f.Dispose()
-        Next
-        AppHost.GetInstance().Dispose()
-        closer.Dispose()
     End Sub
 
     Private Shared Function Box(ByVal form As Form, ByVal name As String) As CheckBox

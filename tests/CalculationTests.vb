@@ -7,25 +7,13 @@ Public Class CalculationTests
         Return StringTable.GetString(id)
     End Function
 
-    ''' <summary>Shows the host and the work panel of a fixture company, as J4 leaves them.</summary>
-    Private Shared Function OpenCompany(ByVal data As DataFolder) As String
-        AppHost.GetInstance().Show()
-        Application.DoEvents()
-        Dim folder As String = CompanyData.Create(data.Root)
-        MainForm4.GetInstance().Show()
-        Application.DoEvents()
-        ' The panel's first activation reloads the data file, whose periods the fixture sets after loading.
-        CompanyData.Load(folder)
-        Return folder
-    End Function
-
     ' J9: the run lists the price-index publications found beside the company in the calculator's master sheet.
     <Fact>
     Public Sub RunButtonListsThePriceIndexFilesInTheCalculator()
         Using data As New DataFolder(), closer As New DialogCloser()
             Try
                 ' BasePath is the company folder joined with the separator token, as the home tree's Start builds it.
-                Dim basePath As String = OpenCompany(data)
+                Dim basePath As String = CompanyData.Open(data.Root)
                 File.WriteAllText(basePath & "LIFO" & Token(1771142001), "")
                 File.WriteAllText(basePath & "LIFO 2023" & Token(1771158524) & Token(1771142001), "")
                 File.WriteAllLines(basePath & "LIFO .qxt", {"JAN".PadRight(9) & "2023 " & "100.5".PadRight(12) & "1.0500"})
@@ -52,7 +40,7 @@ Public Class CalculationTests
     Public Sub RunStopsForAnAllZeroItemAndOutsideLifoMode()
         Using data As New DataFolder(), closer As New DialogCloser() With {.PressDefault = True}
             Try
-                OpenCompany(data)
+                CompanyData.Open(data.Root)
                 ReportBuilder.ActiveIndex = 2
                 ReportBuilder.LoadRecords()
                 For p As Integer = 1 To ReportBuilder.CurrentIndex
@@ -87,7 +75,7 @@ Public Class CalculationTests
     Public Sub PoolGridShowsEachPoolsBalancesForTheChosenPeriod()
         Using data As New DataFolder(), closer As New DialogCloser()
             Try
-                OpenCompany(data)
+                CompanyData.Open(data.Root)
                 MainForm4.GetInstance().EighthButton.PerformClick()
                 Application.DoEvents()
                 ChoiceForm.GetInstance().ConfirmButton.PerformClick()

@@ -70,6 +70,18 @@ Public Module CompanyData
         Return folder
     End Function
 
+    ''' <summary>Shows the host and the work panel of a fixture company in root, as J4 leaves them; returns its BasePath.</summary>
+    Public Function Open(ByVal root As String) As String
+        AppHost.GetInstance().Show()
+        Application.DoEvents()
+        Dim folder As String = Create(root)
+        MainForm4.GetInstance().Show()
+        Application.DoEvents()
+        ' The panel's first activation reloads the data file, whose periods the fixture sets after loading.
+        Load(folder)
+        Return folder
+    End Function
+
     ''' <summary>Shows the MDI host when it is not up: its Load opens the access log the loader writes to (a file
     ''' number belongs to the assembly that opened it, so a test cannot open the log for the program).</summary>
     Public Sub EnsureHost()
@@ -92,3 +104,27 @@ Public Module CompanyData
         Next
     End Sub
 End Module
+
+''' <summary>Test base: the fixture company in a new temp root, made the current directory; disposing closes every
+''' form and the host.</summary>
+Public MustInherit Class CompanyFixture
+    Implements IDisposable
+
+    Protected ReadOnly root As String = Path.Combine(Path.GetTempPath(), "lifo" & Guid.NewGuid().ToString("N"))
+    Protected ReadOnly closer As New DialogCloser()
+    Protected ReadOnly basePath As String
+
+    Protected Sub New()
+        Directory.CreateDirectory(root)
+        ChDir(root)
+        basePath = CompanyData.Create(root)
+    End Sub
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is AppHost).ToList()
+            f.Dispose()
+        Next
+        AppHost.GetInstance().Dispose()
+        closer.Dispose()
+    End Sub
+End Class

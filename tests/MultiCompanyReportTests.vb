@@ -4,24 +4,10 @@ Imports Xunit
 ''' <summary>Jobs J16-J20: the multi-company LIFO report, the final report's multi-pass run, the company status
 ''' report, the multi-company selection ("Dispatch Selections") and the report preview.</summary>
 Public Class MultiCompanyReportTests
-    Implements IDisposable
+    Inherits CompanyFixture
 
-    Private ReadOnly root As String = Path.Combine(Path.GetTempPath(), "lifo" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly closer As New DialogCloser()
-    Private ReadOnly basePath As String
-
-    Public Sub New()
-        Directory.CreateDirectory(root)
-        ChDir(root)
-        basePath = CompanyData.Create(root)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) Not TypeOf x Is AppHost).ToList()
-            f.Dispose()
-        Next
-        AppHost.GetInstance().Dispose()
-        closer.Dispose()
+    Public Overrides Sub Dispose()
+        MyBase.Dispose()
         ReportBuilder.UserRole = 0
         ' The reports leave the report mode on (only labels are written then); the next test starts as a new session.
         ReportBuilder.ReportMode = 0

@@ -6,13 +6,7 @@ Public Class ReportWindowTests
 
     ''' <summary>Shows the host and the work panel of a fixture company; saves go to the data root (the last save folder).</summary>
     Private Shared Sub OpenCompany(ByVal data As DataFolder)
-        AppHost.GetInstance().Show()
-        Application.DoEvents()
-        Dim folder As String = CompanyData.Create(data.Root)
-        MainForm4.GetInstance().Show()
-        Application.DoEvents()
-        ' The panel's first activation reloads the data file, whose periods the fixture sets after loading.
-        CompanyData.Load(folder)
+        CompanyData.Open(data.Root)
         ReportBuilder.LastSaveDirectory = data.Root & Path.DirectorySeparatorChar
         ReportBuilder.LastPath = data.Root & Path.DirectorySeparatorChar
     End Sub
