@@ -48,14 +48,15 @@ Public NotInheritable Class ChoiceForm
         On Error GoTo err_order
 
         index = ReportBuilder.CurrentIndex
-        ' Searches from the newest entry down, matching each entry as a prefix of the combo text,
-        ' so the preselected entry still matches despite its added suffix. The first match from
-        ' the top wins, and an empty entry matches any text.
+        ReportBuilder.SelectedIndex = 0L
+        ' Searches from the newest entry down, matching the combo text against each entry exactly,
+        ' and the current entry also with its added suffix, so the preselected entry still matches.
+        ' The first match from the top wins.
         While index >= 1L
 
             entryLength = Len(ReportBuilder.InputLines(index))
 
-            If ReportBuilder.InputLines(index) = Strings.Left(Me.ComboBoxPATIENT_LIST.Text, entryLength) Then
+            If (Me.ComboBoxPATIENT_LIST.Text = ReportBuilder.InputLines(index)) OrElse ((index = ReportBuilder.CurrentIndex) AndAlso (Me.ComboBoxPATIENT_LIST.Text = ReportBuilder.InputLines(index) + StringTable.GetString(1771121592))) Then
                 ReportBuilder.SelectedIndex = index
                 Exit While
             End If
@@ -63,9 +64,8 @@ Public NotInheritable Class ChoiceForm
             index -= 1L
         End While
 
-        ' SelectedIndex is not cleared before the search, so if nothing matches, an earlier
-        ' in-range value stays. Only zero, negative or too-high values fall back to the current
-        ' entry.
+        ' SelectedIndex is cleared before the search, so if nothing matches, it stays zero. Only
+        ' zero, negative or too-high values fall back to the current entry.
         If (ReportBuilder.SelectedIndex <= 0L) Or (ReportBuilder.SelectedIndex > ReportBuilder.CurrentIndex) Then ReportBuilder.SelectedIndex = ReportBuilder.CurrentIndex
         ' Any other action value opens nothing but still logs and closes.
         Select Case ReportBuilder.PendingAction
