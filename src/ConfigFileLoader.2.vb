@@ -290,6 +290,7 @@ Partial Public Module ConfigFileLoader
 WriteReportFile_Error:
         ' Any failure sets ErrorFlag to 1; this module only ever sets it and never clears it.
         ErrorFlag = 1
+        FileClose(ReportBuilder.FileHandle)
     End Sub
 
     Public Sub ScanFolder(ByVal vDIR As String)
@@ -334,6 +335,7 @@ WriteReportFile_Error:
 ' This is reached on success as well as on error. So the drive and folder are always reset to
 ' DefaultFolder when it exists, except after the over-limit exit above.
 ScanFolder_Error:
+        If Err.Number <> 0 Then ErrorFlag = 1
         If (ReportBuilder.FileOrDirectoryExists(DefaultFolder)) Then
             ChDrive(DefaultFolder)
             ChDir(DefaultFolder)
@@ -459,15 +461,20 @@ BuildWorkbook_Exit:
                 Exit For
             End If
         Next row
+        ' Blank rows clear ItemTexts by sheet row, not by item number, before any numbered row is
+        ' loaded.
+        For row = 2 To MainForm16.GetInstance().ReportView.RowLimit
+            If Len(Trim(MainForm16.GetInstance().ReportView.GetCellValueText(row, 1))) = 0 Then
+                ReportBuilder.ItemTexts(row) = ""
+            End If
+        Next row
         ' A row with a number in column 1 stores its column 2 text under that number, so rows may
         ' appear in any order. A non-numeric entry makes CInt raise, and there is no handler here.
         For row = 2 To MainForm16.GetInstance().ReportView.RowLimit
             If Len(Trim(MainForm16.GetInstance().ReportView.GetCellValueText(row, 1))) = 0 Then
-                ' Blank rows clear ItemTexts by sheet row, not by item number. SelectedCount ends
-                ' as the count of blank rows from row 2 on.
+                ' SelectedCount ends as the count of blank rows from row 2 on.
                 emptyCount = emptyCount + 1
                 ReportBuilder.SelectedCount = emptyCount
-                ReportBuilder.ItemTexts(row) = ""
             Else
                 itemIndex = CInt(MainForm16.GetInstance().ReportView(row, 1))
                 ReportBuilder.ItemTexts(itemIndex) = MainForm16.GetInstance().ReportView.GetCellValueText(row, 2)
@@ -540,6 +547,7 @@ BuildWorkbook_Exit:
 
 WriteListFile_Error:
         ErrorFlag = 1
+        FileClose(ReportBuilder.FileHandle)
     End Sub
 
     Public Sub ReadListFile()
