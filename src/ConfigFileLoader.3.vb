@@ -419,7 +419,7 @@ Partial Public Module ConfigFileLoader
         End If
         ' The year is read from the last four characters of each line. The message is only a
         ' warning and loading goes on. A blank next line gives Val("") = 0, which also raises it.
-        If Val(Right(ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1), 4)) < Val(Right(ReportBuilder.InputLines(ReportBuilder.CurrentIndex), 4)) Then
+        If ReportBuilder.CurrentIndex >= LBound(ReportBuilder.InputLines) AndAlso ReportBuilder.CurrentIndex < UBound(ReportBuilder.InputLines) AndAlso Val(Right(ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1), 4)) < Val(Right(ReportBuilder.InputLines(ReportBuilder.CurrentIndex), 4)) Then
             ReportBuilder.LineBreak = StringTable.GetText(1771174187)
             Dim pp As Int16 = 0
             Dim oo As String = StringTable.GetText(1771163855)
@@ -495,6 +495,7 @@ Partial Public Module ConfigFileLoader
         MessageBox.Show(ErrorMessage, "", MessageBoxButtons.OK)
 ' Reached only through On Error. Sets ErrorFlag for the caller and returns.
 L1:
+        FileClose(ReportBuilder.FileHandle)
         ErrorFlag = 1
         Exit Sub
         Resume Next
