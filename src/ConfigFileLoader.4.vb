@@ -11,6 +11,7 @@ Partial Module ConfigFileLoader
     Public Sub LoadSettingsFile()
         Dim In1 As String = String.Empty
         Dim We2 As String = String.Empty
+        Dim Op1 As Boolean = False
         ' A single handler covers the whole routine, including opening, reading and converting
         ' values.
         On Error GoTo LOADFILE_Error
@@ -26,8 +27,9 @@ Partial Module ConfigFileLoader
             ' reuses that field while this loop runs would redirect the reads.
             ReportBuilder.FileNumber = FreeFile()
             FileOpen(ReportBuilder.FileNumber, ReportBuilder.CurrentFileName, OpenMode.Input)
+            Op1 = (FileAttr(ReportBuilder.FileNumber) = OpenMode.Input)
             ' EOF is tested before each read, so an empty file runs the loop zero times.
-            Do Until EOF(ReportBuilder.FileNumber)
+            Do Until (Not Op1) OrElse EOF(ReportBuilder.FileNumber)
                 ' LineInput returns the line without its line terminator, so values do not carry a
                 ' trailing carriage return.
                 In1 = LineInput(ReportBuilder.FileNumber)
