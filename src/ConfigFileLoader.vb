@@ -31,6 +31,7 @@ Partial Module ConfigFileLoader
         If ReportBuilder.FileOrDirectoryExists(ReportPath) Then
             ReportBuilder.FileHandle = FreeFile()
             FileOpen(ReportBuilder.FileHandle, ReportPath, OpenMode.Input)
+            Try
             ' Do...Loop Until runs the body once before testing EOF. For an empty file, linex
             ' stays empty on that pass, so nothing is set.
             Do
@@ -78,7 +79,7 @@ Partial Module ConfigFileLoader
                             ReportBuilder.OptionA = 0
                         End If
                     End If
-                    If InStr(1, UCase(linex), StringTable.GetString(1771160966), CompareMethod.Binary) > 0 Then
+                    If InStr(1, UCase(linex), StringTable.GetString(1771160966), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
                         pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
                         y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
                         If InStr(1, UCase(y), StringTable.GetString(1771174005), CompareMethod.Binary) > 0 Then
@@ -87,7 +88,7 @@ Partial Module ConfigFileLoader
                             ReportBuilder.OptionB = 0
                         End If
                     End If
-                    If InStr(1, UCase(linex), StringTable.GetString(1771161066), CompareMethod.Binary) > 0 Then
+                    If InStr(1, UCase(linex), StringTable.GetString(1771161066), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
                         pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
                         y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
                         If InStr(1, UCase(y), StringTable.GetString(1771174005), CompareMethod.Binary) > 0 Then
@@ -342,7 +343,9 @@ Partial Module ConfigFileLoader
             Loop Until EOF(ReportBuilder.FileHandle)
             ' The handle is stored in ReportBuilder.FileHandle. It must be closed here before any
             ' other code reuses that field.
-            FileClose(ReportBuilder.FileHandle)
+            Finally
+                FileClose(ReportBuilder.FileHandle)
+            End Try
             ' A single level given alone becomes a one-level range. FirstLevel=3 with no LastLevel
             ' gives 3..3.
             If ReportBuilder.FirstLevel > 0 AndAlso ReportBuilder.LastLevel = 0 Then
