@@ -85,6 +85,7 @@ Public NotInheritable Class ControlLayoutRecorder
         Dim controlName As String = Nothing
 
         Try
+            controlName = control.Name
             PrintLine(ReportBuilder.LogFileNumber, cx.drh(1771273891) & controlName & cx.drh(1771273923) & control.FindForm().Name)
         Catch ex As Exception
         End Try
