@@ -155,7 +155,7 @@ Public NotInheritable Class DirectoryPickerForm
             DirectoryPickerForm.GetInstance().DirectoryList.Path = CurDir()
         Else
             If Not Strings.Right(temp_path_name, 1) = StringTable.drh(1771165662) Then
-                temp_file_name = DirectoryPickerForm.GetInstance().PathInput.Text & StringTable.drh(1771165662)
+                temp_file_name = temp_path_name & StringTable.drh(1771165662)
             Else
                 temp_file_name = temp_path_name
             End If
