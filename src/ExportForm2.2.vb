@@ -224,7 +224,7 @@ Partial Public NotInheritable Class ExportForm2
             ' The first name is kept when neither check passes, and SaveWorkbookAs writes to that
             ' name.
             If FileOrDirectoryExists(appmlname) = False Then
-                If FileOrDirectoryExists(StringTable.GetString(1771086925)) = True Then
+                If FileOrDirectoryExists(BasePath + StringTable.GetString(1771086925)) = True Then
                     appmlname = BasePath + StringTable.GetString(1771086925)
                 End If
             End If
@@ -299,6 +299,7 @@ SeTrror56:
         Dim ws2m5 As Integer = 0
 
         Spreadsheet.GetLock()
+        Try
         Dim wschm As IWorksheets = Spreadsheet.ActiveWorkbook.Worksheets()
         Dim wbs3 As IWorkbookSet = Spreadsheet.ActiveWorkbookSet
 
@@ -364,7 +365,9 @@ SeTrror56:
 
         ' Returns the view to sheet index 1 before the lock is released.
         Spreadsheet.ActiveSheetIndex = 1
-        Spreadsheet.ReleaseLock()
+        Finally
+            Spreadsheet.ReleaseLock()
+        End Try
     End Sub
 
     Private Sub InsertLogoPicture(ByRef wsmgot As SpreadsheetGear.Windows.Forms.WorkbookView)
