@@ -127,15 +127,14 @@ Partial Public NotInheritable Class ExportForm2
 
             ' When the path fails IsValidOutputPath, nothing is saved and no report files are
             ' written; only the message appears.
-            If IsValidOutputPath(SaveFileDialog1.FileName) = True Then
+            If IsValidOutputPath(SaveFileDialog1.FileName) = True AndAlso TrySaveWorkbook(CurrentWorkbook2, SaveFileDialog1.FileName) Then
 
-                CurrentWorkbook2.SaveAs(SaveFileDialog1.FileName, FileFormat.OpenXMLWorkbook)
 
-                ' Strings.Right takes the last indyI - 1 characters. For "ab!cd" the "!" is at 3,
+                ' Strings.Right takes the characters after the first "!". For "ab!cd" the "!" is at 3,
                 ' giving "cd".
                 If InStr(ReportBuilder.FullPath, "!") <> 0 Then
                     Dim indyI As Short = InStr(ReportBuilder.FullPath, "!")
-                    ReportBuilder.FileName = Strings.Right(ReportBuilder.FullPath, indyI - 1) & ".xml"
+                    ReportBuilder.FileName = Strings.Right(ReportBuilder.FullPath, Len(ReportBuilder.FullPath) - indyI) & ".xml"
                 Else
                     ReportBuilder.FileName = ReportBuilder.FullPath & ".xml"
                 End If
@@ -144,13 +143,13 @@ Partial Public NotInheritable Class ExportForm2
                     ReportBuilder.FileName = ReportBuilder.FileName.Replace(".xlsx", String.Empty)
                 End If
                 If InStr(ReportBuilder.FileName, ".") > 0 Then
-                    ReportBuilder.FileName = ReportBuilder.FileName.Replace(".", String.Empty)
+                    ReportBuilder.FileName = Strings.Left(ReportBuilder.FileName, Len(ReportBuilder.FileName) - 4).Replace(".", String.Empty) & ".xml"
                 End If
                 If InStr(ReportBuilder.FileName, ",") > 0 Then
                     ReportBuilder.FileName = ReportBuilder.FileName.Replace(",", String.Empty)
                 End If
                 If InStr(ReportBuilder.FileName, "&") > 0 Then
-                    ReportBuilder.FileName = ReportBuilder.FileName.Replace(".", String.Empty)
+                    ReportBuilder.FileName = ReportBuilder.FileName.Replace("&", String.Empty)
                 End If
 
                 ReportBuilder.WriteReport2()
@@ -288,7 +287,9 @@ ERROR_HANDLER:
 
             Dim MySheets2 As IWorkbook = Spreadsheet.ActiveWorkbook
 
-            MySheets2.SaveAs(SaveFileDialog1.FileName, FileFormat.OpenXMLWorkbook)
+            If Not TrySaveWorkbook(MySheets2, SaveFileDialog1.FileName) Then
+                MessageBox.Show("File could not be saved")
+            End If
 
         End If
 
@@ -359,7 +360,7 @@ ERROR_HANDLER:
         Dim rownum As Long = Spreadsheet.ActiveCell.Row + 1
 
         With Spreadsheet.ActiveWorksheet
-            .Cells(0, rownum - 1, 0, rownum - 1).EntireColumn.Delete()
+            .Cells(rownum - 1, 0, rownum - 1, 0).EntireRow.Delete()
         End With
     End Sub
 
@@ -441,7 +442,7 @@ ERROR_HANDLER:
     ''' <summary>
     ''' Searches header cells (5, 1) through (5, used column count), ignoring case, for COMMENT. On
     ''' a match it wraps and centers zero-based row 4 across the used columns, then calls Unlock on
-    ''' FunctionalWelcome.xls in BasePath.
+    ''' FunctionalWelcome.xls in BasePath, or in the working directory when only found there.
     ''' </summary>
     Private Sub WrapMatchingHeaders(ByVal sender As Object, ByVal e As EventArgs)
         Dim x As Short = 0
@@ -460,7 +461,7 @@ ERROR_HANDLER:
 
             Dim ReportName As String = ReportBuilder.BasePath & "FunctionalWelcome.xls" 'Default
 
-            If Not ReportBuilder.FileOrDirectoryExists(ReportName) AndAlso ReportBuilder.FileOrDirectoryExists("FunctionalWelcome.xls") Then ReportName = ReportBuilder.BasePath & "FunctionalWelcome.xls"
+            If Not ReportBuilder.FileOrDirectoryExists(ReportName) AndAlso ReportBuilder.FileOrDirectoryExists("FunctionalWelcome.xls") Then ReportName = "FunctionalWelcome.xls"
 
             Spreadsheet.Unlock(ReportName, ReportBuilder.StockFileRead)
 
@@ -477,7 +478,7 @@ ERROR_HANDLER:
         If ReportBuilder.WorkFlag = 0 Then
             CS = Spreadsheet.GetValue(3, 1)
             Dim indy As Short = InStr(CS, "ECS: ")
-            CS = Strings.Right(CS, Len(CS) - indy - 1)
+            CS = Strings.Right(CS, Len(CS) - indy - 4)
             ReportBuilder.CurrentKey = CS
         End If
         ' Work proceeds only when the key equals the input line after CurrentIndex. Otherwise the
@@ -539,15 +540,15 @@ ERROR_HANDLER:
             End If
 
             If ReportBuilder.ItemCount > 1 Then
-                ReportBuilder.CustArray(2) = Spreadsheet(i + 1, 6)
-                ReportBuilder.CustArray(1) = Spreadsheet(i + 1, 11)
+                ReportBuilder.CustArray(2) = Spreadsheet(i, 6)
+                ReportBuilder.CustArray(1) = Spreadsheet(i, 11)
             End If
 
             If ReportBuilder.CurrentKey = ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1) Then
-                ' FileName is cut at the first dot anywhere in FullPath, so "C:\r\ABC.xlsx" gives
+                ' FileName is cut at the last dot in FullPath, so "C:\r\ABC.xlsx" gives
                 ' "C:\r\ABC.xml".
-                If InStr(ReportBuilder.FullPath, ".") <> 0 Then
-                    Dim indyI As Short = InStr(ReportBuilder.FullPath, ".")
+                If InStrRev(ReportBuilder.FullPath, ".") <> 0 Then
+                    Dim indyI As Short = InStrRev(ReportBuilder.FullPath, ".")
                     ReportBuilder.FileName = Strings.Left(ReportBuilder.FullPath, indyI - 1) & ".xml"
                 ElseIf InStr(ReportBuilder.FullPath, ".xlsx") <> 0 Then
                     Dim indyI As Short = InStr(ReportBuilder.FullPath, ".xlsx")
@@ -560,13 +561,13 @@ ERROR_HANDLER:
                     ReportBuilder.FileName = ReportBuilder.FileName.Replace(".xlsx", String.Empty)
                 End If
                 If InStr(ReportBuilder.FileName, ".") > 0 Then
-                    ReportBuilder.FileName = ReportBuilder.FileName.Replace(".", String.Empty)
+                    ReportBuilder.FileName = Strings.Left(ReportBuilder.FileName, Len(ReportBuilder.FileName) - 4).Replace(".", String.Empty) & ".xml"
                 End If
                 If InStr(ReportBuilder.FileName, ",") > 0 Then
                     ReportBuilder.FileName = ReportBuilder.FileName.Replace(",", String.Empty)
                 End If
                 If InStr(ReportBuilder.FileName, "&") > 0 Then
-                    ReportBuilder.FileName = ReportBuilder.FileName.Replace(".", String.Empty)
+                    ReportBuilder.FileName = ReportBuilder.FileName.Replace("&", String.Empty)
                 End If
 
                 ReportBuilder.WriteReport2()
@@ -586,5 +587,15 @@ ERROR_HANDLER:
         ConfigFileLoader.ErrorFlag = 1
         Resume Next
     End Sub
+
+    Private Function TrySaveWorkbook(ByVal book As IWorkbook, ByVal fileName As String) As Boolean
+        Try
+            book.SaveAs(fileName, FileFormat.OpenXMLWorkbook)
+            Return True
+        Catch ex As Exception
+            ConfigFileLoader.ErrorFlag = 1
+            Return False
+        End Try
+    End Function
 
 End Class
