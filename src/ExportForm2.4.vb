@@ -154,7 +154,7 @@ next_fl_name:
         cnter = 1
         If place_cntr = 1 Then
             shts.AddBefore(shts(0))
-            Spreadsheet().ren_sheet(shts.Count - 1, "Suggestion")
+            Spreadsheet().ren_sheet(0, "Suggestion")
             Spreadsheet().ActiveWorksheet = shts("Suggestion")
             Spreadsheet().putdata(1, 1, "Ticket Nbrs for File Update")
             For tic_cntr = 1 To UBound(ReportBuilder.file_tics)
@@ -209,7 +209,7 @@ proc_err:
         Spreadsheet().GetLock()
         Dim trying_to As Double
         trying_to = Val(Spreadsheet().ActiveCell.Value)
-        If trying_to = 0 Then GoTo lskp
+        If trying_to = 0 Then Spreadsheet().ReleaseLock() : GoTo lskp
 
         Dim firsto As Long
         ' ActiveCell.Row and Column are zero-based, and the indexer used here is 1-based.
