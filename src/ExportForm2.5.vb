@@ -231,6 +231,8 @@ Partial Public NotInheritable Class ExportForm2
 
                             If ReportBuilder.HoldDis_ColM(11) > 0 Then ReportBuilder.HoldDis01(i, 11) = Spreadsheet().Cell_value_F(row_no3015, ReportBuilder.HoldDis_ColM(11))
 
+                            If ReportBuilder.HoldDis_ColM(12) > 0 Then ReportBuilder.HoldDis01(i, 12) = Spreadsheet().Cell_value_F(row_no3015, ReportBuilder.HoldDis_ColM(12))
+
                             If ReportBuilder.HoldDis_ColM(13) > 0 Then ReportBuilder.HoldDis01(i, 13) = Spreadsheet().Cell_value_F(row_no3015, ReportBuilder.HoldDis_ColM(13))
 
                             If ReportBuilder.HoldDis_ColM(14) > 0 Then ReportBuilder.HoldDis01(i, 14) = Spreadsheet().Cell_value_F(row_no3015, ReportBuilder.HoldDis_ColM(14))
@@ -284,7 +286,7 @@ Partial Public NotInheritable Class ExportForm2
 
             ' The search leaves the matching sheet active. The sections below still switch to it
             ' by name before reading.
-            For Student As Short = 0 To Spreadsheet().ActiveWorkbook.Sheets.Count
+            For Student As Short = 0 To Spreadsheet().ActiveWorkbook.Sheets.Count - 1
                 Spreadsheet().ActiveSheetNo = Student + 1
                 If UCase(Spreadsheet().ActiveSheet.Name) = My.Resources.F023 Then
                     ReportBuilder.ColM_InputF = 1
@@ -303,10 +305,9 @@ Partial Public NotInheritable Class ExportForm2
                         ' data-row count.
                         i = 0
                         For i = row_no3015 + 1 To Spreadsheet().ActiveWorksheet.UsedRange.RowCount
-                            ' The end-marker row is non-empty too, so it is stored as the last
-                            ' entry before the trim below. Entries start at index 1, and index 0
-                            ' stays unused.
-                            If Len(Spreadsheet().Cell_value_F(i, 1)) <> 0 Then
+                            ' The end-marker row is not stored as an entry. Entries start at
+                            ' index 1, and index 0 stays unused.
+                            If Len(Spreadsheet().Cell_value_F(i, 1)) <> 0 And InStr(UCase(Spreadsheet().Cell_value_F(i, 1)), My.Resources.F058) = 0 Then
                                 RZ_Row_No_ID = RZ_Row_No_ID + 1
                                 ReportBuilder.RZ_Row(RZ_Row_No_ID) = Trim(Spreadsheet().Cell_value_F(i, 1))
                             End If
@@ -328,7 +329,7 @@ Partial Public NotInheritable Class ExportForm2
                         NZ_Row_No_ID = 0
                         i = 0
                         For i = row_no3015 + 1 To Spreadsheet().ActiveWorksheet.UsedRange.RowCount
-                            If Len(Spreadsheet().Cell_value_F(i, 1)) <> 0 Then
+                            If Len(Spreadsheet().Cell_value_F(i, 1)) <> 0 And InStr(UCase(Spreadsheet().Cell_value_F(i, 1)), My.Resources.F060) = 0 Then
                                 NZ_Row_No_ID = NZ_Row_No_ID + 1
                                 ReportBuilder.NZ_Row(NZ_Row_No_ID) = Trim(Spreadsheet().Cell_value_F(i, 1))
                             End If
@@ -439,9 +440,9 @@ Partial Public NotInheritable Class ExportForm2
                         Next
                     End If
                 Next row_no3015
-                Spreadsheet().ActiveWorksheet = MyWhorkSheet.Item(Current_sh_Format)
 
             End If
+            Spreadsheet().ActiveWorksheet = MyWhorkSheet.Item(Current_sh_Format)
         End If
         ' Stops the normal path from running into the handler.
         Exit Sub
