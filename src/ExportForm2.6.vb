@@ -115,7 +115,9 @@ Partial Public NotInheritable Class ExportForm2
             If IsValidOutputPath(SaveFileDialog1.FileName) Then
                 Dim savedBook As IWorkbook = Spreadsheet.ActiveWorkbook
                 ' Excel8 is the Excel 97-2003 binary format.
+                On Error GoTo SaveFailed
                 savedBook.SaveAs(SaveFileDialog1.FileName, FileFormat.Excel8)
+                On Error GoTo UnexpectedError
                 If InStr(ReportBuilder.ExportFileName, StringTable.GetString(1771077148)) Then
                     ' FileName keeps only the text before the first marker. With the marker at
                     ' position 12, characters 1 to 11 are kept before the suffix is added.
@@ -155,7 +157,7 @@ Partial Public NotInheritable Class ExportForm2
         End If
         Spreadsheet.ReleaseLock()
         ' After a confirmed dialog, the form closes and its instance is cleared, even when the
-        ' path check failed or a step raised an error.
+        ' path check failed or a step other than the save raised an error.
         Me.Close()
         SetInstance(Nothing)
         Exit Sub
@@ -163,6 +165,12 @@ Partial Public NotInheritable Class ExportForm2
 UnexpectedError:
         ConfigFileLoader.ErrorFlag = 1
         Resume Next
+
+SaveFailed:
+        ConfigFileLoader.ErrorFlag = 1
+        Spreadsheet.ReleaseLock()
+        MsgBox(Err.Description)
+        Exit Sub
     End Sub
 
     Private Sub HandleBlankClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -201,7 +209,7 @@ UnexpectedError:
     Private Sub FormatSummaryRows(ByVal sender As Object, ByVal e As EventArgs)
         On Error GoTo UnexpectedError
         Spreadsheet.GetLock()
-        If Spreadsheet.ActiveWorksheet.Name = StringTable.GetString(1771094155) Or Spreadsheet.ActiveWorksheet.Name = StringTable.GetString(1771094168) Or Spreadsheet.ActiveWorksheet.Name = StringTable.GetString(1771081927) Then Exit Sub
+        If Spreadsheet.ActiveWorksheet.Name = StringTable.GetString(1771094155) Or Spreadsheet.ActiveWorksheet.Name = StringTable.GetString(1771094168) Or Spreadsheet.ActiveWorksheet.Name = StringTable.GetString(1771081927) Then Spreadsheet.ReleaseLock() : Exit Sub
         Dim rowIndex As Single = 0
         Dim headerRow As Short = 0
         Dim sourceColumn As Short = 0
@@ -276,6 +284,7 @@ UnexpectedError:
 
 UnexpectedError:
         ConfigFileLoader.ErrorFlag = 1
+        Spreadsheet.ReleaseLock()
     End Sub
 
     Private Sub InsertStatusColumn(ByVal sender As Object, ByVal e As EventArgs)
@@ -283,7 +292,7 @@ UnexpectedError:
         Dim columnIndex As Short
         Dim insertColumn As Short
         Spreadsheet.GetLock()
-        If Spreadsheet.ActiveWorksheet.Name <> StringTable.GetString(1771093352) And Spreadsheet.ActiveWorksheet.Name <> StringTable.GetString(1771090597) Then Exit Sub
+        If Spreadsheet.ActiveWorksheet.Name <> StringTable.GetString(1771093352) And Spreadsheet.ActiveWorksheet.Name <> StringTable.GetString(1771090597) Then Spreadsheet.ReleaseLock() : Exit Sub
         Dim rowIndex As Single = 0
         columnIndex = 0
         Dim headerRow As Short = 0
@@ -314,7 +323,7 @@ UnexpectedError:
         ' StatusColumnIndex were found at or left of it, so columns left of it keep their numbers.
         If insertColumn <> 0 Then
             Spreadsheet.ActiveWorksheet.Range(0, insertColumn - 1, 0, insertColumn - 1).EntireColumn.Insert()
-            Spreadsheet.SetColumnWidth(insertColumn - 1, 2500)
+            Spreadsheet.SetColumnWidth(insertColumn, 2500)
         End If
         statusColumn = insertColumn
         Spreadsheet.SetCellValue(headerRow, statusColumn, StringTable.GetString(1771074966))
@@ -328,7 +337,7 @@ UnexpectedError:
             If Len(Spreadsheet.GetCellText(rowIndex, keyColumn)) > 0 Then
                 ' This looks at the four columns just left of the status column. For status column
                 ' 10, it checks columns 9, 8, 7 and 6.
-                For columnIndex = statusColumn - 1 To statusColumn - 4 Step -1
+                For columnIndex = statusColumn - 1 To Math.Max(statusColumn - 4, 1) Step -1
                     If InStr(UCase(Spreadsheet.GetCellText(rowIndex, columnIndex)), StringTable.GetString(1771160698)) Then matchFlag = 1
                     If UCase(ReportBuilder.ValuationMethod) = StringTable.GetString(1771160698) AndAlso InStr(Spreadsheet.GetCellText(rowIndex, columnIndex), StringTable.GetString(1771146991)) Then matchFlag = 1
                     If ReportBuilder.StatusColumnIndex > 0 Then
@@ -350,6 +359,7 @@ UnexpectedError:
 
 UnexpectedError:
         ConfigFileLoader.ErrorFlag = 1
+        Spreadsheet.ReleaseLock()
     End Sub
 
     ''' <summary>
