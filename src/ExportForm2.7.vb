@@ -140,14 +140,18 @@ Partial Public NotInheritable Class ExportForm2
 
                     wbFile = Path.Combine(DirName, newFileName)
 
-                    SaveSheetAs(WS, wbFile)
+                    If WS IsNot Nothing Then
+                        SaveSheetAs(WS, wbFile)
+                    End If
 
                     ' The new file becomes the source, so the next export and version number start
                     ' from it, and the change is persisted straight away.
-                    ApplySourcePath(wbFile)
-                    Application.DoEvents()
-                    GetTextBox8().Text = drh(1771075210)
-                    GetTextBox8().Refresh()
+                    If WS IsNot Nothing AndAlso File.Exists(wbFile) Then
+                        ApplySourcePath(wbFile)
+                        Application.DoEvents()
+                        GetTextBox8().Text = drh(1771075210)
+                        GetTextBox8().Refresh()
+                    End If
 
                 End If
 
@@ -254,6 +258,8 @@ Partial Public NotInheritable Class ExportForm2
         Dim sheetName As String
         Dim wb As IWorkbook
         Dim buwb As IWorksheet
+        Dim wsLocked As Boolean = False
+        Dim buwbLocked As Boolean = False
 
         Try
 
@@ -265,7 +271,9 @@ Partial Public NotInheritable Class ExportForm2
             buwb = wb.Worksheets(drh(1771093352))
 
             ws.WorkbookSet.GetLock()
+            wsLocked = True
             buwb.WorkbookSet.GetLock()
+            buwbLocked = True
 
             rng.Copy(buwb.Cells(sheetName))
 
@@ -275,8 +283,8 @@ Partial Public NotInheritable Class ExportForm2
             MessageBox.Show(ex.Message)
 
         Finally
-            buwb.WorkbookSet.ReleaseLock()
-            ws.WorkbookSet.ReleaseLock()
+            If buwbLocked Then buwb.WorkbookSet.ReleaseLock()
+            If wsLocked Then ws.WorkbookSet.ReleaseLock()
         End Try
 
     End Function
