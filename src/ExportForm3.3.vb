@@ -98,6 +98,7 @@ L2:
             ' not printing fails.
             gw.GetLock()
             Dim printDoc As PrintDocument = CreatePrintDocument2(gw.ActiveWorkbook)
+            Using printDoc
             printDoc.PrinterSettings.PrinterName = ReportBuilder.UseInPrintsDefaultPrinterName
             ' With PrintToFile set, the driver writes its output to PrintFileName rather than
             ' sending it to the device.
@@ -107,6 +108,7 @@ L2:
             printDoc.PrinterSettings.PrintFileName = System.IO.Path.Combine(ReportBuilder.ExtraNote, fn + ".PCL6")
 
             printDoc.Print()
+            End Using
         Catch ex As Exception
             ' Errors are shown to the user rather than rethrown, so the caller continues as if
             ' printing finished.
