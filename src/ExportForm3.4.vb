@@ -15,8 +15,8 @@ Partial Public NotInheritable Class ExportForm3
         ' print or export call below receives it together with ExtraNote.
         ReportBuilder.IsEnabled = False
         ' Any runtime error jumps to ErrorHandler. The run continues only when ErrorMode equals
-        ' ResumeOnError. Otherwise the sub ends there, and the closing steps at the end (restoring
-        ' ReportKind, clearing IsRunning, closing the form) do not run.
+        ' ResumeOnError. Otherwise the error is shown and the closing steps (restoring
+        ' ReportKind, clearing IsRunning, closing the form) run there before the sub ends.
         On Error GoTo ErrorHandler
         ' ExtraNote is copied from the box before the check, so the folder tested is the one every
         ' print call below receives.
@@ -65,12 +65,11 @@ Partial Public NotInheritable Class ExportForm3
                 Dim activeBook As IWorkbook = MainForm5.GetInstance().WorkbookHost.ActiveWorkbook
                 Dim sheets As IWorksheets = activeBook.Worksheets
                 Dim wsi As IWorksheetWindowInfo = MainForm5.GetInstance().WorkbookHost.ActiveWorksheetWindowInfo
-                ' LastSheetIndex is Count - 1 and the loop reads sheets(sheetNumber - 1), so it
-                ' tests indices 0 to Count - 2. With 5 sheets it tests indices 0 to 3, and the
-                ' last sheet is reached only as the sheet after a match. With one sheet the loop
-                ' does not run.
+                ' LastSheetIndex is Count - 1 and the loop reads sheets(sheetNumber - 1) up to
+                ' LastSheetIndex + 1, so it tests indices 0 to Count - 1. With 5 sheets it tests
+                ' indices 0 to 4. With one sheet the loop runs once.
                 MainForm5.GetInstance().WorkbookHost.LastSheetIndex = sheets.Count - 1
-                For sheetNumber As Short = 1 To CShort(MainForm5.GetInstance().WorkbookHost.LastSheetIndex)
+                For sheetNumber As Short = 1 To CShort(MainForm5.GetInstance().WorkbookHost.LastSheetIndex + 1)
                     MainForm5.GetInstance().WorkbookHost.ActiveWorksheet = sheets(sheetNumber - 1)
                     ' A sheet is picked when its cell text at (3, 1) equals the current input
                     ' line. When CurrentIndex is 1 or less, the loop goes on after a match, so
@@ -79,10 +78,10 @@ Partial Public NotInheritable Class ExportForm3
                         MainForm5.GetInstance().WorkbookHost.ActiveSheetNumber = sheetNumber
                         MainForm5.GetInstance().WorkbookHost.SelectSheet(sheetNumber, True)
                         MainForm5.GetInstance().PrintAllSheets(ReportBuilder.IsEnabled, ReportBuilder.ExtraNote)
-                        ' When CurrentIndex is 2 or more, the sheet after the match is printed too
-                        ' and the search stops. Example: CurrentIndex 3 gives 3 - 1 = 2, which is
-                        ' greater than 0.
-                        If ReportBuilder.CurrentIndex - 1 > 0 Then
+                        ' When CurrentIndex is 2 or more and a sheet follows the match, that sheet
+                        ' is printed too and the search stops. Example: CurrentIndex 3 gives
+                        ' 3 - 1 = 2, which is greater than 0.
+                        If ReportBuilder.CurrentIndex - 1 > 0 And sheetNumber < sheets.Count Then
                             MainForm5.GetInstance().WorkbookHost.ActiveSheetNumber = sheetNumber + 1
                             MainForm5.GetInstance().WorkbookHost.SelectSheet(sheetNumber + 1, True)
                             MainForm5.GetInstance().PrintAllSheets(ReportBuilder.IsEnabled, ReportBuilder.ExtraNote)
@@ -271,15 +270,13 @@ Partial Public NotInheritable Class ExportForm3
                         Exit For
                     End If
                 Next
-            End If
-            ' These lines sit outside the Else above, so they also run when GetVerbose is checked.
-            ' In that case SheetCounter holds whatever an earlier loop or other code left in it.
+            ' These lines sit inside the Else above, so they run only when GetVerbose is unchecked.
             System.Windows.Forms.Application.DoEvents()
             ' The search loop leaves SheetCounter at the matching sheet, or at 10 when no name
-            ' matched. Only a match on sheets 1 to 8 passes this test, so a match on sheet 9 is
-            ' not printed.
-            If ConfigFileLoader.SheetCounter < 9 Then
+            ' matched. Only a match on sheets 1 to 9 passes this test.
+            If ConfigFileLoader.SheetCounter < 10 Then
                 ExportForm2.GetInstance().PrintActiveSheet(ReportBuilder.IsEnabled, ReportBuilder.ExtraNote)
+            End If
             End If
         End If
 
@@ -474,6 +471,15 @@ ErrorHandler:
         If ConfigFileLoader.ErrorMode = CInt(ConfigFileLoader.ResumeOnError) Then
             Resume Next
         End If
+        MessageBox.Show(Err.Description)
+        ReportBuilder.ReportKind = savedReportKind
+        ReportBuilder.PassNumber = 0
+        MainForm4.GetInstance().WindowState = FormWindowState.Maximized
+        ReportBuilder.IsRunning = 0
+        MainForm4.GetInstance().Show()
+        PrintForm.SetInstance(Nothing)
+        Close()
+        SetInstance(Nothing)
     End Sub
 
     ''' <summary>
