@@ -31,8 +31,9 @@ Public Module FormHelpers
             font = GetDefaultFont()
         End If
 
-        Dim copy As Font = CType(font.Clone(), Font)
-        Return New Font(familyName, copy.Size, copy.Style)
+        Using copy As Font = CType(font.Clone(), Font)
+            Return New Font(familyName, copy.Size, copy.Style)
+        End Using
     End Function
 
     ''' <summary>
@@ -50,8 +51,9 @@ Public Module FormHelpers
             size = font.Size
         End If
 
-        Dim copy As Font = CType(font.Clone(), Font)
-        Return New Font(copy.FontFamily, size)
+        Using copy As Font = CType(font.Clone(), Font)
+            Return New Font(copy.FontFamily, size, copy.Style)
+        End Using
     End Function
 
     ''' <summary>
@@ -164,7 +166,7 @@ Public Module FormHelpers
             If Not obj Is Nothing AndAlso TypeOf (obj) Is ControlTag Then
                 '如果已经有ControlTag只改值
                 Dim tag As ControlTag = CType(obj, ControlTag)
-                tag.SetIndex(CInt(value.ehb))
+                tag.SetIndex(Integer.Parse(CStr(value)))
                 items(index) = tag
             Else
                 ' The item's current text is kept as the tag's text, and a Nothing item becomes an
