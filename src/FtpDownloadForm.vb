@@ -32,7 +32,7 @@ Public NotInheritable Class FtpDownloadForm
 
         request.Credentials = New NetworkCredential("anonymous", "test")
 
-        request.Method = WebRequestMethods.Ftp.DeleteFile
+        request.Method = WebRequestMethods.Ftp.UploadFile
 
         Dim responseStream As Stream
 
@@ -64,7 +64,7 @@ Public NotInheritable Class FtpDownloadForm
         ' The whole file is held in memory. If the transfer fails, no local file is created and
         ' the exception reaches the caller's handler.
         Dim buffer As Byte() = client.DownloadData(fileUrl)
-        Dim saveFile As FileStream
+        Dim saveFile As FileStream = Nothing
 
         Try
             ' File.Create replaces any existing file of the same name.
@@ -75,6 +75,8 @@ Public NotInheritable Class FtpDownloadForm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
             Exit Sub
+        Finally
+            If saveFile IsNot Nothing Then saveFile.Close()
         End Try
 
         MessageBox.Show("file downloaded complete ")
