@@ -30,7 +30,7 @@ Partial Public NotInheritable Class MainForm11
         ' Restores the home file and its tally before the data file is reloaded, so the reload
         ' reads the home file.
         ReportBuilder.CurrentFileName = ReportBuilder.HomeFileName
-        ReportBuilder.HomeTally = ReportBuilder.Tally
+        ReportBuilder.Tally = ReportBuilder.HomeTally
         ReportBuilder.CurrentStatus = "Welcome"
         ConfigFileLoader.LoadDataFile()
         GetInstance().Close()
@@ -435,6 +435,7 @@ L0:
 L1:
         ' Only this error value goes back through L0 to restore the directory; any other error
         ' ends the sub with the directory as the dialog left it.
+        MessageBox.Show(Me, Err.Description, "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         If ConfigFileLoader.LastError = ConfigFileLoader.IgnoreErrors Then
             GoTo L0
         End If
