@@ -118,9 +118,9 @@ Partial Public NotInheritable Class MainForm14
 
                     If ConfigFileLoader.chan <> 0 Then
 
-                        ' This test also passes for negative Activities, because only the upper
-                        ' bound is checked.
-                        If ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 And ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) < 0.000001 Then
+                        ' This test skips zero and near-zero Activities, so the division below
+                        ' runs for positive and negative values alike.
+                        If Math.Abs(ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))) > 0.000001 Then
                             avgi = ReportBuilder.PrincipalBalances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
                             navg = ReportBuilder.Multipliers2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
 
