@@ -296,7 +296,7 @@ Partial Public NotInheritable Class MainForm14
                 Else
                     If rowbg > 7 And GetInstance().GetLifoGrid()(rowbg, 2) = GetInstance().GetLifoGrid()(rowbg - 1, 2) Then
                         If GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(15)) > 0 Then
-                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(14)) = GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(15))
+                            GetInstance().GetLifoGrid()(rowbg, ReportBuilder.Item(15)) = GetInstance().GetLifoGrid()(rowbg - 1, ReportBuilder.Item(15))
                         End If
                     End If
                     If rowbg = 7 + ReportBuilder.CurrentIndex - ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) Then
@@ -647,7 +647,7 @@ Partial Public NotInheritable Class MainForm14
             FoundFlag = 0
             dg = ReportBuilder.Item(7)
             If dg <> 0 Then
-                If ReportBuilder.Activities(tr) <> 0 And ReportBuilder.Activities(tr) < 0.000001 Then
+                If Math.Abs(ReportBuilder.Activities(tr)) > 0.000001 Then
                     cppa = ReportBuilder.PrincipalBalances(tr) / ReportBuilder.Activities(tr)
                     NewPriceDiff = ReportBuilder.Multipliers2(tr)
                     If Math.Abs(cppa - NewPriceDiff) < 0.000001 Then
