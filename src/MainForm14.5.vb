@@ -233,16 +233,18 @@ Partial Public NotInheritable Class MainForm14
                 Else
                     ZoomUpDown.Value = 95
                 End If
-                ReportView.ActiveWorksheetWindowInfo.Zoom = CInt(ZoomUpDown.Value)
             End If
             ' And binds tighter than Or, so the pass at ItemCount + 1 is admitted regardless of
             ' its item text.
             If Len(Trim(ReportBuilder.ItemTexts(lineNumber))) And Not (InStr(1, ReportBuilder.ItemTexts(lineNumber), StringTable.GetString(1771174617), CompareMethod.Binary) + ReportBuilder.MarkerOffset = 2) Or lineNumber = ReportBuilder.ItemCount + 1 Then
-                ' The last pass always starts a sheet, even when its group lies beyond
+                ' The summary pass always starts a sheet, even when its group lies beyond
                 ' CurrentIndex.
-                If ReportBuilder.ItemGroups(lineNumber) <= ReportBuilder.CurrentIndex Or lineNumber = shift Then
+                If ReportBuilder.ItemGroups(lineNumber) <= ReportBuilder.CurrentIndex Or lineNumber = ReportBuilder.ItemCount + 1 Then
                     sheetNumber = sheetNumber + 1
                     ReportView.ActiveSheetIndex = sheetNumber
+                    If ReportBuilder.Scheme = StringTable.GetString(1771157603) Then
+                        ReportView.ActiveWorksheetWindowInfo.Zoom = CInt(ZoomUpDown.Value)
+                    End If
                     ReportView.SetWrapText(False)
                     ' The sheet needs six heading rows, the data rows and one trailing row. For
                     ' example, CurrentIndex 40 gives 47 rows, and data starts at row 7.
@@ -639,8 +641,9 @@ Partial Public NotInheritable Class MainForm14
                         ReportView.SetCell(6, ReportBuilder.ColumnMap(mapIndex), StringTable.GetString(1771298522))
 
                         rowIndex = ReportView.RowCount()
+                        lastDataRow = 0
                         ' The scan runs up from the bottom for the last row with text in column 2.
-                        ' lastDataRow is declared outside the loop and is not reset for each
+                        ' lastDataRow is declared outside the loop and is reset for each
                         ' sheet.
                         Do While rowIndex >= 7
                             If Len(ReportView.GetCellText(rowIndex, 2)) <> 0 Then
@@ -729,7 +732,7 @@ Partial Public NotInheritable Class MainForm14
                         End If
                     End If
                 End If
-                If ReportBuilder.CompactFlag And ReportBuilder.Scheme = StringTable.GetString(1771157603) Then
+                If ReportBuilder.CompactFlag And ReportBuilder.Scheme = StringTable.GetString(1771157603) And (ReportBuilder.ItemGroups(lineNumber) <= ReportBuilder.CurrentIndex Or lineNumber = ReportBuilder.ItemCount + 1) Then
                     scanRow = ReportView.ActiveWorksheet.UsedRange.RowCount
                     Do While scanRow >= 7
                         If Len(ReportView.GetCellText(scanRow, 2)) <> 0 Then
@@ -816,7 +819,7 @@ Partial Public NotInheritable Class MainForm14
 
         ' Copy, cut and paste are hidden when the report covers a narrowed range or uses the
         ' matching Scheme.
-        If ReportBuilder.SelectedIndex > 0 AndAlso (ReportBuilder.SelectedIndex < ReportBuilder.CurrentIndex Or ReportBuilder.Scheme = StringTable.GetString(1771157603)) Then
+        If ReportBuilder.SelectedIndex > 0 AndAlso (ReportBuilder.SelectedIndex < savedCount Or ReportBuilder.Scheme = StringTable.GetString(1771157603)) Then
             GetCopyItem.Visible = False
             GetCutItem.Visible = False
             PasteItem.Visible = False
