@@ -101,7 +101,7 @@ Partial Public NotInheritable Class MainForm14
         End If
 
         If (Len(ReportBuilder.SheetTitle)) Then
-            SaveFileDialog1.FileName = SaveFileDialog1.FileName + (" ") + ReportBuilder.SheetTitle + (")")
+            SaveFileDialog1.FileName = SaveFileDialog1.FileName + (" (") + ReportBuilder.SheetTitle + (")")
         End If
 
         SaveFileDialog1.FileName = SaveFileDialog1.FileName + (".xlsx")
@@ -130,6 +130,7 @@ L0:
         Exit Sub
 
 L1:
+        MessageBox.Show(Err.Description)
         If ConfigFileLoader.StatusCode = ConfigFileLoader.IsReady Then
             GoTo L0
         End If
@@ -349,9 +350,9 @@ L0:
         InputBox(StringTable.GetString(1771059148), StringTable.GetString(1771067228))
         ' The log is closed before copying, so its buffered output is written to disk first.
         FileClose(ReportBuilder.LogFileNumber)
-        ' Second and minute are joined without padding, e.g. minute 5, second 7 gives "75".
-        ' Different times can therefore give the same name.
-        backupName = StringTable.GetString(1771065400) & ReportBuilder.ReportName & "-" & CStr(Second(Now)) & CStr(Minute(Now)) & StringTable.GetString(1771160734)
+        ' Second and minute are each padded to two digits, e.g. minute 5, second 7 gives "0705".
+        ' Times an hour apart can still give the same name.
+        backupName = StringTable.GetString(1771065400) & ReportBuilder.ReportName & "-" & Format(Second(Now), "00") & Format(Minute(Now), "00") & StringTable.GetString(1771160734)
         FileCopy(ConfigFileLoader.LogFilePath, backupName)
         ConfigFileLoader.ResetLog()
         ' OpenMode.Output empties the log file when it is reopened.
