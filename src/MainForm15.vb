@@ -243,6 +243,8 @@ CloseForm:
 ErrorHandler:
         If ConfigFileLoader.ErrorCode = ConfigFileLoader.ErrorFlag Then
             GoTo CloseForm
+        Else
+            MessageBox.Show(Me, Err.Description, StringTable.GetString(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
     End Sub
@@ -292,6 +294,8 @@ ErrorHandler:
 PrintOrExportEnd:
         If ConfigFileLoader.ErrorCode = ConfigFileLoader.ErrorFlag Then
             Exit Sub
+        Else
+            MessageBox.Show(Me, Err.Description, StringTable.GetString(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
     End Sub
 
