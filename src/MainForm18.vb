@@ -161,6 +161,7 @@ Partial Public NotInheritable Class MainForm18
 ' closing. Flags read before the failure stay changed in ReportBuilder.
 ErrorHandler:
         ConfigFileLoader.ErrorFlag = 1
+        MessageBox.Show(Err.Description, String.Empty, MessageBoxButtons.OK)
         Exit Sub
     End Sub
 
@@ -523,8 +524,8 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' Bound to Ctrl+S. Unlike the close handler, a sheet matched by the first title always fills
-    ''' KeywordFlags(1, ...), and row 0 is neither read nor filled in. There is no error handler, so
+    ''' Bound to Ctrl+S. Unlike the close handler, entries of KeywordFlags(0, ...) are not filled
+    ''' in from KeywordFlags(1, ...). There is no error handler, so
     ''' a cell CInt cannot convert raises out of this click.
     ''' </summary>
     Private Sub mnuPreferences_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPreferences.Click
@@ -533,9 +534,15 @@ ErrorHandler:
         For iSheet = 1 To WSGearShtW.PageNumber
             WSGearShtW.ActiveSheetIndex = iSheet
             If InStr(1, WSGearShtW.UnsupportedCellText(1), StringTable.GetString(1771144363)) > 0 Then
-                For iRow = 1 To 11
-                    ReportBuilder.KeywordFlags(1, iRow) = CInt(WSGearShtW(iRow + 1, 2))
-                Next iRow
+                If InStr(1, UCase(WSGearShtW.UnsupportedCellText(1)), StringTable.GetString(1771144357)) > 0 Then
+                    For iRow = 1 To 12
+                        ReportBuilder.KeywordFlags(0, iRow) = CInt(WSGearShtW(iRow + 1, 2))
+                    Next iRow
+                Else
+                    For iRow = 1 To 11
+                        ReportBuilder.KeywordFlags(1, iRow) = CInt(WSGearShtW(iRow + 1, 2))
+                    Next iRow
+                End If
             End If
             If InStr(1, WSGearShtW.UnsupportedCellText(1), StringTable.GetString(1771146065)) > 0 Then
                 For iRow = 1 To 15
@@ -570,9 +577,9 @@ Cleanup:
         Exit Sub
 
 ErrorHandler:
-        ' Only when ErrorNumber equals ErrorHandled does control return through Cleanup. Otherwise
-        ' the routine exits with the directory as the dialog left it.
-        If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then GoTo Cleanup
+        ' Control returns through Cleanup, so the directory is put back.
+        MessageBox.Show(Err.Description, String.Empty, MessageBoxButtons.OK)
+        GoTo Cleanup
     End Sub
 
 End Class
