@@ -90,8 +90,8 @@ Public NotInheritable Class MainForm5
         Currentdir = String.Empty
         SheetNr = 0
         czindexActiveSheet = 0
-        ' Any error jumps to L1. Cleanup at L0 only runs from there when ErrorMode is SkipErrors;
-        ' otherwise the sub exits without restoring the directory or closing the form.
+        ' Any error jumps to L1. The message is shown unless ErrorMode is SkipErrors, and cleanup
+        ' at L0 then runs in both cases.
         On Error GoTo L1
 
         ' The save dialog can change the process's current directory. It is captured here and
@@ -114,13 +114,13 @@ Public NotInheritable Class MainForm5
             WorkbookHost.ActiveWorksheet.Cells("A:A").Columns.Hidden = False
             WorkbookHost.ActiveWorksheet.Cells("1:1").Rows.Hidden = False
             LastRow = WorkbookHost.ActiveWorksheet.UsedRange.RowCount
+            LastColumnsNr = 0
             ' This walks up to the last row with text in either of the first two columns. For
             ' example, with RowCount 80 and text last in row 42, LastColumnsNr becomes 42 and the
             ' sheet is set to landscape.
             While LastRow >= 1
                 If Len(WorkbookHost.GetCellValueText(LastRow, 1)) > 0 Or Len(WorkbookHost.GetCellValueText(LastRow, 2)) > 0 Then
-                    ' LastColumnsNr is not reset per sheet. A sheet with no such text keeps the
-                    ' previous sheet's value, or 0 on the first sheet.
+                    ' LastColumnsNr is reset per sheet. A sheet with no such text keeps 0.
                     LastColumnsNr = LastRow
                     Exit While
                 End If
@@ -184,6 +184,8 @@ L0:
         Exit Sub
 L1:
         If ConfigFileLoader.ErrorMode = ConfigFileLoader.SkipErrors Then GoTo L0
+        MessageBox.Show(Err.Description)
+        GoTo L0
     End Sub
 
     Public Sub PrintWorkbook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
