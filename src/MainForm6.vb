@@ -109,7 +109,7 @@ Partial Public NotInheritable Class MainForm6
         PrintLine(ReportBuilder.LogFileNumber, "____________________________________________________________________")
         If ReportBuilder.Category = 2 Then
           Dim columnCount As Int32 = 0
-          columnCount = WorkbookView.ActiveWorksheet.UsedRange.RowCount
+          columnCount = WorkbookView.ActiveWorksheet.UsedRange.ColumnCount
           If columnCount > ReportBuilder.ItemCount + 1 Then columnCount = ReportBuilder.ItemCount + 1
           For row = (5 + rowOffset) To WorkbookView.ActiveWorksheet.UsedRange.RowCount
             If row > (UBound(ReportBuilder.RateMatrix, 2) + 4) Then Exit For
