@@ -222,14 +222,14 @@ ErrorHandler:
 
         Else
 
-            ' Integer division, then one more page: a lastRow of 150 gives 150 \ 70 + 1 = 3 pages,
-            ' and 140 also gives 3.
-            pageCount = (lastRow \ rowsPerPage) + 1
+            ' Rounded-up division: a lastRow of 150 gives (150 - 1) \ 70 + 1 = 3 pages,
+            ' and 140 gives 2.
+            pageCount = ((lastRow - 1) \ rowsPerPage) + 1
 
         End If
 
         For colIndex = 1 To SheetView.LastUsedColumn()
-            totalWidth = totalWidth + SheetView.ColumnWidth(1)
+            totalWidth = totalWidth + SheetView.ColumnWidth(colIndex)
             ' Widths accumulate until they pass 17000. If they never do, lastColumn stays 0 and
             ' the fallback below uses the last used column.
             If (totalWidth > 17000) Then
@@ -241,7 +241,7 @@ ErrorHandler:
         ' This walks back from the width cut-off and stops at the first column holding text. It
         ' never goes below column 4, and it does not run at all when lastColumn is 0.
         For colIndex = lastColumn To 4 Step -1
-            For rowIndex = 1 To SheetView.LastUsedColumn()
+            For rowIndex = 1 To SheetView.LastUsedRow()
                 If Len(Trim(SheetView.CellText(rowIndex, colIndex))) <> 0 Then
                     foundColumn = colIndex
                     Exit For
