@@ -182,6 +182,8 @@ Partial Public Class MainForm7
         Dim entryIndex As Integer = 0
         Dim description As String = ""
         Dim itemCode As String = ""
+        Dim fileOpen As Integer = 0
+        Dim fullText As String = ""
         If ReportBuilder.AlternateFormat <> 0 Then ' mark first pass
             recording = 0
         Else
@@ -199,6 +201,7 @@ Partial Public Class MainForm7
             Calculator.GetInstance().Show()
             Exit Sub
         End If
+        fileOpen = 1
 
         ' Only the second line is kept; WH in it selects a 12-character label width, otherwise 8,
         ' including for an empty file.
@@ -252,6 +255,7 @@ Partial Public Class MainForm7
         Loop
 
         FileClose(ReportBuilder.FileHandle)
+        fileOpen = 0
 
         lineCount = lineIndex
         ' Searching upward to totalRow, the last item row is the lowest starting with "+" or a
@@ -292,9 +296,11 @@ ProcessRow:
 
             GetInstance().NotesBox.Text = "Working... Row " & Trim(Str(row))
             If Len(Trim(SheetView.GetCellText(row, 1))) <> 0 Then
-                ' Drops one trailing character per try until FindConfigEntry sets keyFound to 1;
-                ' the shortened text then replaces column A.
+                ' Drops one trailing character per try until FindConfigEntry sets keyFound to 1
+                ' or one character is left;
+                ' the shortened text then replaces column A. With no match the text is kept whole.
                 If itemText.EndsWith("SUB") And itemText <> "WH" Then
+                    fullText = itemText
                     Do
                         searchKey = itemText
 
@@ -305,6 +311,10 @@ ProcessRow:
                             Exit Do
                         Else
 
+                            If Len(itemText) <= 1 Then
+                                itemText = fullText
+                                Exit Do
+                            End If
                             itemText = Strings.Left(itemText, Len(itemText) - 1)
                             keyFound = 0
                         End If
@@ -462,6 +472,9 @@ ProcessRow:
 
 ErrorHandler:
 
+        If fileOpen <> 0 Then
+            FileClose(ReportBuilder.FileHandle)
+        End If
         GetInstance().NotesBox.Text = ""
         GetInstance().NotesBox.Visible = False
         SheetView.Focus()
