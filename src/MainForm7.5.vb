@@ -67,6 +67,7 @@ Partial Public NotInheritable Class MainForm7
         On Error GoTo er1
 
         GetInstance().GetWorkbookView().RefreshView()
+        Exit Sub
 
 er1:
 
@@ -94,8 +95,8 @@ er1:
         PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065573) + ReportBuilder.OperatorName + StringTable.GetString(1771172467) + ReportBuilder.MachineName2 + StringTable.GetString(1771171357) + Now())
         FileClose(ReportBuilder.LogFile)
         ' The log was closed just above so the copy holds every line written so far. Seconds and
-        ' minutes are joined without padding, so at 10:12:05 the name part is "512".
-        fnl2 = StringTable.GetString(1771065400) & ReportBuilder.OperatorName & StringTable.GetString(1771161778) & Second(Now()) & Minute(Now()) & StringTable.GetString(1771160734)
+        ' minutes are each padded to two digits, so at 10:12:05 the name part is "0512".
+        fnl2 = StringTable.GetString(1771065400) & ReportBuilder.OperatorName & StringTable.GetString(1771161778) & Format(Second(Now()), "00") & Format(Minute(Now()), "00") & StringTable.GetString(1771160734)
         FileCopy(ConfigFileLoader.LogFilePath, fnl2)
         ' The log is reopened in Output mode, which starts a fresh file at the same path, and the
         ' sign-on line is written again at its top.
@@ -240,6 +241,7 @@ er:
 
         ' Commits any pending cell edit so it is included in the saved file.
         GetWorkbookView().CommitEdit(1)
+        Dim nfm As Integer = ReportBuilder.NewFileMode
 
         Dim j As Integer = 0
         Dim k As Integer = 0
@@ -278,6 +280,7 @@ er:
         ' The lock is taken before unprotecting and released after the dialog, whether or not the
         ' user confirms.
         GetWorkbookView().GetLock()
+        Try
 
         If GetWorkbookView().ActiveWorksheet.ProtectContents = True Then
 
@@ -292,7 +295,7 @@ er:
                 ReportBuilder.ConfigValues(9) = GetSaveDialog().FileName
             End If
             ' When NewFileMode is 3 or 4, the active sheet name is not stored.
-            If ReportBuilder.NewFileMode = 3 Or ReportBuilder.NewFileMode = 4 Then
+            If nfm = 3 Or nfm = 4 Then
             Else
                 If Len(GetWorkbookView().ActiveWorksheet.Name) Then
                     ReportBuilder.ConfigValues(11) = GetWorkbookView().ActiveWorksheet.Name
@@ -305,7 +308,9 @@ er:
             End If
 
         End If
+        Finally
         GetWorkbookView().ReleaseLock()
+        End Try
 
     End Sub
 
