@@ -154,7 +154,7 @@ Partial Public NotInheritable Class MainForm7
         SheetView().GetLock()
         ' A workbook is loaded only when the path differs from the previous row's path, so
         ' consecutive rows for one file share it. A missing file leaves the previous workbook in
-        ' use.
+        ' use. A source whose sheet is not in its workbook is skipped.
         For x = 1 To LSH
             If Len(CSheetCol(x)) > 0 Then
                 wsMenu = CSheetCol(x)
@@ -175,6 +175,7 @@ Partial Public NotInheritable Class MainForm7
                 ' Ways ends at the last occurrence of the separator, and area1 is the text after
                 ' it. With the separator at position 8 of a 12-character path, area1 is the last 4
                 ' characters.
+                Ways = 0
                 S1 = Len(wsname)
                 Do Until S1 < 1
                     If Mid(wsname, S1, 1) = StringTable.GetString(1771165662) Then
@@ -183,7 +184,7 @@ Partial Public NotInheritable Class MainForm7
                     S1 = S1 - 1
                 Loop
                 area1 = Strings.Right(wsname, Len(wsname) - Ways)
-                If Len(CSheetH(1, x)) Then
+                If Len(CSheetH(1, x)) AndAlso sets(CSheetH(1, x)) IsNot Nothing Then
                     SheetView().ActiveWorksheet = sets(CSheetH(1, x))
                     S2 = SheetView().ActiveWorksheet.UsedRange.RowCount
                     RowBar = 0
@@ -240,7 +241,7 @@ Partial Public NotInheritable Class MainForm7
         WS3 = 0
         ROW_CNO = 0
         S1 = 1
-        If Len(CSheetH(2, 1)) Then
+        If Len(CSheetH(2, 1)) AndAlso Sheets(CSheetH(2, 1)) IsNot Nothing Then
             wsMenu = CSheetH(2, 1)
             S2 = SheetView().ActiveWorksheet.UsedRange.RowCount
             Dim w As SpreadsheetGear.IRange
@@ -261,7 +262,7 @@ Partial Public NotInheritable Class MainForm7
             Next
             S3 = SheetView().ActiveWorksheet.Index
             Sheets.AddBefore(Sheets(S3))
-            SheetView().RenameSheet(S3 - 1, StringTable.GetString(1771066037))
+            SheetView().RenameSheet(S3, StringTable.GetString(1771066037))
             For d = 1 To fa
                 SheetView().SetCellValue(d, 1, S(d))
                 SheetView().SetCellValue(d, 2, W4Sheets(d))
@@ -327,7 +328,8 @@ Partial Public NotInheritable Class MainForm7
             Next
             Exit Sub
         End If
-        ' Reached only when no target sheet name was given.
+        ' Reached only when no target sheet name was given, or the target workbook has no sheet
+        ' of that name.
         InitialSet.Calculation = SpreadsheetGear.Calculation.Manual
         Exit Sub
 L1:
