@@ -33,9 +33,8 @@ Partial Public NotInheritable Class MainForm7
         Dim col_out(2, max_workbook_index) As Integer
         wb_row = 0
         Dim Text As String = String.Empty
-        ' A Static initializer runs only the first time it is reached. Both _lastRefreshTime and
-        ' _lastSaveTime (480) keep their first-run values on later calls.
-        Static _lastRefreshTime As DateTime = Now
+        ' Both _lastRefreshTime and _lastSaveTime (480) are taken afresh on every call.
+        Dim _lastRefreshTime As DateTime = Now
         Dim stxt As String = Trim(UCase(ThisApp.GetCellValueText(1, 1)))
         If (InStr(stxt, "TESTING") <> 0) Then
             Toolbar1.Visible = False
@@ -205,7 +204,7 @@ Partial Public NotInheritable Class MainForm7
                 ' A workbook is reloaded only when its path differs from the previous entry.
                 ' Consecutive setup rows naming the same file therefore read different sheets of
                 ' one loaded workbook. If the path does not exist, tw keeps the previously loaded
-                ' workbook.
+                ' workbook. A source whose sheet is not in its workbook is skipped.
                 If file_ndx >= 2 Then
                     If wki(file_ndx) <> wki(file_ndx - 1) Then
                         If ReportBuilder.FileOrDirectoryExists(wki(file_ndx)) Then
@@ -226,6 +225,7 @@ Partial Public NotInheritable Class MainForm7
                 End If
                 ' tw2_name is the text after the last "W" in the path. For "X\W12.xls", W is at
                 ' position 3, which gives "12.xls".
+                wa_del = 0
                 For ndx_i = Len(a2) To 1 Step -1
                     If Mid(a2, ndx_i, 1) = "W" Then
                         wa_del = ndx_i
@@ -233,7 +233,7 @@ Partial Public NotInheritable Class MainForm7
                     End If
                 Next
                 tw2_name = Strings.Right(a2, Len(a2) - wa_del)
-                If Len(wks(1, file_ndx)) Then
+                If Len(wks(1, file_ndx)) AndAlso ws(wks(1, file_ndx)) IsNot Nothing Then
                     ThisApp.ActiveWorksheet = ws(wks(1, file_ndx))
                     lastrow = ThisApp.ActiveWorksheet.UsedRange.RowCount
                     alpha_or_numeric = 0
@@ -319,7 +319,7 @@ Partial Public NotInheritable Class MainForm7
         Dim use_this_lgr As Single = 0
         Dim lgr_col_2 As Single = 0
         ndx_i = 1
-        If Len(wks(2, 1)) <> 0 Then
+        If Len(wks(2, 1)) <> 0 AndAlso out_worksheets(wks(2, 1)) IsNot Nothing Then
             Dim sheet_ndx As Short
             Dim footer_d As Short
             Dim row_ofs As Short
@@ -544,7 +544,7 @@ Partial Public NotInheritable Class MainForm7
             ThisApp.ActiveWorksheet.Range(wb_row + 3 - 1, col_out(2, 1) - 1, wb_row + 3 - 1, col_out(2, 1) - 1).NumberFormat = "#,##0.00%"
             ThisApp.ActiveWorksheet.Range(wb_row + 4 - 1, col_out(2, 1) - 1, wb_row + 4 - 1, col_out(2, 1) - 1).NumberFormat = "#,##0"
 
-            Static _lastSaveTime As DateTime = Now
+            Dim _lastSaveTime As DateTime = Now
             Dim elapsed As TimeSpan = _lastSaveTime.Subtract(_lastRefreshTime)
             ' Hours and Minutes are components of the span, not totals. A span of 1:05:00 writes 1
             ' and 5.
@@ -582,7 +582,7 @@ Partial Public NotInheritable Class MainForm7
 
             ThisApp.ActivateCell(wb_row + 8, col_out(2, 1))
             ' The final calculation setting after this block runs only when no target sheet name
-            ' was given.
+            ' was given, or the target workbook has no sheet of that name.
             Exit Sub
         End If
         workbookSet.Calculation = SpreadsheetGear.Calculation.Manual
