@@ -232,9 +232,9 @@ Partial Public NotInheritable Class MainForm7
                 End If
             End If
             For iMonth = 1 To 12
-                ' FromDate is not upper-cased here, so only an upper-case month name in it
-                ' matches. MonthName follows the current culture.
-                If InStr(1, FromDate, UCase(MonthName(iMonth))) > 0 Then
+                ' Both sides are upper-cased here, so a month name in any case matches.
+                ' MonthName follows the current culture.
+                If InStr(1, UCase(FromDate), UCase(MonthName(iMonth))) > 0 Then
                     intMonth = iMonth
                     Exit For
                 End If
@@ -493,22 +493,22 @@ ErrorOut:
         Loop Until lop > 12
 
         ' A value above 12 is taken as a month count. For example, with 18 and Pmonth 1, 18 \ 12 =
-        ' 1, so intMTT = 0, the year shift becomes 2 and the new month is 12. With 18 and Pmonth
-        ' 6, intMTT = 5 and the new month is 1.
+        ' 1 and 18 Mod 12 = 6, so intMTT = -5, the year shift becomes 2 and the new month is 7.
+        ' With 18 and Pmonth 8, intMTT = 2 and the new month is 2.
         If (Val((ReportBuilder.ConfigValues(7))) > 12) Then
 
             Pday = ReportBuilder.ConfigValues(7)
             ' CLng rounds Val's result before the integer division, so 23.6 counts as 24, which
             ' gives 2 years.
             intYTT = CLng(Val((ReportBuilder.ConfigValues(7)))) \ 12
-            intMTT = Pmonth - intYTT
+            intMTT = Pmonth - (CLng(Val((ReportBuilder.ConfigValues(7)))) Mod 12)
 
             If (intMTT <= 0) Then
                 intYTT = intYTT + 1
                 intNewMonth = 12 + intMTT
 
             Else
-                intNewMonth = Pmonth - intMTT
+                intNewMonth = intMTT
 
             End If
             ReportBuilder.SecondCount = ReportBuilder.FirstCount - intYTT
