@@ -230,7 +230,7 @@ L1:                 Next colIndex
         'warehouse cost shares column
         rowNumber = UBound(ReportBuilder.InputLines) + 4
         'saved warehouse columns and shares rows are above Hub Inventory add const = 4      
-        If rowNumber > SheetView.ColumnLimit Then rowNumber = SheetView.ColumnLimit
+        If rowNumber > SheetView.RowLimit Then rowNumber = SheetView.RowLimit
         'any columns higher than City
         For colIndex = 2 To lastColumn
             ' For each column this finds the lowest row, between the start row and row 5, that
@@ -385,6 +385,7 @@ L0:
     Private Sub SetupForm(sender As Object, e As EventArgs)
         MdiParent = AppHost.GetInstance()
         On Error GoTo L0
+        Exit Sub
 L0:
         ConfigFileLoader.ErrorFlag = 1
     End Sub
