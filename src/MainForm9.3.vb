@@ -263,7 +263,7 @@ Partial Public NotInheritable Class MainForm9
                         supplierTotals(row) = CDbl(PrimaryView.GetCellText(row, amountColumn))
                     End If
 
-                    If Microsoft.VisualBasic.Left(PrimaryView.GetCellValueText(row, 1), 15) = "Grand Total On" Then
+                    If Microsoft.VisualBasic.Left(PrimaryView.GetCellValueText(row, 1), 14) = "Grand Total On" Then
                         grandTotals(row) = CDbl(PrimaryView.GetCellText(row, amountColumn))
                     End If
 
@@ -428,7 +428,7 @@ Partial Public NotInheritable Class MainForm9
             PrimaryView.ActiveWorksheet.Cells(7, 1, outRow, 4).VerticalAlignment = VAlign.Bottom
             PrimaryView.SelectRange(8, 3, outRow + 1, 3)
 
-            PrimaryView.NumberFormat = "Tahoma"
+            PrimaryView.SetFontName("Tahoma")
             PrimaryView.ColumnLimit = 15
             ' The view's row limit is lastRow + 10 with a floor of 30. For example, lastRow 12
             ' gives 30 and lastRow 45 gives 55.
@@ -675,7 +675,7 @@ Partial Public NotInheritable Class MainForm9
                             supplierTotals2(row2) = CDbl(SecondaryView.GetCellText(row2, amountColumn))
                         End If
 
-                        If Microsoft.VisualBasic.Left(SecondaryView.GetCellValueText(row2, 1), 15) = "Grand Total On" Then
+                        If Microsoft.VisualBasic.Left(SecondaryView.GetCellValueText(row2, 1), 14) = "Grand Total On" Then
                             grandTotals2(row2) = CDbl(SecondaryView.GetCellText(row2, amountColumn))
                         End If
 
@@ -753,6 +753,7 @@ Partial Public NotInheritable Class MainForm9
                 End If
 
                 outRow = 7
+                runningTotal = 0
 
                 For row2 = 9 To lastRow
 
@@ -787,8 +788,8 @@ Partial Public NotInheritable Class MainForm9
                         outRow = outRow + 1
                         SecondaryView.SetFormattedCell(outRow, 4, "******** Account No :" + CStr(accountNumbers2(row2)) + StringTable.GetString(1771068376))
                         SecondaryView(outRow, 3) = CDbl(Convert.ToString(supplierTotals2(row2)))
-                        ' runningTotal is not reset after the daybook, so the breach workbook's
-                        ' supplier totals add to the daybook's sum.
+                        ' runningTotal is reset before this loop, so it sums only the breach
+                        ' workbook's supplier totals.
                         runningTotal = runningTotal + CDbl(FormHelpers.FormatValue(supplierTotals2(row2), "#,##0.00"))
                     End If
 
@@ -808,7 +809,7 @@ Partial Public NotInheritable Class MainForm9
                 SecondaryView.ActiveWorksheet.Cells(7, 1, outRow, 4).VerticalAlignment = VAlign.Bottom
                 SecondaryView.SelectRange(8, 3, outRow + 1, 3)
 
-                SecondaryView.NumberFormat = "Times New Roman"
+                SecondaryView.SetFontName("Times New Roman")
                 SecondaryView.ColumnLimit = 15
                 SecondaryView.RowLimit(CInt(lastRow + 10))
 
@@ -1508,12 +1509,10 @@ Partial Public NotInheritable Class MainForm9
                 ' gives 3.5, which becomes 4. An appendRow of 30 or less gives 0.
                 MainView.SetFitToPages(400, True, CInt(appendRow / rowsPerPage), 1) : MainView.PrintGridlines = True : MainView.SetPrintReady(True)
                 MainView.LandscapeOrientation = False : MainView.ActiveWorksheet.PageSetup.PaperSize = SpreadsheetGear.PaperSize.Letter : MainView.ActiveWorksheet.PageSetup.CenterHorizontally = True
-                ' monthIndex no longer holds a month here. It keeps the value left by the last
-                ' sheet loop over SecondaryView.PageNumber. That is PageNumber + 1 when the loop
-                ' ran and 1 when PageNumber was below 1, so the extents come from
-                ' primarySheets(PageNumber) or primarySheets(0).
-                MainView.ActiveWorksheet.Cells(0, 0, primarySheets(monthIndex - 1).UsedRange.RowCount - 1, primarySheets(monthIndex - 1).UsedRange.ColumnCount - 1).VerticalAlignment = VAlign.Bottom
-                MainView.SelectRange(1, 1, primarySheets(monthIndex - 1).UsedRange.RowCount, primarySheets(monthIndex - 1).UsedRange.ColumnCount)
+                ' The extents come from the daybook's remaining sheet, primarySheets(0), which
+                ' holds the control sheet.
+                MainView.ActiveWorksheet.Cells(0, 0, primarySheets(0).UsedRange.RowCount - 1, primarySheets(0).UsedRange.ColumnCount - 1).VerticalAlignment = VAlign.Bottom
+                MainView.SelectRange(1, 1, primarySheets(0).UsedRange.RowCount, primarySheets(0).UsedRange.ColumnCount)
                 MainView.SetFontName("Tahoma")
                 MainView.SetFontSize(11) : MainView.SelectRange(1, 3, 1, 3) : MainView.SetFontBold(True) : MainView.SetFormattedCell(1, 3, "LIFO PROCEDURES")
                 MainView.SetFormattedCell(2, 1, "CASHBOOK WAS GET FROM : " + firstFile) : MainView.SetFormattedCell(3, 1, "WACCWIPS WAS BROUGHT FROM : " + secondFile) : MainView.SetFormattedCell(5, 1, "Error Message")
@@ -1532,9 +1531,9 @@ Partial Public NotInheritable Class MainForm9
                 StyleCellBorder(MainView, 12, 12, SpreadsheetGear.Colors.Tomato) : MainView.SetFormattedCell(13, 13, "WACCWIPS and CASHBOOK Not Reconciled") : StyleCellBorder(MainView, 13, 12, SpreadsheetGear.Colors.DarkTurquoise)
                 MainView.SetFormattedCell(14, 13, "OrderLinkNumber from previous NOT IN CASHBOOK?")
                 MainView.SelectRange(5, 1, 5, 12) : MainView.ApplyAlignment(HAlign.Center, False, VAlign.Bottom, 0) : MainView.SetFontBold(True)
-                ' The first group's heading is taken from export row 2, using its account and
+                ' The first group's heading is taken from export row 1, using its account and
                 ' name.
-                MainView.SetFormattedCell(6, 2, StringTable.GetString(1771278410) + ExportView.GetCellValueText(2, 2) + StringTable.GetString(1771171357) + ExportView.GetCellValueText(2, 5))
+                MainView.SetFormattedCell(6, 2, StringTable.GetString(1771278410) + ExportView.GetCellValueText(1, 2) + StringTable.GetString(1771171357) + ExportView.GetCellValueText(1, 5))
                 reportRow = 7
 
                 ' ReportBuilder.ReportRow walks export rows 1 to appendRow - 1 (ReportRow - 6).
