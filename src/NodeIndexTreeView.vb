@@ -108,7 +108,6 @@ Public NotInheritable Class NodeIndexTreeView
     End Function
     Public Sub SetNodeText(ByVal index As Integer, ByVal value As String)
         listaInternaElementi(index).Text = value
-        GetNodeAt(index).Tag = value
     End Sub
     Public Function GetNodeOrder(ByVal index As Integer) As Integer
         Return listaLivelli(index)
