@@ -24,7 +24,7 @@ Public NotInheritable Class PageSelectionForm
         MyBase.New()
         Me.alreadyDisposed = False
         Me.InitializeComponent()
-        If (PageSelectionForm.defaultInstance Is Nothing) Then
+        If (PageSelectionForm.defaultInstance Is Nothing OrElse PageSelectionForm.defaultInstance.IsDisposed) Then
             If (PageSelectionForm.initializingDefault) Then
                 ' When the form is built through GetInstance it registers itself before LoadForm
                 ' runs. The GetInstance calls inside LoadForm then return this same form.
@@ -71,20 +71,19 @@ Public NotInheritable Class PageSelectionForm
 
         ' ASIGNAR VALORES AL INDICE'
 
+        ReportBuilder.SelectedIndex = 0
         For itemIndex = ReportBuilder.ItemCount2 To 1 Step -1
             itemLength = Len(ReportBuilder.Items(itemIndex))
-            ' The newest entry is shown with " ...actual" appended, so the comparison uses only
-            ' the first Len(item) characters. For example, item "MAP01" (length 5) matches text
-            ' "MAP01 ...actual". Scanning downward means the highest index whose item is a prefix
-            ' of the text wins.
-            If ReportBuilder.Items(itemIndex) = Strings.Left(PageSelector.Text, itemLength) Then
+            ' The text must equal an item exactly; the newest entry also matches with the
+            ' " ...actual" it is shown with, e.g. item "MAP01" matches text "MAP01 ...actual".
+            If PageSelector.Text = ReportBuilder.Items(itemIndex) OrElse (itemIndex = ReportBuilder.ItemCount2 AndAlso PageSelector.Text = ReportBuilder.Items(itemIndex) & " ...actual") Then
                 ReportBuilder.SelectedIndex = itemIndex
                 Exit For
             End If
         Next
 
-        ' If nothing matched, SelectedIndex keeps its previous value; only a value outside
-        ' 1..ItemCount2 falls back to the newest item.
+        ' SelectedIndex is cleared before the search, so if nothing matched it falls back to the
+        ' newest item, as does a value outside 1..ItemCount2.
         If ReportBuilder.SelectedIndex <= 0 Or ReportBuilder.SelectedIndex > ReportBuilder.ItemCount2 Then
             ReportBuilder.SelectedIndex = ReportBuilder.ItemCount2
         End If
