@@ -70,6 +70,7 @@ Partial Public NotInheritable Class PrintForm
         End If
 
         ReportBuilder.ChoiceMode = 1
+        ReportBuilder.DocumentTitle = NoteBox.Text
         ' PrimaryToggle and CompactToggle exclude each other through their CheckedChanged
         ' handlers, so this preview print happens only in the print path.
         If PrimaryToggle.CheckState = System.Windows.Forms.CheckState.Checked And CompactToggle.Checked = False Then
@@ -77,8 +78,6 @@ Partial Public NotInheritable Class PrintForm
             PreviewView.SetFormattedCell(1, 1, StringTable.GetString(1771278101))
             Print(PreviewView)
         End If
-
-        ReportBuilder.DocumentTitle = NoteBox.Text
 
         If LogToggle.CheckState = System.Windows.Forms.CheckState.Checked Then
 
