@@ -349,10 +349,10 @@ Public NotInheritable Class PrintableWorkbookView
 	End Property
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Overloads Property LandscapeOrientation() As Boolean
 		Get
-			Return IIf(CurrentPageSetup.Orientation = PageOrientation.Portrait, True, False)
+			Return IIf(CurrentPageSetup.Orientation = PageOrientation.Landscape, True, False)
 		End Get
 		Set(ByVal Value As Boolean)
-			CurrentPageSetup.Orientation = IIf(Value, PageOrientation.Portrait, PageOrientation.Landscape)
+			CurrentPageSetup.Orientation = IIf(Value, PageOrientation.Landscape, PageOrientation.Portrait)
 		End Set
 	End Property
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Overloads Property LegalPaper() As Boolean
@@ -633,7 +633,7 @@ Public NotInheritable Class PrintableWorkbookView
 	Public Sub UnionRange(ByVal StartRow As Integer, ByVal StartColumn As Integer, ByVal endRow As Integer, ByVal endCol As Integer)
 		Dim rng As IRange
 		rng = CurrentSheet.Cells(StartRow - 1, StartColumn - 1, endRow - 1, endCol - 1)
-		SelectedRange.Union(rng)
+		SelectedRange = SelectedRange.Union(rng)
 	End Sub
 	Public Sub NoOpRangeClear(ByVal SelRow1 As Integer, ByVal SelCol1 As Integer, ByVal SelRow2 As Integer, ByVal SelCol2 As Integer, ByVal DataType As RangeClearOptions)
 	End Sub
@@ -820,7 +820,7 @@ Public NotInheritable Class PrintableWorkbookView
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub ResetPrintSetup()
 	End Sub
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub SetPrintTitleRows(ByVal Row As Integer)
-		CurrentPageSetup.PrintTitleRows = Row
+		CurrentPageSetup.PrintTitleRows = CurrentSheet.Cells(Row - 1, 0).EntireRow.Address
 	End Sub
 	''' <summary>
 	''' Hiding acts on the whole columns of the selection, not its rows. Locked applies only to the
@@ -863,7 +863,7 @@ Public NotInheritable Class PrintableWorkbookView
 	End Function
 	Public Sub AddSheets(ByVal WorksheetIndexNumber As Integer, ByVal NumberOfSheetsToInsert As Integer)
 		Dim wbk As IWorkbook
-		wbk = Factory.GetWorkbook
+		wbk = MyBase.ActiveWorkbook
 		Dim i As Integer
 		Dim sheet As IWorksheet = wbk.Worksheets.Item(WorksheetIndexNumber)
 		For i = 1 To NumberOfSheetsToInsert
