@@ -69,7 +69,7 @@ Partial Module ReportBuilder
         If Basis = 0 Then
             Basis = 2
         End If
-        ConfigValues(2) = Convert.ToString(defaultCount)
+        ConfigValues(2) = Convert.ToString(Basis)
         ConfigValues(3) = RTrim(HeaderText)
         Flags(11) = GroupCounter + 1
         ' ItemNames stops at index 100, so an ItemCount above 100 raises IndexOutOfRangeException.
@@ -93,6 +93,7 @@ Partial Module ReportBuilder
             Dim lines(201) As String
             FileHandle = FreeFile()
             FileOpen(FileHandle, ConfigFileLoader.ReportPath, OpenMode.Input)
+            Try
             ' The body runs once even for an empty file. In that case line stays "" and lineCount
             ' stays 0.
             Do
@@ -104,7 +105,9 @@ Partial Module ReportBuilder
                     lines(lineCount) = Trim(line)
                 End If
             Loop While Not EOF(FileHandle)
-            FileClose(FileHandle)
+            Finally
+                FileClose(FileHandle)
+            End Try
             ' Both file-set checks run before the line loop because they decide which tables the
             ' loop may collect.
             If Dir(BasePath & StringTable.GetString(1771145263), FileAttribute.Normal) <> "" Or Dir(ConfigFileLoader.DefaultFolder & StringTable.GetString(1771145275), FileAttribute.Normal) <> "" Or Dir(ConfigFileLoader.DefaultFolder & StringTable.GetString(1771145226), FileAttribute.Normal) <> "" Or Dir(ConfigFileLoader.ReferenceFile & StringTable.GetString(1771145275), FileAttribute.Normal) <> "" Or Dir(ConfigFileLoader.ReferenceFile & StringTable.GetString(1771145226), FileAttribute.Normal) <> "" Then
