@@ -15,6 +15,7 @@ Partial Public Module ReportBuilder
         Dim index As Integer, maxValue As Integer, upper As Integer, maxHeight As Integer, sheetIndex As Integer
         Dim text As String
         Dim tabColumn As Integer
+        Dim fileOpened As Boolean
         '
         ' Procedure writes the control file responsible
         ' for setting up and formatting the file for export
@@ -31,6 +32,7 @@ Partial Public Module ReportBuilder
         FileHandle = FreeFile() ' Next available file number
         ' OpenMode.Output replaces any existing FRMTPXL.CTL with a fresh file.
         FileOpen(FileHandle, ConfigFileLoader.ReportPath, OpenMode.Output)
+        fileOpened = True
         PrintLine(FileHandle, "'This control file describes the form layout for the ", ConfigFileLoader.ReportPath, "' file:", ReportName)
         PrintLine(FileHandle, "")
         ' Values are aligned at column 60 by TAB so the export step can read label and value
@@ -86,6 +88,7 @@ Partial Public Module ReportBuilder
         End If
         PrintLine(FileHandle, "Read formats from cells: ", TAB(tabColumn), text)
         If ParseNumber(ConfigValues(10)) > 0 Then ConfigFileLoader.ErrorFlag = 1
+        text = "No"
         If Flags(17) <> 0 Then
             If Flags(17) <> 0 Then
                 text = "Yes"
@@ -202,6 +205,7 @@ Partial Public Module ReportBuilder
 ' ConfigFileLoader.ErrorFlag.
 ErrorHandler:     ' Error processing
         ConfigFileLoader.ErrorFlag = 1
+        If fileOpened Then FileClose(FileHandle)
     End Sub
 #End Region
 End Module
