@@ -247,12 +247,12 @@ Partial Module ReportBuilder
                         label = ItemLabels(index)
                         If Len(label) > maxLabelLength Then
                             If InStr(1, label, StringTable.GetString(1771160615)) > 0 Then
-                                Left(label, maxLabelLength - 1)
+                                label = Left(label, maxLabelLength - 1)
                             Else
-                                Left(label, maxLabelLength)
+                                label = Left(label, maxLabelLength)
                             End If
                         End If
-                        ReportCells(row, 1) = ItemLabels(index)
+                        ReportCells(row, 1) = label
                         If LinkedMatrix(ConfigFileLoader.Index, index) <> 0 Then
                             ReportCells(row, 2) = ItemKeys(index) & StringTable.GetString(1771149833)
                             hasLinked = 1
