@@ -105,7 +105,7 @@ Partial Module ReportBuilder
                         ' The folder part is everything before the first "LIFO" in the whole path.
                         ' Years 1999 down to 1980 use two digits, so 1985 gives "LIFO 85".
                         ' Str(1985) is " 1985" and Right(..., 2) takes "85".
-                        ProjectPath = Left(apath(lChecked), InStr(1, apath(lChecked), "LIFO") - 1) & "LIFO " & Trim(Right(Str(lYear), 2)) & StringTable.GetText(1771158524) & sFilename1
+                        ProjectPath = FolderPart(apath(lChecked)) & "LIFO " & Trim(Right(Str(lYear), 2)) & StringTable.GetText(1771158524) & sFilename1
                         If FileOrDirectoryExists(ProjectPath) = True Then
                             Call FindLastSeparator(lPos)
                             ' Only paths for which FindLastSeparator reports a position above zero
@@ -120,7 +120,7 @@ Partial Module ReportBuilder
                         ProjectPath = ""
                         ' From 2000 to 2040 the full four digits are used. Right(" 2040", 4) gives
                         ' "2040". Million files are only looked for in this range.
-                        ProjectPath = Left(apath(lChecked), InStr(1, apath(lChecked), "LIFO") - 1) & "LIFO " & Trim(Right(Str(lYear), 4)) & StringTable.GetText(1771158524) & sFilename1
+                        ProjectPath = FolderPart(apath(lChecked)) & "LIFO " & Trim(Right(Str(lYear), 4)) & StringTable.GetText(1771158524) & sFilename1
                         If FileOrDirectoryExists(ProjectPath) = True Then
                             Call FindLastSeparator(lPos)
                             If lPos > 0 Then
@@ -129,7 +129,7 @@ Partial Module ReportBuilder
                             End If
                         End If
                         ProjectPath = ""
-                        ProjectPath = Left(apath(lChecked), InStr(1, apath(lChecked), "LIFO") - 1) & "LIFO " & Trim(Right(Str(lYear), 4)) & " MILLION.txt" & sFilename1
+                        ProjectPath = FolderPart(apath(lChecked)) & "LIFO " & Trim(Right(Str(lYear), 4)) & " MILLION.txt" & sFilename1
                         If FileOrDirectoryExists(ProjectPath) = True Then
                             Call FindLastSeparator(lPos)
                             If lPos > 0 Then
@@ -139,7 +139,7 @@ Partial Module ReportBuilder
                         End If
                     Next lYear
                     ProjectPath = ""
-                    ProjectPath = Left(apath(lChecked), InStr(1, apath(lChecked), "LIFO") - 1) & "LIFOWORKSHEETS " & sFilename1
+                    ProjectPath = FolderPart(apath(lChecked)) & "LIFOWORKSHEETS " & sFilename1
                     If FileOrDirectoryExists(ProjectPath) = True Then
                         Call FindLastSeparator(lPos)
                         If lPos > 0 Then
@@ -148,7 +148,7 @@ Partial Module ReportBuilder
                         End If
                     End If
                     ProjectPath = ""
-                    ProjectPath = Left(apath(lChecked), InStr(1, apath(lChecked), "LIFO") - 1) & "LIFOCOMMENTS " & sFilename1
+                    ProjectPath = FolderPart(apath(lChecked)) & "LIFOCOMMENTS " & sFilename1
                     If FileOrDirectoryExists(ProjectPath) = True Then
                         Call FindLastSeparator(lPos)
                         If lPos > 0 Then
@@ -157,7 +157,7 @@ Partial Module ReportBuilder
                         End If
                     End If
                     ProjectPath = ""
-                    ProjectPath = Left(apath(lChecked), InStr(1, apath(lChecked), "LIFO") - 1) & "LIFO .qxt"
+                    ProjectPath = FolderPart(apath(lChecked)) & "LIFO .qxt"
                     PrintLine(LogFileNumber, "BMPK " & ProjectPath)
                     If FileOrDirectoryExists(ProjectPath) = True Then
                         PrintLine(LogFileNumber, "A BMPK " & ProjectPath)
@@ -166,6 +166,7 @@ Partial Module ReportBuilder
                         If lPos > 0 Then
                             ' Both passes can reach the same "LIFO .qxt" file, so it is only added
                             ' if it is not already listed.
+                            lFound = 0
                             For lChk = LBound(FileNames2) To UBound(FileNames2)
                                 If FileNames2(lChk) = ProjectPath Then
                                     lFound = 1
@@ -433,9 +434,8 @@ Partial Module ReportBuilder
         Else
             sTempYear2 = Trim(sTempYear)
         End If
-        ' The year comes from the last four characters of the date text, so the result depends on
-        ' a date format that ends with the year.
-        sLastYear = Trim(Str(Val(Right(CStr(Today), 4)) - 1))
+        ' The year is taken from today's date value, whatever the date format.
+        sLastYear = Trim(Str(Today.Year - 1))
         PriorYear = sLastYear
         ' The balance-out sheet is hidden when no prior-year file was found.
         If lPreviousYear = 0 Then
@@ -736,5 +736,13 @@ errorhandler:
         ConfigFileLoader.ErrorFlag = 1
         Resume Next
     End Sub
+
+    Private Function FolderPart(ByVal sPath As String) As String
+        Dim lAt As Integer = InStr(1, sPath, "LIFO")
+        If lAt = 0 Then
+            lAt = InStr(1, sPath, ".qxt")
+        End If
+        Return Left(sPath, Math.Max(lAt - 1, 0))
+    End Function
 
 End Module
