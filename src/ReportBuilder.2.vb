@@ -56,15 +56,15 @@ Partial Module ReportBuilder
         Dim lineText As String
         Dim i As Integer
 
-        ' Every runtime error is skipped and the next statement runs, so a failing step leaves the
-        ' file partly written instead of raising.
-        On Error Resume Next
         ' BasePath is joined with no separator added. The path is kept in ConfigFileLoader for use
         ' elsewhere.
         ConfigFileLoader.ReportPath = BasePath & StringTable.GetString(1771166345)
         FileHandle = FreeFile()
-        ' OpenMode.Output replaces any existing file at this path.
+        ' OpenMode.Output replaces any existing file at this path. A file that cannot be opened
+        ' raises to the caller; after that every runtime error is skipped and the next statement
+        ' runs.
         FileOpen(FileHandle, ConfigFileLoader.ReportPath, OpenMode.Output)
+        On Error Resume Next
         PrintLine(FileHandle, StringTable.GetString(1771160320), ConfigFileLoader.ReportPath, StringTable.GetString(1771152418), ReportName)
         PrintLine(FileHandle)
         PrintLine(FileHandle, StringTable.GetString(1771152487), ReportName)
