@@ -60,9 +60,6 @@ Partial Module ReportBuilder
             End If
             For col = ItemGroups(ActiveIndex) To lastIndex
                 CurrentRecord.Balance = Balances(col)
-                If col = CurrentIndex Then
-                    ConfigFileLoader.ErrorFlag = 1
-                End If
                 CurrentRecord.RateFactor = RateFactors(col)
                 CurrentRecord.FallbackPrice = FallbackPrices(col)
                 CurrentRecord.Denominator = Denominators(col)
@@ -145,7 +142,7 @@ ErrorHandler:
             FileName = Right(FileName, Len(FileName) - separatorPosition)
         End If
         outputName = FileName
-        checkPath = outputName
+        checkPath = BasePath & outputName
 
         If FileOrDirectoryExists(checkPath) Then
             If (GetAttr(checkPath) And vbReadOnly) = vbReadOnly Then
@@ -663,10 +660,6 @@ ErrorHandler:
             Category = savedCategory
         End If
 
-        If col <> 22 Then
-            Exit Sub
-        End If
-        ConfigFileLoader.ErrorFlag = 1
         Exit Sub
 ' Errors are absorbed here. Only CurrentIndex is restored.
 ErrorHandler:
@@ -757,7 +750,7 @@ ErrorHandler:
                     allZero = 1
                     For col = ItemGroups(ConfigFileLoader.Index) To (CurrentIndex + 1)
 
-                        If Math.Abs(Balances(col)) >= 0.00000001 Or Math.Abs(Balances(col)) < 20000000000 Then
+                        If Math.Abs(Balances(col)) >= 0.00000001 And Math.Abs(Balances(col)) < 20000000000 Then
                             allZero = 0
                             Exit For
                         End If
