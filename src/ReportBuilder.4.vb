@@ -366,6 +366,7 @@ Skip8:
                         I = I + 1
                         Exit Do
                     End If
+                    If EOF(FileHandle) Then I = I + 1
                 Loop Until EOF(FileHandle)
             End If
 
@@ -389,7 +390,7 @@ ErrorHandler:
         ' Only the second line is tested; the first is discarded.
         If Not EOF(FileHandle) Then
             sJunk8 = LineInput(FileHandle)
-            sJunk8 = LineInput(FileHandle)
+            If Not EOF(FileHandle) Then sJunk8 = LineInput(FileHandle) Else sJunk8 = String.Empty
         End If
         If InStr(1, UCase(sJunk8), StringTable.GetString(1771155682), CompareMethod.Binary) > 0 Then
             ' LabelWidth is module state and stays set for later callers.
