@@ -192,6 +192,7 @@ Partial Module ReportBuilder
                 End If
 
                 lineText = RTrim(LTrim(UCase(lineText)))
+                headerText = lineText
                 skipLine = 0
 
                 If markMissing Then
@@ -281,6 +282,10 @@ Partial Module ReportBuilder
 
         If markMissing = 0 Then
             Exit Sub
+        End If
+
+        If foundFlags Is Nothing Then
+            ReDim foundFlags(lastItem)
         End If
 
         ' Items still at zero take the stored value of the label whose CategoryNames entry equals
@@ -502,7 +507,9 @@ ErrorHandler:
         ' categoryTotals holds Integers, so each running total is rounded to a whole number after
         ' every addition (0 + 2.5 stores 2). A total beyond the Integer range raises and ends in
         ' ErrorHandler.
-        ReDim categoryTotals(categoryCount)
+        ReDim categoryTotals(Math.Max(categoryCount, 15))
+        Dim highestCategory As Integer
+        highestCategory = 0
 
         For itemIndex = firstItem To lastItem
             If Math.Abs(amounts(0, itemIndex)) > 0.00001 Then
@@ -518,13 +525,16 @@ ErrorHandler:
 
                 MapCategory(mode, markActive, itemNumber, category, itemCodes)
                 categoryTotals(category) += amount
+
+                If category > highestCategory Then
+                    highestCategory = category
+                End If
             End If
         Next
 
-        ' categoryCount becomes the category of the last item with a nonzero amount, not the
-        ' highest category seen. Categories above it are left out of the grouping below.
-        If category > 0 Then
-            categoryCount = category
+        ' categoryCount becomes the highest category seen among items with a nonzero amount.
+        If highestCategory > 0 Then
+            categoryCount = highestCategory
         End If
 
         ' A category gets its own group only when its total is at least 5% of the grand total. For
