@@ -47,8 +47,11 @@ Partial Public Module ReportBuilder
                 End If
                 ' A FIXED-ENTRY COLUMN WITH NO TEXT IN APC DOES NOT STOP THE SCAN; A FIXED ONE
                 ' WITH TEXT DOES.
-                If iret(x) = 0 And apc(x) <> String.Empty Then ourflg = 1
-                If os - 1 = ye Then ourflg = 1
+                If iret(x) = 0 And apc(x) <> String.Empty Then
+                    ourflg = 1
+                    Exit For
+                End If
+                If x = ye Then ourflg = 1
                 If rt <> 0 Then
                     If Left(apc(y), 2) <> Left(apc(x), 2) Then ourflg = 1
                 End If
