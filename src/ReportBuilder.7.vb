@@ -209,7 +209,7 @@ Partial Public Module ReportBuilder
                         If owners(groupIndex, other) <> groupIndex Then Exit For
                         If levels(other) < levels(row) And InStr(1, childLists(other), CStr(row), vbBinaryCompare) <> 0 Then
                             hasOtherCode = 0
-                            For inner = CInt(other = 1) To lastRow
+                            For inner = other + 1 To lastRow
                                 If levels(inner) <> levels(row) Or owners(groupIndex, inner) <> groupIndex Then Exit For
                                 If CodeTable(groupIndex, inner) <> -1 Then
                                     hasOtherCode = 1
@@ -575,7 +575,7 @@ SkipSingleCategories:
                             If assigned(groupIndex, other) <> 0 Or LinkTable(groupIndex, other) <> 0 Or subtotals(groupIndex, other) <> 0 Then
                                 hasAssignedChild = 1
                             End If
-                            If owners(groupIndex, row) <> groupIndex Then Exit For
+                            If owners(groupIndex, other) <> groupIndex Then Exit For
                             If levels(other) <= levels(row) Then Exit For
                             If Abs(amounts(groupIndex, other)) > 0.00001 Then
                                 hasChildAmount = 1
@@ -1160,8 +1160,9 @@ SkipSingleCategories:
                                     searchRow = other
                                     Exit For
                                 End If
-                                If levels(other) = 0 And codes(other) <> String.Empty Then done = 1
+                                If levels(other) = 0 And codes(other) <> String.Empty Then done = 1 : Exit For
                             Next
+                            If other < firstRow Then done = 1
                             If searchRow - 1 = firstRow Then scanCount += 1
                         Loop Until done Or searchRow - 1 < firstRow Or scanCount >= 10000
                         ' A parent still unlabelled whose descendant carries the 1771146958 label
