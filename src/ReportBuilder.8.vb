@@ -269,11 +269,11 @@ handle_error:
         delimiter = StringTable.GetString(1771163876)
         Tokens = Split(fieldText, delimiter, -1, CompareMethod.Binary)
         number_comma = 0
-        ' Names are stored at token position + 1, so blank tokens leave their slot unset.
+        ' Names are stored by non-blank count from 1, so blank tokens are skipped.
         For fieldIndex = LBound(Tokens) To UBound(Tokens)
             If (Len(Trim(Tokens(fieldIndex)))) Then
                 number_comma = number_comma + 1
-                fieldNames(fieldIndex + 1) = Tokens(fieldIndex)
+                fieldNames(number_comma) = Tokens(fieldIndex)
             End If
         Next
 
@@ -397,14 +397,13 @@ handle_error:
             Next ijk
 
             ' With no header line a default column order is used. Basis 1, Mode 2, Category 3 and
-            ' no proj_checker give 2, 3, 4, 5, 6, 9 at slots 0 to 5, while the read loop below
-            ' starts at slot 1.
+            ' no proj_checker give 1, 2, 3, 4, 5, 6, 9 at slots 1 to 7, where the read loop below
+            ' starts; with proj_checker the rows have no index column, so type 1 sits unread at
+            ' slot 0.
             If (lambert = 0) Then
-                uec = 0
-                If (proj_checker) Then
-                    integer_ut(uec) = 1
-                    uec = uec + 1
-                End If
+                uec = IIf(proj_checker, 0, 1)
+                integer_ut(uec) = 1
+                uec = uec + 1
                 integer_ut(uec) = 2
                 uec = uec + 1
                 integer_ut(uec) = 3
@@ -516,6 +515,7 @@ handle_error:
 
 handle_error:
         ConfigFileLoader.ErrorFlag = 1
+        FileClose(FileHandle)
 
     End Sub
 
