@@ -870,10 +870,10 @@ Partial Public Module ReportBuilder
                 ' must be above 1 and above the item's first period in ItemGroups, so CurrentIndex
                 ' - 1 is a valid index inside the item's range.
                 If (CurrentIndex > 1 And CurrentIndex > ItemGroups(ConfigFileLoader.Index)) Then
-                    ' Both periods need a positive balance and a non-zero denominator before
+                    ' Both periods need a positive balance and a positive denominator before
                     ' dividing. If either is missing, the item keeps the RateFactors value for
                     ' this period.
-                    If (Balances(CurrentIndex) > 0 And Denominators(CurrentIndex) And Balances(CurrentIndex - 1) > 0 And Denominators(CurrentIndex - 1) > 0) Then
+                    If (Balances(CurrentIndex) > 0 And Denominators(CurrentIndex) > 0 And Balances(CurrentIndex - 1) > 0 And Denominators(CurrentIndex - 1) > 0) Then
                         useRatio = 1
                     End If
                 End If
