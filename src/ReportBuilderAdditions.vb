@@ -640,13 +640,14 @@ Partial Module ReportBuilder
         ' inserts column 5, shifting columns 5 to 11 to 6 to 12; header, item rows and totals row
         ' must apply the same shift.
         If Flags(9) <> 0 Then
-            SummaryCells(row, 5) = StringTable.GetString(1771143496)
-            SummaryCells(row, 6) = StringTable.GetString(1771143496)
-            SummaryCells(row, 7) = CStr(FirstCount)
-            SummaryCells(row, 8) = CStr(SecondCount)
-            SummaryCells(row, 9) = StringTable.GetString(1771143494)
-            SummaryCells(row, 10) = StringTable.GetString(1771143494)
-            SummaryCells(row, 11) = StringTable.GetString(1771143494)
+            If Flags(9) = 2 Then shift = 1
+            SummaryCells(row, 5 + shift) = StringTable.GetString(1771143496)
+            SummaryCells(row, 6 + shift) = StringTable.GetString(1771143496)
+            SummaryCells(row, 7 + shift) = CStr(FirstCount)
+            SummaryCells(row, 8 + shift) = CStr(SecondCount)
+            SummaryCells(row, 9 + shift) = StringTable.GetString(1771143494)
+            SummaryCells(row, 10 + shift) = StringTable.GetString(1771143494)
+            SummaryCells(row, 11 + shift) = StringTable.GetString(1771143494)
             row += 1
         End If
         SummaryCells(row, 1) = StringTable.GetString(1771143509)
@@ -957,7 +958,7 @@ Partial Module ReportBuilder
                 SummaryCells(row, 7 + shift) = Trim(Str(firstSum / totalWeight))
                 SummaryCells(row, 8 + shift) = Convert.ToString(secondSum / totalWeight)
             End If
-            If totalWeight <> 0 AndAlso UnitData(ConfigFileLoader.Index, 2) <> 0 Then
+            If totalWeight <> 0 AndAlso secondSum <> 0 Then
                 SummaryCells(row, 9 + shift) = Convert.ToString(ratioSum / totalWeight)
             End If
             If totalUnits <> 0 Then
