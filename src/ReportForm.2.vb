@@ -171,7 +171,7 @@ Partial Public NotInheritable Class ReportForm
             ' LayBar.
             fchar = InStr(1, fTitle, StringTable.GetString(1771173437))
             If fchar <> 0 Then LayBar = Strings.Left(fTitle, fchar - 1)
-            If Strings.Left(fTitle, 1) <> StringTable.GetString(1771162994) Then LayBar = StringTable.GetString(1771162482) & LayBar
+            If fchar <> 0 AndAlso Strings.Left(fTitle, 1) <> StringTable.GetString(1771162994) Then LayBar = StringTable.GetString(1771162482) & LayBar
             LayBar2 = Mid(fTitle, fchar + 1, 4) & LayBar
             WorkbookView.SetCell(fLayBarColumn, 7, LayBar2)
 
@@ -179,7 +179,7 @@ Partial Public NotInheritable Class ReportForm
         ' SpreadsheetGear's Cells indexes are zero-based, so both row bounds shift down by one.
         ' The sort key index counts from the range's first column, so key 1 is its second column.
         ' TextAsNumbers sorts numeric text as numbers.
-        WorkbookView.ActiveWorksheet.Cells(fTitleColumn(fColNum) - 1, 0, fEndCol(fColNum) - 1, 5).Sort(SortOrientation.Rows, False, New SortKey() {New SortKey(1, SortOrder.Ascending, SortDataOption.TextAsNumbers)})
+        WorkbookView.ActiveWorksheet.Cells(fTitleColumn(fColNum) - 1, 0, fEndCol(fColNum) - 1, 6).Sort(SortOrientation.Rows, False, New SortKey() {New SortKey(1, SortOrder.Ascending, SortDataOption.TextAsNumbers)})
         If fColNum = 2 Or fColNum = 4 Then
             For fLayBarColumn = fEndCol(fColNum) To fTitleColumn(fColNum) Step -1
                 If WorkbookView.GetCell(fLayBarColumn, 4) = WorkbookView.GetCell(fLayBarColumn - 1, 4) Then
