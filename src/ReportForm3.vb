@@ -144,6 +144,7 @@ ErrHand:
 ErrHand:
         Dim errNumber As Integer = ConfigFileLoader.ErrorNumber
         Dim errResume As Boolean = ConfigFileLoader.ErrorResume
+        MessageBox.Show(Me, Err.Description, StringTable.GetString(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Hand)
     End Sub
 
     Private Sub btnПред_Click()
