@@ -195,7 +195,7 @@ skip_p1:
                                     ' One modal box per qualifying row, so a file with many such
                                     ' rows stops once for each.
                                     If Val(Mid(Line, StartPos, FieldSize)) > 0 And Val(Right(ReportBuilder.bnd, 4)) >= 9000 Then
-                                        If (Mid(Txt1, 1, 1) = Chr(149)) Then
+                                        If (Mid(Txt1, 1, 1) <> Chr(149)) Then
                                             MyTitle = Chr(7) & Chr(7) & Chr(7) & Chr(7)
                                             MyTxt1 = ReportBuilder.bnd
                                             ' Shorter lines keep the previous row's MyTxt2.
@@ -354,13 +354,13 @@ skip_p4:
             If ReportBuilder.ConfigValues(14) = ".BK" And ReportBuilder.HasGroups <> 0 Then
                 ' Name is yt, then the last four characters of bnd, then the extension. Example:
                 ' bnd ending "1234" gives yt & "1234" & tmpStr.
-                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & Chr(46) & tmpStr
+                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & If(Left(tmpStr, 1) = Chr(46), "", Chr(46)) & tmpStr
             Else
                 ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & tmpStr
             End If
         Else
             If ReportBuilder.ConfigValues(15) = ".BK" And ReportBuilder.HasGroups <> 0 Then
-                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & Chr(46) & tmpStr
+                ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & If(Left(tmpStr, 1) = Chr(46), "", Chr(46)) & tmpStr
             Else
                 ReportBuilder.ProjectPath = ConfigFileLoader.yt & Right(ReportBuilder.bnd, 4) & tmpStr
             End If
