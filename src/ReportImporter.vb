@@ -27,18 +27,18 @@ Partial Public Module ReportImporter
             End If
         Next
         ' Val of a month name is 0, so this block runs only while ConfigValues(7) holds a number,
-        ' and it replaces that number with a month name. Example: "24" and monthNumber 1 give
-        ' yearOffset 2 and monthDifference -1, then yearOffset 3 and targetMonth 11, so
-        ' SecondCount = FirstCount - 3 and ConfigValues(7) = "NOVEMBER". targetMonth must land in
+        ' and it replaces that month count with a month name. Example: "18" and monthNumber 1 give
+        ' yearOffset 1 and monthDifference -5, then yearOffset 2 and targetMonth 7, so
+        ' SecondCount = FirstCount - 2 and ConfigValues(7) = "JULY". targetMonth must land in
         ' 1..12 or MonthName raises.
         If Val(ReportBuilder.ConfigValues(7)) > 12 Then
             yearOffset = Val(ReportBuilder.ConfigValues(7)) \ 12
-            monthDifference = monthNumber - yearOffset
+            monthDifference = monthNumber - (CLng(Val(ReportBuilder.ConfigValues(7))) Mod 12)
             If monthDifference <= 0 Then
                 yearOffset = yearOffset + 1
                 targetMonth = 12 + monthDifference
             Else
-                targetMonth = monthNumber - monthDifference
+                targetMonth = monthDifference
             End If
             ReportBuilder.SecondCount = ReportBuilder.FirstCount - yearOffset
             ReportBuilder.ConfigValues(7) = UCase(MonthName(targetMonth))
@@ -281,6 +281,7 @@ Partial Public Module ReportImporter
                                 ' fileSuffix is overwritten as the outgoing result of an
                                 ' acknowledged notice.
                                 fileSuffix = StringTable.GetString(1771133076)
+                                FileClose(ReportBuilder.FileHandle)
                                 Exit Sub
                             End If
                         End If
