@@ -83,11 +83,12 @@ Public NotInheritable Class WorkbookForm
 
         Exit Sub
 
-' Errors end here silently. The loader's error fields are read and nothing is shown.
+' Errors end here. The loader's error fields are read and the error message is shown.
 ErrorHandler:
         Dim lLine As Integer
         lLine = ConfigFileLoader.ErrorLine
         Dim errorState As Boolean = ConfigFileLoader.ErrorState
+        MessageBox.Show(Me, Err.Description, "Ошибка", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 
@@ -227,6 +228,7 @@ Finish:
         Exit Sub
 
 ErrorHandler:
+        MessageBox.Show(Me, Err.Description, "Ошибка", MessageBoxButtons.OK, MessageBoxIcon.Error)
         If ConfigFileLoader.ErrorLine = CInt(ConfigFileLoader.ErrorState) Then GoTo Finish
     End Sub
 
@@ -284,8 +286,9 @@ ErrorHandler:
 
                 doc.PrinterSettings.PrintToFile = True
 
-                ' The file name is DocumentName, which already starts with DOC_ID, plus ".pdf".
-                doc.PrinterSettings.PrintFileName = Path.Combine(folderPath, doc.DocumentName & ".pdf")
+                ' The file name is DocumentName, which already starts with DOC_ID, with ":" changed
+                ' to "_", plus ".pdf".
+                doc.PrinterSettings.PrintFileName = Path.Combine(folderPath, doc.DocumentName.Replace(":"c, "_"c) & ".pdf")
 
                 doc.Print()
             End Using
