@@ -97,10 +97,11 @@ Partial Public NotInheritable Class WorkbookForm2
 
         If GrandTotal = 0 Then
             ConfigFileLoader.ErrorMessage = "MISSING DATA, DO YOU WANT TO CLOSE WITHOUT SAVING?"
-            ' The default button is No. Answering No hides the window without saving or closing
-            ' it. Yes continues with the save below.
-            If CStr(MessageBox.Show(ConfigFileLoader.ErrorMessage, "CLOSE", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2)) = vbNo Then
-                GetInstance().Visible = False
+            ' The default button is No. Answering Yes closes the window without saving. No
+            ' continues with the save below.
+            If MessageBox.Show(ConfigFileLoader.ErrorMessage, "CLOSE", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
+                Me.Close()
+                SetInstance(Nothing)
                 Exit Sub
             End If
         End If
@@ -305,6 +306,8 @@ ErrorHandler:
 ErrorHandler:
         ErrNum = ConfigFileLoader.zj
         ErrFlag = ConfigFileLoader.zk
+        ConfigFileLoader.ErrorFlag = 1
+        MessageBox.Show(Me, Err.Description, "Print Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 
