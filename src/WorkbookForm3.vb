@@ -247,7 +247,7 @@ Partial Public NotInheritable Class WorkbookForm3
                 If bw.Mode > 4 Then
                     col = col + 1
                     If WorkbookView(rowIndex, col) < 0 Then
-                        WorkbookView(rowIndex, col) = WorkbookView(rowIndex, col) - 2
+                        WorkbookView(rowIndex, col) = WorkbookView(rowIndex, col) + 2
                     End If
                     If InStr(1, WorkbookView.GetCellValueText(rowIndex, col), StringTable.drh(1771150234)) > 0 Then
                         WorkbookView(rowIndex, col) = 1 + bw.ParseNumber(WorkbookView.GetCellValueText(rowIndex, col)) / 100
@@ -367,6 +367,7 @@ Partial Public NotInheritable Class WorkbookForm3
                     ' Turnover is Amount / CarryValue divided by Balance / Denominator, minus 1.
                     ' For example, 120 / 100 against 50 / 50 gives 1.2 − 1 = 0.2, so part 2 =
                     ' ending balance × 0.2.
+                    turnover = 0
                     If Not (bw.CarryValue = 0) And Not (bw.Denominators(bw.CurrentIndex) = 0) And Not (bw.Balances(bw.CurrentIndex) = 0) Then
                         turnover = bw.Amount / bw.CarryValue / (bw.Balances(bw.CurrentIndex) / bw.Denominators(bw.CurrentIndex))
                     End If
@@ -408,6 +409,7 @@ Partial Public NotInheritable Class WorkbookForm3
                                     bw.FinalValue = bw.Value / bw.FallbackPrices(bw.CurrentIndex)
                                 End If
                             End If
+                            adjustedProceeds = 0
                             If bw.FallbackPrices(bw.CurrentIndex) * bw.CurrentRate > 0 Then
                                 adjustedProceeds = bw.Proceeds / (bw.FallbackPrices(bw.CurrentIndex) * bw.FinalValue) * (bw.FallbackPrices(bw.CurrentIndex) * bw.CurrentRate)
                             End If
@@ -938,7 +940,7 @@ L0:
 
     ''' <summary>
     ''' Legal paper when ExtendedFlag is set, otherwise letter. Gridlines are switched on for
-    ''' printing, and errors end the handler silently.
+    ''' printing, and errors end the handler with the error message.
     ''' </summary>
     Private Sub PrintButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PrintButton.Click
         On Error GoTo L0
@@ -955,6 +957,7 @@ L0:
         WorkbookView.Focus()
         Exit Sub
 L0:
+        MessageBox.Show(Me, Err.Description, StringTable.drh(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Hand)
     End Sub
 
     ''' <summary>
@@ -1026,7 +1029,12 @@ L0:
             Else
                 SaveDialog.FileName = bw.FileName
             End If
-            SaveDialog.ShowDialog()
+            If SaveDialog.ShowDialog() <> DialogResult.OK Then
+                bw.cby = 0
+                ChDrive(currentDir)
+                ChDir(currentDir)
+                GoTo L0
+            End If
             bw.FileName = SaveDialog.FileName
             If InStrRev(bw.FileName, StringTable.drh(1771165662)) <> 0 Then
                 Dim lastSep As Short = CShort(InStrRev(bw.FileName, StringTable.drh(1771165662)))
@@ -1266,6 +1274,7 @@ L0:
             End If
             GetInstance().OpenDialog.InitialDirectory = bw.BasePath
             GetInstance().OpenDialog.Filter = StringTable.drh(1771286759)
+            GetInstance().OpenDialog.ShowDialog()
             bw.FileName = GetInstance().OpenDialog.FileName
             If InStrRev(bw.FileName, StringTable.drh(1771165662)) <> 0 Then
                 lastSep = CShort(InStrRev(bw.FileName, StringTable.drh(1771165662)))
@@ -1948,9 +1957,10 @@ L0:
         bw.cgj = 0
         ChDrive(currentDir)
         Exit Sub
-' Errors resume at the next statement unless zj equals zk; in that case control jumps to the
-' common exit.
+' Errors show their message, then resume at the next statement unless zj equals zk; in that
+' case control jumps to the common exit.
 L1:
+        MessageBox.Show(Me, Err.Description, StringTable.drh(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Hand)
         If ConfigFileLoader.zj = ConfigFileLoader.zk Then
             GoTo L0
         End If
