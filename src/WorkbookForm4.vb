@@ -105,8 +105,9 @@ Partial Public NotInheritable Class WorkbookForm4
         GetInstance().WorkbookPanel.Focus()
         Exit Sub
 
-' Any error ends the method without a message.
+' Any error ends the method with the error message.
 LoadWorkbook_err:
+        MessageBox.Show(Me, Err.Description, StringTable.GetText(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Error)
         If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
             Exit Sub
         End If
@@ -241,12 +242,15 @@ exportExit:
         Exit Sub
 
 exportSPG2_err:
+        errorNum = Err.Number
+        ' Every error shows this message. The handled one then closes the form and restores the
+        ' directory at exportExit; the others restore the directory and skip the close.
+        MessageBox.Show(StringTable.GetText(1771061197) + ErrorToString(CInt(errorNum)) + StringTable.GetText(1771296295) + CStr(errorNum), CStr(""), MessageBoxButtons.OK)
         If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
             GoTo exportExit
         End If
-        ' Errors other than the handled one show this message and skip the close and directory
-        ' restore.
-        MessageBox.Show(StringTable.GetText(1771061197) + ErrorToString(0) + StringTable.GetText(1771296295) + CStr(errorNum), CStr(""), MessageBoxButtons.OK)
+        ChDrive(strCurrentDirectory)
+        ChDir(strCurrentDirectory)
     End Sub
 #End Region
 
@@ -421,15 +425,15 @@ exportSPG2_err:
             Dim i As Int16
             Dim intFile As Int16
             Dim dScale As Double
-            ' dScale is set once here and not reset for each item. If an item's last denominator
-            ' is zero, that item is scaled by the previous item's factor, or by 0 if no item has
-            ' set one yet.
+            ' dScale is reset to 1 for each item, so an item whose last denominator is zero keeps
+            ' its values unscaled.
             dScale = 0
             For intFile = 1 To ReportBuilder.ItemCount
                 ReportBuilder.ActiveIndex = intFile
                 ' Items with empty text are skipped and are neither loaded nor saved.
                 If Len(ReportBuilder.ItemTexts(intFile)) Then
                     ReportBuilder.LoadRecords()
+                    dScale = 1
                     ' Rows ItemGroups(intFile) to CurrentIndex form one item's layers.
                     ' Denominators holds running totals and the last row carries the book total.
                     For i = ReportBuilder.ItemGroups(intFile) To ReportBuilder.CurrentIndex
