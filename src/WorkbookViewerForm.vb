@@ -43,7 +43,7 @@ Public Class WorkbookViewerForm
             MessageBox.Show(ex.Message)
         Finally
             'sblocco finestra
-            wb1.WorkbookSet.ReleaseLock()
+            If wb1 IsNot Nothing Then wb1.WorkbookSet.ReleaseLock()
         End Try
     End Sub
 
@@ -122,15 +122,15 @@ Public Class WorkbookViewerForm
     End Function
 
     Private Sub SelectRangeButton_Click(sender As Object, e As EventArgs) Handles SelectRangeButton.Click
-        wb2.WorkbookSet.GetLock()
         Try
+            wb2.WorkbookSet.GetLock()
             ws2 = wb2.ActiveWorksheet
             range_INPUT = WorkbookViewerForm.GetOffsetRangeCopy(ws2, True)
             range_INPUT.Select()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         Finally
-            wb2.WorkbookSet.ReleaseLock()
+            If wb2 IsNot Nothing Then wb2.WorkbookSet.ReleaseLock()
         End Try
     End Sub
 
@@ -162,8 +162,8 @@ Public Class WorkbookViewerForm
     End Sub
 
     Private Sub StampaDati(ByVal ws_output As IWorksheet)
-        wb1.WorkbookSet.GetLock()
         Try
+            wb1.WorkbookSet.GetLock()
             Dim my_wb As IWorkbook = Factory.GetWorkbook()
             ' The new workbook's first sheet takes the name the lines below look it up by (an Italian
             ' Excel's default name), whatever the library names it.
@@ -178,7 +178,7 @@ Public Class WorkbookViewerForm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         Finally
-            wb1.WorkbookSet.ReleaseLock()
+            If wb1 IsNot Nothing Then wb1.WorkbookSet.ReleaseLock()
         End Try
     End Sub
 
@@ -230,8 +230,8 @@ Public Class WorkbookViewerForm
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         Finally
-            ws_input.WorkbookSet.ReleaseLock()
-            ws_output.WorkbookSet.ReleaseLock()
+            If ws_input IsNot Nothing Then ws_input.WorkbookSet.ReleaseLock()
+            If ws_input IsNot Nothing AndAlso ws_output IsNot Nothing Then ws_output.WorkbookSet.ReleaseLock()
         End Try
     End Sub
 End Class
