@@ -173,7 +173,7 @@ Partial Module ReportBuilder
                             Else
                                 itemLabel = Left(itemLabel, maxLabelLength)
                             End If
-                            HeaderCells(rowIndex, 1) = ItemLabels(col)
+                            HeaderCells(rowIndex, 1) = itemLabel
                         Else
                             HeaderCells(rowIndex, 1) = ItemLabels(col)
                         End If
