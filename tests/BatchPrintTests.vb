@@ -61,4 +61,19 @@ Public Class BatchPrintTests
         Assert.Contains(StringTable.GetString(1771151837), definition)        ' option 9 (the company report) on
         Assert.DoesNotContain(StringTable.GetString(1771151493), definition)  ' option 1 (the balance report) off
     End Sub
+
+    ' J21, ExportForm3: a save run with only the GetCheckTwo report chosen prints nothing (no print dialog, no message).
+    <Fact>
+    Public Sub ExportForm3_SaveRunWithGetCheckTwoPrintsNothing()
+        MainForm4.GetInstance().StartMenuItem.PerformClick()
+        Dim batch As ExportForm3 = ExportForm3.GetInstance()
+        For Each option1 As CheckBox In batch.OptionsGroup.Controls.OfType(Of CheckBox)()
+            option1.Checked = False
+        Next
+        Box(batch, "GetCheckTwo").Checked = True
+        Box(batch, "GetVerbose").Checked = True
+        batch.RunButton.PerformClick()
+        Assert.True(batch.IsDisposed)
+        Assert.Empty(closer.Texts)
+    End Sub
 End Class

@@ -124,6 +124,20 @@ Public Class CompanyTests
         Assert.False(details.Visible)
     End Sub
 
+    ' J5: an item numbered past the rows below it keeps its text on Save, though a later blank row has its number.
+    <Fact>
+    Public Sub J5_UserDetailsKeepsAnItemNumberedPastTheRowsBelowIt()
+        Dim panel As MainForm4 = OpenCompany()
+        panel.FourthButton.PerformClick()
+        Dim details As MainForm16 = MainForm16.GetInstance()
+        details.ReportView.ActiveSheetIndex = 1
+        details.ReportView(5, 1) = 7
+        details.ReportView.SetFormattedCell(5, 2, "POOL 7")
+        details.txteradd.PerformClick()
+        Assert.Equal("POOL 7", ReportBuilder.ItemTexts(7))
+        Assert.Contains("7   POOL 7", File.ReadAllText(ReportBuilder.BasePath & StringTable.GetString(1771166345)))
+    End Sub
+
     ' J7: the data-entry worksheet lists the company's items for the current period.
     <Fact>
     Public Sub J7_DataEntryWorksheetListsTheItems()
@@ -147,6 +161,18 @@ Public Class CompanyTests
         sheet.ExportButton.PerformClick()
         Assert.True(File.Exists(ReportBuilder.BasePath & StringTable.GetString(1771174314)))
         Assert.True(panel.ReportButton1.Visible)
+    End Sub
+
+    ' J8: the opening worksheet's Format button prints its few columns upright (landscape is for wide sheets).
+    <Fact>
+    Public Sub J8_OpeningWorksheetPrintsItsFewColumnsUpright()
+        Dim panel As MainForm4 = OpenCompany()
+        panel.PrimaryButton.PerformClick()
+        Dim sheet As WorkbookForm2 = WorkbookForm2.GetInstance()
+        closer.AcceptDialogs = True
+        sheet.FormatButton.PerformClick()
+        Application.DoEvents()
+        Assert.Equal(SpreadsheetGear.PageOrientation.Portrait, sheet.SheetView.ActiveWorksheet.PageSetup.Orientation)
     End Sub
 
     ' J11: the period chooser lists the periods newest first, the current one marked, and confirms the chosen one.

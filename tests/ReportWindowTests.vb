@@ -139,4 +139,36 @@ Public Class ReportWindowTests
             End Try
         End Using
     End Sub
+
+    ' J15: RunButton leaves the layers of a pool whose stored total of the current period is zero as they are.
+    <Fact>
+    Public Sub TrialBalanceRunKeepsThePoolWithoutACurrentTotal()
+        Using data As New DataFolder(), closer As New DialogCloser()
+            Try
+                OpenCompany(data)
+                ReportBuilder.ActiveIndex = 1
+                ReportBuilder.LoadRecords()
+                For p As Integer = 1 To 3
+                    ReportBuilder.Denominators(p) = CompanyData.Balance(1, p) / 2
+                Next
+                ReportBuilder.Denominators(4) = 0
+                ReportBuilder.ItemGroups(1) = 0
+                ReportBuilder.SaveRecords()
+                ReportBuilder.ItemGroups(1) = 0
+                MainForm4.GetInstance().ReportButton4.PerformClick()
+                Application.DoEvents()
+                ChoiceForm.GetInstance().ConfirmButton.PerformClick()
+                Application.DoEvents()
+                WorkbookForm4.GetInstance().RunButton.PerformClick()
+                Application.DoEvents()
+                ReportBuilder.ActiveIndex = 1
+                ReportBuilder.LoadRecords()
+                For p As Integer = 1 To 3
+                    Assert.Equal(CompanyData.Balance(1, p) / 2, ReportBuilder.Denominators(p))
+                Next
+            Finally
+                AppHost.GetInstance().Close()
+            End Try
+        End Using
+    End Sub
 End Class
