@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Job J21: the batch "print / save all reports" run, in its two variants (PrintForm and ExportForm3),
+''' <summary>The batch "print / save all reports" run, in its two variants (PrintForm and ExportForm3),
 ''' and the company report ReportForm2 that both run.</summary>
 Public Class BatchPrintTests
     Inherits CompanyFixture
@@ -27,7 +27,7 @@ Public Class BatchPrintTests
         Assert.Equal(CompanyData.CompanyName, report.ReportView.ActiveWorksheet.Cells(0, 0).Text)
     End Sub
 
-    ' J21, PrintForm (host menu): a save run with the company report chosen saves it, then closes and shows the panel.
+    ' PrintForm (host menu): a save run with the company report chosen saves it, then closes and shows the panel.
     <Fact>
     Public Sub PrintForm_SaveRunSavesTheChosenReportAndReturnsToThePanel()
         AppHost.GetInstance().PrintMenuItem.PerformClick()
@@ -43,7 +43,7 @@ Public Class BatchPrintTests
         Assert.True(MainForm4.GetInstance().Visible)
     End Sub
 
-    ' J21, ExportForm3 (panel menu Start): a save run saves the chosen report and stores the choice in the company file.
+    ' ExportForm3 (panel menu Start): a save run saves the chosen report and stores the choice in the company file.
     <Fact>
     Public Sub ExportForm3_SaveRunSavesTheChosenReportAndStoresTheChoice()
         MainForm4.GetInstance().StartMenuItem.PerformClick()
@@ -62,7 +62,7 @@ Public Class BatchPrintTests
         Assert.DoesNotContain(StringTable.GetString(1771151493), definition)  ' option 1 (the balance report) off
     End Sub
 
-    ' J21, ExportForm3: a save run with only the GetCheckTwo report chosen prints nothing (no print dialog, no message).
+    ' ExportForm3: a save run with only the GetCheckTwo report chosen prints nothing (no print dialog, no message).
     <Fact>
     Public Sub ExportForm3_SaveRunWithGetCheckTwoPrintsNothing()
         MainForm4.GetInstance().StartMenuItem.PerformClick()

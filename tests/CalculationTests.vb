@@ -7,7 +7,7 @@ Public Class CalculationTests
         Return StringTable.GetString(id)
     End Function
 
-    ' J9: the run lists the price-index publications found beside the company in the calculator's master sheet.
+    ' The run lists the price-index publications found beside the company in the calculator's master sheet.
     <Fact>
     Public Sub RunButtonListsThePriceIndexFilesInTheCalculator()
         Using data As New DataFolder(), closer As New DialogCloser()
@@ -34,7 +34,7 @@ Public Class CalculationTests
         End Using
     End Sub
 
-    ' J9 rules: an item with no balance from its start to the current period is reported and, No being the default
+    ' The run's rules: an item with no balance from its start to the current period is reported and, No being the default
     ' answer, the run stops; a company not in LIFO mode (Mode <> 1) gets an information box and no run.
     <Fact>
     Public Sub RunStopsForAnAllZeroItemAndOutsideLifoMode()
@@ -68,7 +68,7 @@ Public Class CalculationTests
         End Using
     End Sub
 
-    ' J10: the pool grid, opened for the chosen period through the period chooser, has a sheet per pool (and a summary)
+    ' The pool grid, opened for the chosen period through the period chooser, has a sheet per pool (and a summary)
     ' with the company, the pool and its balances by period. The run stops after the first pool's rows (ErrorFlag):
     ' its column hiding splits a cell address at the hidden separator 1771146887, which digit tokens never meet.
     <Fact>

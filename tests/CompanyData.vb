@@ -4,7 +4,7 @@ Imports System.IO
 ''' Test fixture: a company (pool) in a data root. The program joins folder and file with the path separator
 ''' 1771165662, a hidden string, so the company's BasePath is root/TESTCO &amp; 1771165662 and its files lie in the root
 ''' under BasePath &amp; name (MainForm12's Start builds BasePath so from the scanned entry root/TESTCO):
-''' - the definition file BasePath &amp; 1771166345 that ConfigFileLoader.LoadDataFile reads (J4), also under the name
+''' - the definition file BasePath &amp; 1771166345 that ConfigFileLoader.LoadDataFile reads when the company opens, also under the name
 '''   root/TESTCO &amp; 1771156827 the scan's ReportBuilder.ReadFileTitles reads titles from;
 ''' - the record file BasePath &amp; 1771174335 written by the program's own ReportBuilder.SaveRecords.
 ''' The definition file's writer, ReportBuilder.WriteReport, writes under other string ids than the reader's keys
@@ -70,7 +70,7 @@ Public Module CompanyData
         Return folder
     End Function
 
-    ''' <summary>Shows the host and the work panel of a fixture company in root, as J4 leaves them; returns its BasePath.</summary>
+    ''' <summary>Shows the host and the work panel of a fixture company in root, as opening it from the home tree leaves them; returns its BasePath.</summary>
     Public Function Open(ByVal root As String) As String
         AppHost.GetInstance().Show()
         Application.DoEvents()

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports Xunit
 
-''' <summary>Jobs J4-J8 and J11: open, define and work on a company (pool).</summary>
+''' <summary>Open, define and work on a company (pool).</summary>
 Public Class CompanyTests
     Implements IDisposable
 
@@ -40,9 +40,9 @@ Public Class CompanyTests
         Return host
     End Function
 
-    ' J4: the home tree lists the companies found in the data folder; clicking one loads that company and shows the work panel.
+    ' The home tree lists the companies found in the data folder; clicking one loads that company and shows the work panel.
     <Fact>
-    Public Sub J4_ClickingACompanyInTheHomeTreeLoadsThatCompanyAndShowsTheWorkPanel()
+    Public Sub ClickingACompanyInTheHomeTreeLoadsThatCompanyAndShowsTheWorkPanel()
         CompanyData.Create(root)
         ' A second company: TESTCO's definition and title files under another name.
         For Each name As String In {StringTable.GetString(1771165662) & StringTable.GetString(1771166345), StringTable.GetString(1771156827)}
@@ -65,9 +65,9 @@ Public Class CompanyTests
         Assert.Equal(FormWindowState.Maximized, MainForm4.GetInstance().WindowState)
     End Sub
 
-    ' J4/J33: a company whose definition file is missing opens empty, and the access log stays open.
+    ' A company whose definition file is missing opens empty, and the access log stays open.
     <Fact>
-    Public Sub J4_OpeningACompanyWithoutItsDefinitionFileKeepsTheAccessLog()
+    Public Sub OpeningACompanyWithoutItsDefinitionFileKeepsTheAccessLog()
         Dim basePath As String = CompanyData.Create(root)
         StartHost()
         File.Delete(basePath & StringTable.GetString(1771166345))
@@ -85,7 +85,7 @@ Public Class CompanyTests
         Assert.Equal(2, log.Count(Function(line) line.StartsWith(StringTable.GetString(1771163994))))
     End Sub
 
-    ''' <summary>The company loaded (fixture, as J4 does) and its work panel up.</summary>
+    ''' <summary>The company loaded (fixture, as opening it from the home tree does) and its work panel up.</summary>
     Private Function OpenCompany() As MainForm4
         CompanyData.Create(root)
         Dim panel As MainForm4 = MainForm4.GetInstance()
@@ -94,10 +94,10 @@ Public Class CompanyTests
         Return panel
     End Function
 
-    ' J6: the work panel shows the open company and its folder; its buttons open the jobs' screens
-    ' (SecondaryButton: J7, PrimaryButton: J8).
+    ' The work panel shows the open company and its folder; its buttons open the jobs' screens
+    ' (SecondaryButton: the data-entry worksheet, PrimaryButton: the opening worksheet).
     <Fact>
-    Public Sub J6_WorkPanelShowsTheCompanyAndItsButtonsOpenTheJobs()
+    Public Sub WorkPanelShowsTheCompanyAndItsButtonsOpenTheJobs()
         Dim panel As MainForm4 = OpenCompany()
         Raise(panel, "OnActivated")
         Assert.Equal(CompanyData.CompanyName, panel.OptionTwoMenuItem.Text)
@@ -106,9 +106,9 @@ Public Class CompanyTests
         Assert.True(MainForm16.GetInstance().Visible)
     End Sub
 
-    ' J5: "User Details" lists the items; an item added in the sheet is saved into the company file by Save.
+    ' "User Details" lists the items; an item added in the sheet is saved into the company file by Save.
     <Fact>
-    Public Sub J5_UserDetailsSavesAnAddedItemIntoTheCompanyFile()
+    Public Sub UserDetailsSavesAnAddedItemIntoTheCompanyFile()
         Dim panel As MainForm4 = OpenCompany()
         panel.FourthButton.PerformClick()
         Dim details As MainForm16 = MainForm16.GetInstance()
@@ -124,9 +124,9 @@ Public Class CompanyTests
         Assert.False(details.Visible)
     End Sub
 
-    ' J5: an item numbered past the rows below it keeps its text on Save, though a later blank row has its number.
+    ' An item numbered past the rows below it keeps its text on Save, though a later blank row has its number.
     <Fact>
-    Public Sub J5_UserDetailsKeepsAnItemNumberedPastTheRowsBelowIt()
+    Public Sub UserDetailsKeepsAnItemNumberedPastTheRowsBelowIt()
         Dim panel As MainForm4 = OpenCompany()
         panel.FourthButton.PerformClick()
         Dim details As MainForm16 = MainForm16.GetInstance()
@@ -138,9 +138,9 @@ Public Class CompanyTests
         Assert.Contains("7   POOL 7", File.ReadAllText(ReportBuilder.BasePath & StringTable.GetString(1771166345)))
     End Sub
 
-    ' J7: the data-entry worksheet lists the company's items for the current period.
+    ' The data-entry worksheet lists the company's items for the current period.
     <Fact>
-    Public Sub J7_DataEntryWorksheetListsTheItems()
+    Public Sub DataEntryWorksheetListsTheItems()
         Dim panel As MainForm4 = OpenCompany()
         panel.SecondaryButton.PerformClick()
         Dim sheet As WorkbookForm3 = WorkbookForm3.GetInstance()
@@ -149,9 +149,9 @@ Public Class CompanyTests
         Assert.Contains("POOL 3", texts)
     End Sub
 
-    ' J8: the new LIFO opening worksheet shows its entry columns (B-E), saves to the company folder and brings up the report buttons.
+    ' The new LIFO opening worksheet shows its entry columns (B-E), saves to the company folder and brings up the report buttons.
     <Fact>
-    Public Sub J8_OpeningWorksheetSaveWritesTheWorkbookAndShowsTheReportButtons()
+    Public Sub OpeningWorksheetSaveWritesTheWorkbookAndShowsTheReportButtons()
         Dim panel As MainForm4 = OpenCompany()
         panel.ReportButton1.Visible = False
         panel.PrimaryButton.PerformClick()
@@ -163,9 +163,9 @@ Public Class CompanyTests
         Assert.True(panel.ReportButton1.Visible)
     End Sub
 
-    ' J8: the opening worksheet's Format button prints its few columns upright (landscape is for wide sheets).
+    ' The opening worksheet's Format button prints its few columns upright (landscape is for wide sheets).
     <Fact>
-    Public Sub J8_OpeningWorksheetPrintsItsFewColumnsUpright()
+    Public Sub OpeningWorksheetPrintsItsFewColumnsUpright()
         Dim panel As MainForm4 = OpenCompany()
         panel.PrimaryButton.PerformClick()
         Dim sheet As WorkbookForm2 = WorkbookForm2.GetInstance()
@@ -175,9 +175,9 @@ Public Class CompanyTests
         Assert.Equal(SpreadsheetGear.PageOrientation.Portrait, sheet.SheetView.ActiveWorksheet.PageSetup.Orientation)
     End Sub
 
-    ' J11: the period chooser lists the periods newest first, the current one marked, and confirms the chosen one.
+    ' The period chooser lists the periods newest first, the current one marked, and confirms the chosen one.
     <Fact>
-    Public Sub J11_PeriodChooserSetsTheChosenPeriod()
+    Public Sub PeriodChooserSetsTheChosenPeriod()
         Dim panel As MainForm4 = OpenCompany()
         ReportBuilder.SkipFlag = 0
         ReportBuilder.AutoContinue = 0

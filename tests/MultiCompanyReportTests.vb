@@ -1,7 +1,7 @@
 Imports System.IO
 Imports Xunit
 
-''' <summary>Jobs J16-J20: the multi-company LIFO report, the final report's multi-pass run, the company status
+''' <summary>The multi-company LIFO report, the final report's multi-pass run, the company status
 ''' report, the multi-company selection ("Dispatch Selections") and the report preview.</summary>
 Public Class MultiCompanyReportTests
     Inherits CompanyFixture
@@ -13,11 +13,11 @@ Public Class MultiCompanyReportTests
         ReportBuilder.ReportMode = 0
     End Sub
 
-    ' J16: the work panel's report button lists every company and shows the first one's balance sheet (its stored
+    ' The work panel's report button lists every company and shows the first one's balance sheet (its stored
     ' balances from row 7); Save writes that sheet, named for the company, as an xlsx file. (Choosing another
     ' company in the list parses its number with ParseNumber, whose digit range is a hidden string.)
     <Fact>
-    Public Sub J16_TheBalanceReportShowsTheFirstCompanyAndSavesItsSheet()
+    Public Sub TheBalanceReportShowsTheFirstCompanyAndSavesItsSheet()
         closer.AcceptDialogs = True
         closer.SaveFolder = root
         MainForm4.GetInstance().OpenReports(Nothing, EventArgs.Empty)
@@ -35,10 +35,10 @@ Public Class MultiCompanyReportTests
         Assert.Equal(CompanyData.Balance(1, 1), CDbl(sheet.Cells(6, 1).Value))
     End Sub
 
-    ' J17: with no cell changed, the pool grid's Backup and its exit item work; the exit opens the final report with
+    ' With no cell changed, the pool grid's Backup and its exit item work; the exit opens the final report with
     ' its chart, whose multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
     <Fact>
-    Public Sub J17_TheGridsExitOpensTheFinalReportWithItsChartAndItsRunRunsEveryPass()
+    Public Sub TheGridsExitOpensTheFinalReportWithItsChartAndItsRunRunsEveryPass()
         MainForm4.GetInstance().Show()
         MainForm4.GetInstance().EighthButton.PerformClick()
         ChoiceForm.GetInstance().ConfirmButton.PerformClick()
@@ -58,9 +58,9 @@ Public Class MultiCompanyReportTests
         Assert.Contains(StringTable.GetString(1771124411), File.ReadAllText(ConfigFileLoader.LogFilePath))
     End Sub
 
-    ' J18: the status report opens only when the company's record file exists.
+    ' The status report opens only when the company's record file exists.
     <Fact>
-    Public Sub J18_TheStatusReportOpensOnlyWithTheRecordFile()
+    Public Sub TheStatusReportOpensOnlyWithTheRecordFile()
         MainForm4.GetInstance().RecordsMenuItem.PerformClick()
         Assert.DoesNotContain(AppHost.GetInstance().MdiChildren, Function(f) TypeOf f Is ReportForm)
         File.WriteAllText(basePath & StringTable.GetText(1771059286), String.Empty)
@@ -68,9 +68,9 @@ Public Class MultiCompanyReportTests
         Assert.True(ReportForm.GetInstance().Visible)
     End Sub
 
-    ' J19: the companies chosen in step 1 (MainForm) are listed by step 2 (MainForm17), one row each, all in its print area.
+    ' The companies chosen in step 1 (MainForm) are listed by step 2 (MainForm17), one row each, all in its print area.
     <Fact>
-    Public Sub J19_DispatchSelectionsListsTheCompaniesChosenInStepOne()
+    Public Sub DispatchSelectionsListsTheCompaniesChosenInStepOne()
         MainForm12.GetInstance().ContinueMenuItem.PerformClick()
         Assert.True(MainForm.GetInstance().Visible)
         ReDim ReportBuilder.EntryNames(200)   ' as MainForm's Next does, then one chosen company
@@ -83,9 +83,9 @@ Public Class MultiCompanyReportTests
         Assert.Equal("$A$1:$G$2", selections.SheetView.PrintArea())     ' the print covers the header and every company row
     End Sub
 
-    ' J20 (and the other branch of J19's Home): role 0 goes to the report preview, any other role to ReportForm2.
+    ' The dispatch window's Home (its other branch): role 0 goes to the report preview, any other role to ReportForm2.
     <Fact>
-    Public Sub J20_HomeOpensThePreviewForRoleZeroAndTheCompanyReportOtherwise()
+    Public Sub HomeOpensThePreviewForRoleZeroAndTheCompanyReportOtherwise()
         ReportBuilder.EntryNames(0) = basePath
         ReportBuilder.UserRole = 0
         MainForm17.GetInstance().Show()

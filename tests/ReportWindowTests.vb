@@ -11,7 +11,7 @@ Public Class ReportWindowTests
         ReportBuilder.LastPath = data.Root & Path.DirectorySeparatorChar
     End Sub
 
-    ' J12: the report mode window opens from the panel with the items' figures of the current period on sheet 2;
+    ' The report mode window opens from the panel with the items' figures of the current period on sheet 2;
     ' MainForm10's Build (its PDF menu) picks the total balance from there, and the Save menu writes the workbook
     ' "<customer>.<company>..xlsx" holding them.
     <Fact>
@@ -45,7 +45,7 @@ Public Class ReportWindowTests
         End Using
     End Sub
 
-    ' J13: the new-run report window opens from the panel; closing it restores the panel and writes the settings (INI).
+    ' The new-run report window opens from the panel; closing it restores the panel and writes the settings (INI).
     <Fact>
     Public Sub NewRunReportWindowWritesTheSettingsOnClose()
         Using data As New DataFolder(), closer As New DialogCloser()
@@ -66,7 +66,7 @@ Public Class ReportWindowTests
         End Using
     End Sub
 
-    ' J14: the "LIFO" report window opens from the panel's loader button with each item's balance of the current
+    ' The "LIFO" report window opens from the panel's loader button with each item's balance of the current
     ' period, and its Save menu writes "<doc>_<company>….xlsx" holding them.
     <Fact>
     Public Sub LifoReportWindowShowsTheItemsAndSavesThem()
@@ -91,7 +91,7 @@ Public Class ReportWindowTests
         End Using
     End Sub
 
-    ' J15: the trial-balance window, opened for a period through the chooser, shows each pool's book balance and
+    ' The trial-balance window, opened for a period through the chooser, shows each pool's book balance and
     ' stored layer total (a start period of 0 is taken as 1), and its print covers the sheet; its RunButton rescales every pool's stored layers (running totals) to the book balance
     ' (totals 550..700 against a balance of 1400 are doubled). Its Save menu stops at the dialog's filter, a hidden string.
     <Fact>
@@ -140,7 +140,7 @@ Public Class ReportWindowTests
         End Using
     End Sub
 
-    ' J15: RunButton leaves the layers of a pool whose stored total of the current period is zero as they are.
+    ' RunButton leaves the layers of a pool whose stored total of the current period is zero as they are.
     <Fact>
     Public Sub TrialBalanceRunKeepsThePoolWithoutACurrentTotal()
         Using data As New DataFolder(), closer As New DialogCloser()
