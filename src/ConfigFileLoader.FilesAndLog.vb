@@ -499,7 +499,7 @@ BuildWorkbook_Exit:
     End Sub
 
     Public Sub WriteListFile()
-        Dim DIE As Integer = 0
+        Dim earlierIndex As Integer = 0
         Dim DoNotPrint As Integer = 0
         Dim I As Integer = 0
         On Error GoTo WriteListFile_Error
@@ -527,12 +527,12 @@ BuildWorkbook_Exit:
                     ' A trimmed, case-insensitive comparison against all earlier entries keeps
                     ' only the first occurrence. The work grows with the square of the entry
                     ' count.
-                    For DIE = I - 1 To 1 Step -1
-                        If UCase(Trim(ReportBuilder.SourceLines(I))) = UCase(Trim(ReportBuilder.SourceLines(DIE))) Then
+                    For earlierIndex = I - 1 To 1 Step -1
+                        If UCase(Trim(ReportBuilder.SourceLines(I))) = UCase(Trim(ReportBuilder.SourceLines(earlierIndex))) Then
                             DoNotPrint = 1
                             Exit For
                         End If
-                    Next DIE
+                    Next earlierIndex
                     If (DoNotPrint = 0) Then
                         PrintLine(ReportBuilder.FileHandle, Trim(ReportBuilder.SourceLines(I)))
                     End If

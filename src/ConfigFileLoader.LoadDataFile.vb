@@ -421,13 +421,13 @@ Partial Public Module ConfigFileLoader
         ' warning and loading goes on. A blank next line gives Val("") = 0, which also raises it.
         If ReportBuilder.CurrentIndex >= LBound(ReportBuilder.InputLines) AndAlso ReportBuilder.CurrentIndex < UBound(ReportBuilder.InputLines) AndAlso Val(Right(ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1), 4)) < Val(Right(ReportBuilder.InputLines(ReportBuilder.CurrentIndex), 4)) Then
             ReportBuilder.LineBreak = StringTable.GetText(1771174187)
-            Dim pp As Int16 = 0
-            Dim oo As String = StringTable.GetText(1771163855)
+            Dim warningResult As Int16 = 0
+            Dim warningTitle As String = StringTable.GetText(1771163855)
             ErrorMessage = ""
-            pp = 0
+            warningResult = 0
             ErrorMessage = ReportBuilder.InputLines(ReportBuilder.CurrentIndex) & StringTable.GetText(1771163661) & ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1) & StringTable.GetText(1771163745)
             ErrorMessage = ErrorMessage & ReportBuilder.LineBreak & ReportBuilder.LineBreak & StringTable.GetText(1771164042) & ReportBuilder.InputLines(ReportBuilder.CurrentIndex)
-            pp = MessageBox.Show(ErrorMessage, oo, MessageBoxButtons.OK, MessageBoxIcon.None)
+            warningResult = MessageBox.Show(ErrorMessage, warningTitle, MessageBoxButtons.OK, MessageBoxIcon.None)
         End If
         ' ReDim(n) gives the indexes 0 to n, so each array holds ten slots past the last period.
         ' The guard makes the minimum 12 elements. ReDim drops any earlier contents, so the arrays

@@ -17,11 +17,11 @@ Partial Module ConfigFileLoader
         Dim _apprun As String
         Dim linex As String
         Dim y As String
-        Dim pozirr As Integer
-        Dim yy As String
-        ' yy only records the raw value of the override key so that, after the loop, its presence
+        Dim equalsPosition As Integer
+        Dim overrideValue As String
+        ' overrideValue only records the raw value of the override key so that, after the loop, its presence
         ' can force the layout.
-        yy = String.Empty
+        overrideValue = String.Empty
         linex = String.Empty
         _apprun = String.Empty
         y = String.Empty
@@ -43,11 +43,11 @@ Partial Module ConfigFileLoader
                 ' 265 where it is upper-cased too.
                 If Len(Trim(linex)) > 0 Then
                     If InStr(1, UCase(linex), StringTable.GetString(1771160794), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
                         ' The value is everything after the first "=", trimmed, so later "=" signs
-                        ' stay in it. For "K=  5 ", pozirr is 2, Mid returns "  5 " and y becomes
+                        ' stay in it. For "K=  5 ", equalsPosition is 2, Mid returns "  5 " and y becomes
                         ' "5".
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ' Any value that does not contain this text selects the other mode, so an
                         ' empty value also sets a mode.
                         If InStr(1, UCase(y), StringTable.GetString(1771161738), CompareMethod.Binary) > 0 Then
@@ -57,8 +57,8 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771160577), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ' The three choices are tested in this order, and the first one contained
                         ' in the value wins. A value containing none leaves PrintChoice unchanged.
                         If InStr(1, UCase(y), StringTable.GetString(1771160684), CompareMethod.Binary) > 0 Then
@@ -71,8 +71,8 @@ Partial Module ConfigFileLoader
                     End If
                     ' This key is recognised only when both substrings and an "=" are on the line.
                     If InStr(1, UCase(linex), StringTable.GetString(1771160646), CompareMethod.Binary) > 0 And InStr(1, UCase(linex), StringTable.GetString(1771161000), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If InStr(1, UCase(y), StringTable.GetString(1771174005), CompareMethod.Binary) > 0 Then
                             ReportBuilder.OptionA = 1
                         Else
@@ -80,8 +80,8 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771160966), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If InStr(1, UCase(y), StringTable.GetString(1771174005), CompareMethod.Binary) > 0 Then
                             ReportBuilder.OptionB = 1
                         Else
@@ -89,8 +89,8 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161066), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If InStr(1, UCase(y), StringTable.GetString(1771174005), CompareMethod.Binary) > 0 Then
                             ReportBuilder.OptionC = 1
                         Else
@@ -98,8 +98,8 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161027), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ' A value without the tested text, including an empty one, always sets the
                         ' other value.
                         If InStr(1, UCase(y), StringTable.GetString(1771160648), CompareMethod.Binary) > 0 Then
@@ -109,8 +109,8 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771160889), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If InStr(1, UCase(y), StringTable.GetString(1771172869), CompareMethod.Binary) > 0 Then
                             ReportBuilder.SwitchB = StringTable.GetString(1771172869)
                         Else
@@ -118,8 +118,8 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771160845), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If InStr(1, UCase(y), StringTable.GetString(1771172869), CompareMethod.Binary) > 0 Then
                             ReportBuilder.SwitchC = StringTable.GetString(1771172869)
                         Else
@@ -129,8 +129,8 @@ Partial Module ConfigFileLoader
                     ' This and the LastLevel key reset to 0 on an empty value, unlike the text
                     ' keys further down, which keep their previous value.
                     If InStr(1, UCase(linex), StringTable.GetString(1771160854), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ' Val reads only the leading number, so "12abc" gives 12 and "abc"
                             ' gives 0. CInt rounds halves to even, so "2.5" gives 2, and a value
@@ -141,8 +141,8 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771160906), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.LastLevel = CInt(Val(y))
                         Else
@@ -150,107 +150,107 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161262), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        ' The value is kept in yy as well as being used for OverrideMode, because
-                        ' a non-empty yy later forces the layout to 0/0.
-                        yy = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
-                        If InStr(1, UCase(yy), StringTable.GetString(1771160648), CompareMethod.Binary) > 0 Then
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        ' The value is kept in overrideValue as well as being used for OverrideMode, because
+                        ' a non-empty overrideValue later forces the layout to 0/0.
+                        overrideValue = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
+                        If InStr(1, UCase(overrideValue), StringTable.GetString(1771160648), CompareMethod.Binary) > 0 Then
                             ReportBuilder.OverrideMode = StringTable.GetString(1771160648)
                         Else
                             ReportBuilder.OverrideMode = StringTable.GetString(1771160698)
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161245), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
                         ' The value is only kept here. It is mapped to LayoutKind and
                         ' LayoutVariant after the loop, when the file is closed.
-                        _apprun = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        _apprun = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161336), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ' ColumnText1, 6, 7, 2 and 3 take the value even when it is empty, which
                         ' later clears their ColumnSet flag condition.
                         ReportBuilder.ColumnText1 = y
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161291), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ReportBuilder.ColumnText6 = y
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161298), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ReportBuilder.ColumnText7 = y
                     End If
                     ' ColumnText2 and ColumnText3 can each be set by two different keys in this
                     ' block. The last matching line in the file decides the value.
                     If InStr(1, UCase(linex), StringTable.GetString(1771161136), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ReportBuilder.ColumnText2 = y
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161114), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ReportBuilder.ColumnText3 = y
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161188), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ReportBuilder.ColumnText2 = y
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161166), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ReportBuilder.ColumnText3 = y
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161512), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ' From here on, an empty value leaves the field as it was.
                         If Len(y) > 0 Then
                             ReportBuilder.ColumnText4 = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161523), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.ColumnText5 = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161489), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.ExtraText1 = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161597), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.ColumnText8 = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161563), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.ExtraText2 = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161405), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.ExtraText3 = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161362), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ' CLng throws OverflowException if the parsed number is outside the
                             ' Long range.
@@ -258,44 +258,44 @@ Partial Module ConfigFileLoader
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161459), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.ExtraText4 = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771161427), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.NumberSetting = CInt(Val(y))
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771159738), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ' Non-numeric text gives 0 through Val.
                             ReportBuilder.ScaleFactor = CSng(Val(y))
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771159682), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.TextSettingA = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771159791), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.TextSettingB = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771159759), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.TextSettingC = y
                         End If
@@ -303,36 +303,36 @@ Partial Module ConfigFileLoader
                     ' Any non-empty value enables the feature, including "0". This method never
                     ' sets it back to False.
                     If InStr(1, UCase(linex), StringTable.GetString(1771159611).ToUpper(), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.FeatureEnabled = True
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771159572), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.TextSettingD = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771159631), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.TextSettingE = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771159995), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         If Len(y) > 0 Then
                             ReportBuilder.TextSettingF = y
                         End If
                     End If
                     If InStr(1, UCase(linex), StringTable.GetString(1771159963), CompareMethod.Binary) > 0 And InStr(1, linex, "=", CompareMethod.Binary) > 0 Then
-                        pozirr = InStr(1, UCase(linex), "=", CompareMethod.Binary)
-                        y = Trim(Mid(linex, pozirr + 1, Len(linex) - pozirr))
+                        equalsPosition = InStr(1, UCase(linex), "=", CompareMethod.Binary)
+                        y = Trim(Mid(linex, equalsPosition + 1, Len(linex) - equalsPosition))
                         ' This key can only clear OptionB, never set it. A later OptionB line in
                         ' the file sets it again.
                         If UCase(y) = StringTable.GetString(1771172895) Then
@@ -395,7 +395,7 @@ Partial Module ConfigFileLoader
             End If
             ' This runs after the Select Case, so a non-empty override value forces layout 0/0
             ' whatever the layout key chose.
-            If Len(yy) <> 0 Then
+            If Len(overrideValue) <> 0 Then
                 ReportBuilder.LayoutKind = 0
                 ReportBuilder.LayoutVariant = 0
             End If

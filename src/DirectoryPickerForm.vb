@@ -4,7 +4,7 @@ Public NotInheritable Class DirectoryPickerForm
     Private Shared vbPobInst As DirectoryPickerForm                         ' Default instance of Form.
     Private Shared vbPobCreatingDefInst As Boolean                          ' Prevents recursion when the default instance is created. 
 
-    Private LG As New ControlLayoutRecorder()
+    Private layoutRecorder As New ControlLayoutRecorder()
 
     Private vbPgbDisposed As Boolean = False
 
@@ -60,7 +60,7 @@ Public NotInheritable Class DirectoryPickerForm
     Private Sub ApplyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ApplyButton.Click
         Dim x, i As Integer
         Dim TEMP_PATH_NAME() As String = Nothing
-        Dim LEN1 As Integer
+        Dim keepTrailingSeparator As Integer
         Try
 
             ' The text is read through GetInstance, so it comes from the default instance.
@@ -74,15 +74,15 @@ Public NotInheritable Class DirectoryPickerForm
                 ConfigFileLoader.ReferenceFile += StringTable.drh(1771165662)
             End If
 
-            ' LEN1 = 1 when the last two characters equal drh(1771274347). That form keeps its
+            ' keepTrailingSeparator = 1 when the last two characters equal drh(1771274347). That form keeps its
             ' final drh(1771165662); any other path loses one trailing drh(1771165662).
-            LEN1 = 0
+            keepTrailingSeparator = 0
             If Len(ConfigFileLoader.ReferenceFile) >= 2 Then
                 If Strings.Right(ConfigFileLoader.ReferenceFile, 2) = StringTable.drh(1771274347) Then
-                    LEN1 = 1
+                    keepTrailingSeparator = 1
                 End If
             End If
-            If ConfigFileLoader.ReferenceFile.EndsWith(StringTable.drh(1771165662)) And LEN1 = 0 Then
+            If ConfigFileLoader.ReferenceFile.EndsWith(StringTable.drh(1771165662)) And keepTrailingSeparator = 0 Then
                 ConfigFileLoader.ReferenceFile = Strings.Left(ConfigFileLoader.ReferenceFile, Len(ConfigFileLoader.ReferenceFile) - 1)
             End If
 
@@ -255,7 +255,7 @@ ErrHandler:
 
         Me.MdiParent = AppHost.aje()
 
-        LG.RecordControlLayout(Me)
+        layoutRecorder.RecordControlLayout(Me)
 
         MdiParent.Text = StringTable.drh(1771274997)
         DirectoryPickerForm.GetInstance().Text = String.Empty
@@ -275,7 +275,7 @@ ErrHandler:
 
     Private Sub Form_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
 
-        LG.ReportFormName(Me)
+        layoutRecorder.ReportFormName(Me)
 
     End Sub
 
@@ -292,7 +292,7 @@ ErrHandler:
         Dim TEST_NEW_DRIVE As Integer
 
         ' 1 is DialogResult.OK. Any other button leaves everything unchanged.
-        If CStr(MessageBox.Show(ConfigFileLoader.ErrorMessage, StringTable.drh(1771112926), MessageBoxButtons.OKCancel, MessageBoxIcon.None)) = 1 Then
+        If MessageBox.Show(ConfigFileLoader.ErrorMessage, StringTable.drh(1771112926), MessageBoxButtons.OKCancel, MessageBoxIcon.None) = DialogResult.OK Then
 
             TEST_NEW_DRIVE = 0
             On Error GoTo ERROR_ROUTINE
@@ -313,7 +313,7 @@ ErrHandler:
                 ReportBuilder.cdm = 1 'need to refresh top half
                 ' 7 is DialogResult.No. Any other answer closes this form, loads the data file and
                 ' shows MainForm4.
-                If CStr(MessageBox.Show(ConfigFileLoader.ErrorMessage, StringTable.drh(1771274794), MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button1)) <> 7 Then
+                If MessageBox.Show(ConfigFileLoader.ErrorMessage, StringTable.drh(1771274794), MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button1) <> DialogResult.No Then
 
                     Me.Close()
 

@@ -84,9 +84,9 @@ Public NotInheritable Class FtpDownloadForm
 
     Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles Button1.Click
         ' "anonymous" holds no "/", so IsDate returns False and the message reads "Hello  False".
-        Dim userName As String = CStr(IsDate("anonymous"))
+        Dim dateCheckText As String = CStr(IsDate("anonymous"))
 
-        MessageBox.Show("Hello  " + userName)
+        MessageBox.Show("Hello  " + dateCheckText)
     End Sub
 
     Private Sub FtpDownloadForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -106,9 +106,9 @@ Public NotInheritable Class FtpDownloadForm
         Dim blnRtn As Boolean
         Try
             'See if conversion to valid date successful.
-            Dim d() As String = Expression.Split("/"c)
+            Dim dateSegments() As String = Expression.Split("/"c)
             ' Part order is month, day, year, so "3/9/2019" gives 9 March 2019.
-            Dim Today As New DateTime(Convert.ToInt32(d(2)), Convert.ToInt32(d(0)), Convert.ToInt32(d(1)))
+            Dim parsedDate As New DateTime(Convert.ToInt32(dateSegments(2)), Convert.ToInt32(dateSegments(0)), Convert.ToInt32(dateSegments(1)))
             blnRtn = True
         Catch
             blnRtn = False

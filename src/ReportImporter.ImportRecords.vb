@@ -11,28 +11,28 @@ Partial Public Module ReportImporter
                              ByRef CurrentPos As Integer, ByRef CheckThis As Integer, on_p As Integer, p As Integer,
                              Default_Basis_Array(,) As Single, ByRef MyComment As String,
                              ByRef MyMessage As String, ByRef MyCaption As String, ByRef MyResult As MsgBoxResult, j As Integer)
-        Dim x As Integer = 0
+        Dim lastLabelIndex As Integer = 0
         Dim i As Integer = 0
         Dim MyTitle As String = String.Empty
         Dim Txt1 As String = String.Empty
         Dim Txt2 As String = String.Empty
         Dim MyTxt1 As String = String.Empty
         Dim MyTxt2 As String = String.Empty
-        Dim Cur_Year As Integer = 0
+        Dim searchStartItem As Integer = 0
         Dim Prev_Year As Integer = 0
         If ReportBuilder.HasGroups = 0 Then GoTo skip_p1
-        If x = 0 Then
-            ' x becomes the highest index holding a non-empty label; index 0 is never used.
+        If lastLabelIndex = 0 Then
+            ' lastLabelIndex becomes the highest index holding a non-empty label; index 0 is never used.
             i = UBound(ReportBuilder.Labels)
             Do While i >= 1
                 If Len(ReportBuilder.Labels(i)) <> 0 Then
-                    x = i
+                    lastLabelIndex = i
                     Exit Do
                 End If
                 i -= 1
             Loop
         End If
-        If x <= 0 Then GoTo skip_p1
+        If lastLabelIndex <= 0 Then GoTo skip_p1
         ReportBuilder.FileHandle = FreeFile()
         FileOpen(ReportBuilder.FileHandle, ReportBuilder.ProjectPath, OpenMode.Input, OpenAccess.Default)
         ' The header scan ends at the marker line or at EOF; LabelWidth comes from the last header
@@ -47,7 +47,7 @@ Partial Public Module ReportImporter
             Else
                 ReportBuilder.LabelWidth = 8
             End If
-        Loop Until (InStr(1, Line, CStr(Chr(45) & Chr(45) & Chr(45)), CompareMethod.Binary) > 0) Or EOF(ReportBuilder.FileHandle)
+        Loop Until (InStr(1, Line, Chr(45) & Chr(45) & Chr(45), CompareMethod.Binary) > 0) Or EOF(ReportBuilder.FileHandle)
         ' Values sit in the same character columns as the bnd heading, so StartPos is that
         ' heading's 1-based position in the last header line; 0 means the column is absent.
         StartPos = InStr(1, UCase(Line), UCase(ReportBuilder.bnd), CompareMethod.Binary)
@@ -83,7 +83,7 @@ Partial Public Module ReportImporter
                     CheckThis = 1
                 End If
                 If CheckThis = 0 Then
-                    For i = 1 To x
+                    For i = 1 To lastLabelIndex
                         If ReportBuilder.Labels(i) = RTrim(Left(Line, ReportBuilder.LabelWidth)) Then
                             Select Case ReportBuilder.bnf
                                 Case by_Year
@@ -121,7 +121,7 @@ skip_p1:
             Else
                 ReportBuilder.LabelWidth = 8
             End If
-        Loop Until (InStr(1, Line, CStr(Chr(45) & Chr(45) & Chr(45)), CompareMethod.Binary) > 0) Or EOF(ReportBuilder.FileHandle)
+        Loop Until (InStr(1, Line, Chr(45) & Chr(45) & Chr(45), CompareMethod.Binary) > 0) Or EOF(ReportBuilder.FileHandle)
         StartPos = InStr(1, UCase(Line), UCase(ReportBuilder.bnd), CompareMethod.Binary)
         If ReportBuilder.ParseNumber(ReportBuilder.bnd) > 99 Then
             FieldSize = 7
@@ -151,7 +151,7 @@ skip_p1:
                 End If
             End If
         Else
-            Cur_Year = 0
+            searchStartItem = 0
             If ReportBuilder.AlternateFormat <> 0 Then CheckThis = 1
             Do
                 If Not EOF(ReportBuilder.FileHandle) Then
@@ -172,10 +172,10 @@ skip_p1:
                     Exit Do
                 End If
                 If CheckThis = 0 Then
-                    If Cur_Year <= ReportBuilder.FirstItem Then
-                        Cur_Year = ReportBuilder.FirstItem
+                    If searchStartItem <= ReportBuilder.FirstItem Then
+                        searchStartItem = ReportBuilder.FirstItem
                     End If
-                    For p = Cur_Year To ReportBuilder.LastItem
+                    For p = searchStartItem To ReportBuilder.LastItem
                         If (RTrim(ReportBuilder.ItemKeys(p)) = RTrim(Left(Line, ReportBuilder.LabelWidth))) Then
                             ' A key equal to this marker sets ErrorFlag, but the row is still
                             ' read.
@@ -212,8 +212,8 @@ skip_p1:
                                     ' A zero value takes the group figure whose CategoryNames
                                     ' entry matches the item key; a zero group figure leaves it at
                                     ' 0.
-                                    If x > 0 And Default_Basis_Array(ReportBuilder.bnf, p) = 0 Then
-                                        For i = 1 To x
+                                    If lastLabelIndex > 0 And Default_Basis_Array(ReportBuilder.bnf, p) = 0 Then
+                                        For i = 1 To lastLabelIndex
                                             If ReportBuilder.CategoryNames(i) = Trim(ReportBuilder.ItemKeys(p)) Then
                                                 Select Case ReportBuilder.bnf
                                                     Case by_Year
@@ -285,8 +285,8 @@ skip_p1:
                                 ' match, or at FirstItem. Example: a match at p = 100 with
                                 ' FirstItem = 1 starts the next search at 70, so a row more than
                                 ' 30 items behind the last match is not found.
-                                If p - 30 > ReportBuilder.FirstItem Then Cur_Year = p - 30 : Exit For
-                                Cur_Year = ReportBuilder.FirstItem
+                                If p - 30 > ReportBuilder.FirstItem Then searchStartItem = p - 30 : Exit For
+                                searchStartItem = ReportBuilder.FirstItem
                             End If
                             Exit For
                         End If
@@ -298,9 +298,9 @@ skip_p1:
         ' After the file is read, items still at 0 in RatioMatrix take a group figure matched by
         ' Labels first, then CategoryNames. A zero group figure jumps to the next item without
         ' trying further groups.
-        If x > 0 Then
+        If lastLabelIndex > 0 Then
             For p = ReportBuilder.FirstItem To ReportBuilder.LastItem
-                For j = 1 To x
+                For j = 1 To lastLabelIndex
                     If ReportBuilder.Labels(j) = Trim(ReportBuilder.ItemKeys(p)) And ReportBuilder.RatioMatrix(ReportBuilder.bnf, p) = 0 Then
                         Select Case ReportBuilder.bnf
                             Case by_Year
