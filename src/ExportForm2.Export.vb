@@ -92,9 +92,9 @@ Partial Public NotInheritable Class ExportForm2
     Private Sub RunExport()
 
         Dim OrigName As String
-        Dim wb As IRange
+        Dim targetRange As IRange
         Dim wbFile As String
-        Dim WS As IWorksheet
+        Dim copiedSheet As IWorksheet
 
         Try
 
@@ -102,51 +102,51 @@ Partial Public NotInheritable Class ExportForm2
 
                 _activeSheet2 = Spreadsheet().ActiveWorksheet
 
-                wb = FindTargetRange(_activeSheet2)
+                targetRange = FindTargetRange(_activeSheet2)
 
                 ' FindTargetRange returns Nothing when the data block cannot be located, so only a
                 ' status message is shown and no file is written.
-                If wb Is Nothing Then
+                If targetRange Is Nothing Then
                     Application.DoEvents()
                     GetTextBox8().Text = drh(1771075267)
                     GetTextBox8().Refresh()
 
                 Else
 
-                    WS = CopyRangeToNewWorkbook(wb, _copyNumber, _activeSheet2)
+                    copiedSheet = CopyRangeToNewWorkbook(targetRange, _copyNumber, _activeSheet2)
 
                     Dim DirName As String
-                    Dim FileName As String
+                    Dim baseFileName As String
                     Dim Extension As String
                     Dim newFileName As String
 
                     OrigName = ReportBuilder.Entry73
 
                     DirName = Path.GetDirectoryName(OrigName)
-                    FileName = Path.GetFileNameWithoutExtension(OrigName)
+                    baseFileName = Path.GetFileNameWithoutExtension(OrigName)
 
                     ' Keeping only the text before the first separator means an already stamped
                     ' name does not pile up a second stamp on the next export.
-                    If FileName.Contains(drh(1771075242)) Then
-                        Dim x As Integer = FileName.IndexOf(drh(1771075242))
-                        FileName = FileName.Substring(0, x)
+                    If baseFileName.Contains(drh(1771075242)) Then
+                        Dim stampPos As Integer = baseFileName.IndexOf(drh(1771075242))
+                        baseFileName = baseFileName.Substring(0, stampPos)
                     End If
                     Extension = Path.GetExtension(OrigName)
 
-                    Dim DT As String = Date.Now.ToString(drh(1771075259))
+                    Dim dateStamp As String = Date.Now.ToString(drh(1771075259))
                     ' The name is built as base, separator, combo box text, note, date, then the
                     ' original extension.
-                    newFileName = FileName & drh(1771075242) & GetComboBox1().Text & drh(1771152581) & GetTextBox9().Text & drh(1771152581) & DT & Extension
+                    newFileName = baseFileName & drh(1771075242) & GetComboBox1().Text & drh(1771152581) & GetTextBox9().Text & drh(1771152581) & dateStamp & Extension
 
                     wbFile = Path.Combine(DirName, newFileName)
 
-                    If WS IsNot Nothing Then
-                        SaveSheetAs(WS, wbFile)
+                    If copiedSheet IsNot Nothing Then
+                        SaveSheetAs(copiedSheet, wbFile)
                     End If
 
                     ' The new file becomes the source, so the next export and version number start
                     ' from it, and the change is persisted straight away.
-                    If WS IsNot Nothing AndAlso File.Exists(wbFile) Then
+                    If copiedSheet IsNot Nothing AndAlso File.Exists(wbFile) Then
                         ApplySourcePath(wbFile)
                         Application.DoEvents()
                         GetTextBox8().Text = drh(1771075210)
@@ -295,12 +295,12 @@ Partial Public NotInheritable Class ExportForm2
             Dim wb As IWorkbook
             wb = Factory.GetWorkbook
 
-            Dim buws As IWorksheet
+            Dim copiedSheet As IWorksheet
 
             ' A new workbook always contains a sheet. Copying after it before deleting it means
             ' the workbook never drops to zero sheets.
-            buws = ws.CopyAfter(wb.Worksheets(drh(1771075128)))
-            buws.Name = drh(1771093352)
+            copiedSheet = ws.CopyAfter(wb.Worksheets(drh(1771075128)))
+            copiedSheet.Name = drh(1771093352)
             wb.Worksheets(drh(1771075128)).Delete()
             ' The file is always written in the Excel 97-2003 format, whatever extension the name
             ' carries.

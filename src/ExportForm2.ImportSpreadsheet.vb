@@ -5,25 +5,25 @@ Partial Public NotInheritable Class ExportForm2
 
 #Region " Methods of function "
     Private Sub ImportSpreadsheet()
-        Dim My_sh_name As String
+        Dim setupSheetName As String
         On Error GoTo error_handler
         Dim i, col_desc, row_no3015 As Integer
         Dim Letext As String
-        Dim RangeOut_Criteri As String
+        Dim formatFilePath As String
         Dim RZ_Row_No_ID, NZ_Row_No_ID As Short
-        Dim No_Fa_BayDep, No_Fa_BayLoad As Short
-        Dim No_CntriMCN As Short
-        Dim No_CheckMCN As Short
-        Dim Count_GL As Short
-        Dim MyWhorkSheet As IWorksheets
+        Dim dischargeCount, loadCount As Short
+        Dim countryIndex As Short
+        Dim setupSheetNeeded As Short
+        Dim slot0Varies As Short
+        Dim formatBookSheets As IWorksheets
         Dim MyWorkbook As IWorkbook
-        Dim Current_sh_Format As String
+        Dim formatSheetName As String
         Dim AF_Check_format_error As Short = 1
 
         WrapMatchingHeaders(Nothing, New System.EventArgs)
         AF_Check_format_error = 0
 
-        Dim Check_format As Short = 0
+        Dim headerRowFound As Short = 0
 
         ' Clears the previous load. Rows 1 to 250 hold data, so a 251st non-empty row raises an
         ' error that the handler skips.
@@ -31,16 +31,16 @@ Partial Public NotInheritable Class ExportForm2
 
         ' F022 is preferred. F038 is used only when F022 is missing and F038 exists, and if
         ' neither exists the whole import is skipped.
-        RangeOut_Criteri = ReportBuilder.BasePath & My.Resources.F022
-        If ReportBuilder.FileOrDirectoryExists(RangeOut_Criteri) = False Then
+        formatFilePath = ReportBuilder.BasePath & My.Resources.F022
+        If ReportBuilder.FileOrDirectoryExists(formatFilePath) = False Then
             If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & My.Resources.F038) Then
-                RangeOut_Criteri = ReportBuilder.BasePath & My.Resources.F038
+                formatFilePath = ReportBuilder.BasePath & My.Resources.F038
             End If
         End If
 
-        If ReportBuilder.FileOrDirectoryExists(RangeOut_Criteri) Then
+        If ReportBuilder.FileOrDirectoryExists(formatFilePath) Then
 
-            Spreadsheet().OpenFormat(RangeOut_Criteri, ReportBuilder.FormatFileNo)
+            Spreadsheet().OpenFormat(formatFilePath, ReportBuilder.FormatFileNo)
 
             ' Switches to sheet number 1 so the header scan on row 5 does not read the F023 sheet.
             If UCase(Spreadsheet().ActiveSheet.Name) = My.Resources.F023 Then
@@ -49,13 +49,13 @@ Partial Public NotInheritable Class ExportForm2
 
             For col_desc = 1 To Spreadsheet().ActiveWorksheet.UsedRange.ColumnCount
                 If InStr(UCase(Spreadsheet().Cell_value_F(5, col_desc)), My.Resources.F024) > 0 Or InStr(UCase(Spreadsheet().Cell_value_F(5, col_desc)), My.Resources.F025) > 0 Then
-                    Check_format = 1
+                    headerRowFound = 1
                     Exit For
                 End If
             Next
             ' Without a recognised header row the column map is not rebuilt, and HoldDis_ColM
             ' keeps whatever it held before. The data rows below are still read with that map.
-            If Check_format = 1 Then
+            If headerRowFound = 1 Then
 
                 Letext = String.Empty
                 ' Headers on row 5 are matched by substring, and later matches overwrite earlier
@@ -179,7 +179,7 @@ Partial Public NotInheritable Class ExportForm2
             ' rows leave empty slots in HoldDis01, and i can exceed MCN_Count, which counts data
             ' rows only.
             i = 0
-            No_CheckMCN = 0
+            setupSheetNeeded = 0
             ReportBuilder.MCN_Count = 0
 
             ' Data starts on row 6, right after the header row, and rows with an empty column A
@@ -192,12 +192,12 @@ Partial Public NotInheritable Class ExportForm2
                     If InStr(UCase(Spreadsheet().Cell_value_F(row_no3015, 1)), My.Resources.F054) > 0 And InStr(UCase(Spreadsheet().Cell_value_F(row_no3015, 1)), My.Resources.F055) > 0 And
                                 Not (InStr(Spreadsheet().Cell_value_F(row_no3015, 1), My.Resources.F056) <>
                                 0) Then
-                        No_CntriMCN = ReportBuilder.ParseNumber(Spreadsheet().Cell_value_F(row_no3015, 1))
-                        If No_CntriMCN > 0 Then
+                        countryIndex = ReportBuilder.ParseNumber(Spreadsheet().Cell_value_F(row_no3015, 1))
+                        If countryIndex > 0 Then
                             ' The country name is kept only when the index parsed from column 1 is
                             ' positive and column 2 compares greater than zero.
                             If Spreadsheet().Cell_value_F(row_no3015, 2) > 0 Then
-                                ReportBuilder.Name_Countri_MCN(No_CntriMCN) = Spreadsheet().Cell_value_F(row_no3015, 2)
+                                ReportBuilder.Name_Countri_MCN(countryIndex) = Spreadsheet().Cell_value_F(row_no3015, 2)
                             End If
                         End If
                     Else
@@ -244,7 +244,7 @@ Partial Public NotInheritable Class ExportForm2
                             ' Any data row with a value in slot 16 enables reading of the setup
                             ' sheet below.
                             If Len(ReportBuilder.HoldDis01(i, 16)) > 0 Then
-                                No_CheckMCN = 1
+                                setupSheetNeeded = 1
                             End If
                         Next col_desc
                     End If
@@ -252,21 +252,21 @@ Partial Public NotInheritable Class ExportForm2
 
             Next row_no3015
 
-            Count_GL = 0
+            slot0Varies = 0
             If ReportBuilder.ColM_MCN = 1 Then
                 ' Column 0 counts as uniform only when every row from 1 to i equals the one before
                 ' it. The empty slots left by country-code rows count as a change. With fewer than
                 ' two rows the loop never runs and ColM_MCN becomes 2.
                 For row_no3015 = 2 To i
                     If ReportBuilder.HoldDis01(row_no3015, 0) <> ReportBuilder.HoldDis01(row_no3015 - 1, 0) Then
-                        Count_GL = 1
+                        slot0Varies = 1
 
                         Exit For
                     End If
                 Next
                 ' ColM_MCN is 1 when slot 0 was found, and it becomes 2 when all of its values are
                 ' the same.
-                If Count_GL = 0 Then ReportBuilder.ColM_MCN = 2
+                If slot0Varies = 0 Then ReportBuilder.ColM_MCN = 2
             End If
 
             Spreadsheet().FG_print = True
@@ -279,25 +279,25 @@ Partial Public NotInheritable Class ExportForm2
             Spreadsheet().Clear_Condition_AF(False)
 
             MyWorkbook = Spreadsheet().ActiveWorkbook
-            MyWhorkSheet = MyWorkbook.Worksheets
+            formatBookSheets = MyWorkbook.Worksheets
             ' Remembered so that this sheet can be made active again after the setup sheet is
             ' read.
-            Current_sh_Format = Spreadsheet().ActiveWorksheet.Name
+            formatSheetName = Spreadsheet().ActiveWorksheet.Name
 
             ' The search leaves the matching sheet active. The sections below still switch to it
             ' by name before reading.
-            For Student As Short = 0 To Spreadsheet().ActiveWorkbook.Sheets.Count - 1
-                Spreadsheet().ActiveSheetNo = Student + 1
+            For sheetOffset As Short = 0 To Spreadsheet().ActiveWorkbook.Sheets.Count - 1
+                Spreadsheet().ActiveSheetNo = sheetOffset + 1
                 If UCase(Spreadsheet().ActiveSheet.Name) = My.Resources.F023 Then
                     ReportBuilder.ColM_InputF = 1
-                    My_sh_name = Spreadsheet().ActiveSheet.Name
+                    setupSheetName = Spreadsheet().ActiveSheet.Name
                     Exit For
                 End If
             Next
             ' Setup sections are read only when a data row had a slot-16 value and a sheet named
             ' F023 was found. ColM_InputF is set above but never cleared in this method.
-            If No_CheckMCN = 1 And ReportBuilder.ColM_InputF = 1 Then
-                Spreadsheet().ActiveWorksheet = MyWhorkSheet.Item(My_sh_name)
+            If setupSheetNeeded = 1 And ReportBuilder.ColM_InputF = 1 Then
+                Spreadsheet().ActiveWorksheet = formatBookSheets.Item(setupSheetName)
                 For row_no3015 = 1 To Spreadsheet().ActiveWorksheet.UsedRange.RowCount
                     If InStr(UCase(Spreadsheet().Cell_value_F(row_no3015, 1)), My.Resources.F057) <> 0 Then
                         RZ_Row_No_ID = 0
@@ -345,19 +345,19 @@ Partial Public NotInheritable Class ExportForm2
                     End If
 
                     If InStr(UCase(Spreadsheet().Cell_value_F(row_no3015, 1)), My.Resources.F061) <> 0 Then
-                        No_Fa_BayDep = 0
+                        dischargeCount = 0
                         i = 0
                         For i = row_no3015 + 1 To Spreadsheet().ActiveWorksheet.UsedRange.RowCount
                             ' Discharge rows need column 2 to compare greater than zero, while
                             ' load rows below only need it non-empty. Unlike the two code lists,
                             ' these tables are not trimmed.
                             If Len(Spreadsheet().Cell_value_F(i, 1)) > 0 And Spreadsheet()(i, 2) > 0 Then
-                                No_Fa_BayDep = No_Fa_BayDep + 1
-                                ReportBuilder.DischInform(No_Fa_BayDep, 1) = Trim(Spreadsheet().Cell_value_F(i, 1))
-                                ReportBuilder.DischInform(No_Fa_BayDep, 2) = Trim(Spreadsheet().Cell_value_F(i, 2))
+                                dischargeCount = dischargeCount + 1
+                                ReportBuilder.DischInform(dischargeCount, 1) = Trim(Spreadsheet().Cell_value_F(i, 1))
+                                ReportBuilder.DischInform(dischargeCount, 2) = Trim(Spreadsheet().Cell_value_F(i, 2))
                             End If
                             If InStr(UCase(Spreadsheet().Cell_value_F(i, 1)), My.Resources.F062) <> 0 Then
-                                If No_Fa_BayDep > 0 Then
+                                If dischargeCount > 0 Then
                                     ReportBuilder.Check_FormatSpec_Add(1) = 1
                                 End If
                                 Exit For
@@ -366,16 +366,16 @@ Partial Public NotInheritable Class ExportForm2
                     End If
 
                     If InStr(UCase(Spreadsheet().Cell_value_F(row_no3015, 1)), My.Resources.F063) <> 0 Then
-                        No_Fa_BayLoad = 0
+                        loadCount = 0
                         i = 0
                         For i = row_no3015 + 1 To Spreadsheet().ActiveWorksheet.UsedRange.RowCount
                             If Len(Spreadsheet().Cell_value_F(i, 1)) > 0 And Len(Spreadsheet().Cell_value_F(i, 2)) > 0 Then
-                                No_Fa_BayLoad = No_Fa_BayLoad + 1
-                                ReportBuilder.LoadInform(No_Fa_BayLoad, 1) = Trim(Spreadsheet().Cell_value_F(i, 1))
-                                ReportBuilder.LoadInform(No_Fa_BayLoad, 2) = Trim(Spreadsheet().Cell_value_F(i, 2))
+                                loadCount = loadCount + 1
+                                ReportBuilder.LoadInform(loadCount, 1) = Trim(Spreadsheet().Cell_value_F(i, 1))
+                                ReportBuilder.LoadInform(loadCount, 2) = Trim(Spreadsheet().Cell_value_F(i, 2))
                             End If
                             If InStr(UCase(Spreadsheet().Cell_value_F(i, 1)), My.Resources.F064) <> 0 Then
-                                If No_Fa_BayLoad > 0 Then
+                                If loadCount > 0 Then
                                     ReportBuilder.Check_FormatSpec_Add(4) = 1
                                 End If
                                 Exit For
@@ -442,7 +442,7 @@ Partial Public NotInheritable Class ExportForm2
                 Next row_no3015
 
             End If
-            Spreadsheet().ActiveWorksheet = MyWhorkSheet.Item(Current_sh_Format)
+            Spreadsheet().ActiveWorksheet = formatBookSheets.Item(formatSheetName)
         End If
         ' Stops the normal path from running into the handler.
         Exit Sub

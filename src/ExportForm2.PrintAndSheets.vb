@@ -209,26 +209,26 @@ Partial Public NotInheritable Class ExportForm2
         ConfigFileLoader.WriteReportFile()
 
         If WSI_n >= 1 Then
-            Dim mv_i, qrdidentsnt As Short
-            Dim appmlname As String
+            Dim markerColumn, markerFound As Short
+            Dim templatePath As String
 
-            qrdidentsnt = 0
-            For mv_i = 1 To 15
+            markerFound = 0
+            For markerColumn = 1 To 15
                 ' Only row 5, columns 1 to 15, is scanned. The first cell holding either marker
                 ' ends the scan.
-                If InStr(UCase(Spreadsheet.GetCellValueText(5, mv_i)), StringTable.GetString(1771087269)) > 0 Or InStr(UCase(Spreadsheet.GetCellValueText(5, mv_i)), StringTable.GetString(1771087241)) > 0 Then qrdidentsnt = 1 : Exit For
+                If InStr(UCase(Spreadsheet.GetCellValueText(5, markerColumn)), StringTable.GetString(1771087269)) > 0 Or InStr(UCase(Spreadsheet.GetCellValueText(5, markerColumn)), StringTable.GetString(1771087241)) > 0 Then markerFound = 1 : Exit For
             Next
-            If qrdidentsnt <> 1 Then Exit Sub
+            If markerFound <> 1 Then Exit Sub
 
-            appmlname = BasePath + StringTable.GetString(1771086958)
+            templatePath = BasePath + StringTable.GetString(1771086958)
             ' The first name is kept when neither check passes, and SaveWorkbookAs writes to that
             ' name.
-            If FileOrDirectoryExists(appmlname) = False Then
+            If FileOrDirectoryExists(templatePath) = False Then
                 If FileOrDirectoryExists(BasePath + StringTable.GetString(1771086925)) = True Then
-                    appmlname = BasePath + StringTable.GetString(1771086925)
+                    templatePath = BasePath + StringTable.GetString(1771086925)
                 End If
             End If
-            Spreadsheet.SaveWorkbookAs(appmlname, heynow)
+            Spreadsheet.SaveWorkbookAs(templatePath, heynow)
 
         End If
         Exit Sub
@@ -285,8 +285,8 @@ SeTrror56:
     End Sub
 
     Private Sub ReadCheckedState(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim o14s As Boolean
-        o14s = CheckBox1.Checked
+        Dim isChecked As Boolean
+        isChecked = CheckBox1.Checked
     End Sub
 
     Private Sub OnRefreshClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -294,29 +294,29 @@ SeTrror56:
     End Sub
 
     Public Sub BuildReportSheet()
-        Dim shte0 As Integer
-        Dim ws4m7 As Integer = 0
-        Dim ws2m5 As Integer = 0
+        Dim sheetOffset As Integer
+        Dim firstSheetFound As Integer = 0
+        Dim secondSheetFound As Integer = 0
 
         Spreadsheet.GetLock()
         Try
-        Dim wschm As IWorksheets = Spreadsheet.ActiveWorkbook.Worksheets()
+        Dim bookSheets As IWorksheets = Spreadsheet.ActiveWorkbook.Worksheets()
         Dim wbs3 As IWorkbookSet = Spreadsheet.ActiveWorkbookSet
 
-        For shte0 = 0 To Spreadsheet.PageNumber
-            Spreadsheet.ActiveSheetIndex = shte0 + 1
-            If Spreadsheet.ActiveSheet.Name = StringTable.GetString(1771094249) Then ws4m7 = 1
-            If Spreadsheet.ActiveSheet.Name = StringTable.GetString(1771072840) Then ws2m5 = 1
+        For sheetOffset = 0 To Spreadsheet.PageNumber
+            Spreadsheet.ActiveSheetIndex = sheetOffset + 1
+            If Spreadsheet.ActiveSheet.Name = StringTable.GetString(1771094249) Then firstSheetFound = 1
+            If Spreadsheet.ActiveSheet.Name = StringTable.GetString(1771072840) Then secondSheetFound = 1
         Next
 
-        If ws4m7 = 1 Then
-            wschm.AddAfter(wschm(StringTable.GetString(1771094249)))
+        If firstSheetFound = 1 Then
+            bookSheets.AddAfter(bookSheets(StringTable.GetString(1771094249)))
         Else
-            wschm.AddAfter(wschm(StringTable.GetString(1771094168)))
+            bookSheets.AddAfter(bookSheets(StringTable.GetString(1771094168)))
         End If
         ' The name goes to the sheet at index Count-1.
-        Spreadsheet.SetSheetName(wschm.Count - 1, StringTable.GetString(1771072131))
-        Spreadsheet.ActiveWorksheet = wschm(StringTable.GetString(1771072131))
+        Spreadsheet.SetSheetName(bookSheets.Count - 1, StringTable.GetString(1771072131))
+        Spreadsheet.ActiveWorksheet = bookSheets(StringTable.GetString(1771072131))
 
         Spreadsheet.ActiveWorksheet.Cells(0, 1, 75, 1).EntireRow.AutoFit()
 
@@ -351,14 +351,14 @@ SeTrror56:
 
         ' Row 9 is filled only when the second sheet exists, and row 11 only when the first one
         ' does. Otherwise those rows stay blank.
-        If ws2m5 = 1 Then
+        If secondSheetFound = 1 Then
             Spreadsheet.SetFormattedCell(9, 1, StringTable.GetString(1771071473))
             Spreadsheet.SetFormattedCell(9, 2, StringTable.GetString(1771071424))
         End If
 
         Spreadsheet.SetFormattedCell(10, 1, StringTable.GetString(1771069728))
         Spreadsheet.SetFormattedCell(10, 2, StringTable.GetString(1771069744))
-        If ws4m7 = 1 Then
+        If firstSheetFound = 1 Then
             Spreadsheet.SetFormattedCell(11, 1, StringTable.GetString(1771069969))
             Spreadsheet.SetFormattedCell(11, 2, StringTable.GetString(1771070049))
         End If
@@ -370,20 +370,20 @@ SeTrror56:
         End Try
     End Sub
 
-    Private Sub InsertLogoPicture(ByRef wsmgot As SpreadsheetGear.Windows.Forms.WorkbookView)
-        Dim pctp_lug As String = StringTable.GetString(1771077023)
+    Private Sub InsertLogoPicture(ByRef logoView As SpreadsheetGear.Windows.Forms.WorkbookView)
+        Dim picturePath As String = StringTable.GetString(1771077023)
         ' Nothing happens, and no lock is taken, when the picture file is absent.
-        If FileOrDirectoryExists(pctp_lug) Then
-            wsmgot.GetLock()
+        If FileOrDirectoryExists(picturePath) Then
+            logoView.GetLock()
             Try
-                Dim ws_3 As IWorksheet = wsmgot.ActiveWorksheet()
-                Dim wsvsde As IWorksheetWindowInfo = ws_3.WindowInfo
+                Dim targetSheet As IWorksheet = logoView.ActiveWorksheet()
+                Dim targetWindowInfo As IWorksheetWindowInfo = targetSheet.WindowInfo
                 ' Left 180, top 565, width 165, height 80, in points.
-                Dim wspct As SpreadsheetGear.Shapes.IShape = ws_3.Shapes.AddPicture(pctp_lug, 180R, 565R, 165R, 80R)
-                wspct.Line.Visible = False
-                wspct.Select(True)
+                Dim logoShape As SpreadsheetGear.Shapes.IShape = targetSheet.Shapes.AddPicture(picturePath, 180R, 565R, 165R, 80R)
+                logoShape.Line.Visible = False
+                logoShape.Select(True)
             Finally
-                wsmgot.ReleaseLock()
+                logoView.ReleaseLock()
             End Try
         End If
     End Sub
@@ -407,29 +407,29 @@ SeTrror56:
             ConfigValues(9) = FRastrdr
         End If
 
-        Dim DirCounter As Integer = 0
-        Dim DrStop As Integer = 0
+        Dim lastSeparatorPos As Integer = 0
+        Dim scanPos As Integer = 0
         If Len(ConfigValues(9)) > 0 And InStr(1, ConfigValues(9), StringTable.GetString(1771165662)) Then
-            DirCounter = 0
-            DrStop = Len(ConfigValues(9))
+            lastSeparatorPos = 0
+            scanPos = Len(ConfigValues(9))
             Do
-                If Mid(ConfigValues(9), DrStop, 1) = StringTable.GetString(1771165662) Then
-                    DirCounter = DrStop
+                If Mid(ConfigValues(9), scanPos, 1) = StringTable.GetString(1771165662) Then
+                    lastSeparatorPos = scanPos
                 Else
-                    DrStop = DrStop - 1
+                    scanPos = scanPos - 1
                 End If
-            Loop Until DirCounter > 0
+            Loop Until lastSeparatorPos > 0
         End If
 
         OpenFileDialog1.Title = StringTable.GetString(1771077118)
-        If InStr(FRastrdr, StringTable.GetString(1771165662)) And DirCounter > 0 Then
-            OpenFileDialog1.FileName = Strings.Right(FRastrdr, Len(FRastrdr) - DirCounter)
+        If InStr(FRastrdr, StringTable.GetString(1771165662)) And lastSeparatorPos > 0 Then
+            OpenFileDialog1.FileName = Strings.Right(FRastrdr, Len(FRastrdr) - lastSeparatorPos)
         Else
             OpenFileDialog1.FileName = FRastrdr
         End If
 
-        If DirCounter > 0 Then
-            OpenFileDialog1.InitialDirectory = Strings.Left(FRastrdr, DirCounter)
+        If lastSeparatorPos > 0 Then
+            OpenFileDialog1.InitialDirectory = Strings.Left(FRastrdr, lastSeparatorPos)
         End If
 
         If Len(FRastrdr) = 0 Then OpenFileDialog1.InitialDirectory = BasePath
@@ -460,27 +460,27 @@ x74:
 
     Private Sub CopyDataRowsToSheet(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Spreadsheet.GetLock()
-        Dim ser_7, px1, dtd7 As Long
-        Dim qtw1, ac4 As Integer
+        Dim copySourceRow, firstSourceRow, firstSourceColumn As Long
+        Dim extraRowCount, targetRow As Integer
 
         If Spreadsheet(6, 5) <> 0 Then
-            px1 = 6
-            dtd7 = 5
-            ser_7 = 0
-            qtw1 = (ItemCount - SelectedCount)
-            ac4 = 6 : CopyComplete = 0 : CopyInProgress = 1 : CopyMode = 1
+            firstSourceRow = 6
+            firstSourceColumn = 5
+            copySourceRow = 0
+            extraRowCount = (ItemCount - SelectedCount)
+            targetRow = 6 : CopyComplete = 0 : CopyInProgress = 1 : CopyMode = 1
             WorkbookForm3.GetInstance().Show()
-            ' Copies qtw1+1 rows. Source rows start at 6 and target rows at 7, so each target row
-            ' is one below its source. For example, qtw1 = 3 copies source rows 6 to 9 into target
-            ' rows 7 to 10. A negative qtw1 copies nothing.
-            For ser_7 = px1 To px1 + qtw1
-                ac4 = ac4 + 1
+            ' Copies extraRowCount+1 rows. Source rows start at 6 and target rows at 7, so each target row
+            ' is one below its source. For example, extraRowCount = 3 copies source rows 6 to 9 into target
+            ' rows 7 to 10. A negative extraRowCount copies nothing.
+            For copySourceRow = firstSourceRow To firstSourceRow + extraRowCount
+                targetRow = targetRow + 1
                 ' The marker is read from column 1 of this sheet at the target row, not the source
                 ' row.
-                If Val(Spreadsheet.GetCellValueText(ac4, 1)) > 0 Then
+                If Val(Spreadsheet.GetCellValueText(targetRow, 1)) > 0 Then
                     ' Source columns 5 and 6 go to target columns 4 and 6.
-                    WorkbookForm3.GetInstance().Spreadsheet(ac4, 4) = Spreadsheet(ser_7, dtd7)
-                    WorkbookForm3.GetInstance().Spreadsheet(ac4, 6) = Spreadsheet(ser_7, dtd7 + 1)
+                    WorkbookForm3.GetInstance().Spreadsheet(targetRow, 4) = Spreadsheet(copySourceRow, firstSourceColumn)
+                    WorkbookForm3.GetInstance().Spreadsheet(targetRow, 6) = Spreadsheet(copySourceRow, firstSourceColumn + 1)
                 End If
             Next
             CopyComplete = 1 : CopyInProgress = 0
@@ -495,24 +495,24 @@ x74:
 
     Public Sub CopyDataRowsAndClose(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Spreadsheet.GetLock()
-        Dim ser_7, px1, dtd7 As Long
-        Dim qtw1, ac4 As Integer
+        Dim copySourceRow, firstSourceRow, firstSourceColumn As Long
+        Dim extraRowCount, targetRow As Integer
         ' Unlike CopyDataRowsToSheet, this version never sets CopyInProgress and sets CopyComplete
         ' only after the lock is released.
         CopyComplete = 0
         If Spreadsheet(6, 5) <> 0 Then
-            px1 = 6
-            dtd7 = 5
-            ser_7 = 0
-            qtw1 = (ItemCount - SelectedCount)
-            ac4 = 6 : CopyMode = 1
+            firstSourceRow = 6
+            firstSourceColumn = 5
+            copySourceRow = 0
+            extraRowCount = (ItemCount - SelectedCount)
+            targetRow = 6 : CopyMode = 1
             WorkbookForm3.GetInstance().Show()
 
-            For ser_7 = px1 To px1 + qtw1
-                ac4 = ac4 + 1
-                If Val(Spreadsheet.GetCellValueText(ac4, 1)) > 0 Then
-                    WorkbookForm3.GetInstance().Spreadsheet(ac4, 4) = Spreadsheet(ser_7, dtd7)
-                    WorkbookForm3.GetInstance().Spreadsheet(ac4, 6) = Spreadsheet(ser_7, dtd7 + 1)
+            For copySourceRow = firstSourceRow To firstSourceRow + extraRowCount
+                targetRow = targetRow + 1
+                If Val(Spreadsheet.GetCellValueText(targetRow, 1)) > 0 Then
+                    WorkbookForm3.GetInstance().Spreadsheet(targetRow, 4) = Spreadsheet(copySourceRow, firstSourceColumn)
+                    WorkbookForm3.GetInstance().Spreadsheet(targetRow, 6) = Spreadsheet(copySourceRow, firstSourceColumn + 1)
                 End If
             Next
             Spreadsheet.ReleaseLock()

@@ -133,8 +133,8 @@ Partial Public NotInheritable Class ExportForm2
                 ' Strings.Right takes the characters after the first "!". For "ab!cd" the "!" is at 3,
                 ' giving "cd".
                 If InStr(ReportBuilder.FullPath, "!") <> 0 Then
-                    Dim indyI As Short = InStr(ReportBuilder.FullPath, "!")
-                    ReportBuilder.FileName = Strings.Right(ReportBuilder.FullPath, Len(ReportBuilder.FullPath) - indyI) & ".xml"
+                    Dim bangPos As Short = InStr(ReportBuilder.FullPath, "!")
+                    ReportBuilder.FileName = Strings.Right(ReportBuilder.FullPath, Len(ReportBuilder.FullPath) - bangPos) & ".xml"
                 Else
                     ReportBuilder.FileName = ReportBuilder.FullPath & ".xml"
                 End If
@@ -268,8 +268,8 @@ ERROR_HANDLER:
         ' CurrFile itself is cut at its first dot and keeps no extension afterwards:
         ' "C:\r\ABC.xlsx" becomes "C:\r\ABC".
         If InStr(ReportBuilder.CurrFile, ".") <> 0 Then
-            Dim indyI As Short = InStr(ReportBuilder.CurrFile, ".")
-            ReportBuilder.CurrFile = Strings.Left(ReportBuilder.CurrFile, indyI - 1)
+            Dim firstDotPos As Short = InStr(ReportBuilder.CurrFile, ".")
+            ReportBuilder.CurrFile = Strings.Left(ReportBuilder.CurrFile, firstDotPos - 1)
 
         End If
 
@@ -277,17 +277,17 @@ ERROR_HANDLER:
         If InStr(ReportBuilder.CurrFile, "\") <> 0 Then
             ' Only the part after the last backslash is kept. "C:\r\ABC" has 8 characters with the
             ' last "\" at 5, giving the 3 characters "ABC".
-            Dim indyI As Short = InStrRev(ReportBuilder.CurrFile, "\")
-            SaveFileDialog1.FileName = Strings.Right(ReportBuilder.CurrFile, Len(ReportBuilder.CurrFile) - indyI)
+            Dim lastSlashPos As Short = InStrRev(ReportBuilder.CurrFile, "\")
+            SaveFileDialog1.FileName = Strings.Right(ReportBuilder.CurrFile, Len(ReportBuilder.CurrFile) - lastSlashPos)
         End If
         SaveFileDialog1.Filter = "Excel File (*.xlsx)|*xlsx"
 
         Dim savestatus As DialogResult = SaveFileDialog1.ShowDialog()
         If savestatus = System.Windows.Forms.DialogResult.OK Then
 
-            Dim MySheets2 As IWorkbook = Spreadsheet.ActiveWorkbook
+            Dim workbookToSave As IWorkbook = Spreadsheet.ActiveWorkbook
 
-            If Not TrySaveWorkbook(MySheets2, SaveFileDialog1.FileName) Then
+            If Not TrySaveWorkbook(workbookToSave, SaveFileDialog1.FileName) Then
                 MessageBox.Show("File could not be saved")
             End If
 
@@ -339,10 +339,10 @@ ERROR_HANDLER:
     End Sub
 
     Private Sub AddSheetClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim Workbook As IWorksheets = Spreadsheet.ActiveWorkbook.Worksheets
+        Dim bookSheets As IWorksheets = Spreadsheet.ActiveWorkbook.Worksheets
         ' AddAfter on the last sheet (index Count - 1) appends the new sheet at the end. A
         ' workbook always has at least one sheet, so the index is never negative.
-        Workbook.AddAfter(Workbook(Workbook.Count - 1))
+        bookSheets.AddAfter(bookSheets(bookSheets.Count - 1))
     End Sub
 
     Private Sub DeleteActiveColumnClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -367,10 +367,10 @@ ERROR_HANDLER:
     Private Sub ConfirmResetClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         ConfigFileLoader.ErrorMessage = "Are you sure you want to delete the row?"
-        Dim prompt As String
+        Dim answer As String
         ' No is the default button, so pressing Enter keeps the row. Any other answer deletes it.
-        prompt = MessageBox.Show(ConfigFileLoader.ErrorMessage, "Don't Delete", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2)
-        If prompt <> vbNo Then
+        answer = MessageBox.Show(ConfigFileLoader.ErrorMessage, "Don't Delete", MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2)
+        If answer <> vbNo Then
             Spreadsheet.DeleteCells(Spreadsheet.SelectedRow, 1)
         End If
 
@@ -445,25 +445,25 @@ ERROR_HANDLER:
     ''' FunctionalWelcome.xls in BasePath, or in the working directory when only found there.
     ''' </summary>
     Private Sub WrapMatchingHeaders(ByVal sender As Object, ByVal e As EventArgs)
-        Dim x As Short = 0
+        Dim commentFound As Short = 0
         For i As Short = 1 To Spreadsheet.ActiveWorksheet.UsedRange.ColumnCount
             If InStr(UCase(Spreadsheet.GetValue(5, i)), "COMMENTS") > 0 Or InStr(UCase(Spreadsheet.GetValue(5, i)), "COMMENT") > 0 Then
 
-                x = 1
+                commentFound = 1
                 Exit For
             End If
 
         Next
-        If x = 1 Then
+        If commentFound = 1 Then
 
             Spreadsheet.ActiveWorksheet.Cells(4, 0, 4, Spreadsheet.ActiveWorksheet.UsedRange.ColumnCount - 1).WrapText = True
             Spreadsheet.ActiveWorksheet.Cells(4, 0, 4, Spreadsheet.ActiveWorksheet.UsedRange.ColumnCount - 1).HorizontalAlignment = HAlign.Center
 
-            Dim ReportName As String = ReportBuilder.BasePath & "FunctionalWelcome.xls" 'Default
+            Dim welcomePath As String = ReportBuilder.BasePath & "FunctionalWelcome.xls" 'Default
 
-            If Not ReportBuilder.FileOrDirectoryExists(ReportName) AndAlso ReportBuilder.FileOrDirectoryExists("FunctionalWelcome.xls") Then ReportName = "FunctionalWelcome.xls"
+            If Not ReportBuilder.FileOrDirectoryExists(welcomePath) AndAlso ReportBuilder.FileOrDirectoryExists("FunctionalWelcome.xls") Then welcomePath = "FunctionalWelcome.xls"
 
-            Spreadsheet.Unlock(ReportName, ReportBuilder.StockFileRead)
+            Spreadsheet.Unlock(welcomePath, ReportBuilder.StockFileRead)
 
         End If
 
@@ -472,14 +472,14 @@ ERROR_HANDLER:
     Public Sub GenerateCalculationReport(sender As Object, e As EventArgs)
         On Error GoTo ERROR_HANDLER
         Dim j As Short
-        Dim CS As String
+        Dim keyText As String
         ' With WorkFlag 0 the key is read again from cell (3, 1). Otherwise the CurrentKey already
         ' set is used.
         If ReportBuilder.WorkFlag = 0 Then
-            CS = Spreadsheet.GetValue(3, 1)
-            Dim indy As Short = InStr(CS, "ECS: ")
-            CS = Strings.Right(CS, Len(CS) - indy - 4)
-            ReportBuilder.CurrentKey = CS
+            keyText = Spreadsheet.GetValue(3, 1)
+            Dim prefixPos As Short = InStr(keyText, "ECS: ")
+            keyText = Strings.Right(keyText, Len(keyText) - prefixPos - 4)
+            ReportBuilder.CurrentKey = keyText
         End If
         ' Work proceeds only when the key equals the input line after CurrentIndex. Otherwise the
         ' method does nothing.
@@ -487,9 +487,9 @@ ERROR_HANDLER:
             Dim i As Short = 5
             j = 0
             Dim TRate As Double = 0
-            Dim PH As Double = 0
-            Dim OH As Short = 0
-            Dim TH As Double = 0
+            Dim fallbackWeightTotal As Double = 0
+            Dim rowItemIndex As Short = 0
+            Dim rateWeightTotal As Double = 0
             ' The lock is taken only inside the key match and released at the end of that same
             ' branch. A non-matching key leaves the sheet unlocked and untouched.
             Spreadsheet.GetLock()
@@ -499,8 +499,8 @@ ERROR_HANDLER:
                 TRate = 0
                 ' This reads the row below the last written one. i advances only when an item is
                 ' taken, so taken items fill consecutive rows starting at row 6.
-                OH = Spreadsheet(i + 1, 1)
-                If OH = j Then TRate = Spreadsheet(i + 1, 5)
+                rowItemIndex = Spreadsheet(i + 1, 1)
+                If rowItemIndex = j Then TRate = Spreadsheet(i + 1, 5)
                 ' Len(...) And CBool(...) is a bitwise And. With True (-1) it yields the text
                 ' length and with False it yields 0, so an item is taken only when its text is
                 ' non-empty and its column 5 value is above 0.
@@ -520,21 +520,21 @@ ERROR_HANDLER:
                     Spreadsheet(i, 11) = ReportBuilder.Surplus
                     ReportBuilder.BaseAmounts(j) = ReportBuilder.Amount
                     ReportBuilder.Averages(j) = ReportBuilder.CurrentRate
-                    ' TH sums amount divided by rate for each taken item. Amounts 100 and 50 at
-                    ' rates 10 and 5 give TH = 20, and the summary row's column 6 becomes its
+                    ' rateWeightTotal sums amount divided by rate for each taken item. Amounts 100 and 50 at
+                    ' rates 10 and 5 give rateWeightTotal = 20, and the summary row's column 6 becomes its
                     ' column 5 divided by 20.
-                    TH = TH + ReportBuilder.Amount / ReportBuilder.CurrentRate
-                    PH = PH + ReportBuilder.Amount / ReportBuilder.FallbackPrices(ReportBuilder.CurrentIndex)
+                    rateWeightTotal = rateWeightTotal + ReportBuilder.Amount / ReportBuilder.CurrentRate
+                    fallbackWeightTotal = fallbackWeightTotal + ReportBuilder.Amount / ReportBuilder.FallbackPrices(ReportBuilder.CurrentIndex)
                 End If
             Next j
             ' The summary row sits right after the last taken item row and is written only when
             ' ItemCount is above 1.
             If ReportBuilder.ItemCount > 1 Then
                 i = i + 1
-                Spreadsheet(i, 6) = Spreadsheet(i, 5) / TH
+                Spreadsheet(i, 6) = Spreadsheet(i, 5) / rateWeightTotal
                 If ReportBuilder.CalcType = "CostAdd" Then
                     Spreadsheet(i, 8) = Spreadsheet(i, 3) / Spreadsheet(i, 4)
-                    Spreadsheet(i, 7) = Spreadsheet(i, 5) / PH
+                    Spreadsheet(i, 7) = Spreadsheet(i, 5) / fallbackWeightTotal
                 End If
 
             End If
@@ -548,11 +548,11 @@ ERROR_HANDLER:
                 ' FileName is cut at the last dot in FullPath, so "C:\r\ABC.xlsx" gives
                 ' "C:\r\ABC.xml".
                 If InStrRev(ReportBuilder.FullPath, ".") <> 0 Then
-                    Dim indyI As Short = InStrRev(ReportBuilder.FullPath, ".")
-                    ReportBuilder.FileName = Strings.Left(ReportBuilder.FullPath, indyI - 1) & ".xml"
+                    Dim lastDotPos As Short = InStrRev(ReportBuilder.FullPath, ".")
+                    ReportBuilder.FileName = Strings.Left(ReportBuilder.FullPath, lastDotPos - 1) & ".xml"
                 ElseIf InStr(ReportBuilder.FullPath, ".xlsx") <> 0 Then
-                    Dim indyI As Short = InStr(ReportBuilder.FullPath, ".xlsx")
-                    ReportBuilder.FileName = Strings.Left(ReportBuilder.FullPath, indyI - 1) & ".xml"
+                    Dim extensionPos As Short = InStr(ReportBuilder.FullPath, ".xlsx")
+                    ReportBuilder.FileName = Strings.Left(ReportBuilder.FullPath, extensionPos - 1) & ".xml"
                 Else
                     ReportBuilder.FileName = ReportBuilder.FullPath & ".xml"
                 End If

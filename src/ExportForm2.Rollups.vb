@@ -6,9 +6,9 @@ Partial Public NotInheritable Class ExportForm2
         On Error GoTo proc_err
 
         Dim shts As SpreadsheetGear.IWorksheets
-        Dim rowcnt, pos_cnt, pos_cnt2, rowcnt2 As Short
-        Dim oldamt, oldusd, vardbl1 As Double
-        Dim b As Short
+        Dim rowcnt, totalsRow, lastTextRow, scanEndRow As Short
+        Dim surplusTotal, baseOverRateTotal, baseAmountTotal As Double
+        Dim itemRow As Short
         shts = Spreadsheet().ActiveWorkbook.Worksheets
         Spreadsheet().ActiveWorksheet = shts(StringTable.GetString(1771081927))
 
@@ -25,9 +25,9 @@ Partial Public NotInheritable Class ExportForm2
             ReportBuilder.Amount = ReportBuilder.BaseAmounts(ConfigFileLoader.Index)
 
             ' Item rows start at row 9; column 1 holds the item index of each row.
-            rowcnt2 = Spreadsheet().ActiveWorksheet.UsedRange.RowCount
+            scanEndRow = Spreadsheet().ActiveWorksheet.UsedRange.RowCount
             rowcnt = 9
-            Do While rowcnt <= rowcnt2
+            Do While rowcnt <= scanEndRow
 
                 If Spreadsheet()(rowcnt, 1) = ConfigFileLoader.Index Then
 
@@ -53,48 +53,48 @@ next_prev_ticket:
         ' Summary rows are rebuilt only when there is more than one item.
         If ReportBuilder.ItemCount > 1 Then
 
-            oldamt = 0 : vardbl1 = 0 : oldusd = 0
+            surplusTotal = 0 : baseAmountTotal = 0 : baseOverRateTotal = 0
 
             ' Scans upward from the end of the used range to the last row with text in column 2;
             ' rows below 9 are never checked.
-            rowcnt = Spreadsheet().ActiveWorksheet.UsedRange.RowCount : Do While rowcnt >= 9 : If Len(Spreadsheet().cell_text(rowcnt, 2)) > 0 Then pos_cnt2 = rowcnt : Exit Do
+            rowcnt = Spreadsheet().ActiveWorksheet.UsedRange.RowCount : Do While rowcnt >= 9 : If Len(Spreadsheet().cell_text(rowcnt, 2)) > 0 Then lastTextRow = rowcnt : Exit Do
                 rowcnt = rowcnt - 1 : Loop
 
-            rowcnt = Spreadsheet().ActiveWorksheet.UsedRange.RowCount : Do While rowcnt >= 9 : If Spreadsheet().cell_text(rowcnt, 2) = "TOTALS" Then pos_cnt = rowcnt : Exit Do
+            rowcnt = Spreadsheet().ActiveWorksheet.UsedRange.RowCount : Do While rowcnt >= 9 : If Spreadsheet().cell_text(rowcnt, 2) = "TOTALS" Then totalsRow = rowcnt : Exit Do
                 rowcnt = rowcnt - 1 : Loop
 
             ' Summary rows run from just below TOTALS to the last non-empty row.
-            rowcnt = pos_cnt + 1
+            rowcnt = totalsRow + 1
 
-            Dim looking_for As String
+            Dim summaryKey As String
 
-            Do While rowcnt <= pos_cnt2
+            Do While rowcnt <= lastTextRow
 
                 ' Summary rows match item rows on the last 20 characters of column 2.
-                looking_for = Strings.Right(Spreadsheet().cell_text(rowcnt, 2), 20)
+                summaryKey = Strings.Right(Spreadsheet().cell_text(rowcnt, 2), 20)
 
-                oldamt = 0 : vardbl1 = 0 : oldusd = 0
+                surplusTotal = 0 : baseAmountTotal = 0 : baseOverRateTotal = 0
 
-                rowcnt2 = pos_cnt - 1
-                b = 9
-                Do While b <= rowcnt2
+                scanEndRow = totalsRow - 1
+                itemRow = 9
+                Do While itemRow <= scanEndRow
 
-                    If looking_for = Strings.Right(Spreadsheet().cell_text(b, 2), 20) Then
+                    If summaryKey = Strings.Right(Spreadsheet().cell_text(itemRow, 2), 20) Then
 
-                        ReportBuilder.ActiveIndex = Spreadsheet()(b, 1)
-                        oldamt = oldamt + Spreadsheet()(b, 6)
-                        vardbl1 = vardbl1 + ReportBuilder.BaseAmounts(ReportBuilder.ActiveIndex)
-                        ' Rows with a zero column 6 still add to vardbl1 but not to oldusd.
-                        If Spreadsheet()(b, 6) <> 0 Then oldusd = oldusd + (ReportBuilder.BaseAmounts(ReportBuilder.ActiveIndex) / Spreadsheet()(b, 5))
+                        ReportBuilder.ActiveIndex = Spreadsheet()(itemRow, 1)
+                        surplusTotal = surplusTotal + Spreadsheet()(itemRow, 6)
+                        baseAmountTotal = baseAmountTotal + ReportBuilder.BaseAmounts(ReportBuilder.ActiveIndex)
+                        ' Rows with a zero column 6 still add to baseAmountTotal but not to baseOverRateTotal.
+                        If Spreadsheet()(itemRow, 6) <> 0 Then baseOverRateTotal = baseOverRateTotal + (ReportBuilder.BaseAmounts(ReportBuilder.ActiveIndex) / Spreadsheet()(itemRow, 5))
                     End If
 
-                    b = b + 1
+                    itemRow = itemRow + 1
                 Loop
 
-                Spreadsheet()(rowcnt, 6) = oldamt
+                Spreadsheet()(rowcnt, 6) = surplusTotal
                 ' Column 5 becomes the weighted rate; for example, base 100 at rate 2 and base 300
                 ' at rate 3 give 400 / (50 + 100) ≈ 2.667.
-                If oldusd <> 0 Then Spreadsheet()(rowcnt, 5) = vardbl1 / oldusd
+                If baseOverRateTotal <> 0 Then Spreadsheet()(rowcnt, 5) = baseAmountTotal / baseOverRateTotal
                 Spreadsheet()(rowcnt, 3) = ReportBuilder.PIT_TypW(2)
                 Spreadsheet()(rowcnt, 4) = ReportBuilder.PIT_TypW(1)
 
@@ -119,40 +119,40 @@ proc_err:
 
         Dim shts As SpreadsheetGear.IWorksheets
         Dim cnter, tic_cntr As Integer
-        Dim myarray() As String
-        Dim place_cntr, act_row As Short
+        Dim sheetNames() As String
+        Dim newTicketFound, ticketHasSheet As Short
 
         shts = Spreadsheet().ActiveWorkbook.Worksheets
 
         Spreadsheet().nbr_of_shts = shts.Count
-        ReDim myarray(shts.Count)
-        place_cntr = 0
-        act_row = 0
+        ReDim sheetNames(shts.Count)
+        newTicketFound = 0
+        ticketHasSheet = 0
 
         cnter = 0 : tic_cntr = 0
 
-        ' myarray is 1-based while shts is zero-based, hence cnter - 1.
+        ' sheetNames is 1-based while shts is zero-based, hence cnter - 1.
         For cnter = 1 To Spreadsheet().nbr_of_shts
             Spreadsheet().ActiveWorksheet = shts(cnter - 1)
-            myarray(cnter) = Spreadsheet().ActiveWorksheet.Name
+            sheetNames(cnter) = Spreadsheet().ActiveWorksheet.Name
         Next
 
         For tic_cntr = 1 To UBound(ReportBuilder.file_tics)
             If Len(ReportBuilder.file_tics(tic_cntr, 1)) = 0 Then GoTo next_fl_name
-            act_row = 0
+            ticketHasSheet = 0
             For cnter = 1 To Spreadsheet().nbr_of_shts
 
-                If ReportBuilder.file_tics(tic_cntr, 1) = myarray(cnter) Then
-                    act_row = 1 : GoTo next_fl_name
+                If ReportBuilder.file_tics(tic_cntr, 1) = sheetNames(cnter) Then
+                    ticketHasSheet = 1 : GoTo next_fl_name
                 End If
             Next
             ' Any ticket with no sheet of the same name is marked "New : " and causes the
             ' Suggestion sheet to be built.
-            If act_row = 0 Then ReportBuilder.file_tics(tic_cntr, 10) = "New : " : place_cntr = 1
+            If ticketHasSheet = 0 Then ReportBuilder.file_tics(tic_cntr, 10) = "New : " : newTicketFound = 1
 next_fl_name:
         Next
         cnter = 1
-        If place_cntr = 1 Then
+        If newTicketFound = 1 Then
             shts.AddBefore(shts(0))
             Spreadsheet().ren_sheet(0, "Suggestion")
             Spreadsheet().ActiveWorksheet = shts("Suggestion")
@@ -171,7 +171,7 @@ next_fl_name:
         Spreadsheet().putdata(cnter, 1, "Current ticket nbrs for file.")
         For tic_cntr = 1 To Spreadsheet().nbr_of_shts
             cnter = cnter + 1
-            Spreadsheet().putdata(cnter, 1, myarray(tic_cntr))
+            Spreadsheet().putdata(cnter, 1, sheetNames(tic_cntr))
         Next
 
         Spreadsheet().set_column_width(1, 5000)
@@ -207,33 +207,31 @@ proc_err:
     Private Sub CopyRowsToPreview(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 
         Spreadsheet().GetLock()
-        Dim trying_to As Double
-        trying_to = Val(Spreadsheet().ActiveCell.Value)
-        If trying_to = 0 Then Spreadsheet().ReleaseLock() : GoTo lskp
+        Dim activeCellValue As Double
+        activeCellValue = Val(Spreadsheet().ActiveCell.Value)
+        If activeCellValue = 0 Then Spreadsheet().ReleaseLock() : GoTo lskp
 
-        Dim firsto As Long
+        Dim firstSourceRow As Long
         ' ActiveCell.Row and Column are zero-based, and the indexer used here is 1-based.
-        firsto = Spreadsheet().ActiveCell.Row + 1
-        Dim myLng1 As Long
-        myLng1 = firsto
-        Dim secondo As Long
-        secondo = Spreadsheet().ActiveCell.Column + 1
-        Dim jerry As Long
-        jerry = 0
-        Dim boxcnt As Integer
+        firstSourceRow = Spreadsheet().ActiveCell.Row + 1
+        Dim sourceColumnNumber As Long
+        sourceColumnNumber = Spreadsheet().ActiveCell.Column + 1
+        Dim copySourceRow As Long
+        copySourceRow = 0
+        Dim extraRowCount As Integer
         ' The loop is inclusive; for example, ItemCount 5 and SelectedCount 2 copy 4 rows.
-        boxcnt = ReportBuilder.ItemCount - ReportBuilder.SelectedCount
-        Dim act_row As Integer
+        extraRowCount = ReportBuilder.ItemCount - ReportBuilder.SelectedCount
+        Dim targetRow As Integer
         ' Form rows start at 7, and only rows whose column 1 is positive receive values.
-        act_row = 6
+        targetRow = 6
         ReportBuilder.id_oldval = 1
         WorkbookForm3.GetInstance().Show()
-        For jerry = myLng1 To myLng1 + boxcnt
-            act_row = act_row + 1
+        For copySourceRow = firstSourceRow To firstSourceRow + extraRowCount
+            targetRow = targetRow + 1
 
-            If Val(Spreadsheet().cell_text(act_row, 1)) > 0 Then
-                WorkbookForm3.GetInstance().gotvals()(act_row, 4) = Spreadsheet()(CInt(jerry), CInt(secondo))
-                WorkbookForm3.GetInstance().gotvals()(act_row, 6) = Spreadsheet()(CInt(jerry), CInt(secondo + 1))
+            If Val(Spreadsheet().cell_text(targetRow, 1)) > 0 Then
+                WorkbookForm3.GetInstance().gotvals()(targetRow, 4) = Spreadsheet()(CInt(copySourceRow), CInt(sourceColumnNumber))
+                WorkbookForm3.GetInstance().gotvals()(targetRow, 6) = Spreadsheet()(CInt(copySourceRow), CInt(sourceColumnNumber + 1))
             End If
 
         Next

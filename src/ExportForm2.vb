@@ -425,40 +425,40 @@ ex:
         'just provide the range of the column desired ,may
         'include  the column heading
         Dim i As Integer
-        Dim ii As Integer
-        Dim bawk2 As IWorkbook
-        Dim vcurclist As List(Of String)
-        Dim csA As String
+        Dim remainingRows As Integer
+        Dim activeBook As IWorkbook
+        Dim seenValues As List(Of String)
+        Dim cellText As String
         ' A failure, including the throw for a multi-column range, jumps to the handler, which
         ' only sets ErrorFlag; rows already deleted stay deleted.
         On Error GoTo paster
-        bawk2 = Spreadsheet.ActiveWorkbook
+        activeBook = Spreadsheet.ActiveWorkbook
         If range.ColumnCount > 1 Then
             Throw New NotImplementedException(StringTable.drh(1771085986))
         End If
-        vcurclist = New List(Of String)
-        ii = range.RowCount
-        For i = 0 To ii - 1
+        seenValues = New List(Of String)
+        remainingRows = range.RowCount
+        For i = 0 To remainingRows - 1
             ' The For bound was fixed when the loop started, so this check stops the loop once
-            ' deletions have shrunk ii below the original row count.
-            If i > ii - 1 Then Exit For
+            ' deletions have shrunk remainingRows below the original row count.
+            If i > remainingRows - 1 Then Exit For
             ' Keeps the form responsive while a long column is scanned.
             Application.DoEvents()
 
-            csA = range(i, 0).Text.ToLower
-            If Not vcurclist.Contains(csA) Then
-                vcurclist.Add(csA)
+            cellText = range(i, 0).Text.ToLower
+            If Not seenValues.Contains(cellText) Then
+                seenValues.Add(cellText)
             Else
                 ' Deletes the whole sheet row, so the rows below shift up into index i.
                 range(i, 0).EntireRow.Delete()
-                ii -= 1
+                remainingRows -= 1
                 ' Steps back so the next pass re-reads index i, which now holds the row that moved
                 ' up.
                 i -= 1
             End If
         Next
-        ' Selects what is left of the column, from the first row to ii - 1.
-        range(0, 0, ii - 1, 0).Select()
+        ' Selects what is left of the column, from the first row to remainingRows - 1.
+        range(0, 0, remainingRows - 1, 0).Select()
         Exit Sub
 paster:
         ConfigFileLoader.ErrorFlag = 1

@@ -782,30 +782,30 @@ ErrorHandler:
     ''' Adds the image at the string-table path to the active worksheet, and exits without change
     ''' when that file is missing.
     ''' </summary>
-    Private Sub AddLogoPicture(ByRef sender As WorkbookView)
-        Dim image_work_directory1 As String
+    Private Sub AddLogoPicture(ByRef logoView As WorkbookView)
+        Dim picturePath As String
 
         Dim image_shape As IShape
 
-        image_work_directory1 = StringTable.GetString(1771094443)
+        picturePath = StringTable.GetString(1771094443)
 
-        If Not ReportBuilder.FileOrDirectoryExists(image_work_directory1) Then Exit Sub
+        If Not ReportBuilder.FileOrDirectoryExists(picturePath) Then Exit Sub
         ' GetLock is paired with ReleaseLock in Finally, so the view is unlocked even when
         ' AddPicture throws.
-        sender.GetLock()
+        logoView.GetLock()
 
         Try
 
-            Dim worksheet As IWorksheet = sender.ActiveWorksheet
+            Dim worksheet As IWorksheet = logoView.ActiveWorksheet
             Dim wsi As IWorksheetWindowInfo = worksheet.WindowInfo
 
             ' Left, top, width and height are in points: 180, 565, 165, 80 puts the right edge at
             ' 345 and the bottom at 645.
-            image_shape = worksheet.Shapes.AddPicture(image_work_directory1, 180, 565, 165, 80)
+            image_shape = worksheet.Shapes.AddPicture(picturePath, 180, 565, 165, 80)
             image_shape.Line.Visible = False
             image_shape.Select(True)
         Finally
-            sender.ReleaseLock()
+            logoView.ReleaseLock()
         End Try
 
     End Sub
