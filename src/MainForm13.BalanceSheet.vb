@@ -1,21 +1,21 @@
 Partial Public NotInheritable Class MainForm13
 
-    ' State of the company report kept by this form: the rebuild flags (bKSel(0) asks UpdateZoom
+    ' State of the company report kept by this form: the rebuild flags (rebuildFlags(0) asks UpdateZoom
     ' to rebuild, 1 to 4 belong to the four range boxes), the load/reload guards, the preset company
     ' and the names used for titles and file names.
-    Private bKSel(4) As Integer
-    Private pnuFMasterLoad As Integer
-    Private pnuFMasterReload As Integer
-    Private pnuMainBegin As Integer
-    Private pdbCompany As Integer
-    Private pamMainASPSettings As String = String.Empty
-    Private PAMCALLLINGCHARGEFILE As String = String.Empty
+    Private rebuildFlags(4) As Integer
+    Private exportingSheets As Integer
+    Private reloadRequested As Integer
+    Private companyFilterOffset As Integer
+    Private presetCompany As Integer
+    Private reportTitlePrefix As String = String.Empty
+    Private chargeFileName As String = String.Empty
 
     ' The folder of the last save starts empty, so the first save starts in BasePath.
-    Private pamCallingEXCELFOLDER As String = String.Empty
+    Private lastExcelFolder As String = String.Empty
 
     ' Printing to a file goes through the PDF printer named in the settings.
-    Private ReadOnly Property pamPDFPrinter() As String
+    Private ReadOnly Property pdfPrinterName() As String
         Get
             Return ReportBuilder.PrinterName
         End Get

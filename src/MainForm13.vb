@@ -7,8 +7,8 @@ Imports SpreadsheetGear.Windows.Forms
 Partial Public NotInheritable Class MainForm13
 
 #Region "Fields"
-    Private Shared pCq As MainForm13
-    Private Shared pCqIsCreating As Boolean
+    Private Shared defaultInstance As MainForm13
+    Private Shared creatingDefaultInstance As Boolean
     Private gWindowLayout As New ControlLayoutRecorder
 #End Region
 
@@ -22,19 +22,19 @@ Partial Public NotInheritable Class MainForm13
         Me.MdiParent = AppHost.GetInstance()
         ' Defensively initialize Instance if constructor is called by 
         ' InitializeComponent or some other method.
-        If MainForm13.pCq Is Nothing OrElse MainForm13.pCq.IsDisposed Then
-            If MainForm13.pCqIsCreating Then
+        If MainForm13.defaultInstance Is Nothing OrElse MainForm13.defaultInstance.IsDisposed Then
+            If MainForm13.creatingDefaultInstance Then
                 ' Here we know that the Instance property was used to get us to this point
-                MainForm13.pCq = Me
+                MainForm13.defaultInstance = Me
             Else
                 Try
                     ' EntryPoint is Nothing when no managed entry assembly exists, for example
-                    ' under the designer, so the lookup can throw; the empty Catch then leaves pCq
+                    ' under the designer, so the lookup can throw; the empty Catch then leaves defaultInstance
                     ' unset.
                     Dim entryPointType As Type = Assembly.GetExecutingAssembly.EntryPoint.DeclaringType
                     If entryPointType Is Me.GetType Then
                         ' Here we know that somone used the Sub New to create this object.
-                        MainForm13.pCq = Me
+                        MainForm13.defaultInstance = Me
                     End If
                 Catch
                 End Try
@@ -51,24 +51,24 @@ Partial Public NotInheritable Class MainForm13
 #Region "Instance"
     Public Shared Function GetInstance() As MainForm13
         ' A closed form is disposed, so the next caller gets a fresh form instead of the dead one.
-        If (MainForm13.pCq Is Nothing) OrElse (MainForm13.pCq.IsDisposed = True) Then
+        If (MainForm13.defaultInstance Is Nothing) OrElse (MainForm13.defaultInstance.IsDisposed = True) Then
             ' The flag tells the constructor it is being built through GetInstance, so it
             ' registers itself as the shared instance.
-            MainForm13.pCqIsCreating = True
-            MainForm13.pCq = New MainForm13
-            MainForm13.pCqIsCreating = False
+            MainForm13.creatingDefaultInstance = True
+            MainForm13.defaultInstance = New MainForm13
+            MainForm13.creatingDefaultInstance = False
         End If
-        Return MainForm13.pCq
+        Return MainForm13.defaultInstance
     End Function
-    Public Shared Sub SetInstance(ByVal pCq2 As MainForm13)
-        MainForm13.pCq = pCq2
+    Public Shared Sub SetInstance(ByVal newInstance As MainForm13)
+        MainForm13.defaultInstance = newInstance
     End Sub
 #End Region
 
     Private Sub Form_Setup(sender As Object, e As EventArgs)
 
-        Dim COCnt As String = String.Empty
-        Dim SCnt As Integer = 0
+        Dim defaultCompanyText As String = String.Empty
+        Dim firstCompanyIndex As Integer = 0
 
         ' Any failure in setup jumps to ErrorCatch, which sets ErrorFlag to 1 and skips the
         ' remaining steps.
@@ -90,34 +90,34 @@ Partial Public NotInheritable Class MainForm13
 
             ' And is bitwise here: Not(...) gives -1 or 0, so the result is either the trimmed
             ' length or zero, which works as the logical test.
-            If Len(Trim(ItemTexts(Index))) And Not (InStr(1, ItemTexts(Index), " - ", CompareMethod.Binary) + pnuMainBegin = 2) Then
+            If Len(Trim(ItemTexts(Index))) And Not (InStr(1, ItemTexts(Index), " - ", CompareMethod.Binary) + companyFilterOffset = 2) Then
 
                 ' The first company that passes the filter becomes the default selection.
-                If SCnt = 0 Then
-                    SCnt = Index
-                    COCnt = "Company: " + Trim(Str(Index)) + " - " + Trim(ItemTexts(Index))
+                If firstCompanyIndex = 0 Then
+                    firstCompanyIndex = Index
+                    defaultCompanyText = "Company: " + Trim(Str(Index)) + " - " + Trim(ItemTexts(Index))
                 End If
 
                 SheetList.Items.Add("Company: " + Trim(Str(Index)) + " - " + Trim(ItemTexts(Index)))
 
             End If
         Next Index
-        SheetList.Text = COCnt
+        SheetList.Text = defaultCompanyText
 
-        ActiveIndex = SCnt
+        ActiveIndex = firstCompanyIndex
 
-        ' A preset pdbCompany overrides the default only when there is more than one company.
-        If ItemCount > 1 And pdbCompany > 0 Then
-            ActiveIndex = pdbCompany
+        ' A positive presetCompany overrides the default only when there is more than one company.
+        If ItemCount > 1 And presetCompany > 0 Then
+            ActiveIndex = presetCompany
         Else
-            ActiveIndex = SCnt
+            ActiveIndex = firstCompanyIndex
         End If
 
         ViewHost.ShowWorkbookTabs(0)
 
         Bal()
         ' Flag 0 lets a later UpdateZoom call rebuild through Bal.
-        bKSel(0) = 1
+        rebuildFlags(0) = 1
 
         ' 95 lies within the control's 50 to 150 range; the change raises ValueChanged, which
         ' applies the zoom to the sheet.
@@ -137,17 +137,17 @@ ErrorCatch:
     End Sub
 
     Public Sub OnApplyClick(sender As Object, e As EventArgs) Handles PrintButton.Click
-        ViewHost.SheetTitle(pamMainASPSettings & " ")
+        ViewHost.SheetTitle(reportTitlePrefix & " ")
         PrintWithDialog(ViewHost)
         ViewHost.Focus()
     End Sub
 
     Public Sub OnExitClick(sender As Object, e As EventArgs) Handles ExitButton.Click
 
-        Dim kx As Integer = 0
-        For kx = 0 To 4
-            bKSel(kx) = 0
-        Next kx
+        Dim flagIndex As Integer = 0
+        For flagIndex = 0 To 4
+            rebuildFlags(flagIndex) = 0
+        Next flagIndex
 
         ' EXIT && FREE
         Me.Close()
@@ -175,36 +175,36 @@ ErrorCatch:
 
     Public Sub UpdateZoom()
 
-        Dim CGSt As String
-        Dim snoy As Integer
+        Dim companyNumberText As String
+        Dim numberLength As Integer
         ' The company number is read from the 8 characters after "Company: " of the list text (as
         ' Form_Setup builds it); shorter text is taken whole.
         If Len(SheetList.Text) >= 8 Then
-            snoy = 8
+            numberLength = 8
         Else
-            snoy = Len(SheetList.Text)
+            numberLength = Len(SheetList.Text)
         End If
 
-        CGSt = Mid(SheetList.Text, Len("Company: ") + 1, snoy)
+        companyNumberText = Mid(SheetList.Text, Len("Company: ") + 1, numberLength)
 
         ' Choosing a different company clears the four input boxes and flags 1 to 4, while flag 0
         ' is kept.
-        If ActiveIndex > 0 AndAlso ActiveIndex <> ParseNumber(CGSt) Then
+        If ActiveIndex > 0 AndAlso ActiveIndex <> ParseNumber(companyNumberText) Then
             ColumnEndBox.Text = String.Empty : ColumnStartBox.Text = String.Empty : EndRowBox.Text = String.Empty : SheetList.Text = String.Empty
 
-            For I = 1 To 4 : bKSel(I) = 0 : Next I
+            For I = 1 To 4 : rebuildFlags(I) = 0 : Next I
         End If
 
-        If Len(CGSt) >= 7 Then CGSt = Strings.Left(CGSt, 7)
-        ActiveIndex = CInt(ParseNumber(CGSt))
+        If Len(companyNumberText) >= 7 Then companyNumberText = Strings.Left(companyNumberText, 7)
+        ActiveIndex = CInt(ParseNumber(companyNumberText))
 
-        If pnuFMasterReload = 1 Then bKSel(0) = 1
+        If reloadRequested = 1 Then rebuildFlags(0) = 1
 
-        ' While ExportSheets runs, pnuFMasterLoad is 1, so Bal is skipped here; ExportSheets calls
+        ' While ExportSheets runs, exportingSheets is 1, so Bal is skipped here; ExportSheets calls
         ' Bal itself once ActiveIndex is set.
-        If pnuFMasterLoad = 0 AndAlso bKSel(0) = 1 Then
+        If exportingSheets = 0 AndAlso rebuildFlags(0) = 1 Then
             Bal()
-            pnuFMasterReload = 0
+            reloadRequested = 0
         End If
 
     End Sub
@@ -215,8 +215,8 @@ ErrorCatch:
 
     Public Sub OnSaveClick(sender As Object, e As EventArgs) Handles SaveMenuItem.Click
 
-        Dim iCounter1 As Integer = 0
-        Dim cDir As String = String.Empty
+        Dim columnNumber As Integer = 0
+        Dim savedDirectory As String = String.Empty
 
         ' An error resumes at the statement after the one that failed, so the tabs are still
         ' hidden again and the directory is restored.
@@ -224,79 +224,79 @@ ErrorCatch:
 
         ' The save dialog can change the current directory, so it is saved here and restored
         ' afterwards.
-        cDir = CurDir()
+        savedDirectory = CurDir()
 
         Dim workbook As IWorkbook = ViewHost.ActiveWorkbook
         Dim worksheets As IWorksheets = workbook.Worksheets
         Dim activeWorksheetInfo As IWorksheetWindowInfo = ViewHost.ActiveWorksheetWindowInfo
 
         ViewHost.ShowWorkbookTabs(1)
-        Dim getReport As String = "LIFO: " & CStr(ActiveIndex) & " - " & ItemTexts(ActiveIndex)
+        Dim worksheetName As String = "LIFO: " & CStr(ActiveIndex) & " - " & ItemTexts(ActiveIndex)
 
         ' Excel limits sheet names to 31 characters; "LIFO: 12 - " uses 11, leaving 20 for the
         ' company name.
-        If Len(getReport) > 31 Then getReport = Strings.Left(getReport, 31)
-        Me.ViewHost.ActiveWorksheet.Name = getReport
+        If Len(worksheetName) > 31 Then worksheetName = Strings.Left(worksheetName, 31)
+        Me.ViewHost.ActiveWorksheet.Name = worksheetName
 
         Dim colCount As Integer = Me.ViewHost.ActiveWorksheet.UsedRange.ColumnCount
         ' Cells is zero-based, so this widens column indexes 1 to colCount-1 by 10 percent; a
         ' width of 8 becomes 8.8.
-        For iCounter1 = 2 To colCount
-            Me.ViewHost.ActiveWorksheet.Cells(1, iCounter1 - 1).EntireColumn.ColumnWidth = (Me.ViewHost.ActiveWorksheet.Cells(1, iCounter1 - 1).EntireColumn.ColumnWidth) * 1.1
-        Next iCounter1
+        For columnNumber = 2 To colCount
+            Me.ViewHost.ActiveWorksheet.Cells(1, columnNumber - 1).EntireColumn.ColumnWidth = (Me.ViewHost.ActiveWorksheet.Cells(1, columnNumber - 1).EntireColumn.ColumnWidth) * 1.1
+        Next columnNumber
 
         Me.ViewHost.ActiveWorksheet.Cells("A:B").Columns.Hidden = False
         Me.ViewHost.ActiveWorksheet.Cells("1:16384").Rows.Hidden = False
 
         SaveDialog.Title = "Save LIFO File"
-        If Len(pamCallingEXCELFOLDER) <> 0 Then
-            SaveDialog.InitialDirectory = pamCallingEXCELFOLDER
+        If Len(lastExcelFolder) <> 0 Then
+            SaveDialog.InitialDirectory = lastExcelFolder
         Else
             SaveDialog.InitialDirectory = BasePath
         End If
 
-        SaveDialog.FileName = String.Concat(pamMainASPSettings, " - ", ReportName)
+        SaveDialog.FileName = String.Concat(reportTitlePrefix, " - ", ReportName)
         ' A colon cannot appear in a Windows file name; only the colon-space pair is removed.
         SaveDialog.FileName = SaveDialog.FileName.Replace(": ", String.Empty)
 
         SaveDialog.FileName = LTrim(SaveDialog.FileName + " EXCEL Report Data Save File")
-        If Len(PAMCALLLINGCHARGEFILE) <> 0 Then SaveDialog.FileName = SaveDialog.FileName + " CS-" + PAMCALLLINGCHARGEFILE + "-TO-LIFO"
+        If Len(chargeFileName) <> 0 Then SaveDialog.FileName = SaveDialog.FileName + " CS-" + chargeFileName + "-TO-LIFO"
         SaveDialog.FileName = SaveDialog.FileName + ".xlsx"
         SaveDialog.Filter = "Excel XLSX|*.XLSX|All Files(*.*)|*.*"
 
         If SaveDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
-            Dim ItsBook As IWorkbook = Me.ViewHost.ActiveWorkbook
-            ItsBook.SaveAs(SaveDialog.FileName, FileFormat.OpenXMLWorkbook)
+            Dim activeBook As IWorkbook = Me.ViewHost.ActiveWorkbook
+            activeBook.SaveAs(SaveDialog.FileName, FileFormat.OpenXMLWorkbook)
             ' Keeps the folder with its trailing backslash for the next save; with no backslash,
             ' the result is empty.
-            pamCallingEXCELFOLDER = Strings.Left(SaveDialog.FileName, InStrRev(SaveDialog.FileName, "\", -1, CompareMethod.Binary))
+            lastExcelFolder = Strings.Left(SaveDialog.FileName, InStrRev(SaveDialog.FileName, "\", -1, CompareMethod.Binary))
 
             ' An empty folder makes the next save start in BasePath.
-            If Not FileOrDirectoryExists(pamCallingEXCELFOLDER) Then pamCallingEXCELFOLDER = String.Empty
+            If Not FileOrDirectoryExists(lastExcelFolder) Then lastExcelFolder = String.Empty
         End If
         ViewHost.ShowWorkbookTabs(0)
-        ChDrive(cDir)
-        ChDir(cDir)
+        ChDrive(savedDirectory)
+        ChDir(savedDirectory)
 
 ErrOut:
         Resume Next
     End Sub
 
     Private Sub ColumnEndBox_TextChanged(sender As Object, e As EventArgs) Handles ColumnEndBox.TextChanged
-        bKSel(1) = 1
+        rebuildFlags(1) = 1
     End Sub
 
     Private Sub ColumnStartBox_TextChanged(sender As Object, e As EventArgs) Handles ColumnStartBox.TextChanged
-        bKSel(2) = 1
+        rebuildFlags(2) = 1
     End Sub
 
     Private Sub EndRowBox_TextChanged(sender As Object, e As EventArgs) Handles EndRowBox.TextChanged
-        bKSel(3) = 1
+        rebuildFlags(3) = 1
     End Sub
 
     Private Sub StartRowBox_TextChanged(sender As Object, e As EventArgs) Handles StartRowBox.TextChanged
-        bKSel(4) = 1
+        rebuildFlags(4) = 1
     End Sub
 
     Public Sub OnRunClick(sender As Object, e As EventArgs) Handles ReloadButton.Click
@@ -306,32 +306,32 @@ ErrOut:
     End Sub
 
 
-    Public Sub ExportSheets(EIB As Boolean, FNT As String)
+    Public Sub ExportSheets(printToFile As Boolean, targetFolder As String)
 
-        Dim WIXCA As Integer = 0
+        Dim listIndex As Integer = 0
 
         On Error GoTo ECZ
 
         ' Setting SelectedIndex below raises SelectedIndexChanged; this flag keeps that UpdateZoom
         ' call from running Bal.
-        pnuFMasterLoad = 1
-        For WIXCA = 0 To ItemCount - 1 'Companies
+        exportingSheets = 1
+        For listIndex = 0 To ItemCount - 1 'Companies
             Me.Cursor = Cursors.WaitCursor
             UseWaitCursor = True
-            GetInstance.ViewHost.NoOpHiddenSetting(WIXCA, True)
-            Me.SheetList.SelectedIndex = WIXCA
+            GetInstance.ViewHost.NoOpHiddenSetting(listIndex, True)
+            Me.SheetList.SelectedIndex = listIndex
 
-            If WIXCA = 1 Then
+            If listIndex = 1 Then
                 PurgeStatus = CStr(1)
             End If
 
             ' The list index is zero-based, while company numbers start at 1.
-            ActiveIndex = WIXCA + 1
+            ActiveIndex = listIndex + 1
             UpdateZoom()
             Bal()
 
-            If EIB = True Then
-                PrintSheetToFile(ViewHost, FNT)
+            If printToFile = True Then
+                PrintSheetToFile(ViewHost, targetFolder)
             Else
                 PrintActiveSheet(ViewHost)
             End If
@@ -344,7 +344,7 @@ ErrOut:
 
         UseWaitCursor = False
         Cursor = Cursors.Default
-        pnuFMasterLoad = 0
+        exportingSheets = 0
 
         Exit Sub
 
@@ -371,9 +371,9 @@ ECZ:
                 ' A 64-bit process needs the extended dialog, or PrintDialog does not appear.
                 If IntPtr.Size > 4 Then printDialog.UseEXDialog = True
                 If ItemCount = 1 Then
-                    Document.DocumentName = pamMainASPSettings & " "
+                    Document.DocumentName = reportTitlePrefix & " "
                 Else
-                    Document.DocumentName = pamMainASPSettings & " Company: " & CStr(ActiveIndex) & " - " & ItemTexts(ActiveIndex)
+                    Document.DocumentName = reportTitlePrefix & " Company: " & CStr(ActiveIndex) & " - " & ItemTexts(ActiveIndex)
                 End If
                 If printDialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then Document.Print()
             End Using
@@ -387,7 +387,7 @@ ECZ:
         End Try
 
     End Sub
-    Public Sub PrintSheetToFile(ByRef view As WorkbookView, ByVal cDir As String)
+    Public Sub PrintSheetToFile(ByRef view As WorkbookView, ByVal targetFolder As String)
 
         Try
 
@@ -395,16 +395,16 @@ ECZ:
             Using Document As WorkbookPrintDocument = Me.PrintCreateDocument(view.ActiveWorkbook)
 
                 If ItemCount = 1 Then
-                    Document.DocumentName = pamMainASPSettings & " "
+                    Document.DocumentName = reportTitlePrefix & " "
                 Else
-                    Document.DocumentName = pamMainASPSettings & " Company: " & CStr(ActiveIndex) & " - " & ItemTexts(ActiveIndex)
+                    Document.DocumentName = reportTitlePrefix & " Company: " & CStr(ActiveIndex) & " - " & ItemTexts(ActiveIndex)
                 End If
                 ' PrintToFile with a file name sends the output straight to that path without
                 ' showing any dialog.
-                Document.PrinterSettings.PrinterName = pamPDFPrinter
+                Document.PrinterSettings.PrinterName = pdfPrinterName
 
                 Document.PrinterSettings.PrintToFile = True
-                Document.PrinterSettings.PrintFileName = Path.Combine(cDir, Document.DocumentName & ".pdf")
+                Document.PrinterSettings.PrintFileName = Path.Combine(targetFolder, Document.DocumentName & ".pdf")
                 Document.Print()
             End Using
 
@@ -428,12 +428,12 @@ ECZ:
                 Dim printDialog As System.Windows.Forms.PrintDialog = New System.Windows.Forms.PrintDialog
                 printDialog.Document = Document
                 If IntPtr.Size > 4 Then printDialog.UseEXDialog = True
-                ' The document name depends on pdbCompany here, but on ItemCount in the other
+                ' The document name depends on presetCompany here, but on ItemCount in the other
                 ' print routines.
-                If ItemCount > 1 And pdbCompany > 0 Then
-                    Document.DocumentName = pamMainASPSettings & " Company: " & CStr(ActiveIndex) & " - " & ItemTexts(ActiveIndex)
+                If ItemCount > 1 And presetCompany > 0 Then
+                    Document.DocumentName = reportTitlePrefix & " Company: " & CStr(ActiveIndex) & " - " & ItemTexts(ActiveIndex)
                 Else
-                    Document.DocumentName = pamMainASPSettings & " "
+                    Document.DocumentName = reportTitlePrefix & " "
 
                 End If
                 If printDialog.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then Document.Print()
@@ -453,15 +453,15 @@ ECZ:
 
     Private Function PrintCreateDocument(ByVal workbook As IWorkbook) As WorkbookPrintDocument
         Dim printables As List(Of IPrintable) = New List(Of IPrintable)
-        Dim IWork As IWorksheet = workbook.ActiveSheet
-        printables.Add(IWork)
+        Dim printSheet As IWorksheet = workbook.ActiveSheet
+        printables.Add(printSheet)
         Return New WorkbookPrintDocument(printables)
     End Function
 
     Private Function PrintCreateWorkbookDocument(ByVal workbook As IWorkbook) As WorkbookPrintDocument
         Dim printables As List(Of IPrintable) = New List(Of IPrintable)
-        Dim IWork As IWorkbook = workbook
-        printables.Add(IWork)
+        Dim printBook As IWorkbook = workbook
+        printables.Add(printBook)
         Return New WorkbookPrintDocument(printables)
     End Function
 

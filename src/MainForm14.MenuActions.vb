@@ -140,17 +140,17 @@ L1:
 
     Private Sub ConfirmReset(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
 
-        Dim dox As Integer = 0
+        Dim backupExists As Integer = 0
 
         ' Both spellings are tested so the check does not depend on the case of the extension.
         If (ReportBuilder.FileOrDirectoryExists((ReportBuilder.BasePath + "\BACKUPS.MDB")) = True Or ReportBuilder.FileOrDirectoryExists((ReportBuilder.BasePath + "\BACKUPS.mdb")) = True) Then
-            dox = 1
+            backupExists = 1
         End If
 
 
         ' The prompt appears only when a backup file exists and the current sheet has no change
         ' flag. The default button is No, which skips the save.
-        If (dox = 1 And ReportBuilder.ChangedFlags(GetInstance().SheetView.SheetIndex) = 0) Then
+        If (backupExists = 1 And ReportBuilder.ChangedFlags(GetInstance().SheetView.SheetIndex) = 0) Then
             Dim msg As String = String.Empty
             If (ReportBuilder.UpdatedSheet = ReportBuilder.ActiveIndex) Then
                 msg = "SAVE ONLY worksheet ( "
@@ -219,13 +219,13 @@ L0:
     End Sub
 
     Private Sub OnRangeChanged(ByVal sender As Object, ByVal e As SpreadsheetGear.Windows.Forms.RangeChangedEventArgs) Handles store.RangeChanged
-        Dim ts As Integer = 0
+        Dim changedSheet As Integer = 0
         CutItem.Enabled = True
 
         ' This resizes to SheetCount + 1 elements (0 to SheetCount) and keeps existing flags. It
         ' runs before the error handler is set, so a failure here is not caught below.
         ReDim Preserve ReportBuilder.ChangedFlags(GetInstance().SheetView.SheetCount)
-        ts = SheetView.SheetIndex
+        changedSheet = SheetView.SheetIndex
         If (ReportBuilder.ErrorCode = 0) Then
 
             On Error GoTo L0
@@ -235,16 +235,16 @@ L0:
                     UndoItem.Checked = False
                     EditMenu.Checked = True
                     CompareItem.Visible = True
-                    If (ReportBuilder.PendingAction = ts) Then
+                    If (ReportBuilder.PendingAction = changedSheet) Then
                         CutItem.Enabled = True
                     End If
                 Else
                     If (EditMenu.Checked = True) Then
-                        If (ReportBuilder.SelectedIndex = 0 And ReportBuilder.PendingAction = ts) Then
+                        If (ReportBuilder.SelectedIndex = 0 And ReportBuilder.PendingAction = changedSheet) Then
                             CutItem.Enabled = True
                         End If
 
-                        If (ReportBuilder.PendingAction = ts) Then
+                        If (ReportBuilder.PendingAction = changedSheet) Then
                             CutItem.Enabled = True
                         End If
                     End If
@@ -256,7 +256,7 @@ L0:
         End If
 
         ' Records the sheet of this change for comparison on the next change.
-        ReportBuilder.PendingAction = ts
+        ReportBuilder.PendingAction = changedSheet
 
         SheetView.UpdateToolbar(False)
 

@@ -9,16 +9,16 @@ Partial Public NotInheritable Class MainForm14
     ''' </summary>
     Public Sub PopulateSheet()
         Dim dtot As Double
-        Dim ratio, ratl As Double
+        Dim ratio, currentRatio As Double
         Dim avgi, navg As Single
-        Dim izin, i As Integer
+        Dim averageMatches, i As Integer
         Dim wb, wd As Object
 
         ' After an error no later row is filled, and the clear at the end never runs.
         On Error GoTo zm
 
-        Dim wbtg As Integer
-        wbtg = ConfigFileLoader.CurrentLine
+        Dim groupLine As Integer
+        groupLine = ConfigFileLoader.CurrentLine
         ' shts is advanced before the sheet is selected, so each call fills the next sheet rather
         ' than overwriting the last one.
         ReportBuilder.shts = ReportBuilder.shts + 1
@@ -26,9 +26,9 @@ Partial Public NotInheritable Class MainForm14
         wd = WorkbookGrid().ActiveWorksheetWindowInfo
         CType(WorkbookGrid().GetSheet(ReportBuilder.shts), SpreadsheetGear.ISheet).Select()
         dtot = 0
-        ' Row 7 is the first data row. With ItemCount2 = 20 and ItemGroups(wbtg) = 11, irn starts
+        ' Row 7 is the first data row. With ItemCount2 = 20 and ItemGroups(groupLine) = 11, irn starts
         ' at 16, so ten rows are written from 16 down to 7.
-        ConfigFileLoader.irn = ReportBuilder.ItemCount2 - ReportBuilder.ItemGroups(wbtg) + 6 + 1
+        ConfigFileLoader.irn = ReportBuilder.ItemCount2 - ReportBuilder.ItemGroups(groupLine) + 6 + 1
 
         While ConfigFileLoader.irn >= 7
 
@@ -86,10 +86,10 @@ Partial Public NotInheritable Class MainForm14
                     ' the group start.
                     If ReportBuilder.FallbackPrices(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1) > 0 Then
 
-                        ' ratl and ratio are not reset for each row. When a denominator is zero,
+                        ' currentRatio and ratio are not reset for each row. When a denominator is zero,
                         ' the value from the row processed just before (the row below) is kept.
                         If ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) <> 0 Then
-                            ratl = ReportBuilder.Balances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
+                            currentRatio = ReportBuilder.Balances(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) / ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1))
                         End If
 
                         If ReportBuilder.Denominators(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1) - 1) <> 0 Then
@@ -100,7 +100,7 @@ Partial Public NotInheritable Class MainForm14
                         ' 1.0 gives 1.1. When ratio is 0 and RateFactors is not positive, the cell
                         ' is left unwritten.
                         If ratio <> 0 Then
-                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ratl / ratio, StringTable.GetString(1771292551)))
+                            WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(currentRatio / ratio, StringTable.GetString(1771292551)))
                         Else
 
                             If ReportBuilder.RateFactors(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) > 0 Then
@@ -111,9 +111,9 @@ Partial Public NotInheritable Class MainForm14
 
                     ConfigFileLoader.chan = 6
                     WorkbookGrid()(ConfigFileLoader.irn, ConfigFileLoader.chan) = CDbl(FormHelpers.FormatValue(ReportBuilder.Activities(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)), StringTable.GetString(1771290971)))
-                    ' izin = 1 marks a row whose average already equals Multipliers2. Such a row
+                    ' averageMatches = 1 marks a row whose average already equals Multipliers2. Such a row
                     ' only gets a number format and no value.
-                    izin = 0
+                    averageMatches = 0
                     ConfigFileLoader.chan = ReportBuilder.cds(7)
 
                     If ConfigFileLoader.chan <> 0 Then
@@ -127,11 +127,11 @@ Partial Public NotInheritable Class MainForm14
                             ' avgi and navg are Single, so they are compared within a tolerance
                             ' rather than for equality.
                             If Math.Abs(avgi - navg) < 0.000001 Then
-                                izin = 1
+                                averageMatches = 1
                             End If
                         End If
 
-                        If izin = 1 Or ReportBuilder.Multipliers2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) = 0 Then
+                        If averageMatches = 1 Or ReportBuilder.Multipliers2(ConfigFileLoader.irn - 6 + (ReportBuilder.ItemGroups(ReportBuilder.ActiveIndex) - 1)) = 0 Then
                             WorkbookGrid().SetNumberFormat(ConfigFileLoader.irn, ConfigFileLoader.chan, StringTable.GetString(1771123079))
                         Else
 

@@ -58,10 +58,10 @@ Partial Public NotInheritable Class MainForm14
     ''' <summary>
     ''' This prints the whole workbook. PrintToFile and PrintWithDialog print only the active sheet.
     ''' </summary>
-    Private Sub PrintWithDialogAndTitle(ByRef Excel As SpreadsheetGear.Windows.Forms.WorkbookView, ByVal SheetName As String)
+    Private Sub PrintWithDialogAndTitle(ByRef view As SpreadsheetGear.Windows.Forms.WorkbookView, ByVal SheetName As String)
         Try
-            Excel.GetLock()
-            Using pd As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreateWorkbookPrintDocument(Excel.ActiveWorkbook)
+            view.GetLock()
+            Using pd As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreateWorkbookPrintDocument(view.ActiveWorkbook)
                 ' Show the print dialog
                 Dim pdialog As New PrintDialog()
                 pdialog.Document = pd
@@ -80,14 +80,14 @@ Partial Public NotInheritable Class MainForm14
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' The lock is released even when building the document, the dialog or printing throws.
-            Excel.ReleaseLock()
+            view.ReleaseLock()
         End Try
     End Sub
 
-    Private Sub PrintToFile(ByRef Excel As SpreadsheetGear.Windows.Forms.WorkbookView, ByVal PathFolder As String, ByVal SheetName As String)
+    Private Sub PrintToFile(ByRef view As SpreadsheetGear.Windows.Forms.WorkbookView, ByVal PathFolder As String, ByVal SheetName As String)
         Try
-            Excel.GetLock()
-            Using pd As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreateSheetPrintDocument(Excel.ActiveWorkbook)
+            view.GetLock()
+            Using pd As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreateSheetPrintDocument(view.ActiveWorkbook)
                 ' The document name must be set first because the output file name below is built
                 ' from it.
                 pd.DocumentName = ReportBuilder.ReportTitle & SheetName
@@ -101,16 +101,16 @@ Partial Public NotInheritable Class MainForm14
             MessageBox.Show(Me, ex.Message, StringTable.GetString(1771126042), _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            Excel.ReleaseLock()
+            view.ReleaseLock()
         End Try
     End Sub
 
-    Private Sub PrintWithDialog(ByRef Excel As SpreadsheetGear.Windows.Forms.WorkbookView)
+    Private Sub PrintWithDialog(ByRef view As SpreadsheetGear.Windows.Forms.WorkbookView)
         ' GetLock sits outside the Try, so ReleaseLock runs only after the lock was taken.
-        Excel.GetLock()
+        view.GetLock()
         ' Create a print doc for this workbook
         Try
-            Using pd As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreateSheetPrintDocument(Excel.ActiveWorkbook)
+            Using pd As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument = CreateSheetPrintDocument(view.ActiveWorkbook)
                 ' Show the print dialog
                 Dim pdialog As New PrintDialog()
                 pdialog.Document = pd
@@ -127,7 +127,7 @@ Partial Public NotInheritable Class MainForm14
             MessageBox.Show(Me, ex.Message, StringTable.GetString(1771126042), _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            Excel.ReleaseLock()
+            view.ReleaseLock()
         End Try
     End Sub
 

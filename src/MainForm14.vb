@@ -224,33 +224,33 @@ err_:
         On Error GoTo err_
         Dim sn As Integer
         Dim i As Integer
-        Dim rp As Double
-        Dim wyR As Integer = 0
-        Dim vrt As Single
+        Dim totalDifference As Double
+        Dim selectedGroup As Integer = 0
+        Dim allowedDifference As Single
         sn = 0
         ' The selected cell is read as a group number. Text that Val cannot parse gives 0, which
         ' selects the no-group row. A fraction is rounded when stored in the Integer.
-        wyR = Val(SheetData.Workbook.ActiveSheet.Cells(SheetData.Workbook.ActiveCell.Row, SheetData.Workbook.ActiveCell.Column).value)
+        selectedGroup = Val(SheetData.Workbook.ActiveSheet.Cells(SheetData.Workbook.ActiveCell.Row, SheetData.Workbook.ActiveCell.Column).value)
 
-        If wyR <> 0 Then
+        If selectedGroup <> 0 Then
             ' Example: CurrentIndex 20 with no group gives row 27, just below item rows 7 to 26.
-            ' With ItemGroups(wyR) = 5 it gives 20 - 4 + 7 = 23. Every row read or written below
+            ' With ItemGroups(selectedGroup) = 5 it gives 20 - 4 + 7 = 23. Every row read or written below
             ' depends on this.
-            sn = ReportBuilder.CurrentIndex - (ReportBuilder.ItemGroups(wyR) - 1) + 6 + 1
+            sn = ReportBuilder.CurrentIndex - (ReportBuilder.ItemGroups(selectedGroup) - 1) + 6 + 1
         Else
             sn = ReportBuilder.CurrentIndex + 6 + 1
         End If
 
-        Dim sr As Integer
-        sr = SheetData.Workbook.ActiveSheet.UsedRange.ColumnCount
+        Dim lastUsedColumn As Integer
+        lastUsedColumn = SheetData.Workbook.ActiveSheet.UsedRange.ColumnCount
 
         ' The total row is zeroed from column 6 to the last used column first, because the sums
         ' below add onto the cell's current value. Running this again without the reset would
         ' double the totals.
-        For i = 6 To sr
+        For i = 6 To lastUsedColumn
             If SheetData.Workbook.ActiveSheet.Cells(sn, i).value <> 0 Then _
                 SheetData.Workbook.ActiveSheet.Cells(sn, i).value = 0
-        Next 'sr
+        Next 'lastUsedColumn
 
         'Start at 7th row, sum item rows to last row
         For i = 7 To sn - 1
@@ -328,44 +328,44 @@ err_:
             End If
         End If
 
-        rp = 0.0#
-        vrt = 0.0!
+        totalDifference = 0.0#
+        allowedDifference = 0.0!
 
         ' This compares the last item row's running total (row sn - 1) with the total row. Under
         ' that scheme the comparison uses the summed column 23, otherwise the summed column 21.
         If ReportBuilder.Scheme = StringTable.GetString(1771157603) Then
-            rp = SheetData.Workbook.ActiveSheet.Cells(sn - 1, ReportBuilder.ColumnMap(14)).Value - SheetData.Workbook.ActiveSheet.Cells(sn, ReportBuilder.ColumnMap(23)).Value
+            totalDifference = SheetData.Workbook.ActiveSheet.Cells(sn - 1, ReportBuilder.ColumnMap(14)).Value - SheetData.Workbook.ActiveSheet.Cells(sn, ReportBuilder.ColumnMap(23)).Value
         Else
-            rp = SheetData.Workbook.ActiveSheet.Cells(sn - 1, ReportBuilder.ColumnMap(14)).Value - SheetData.Workbook.ActiveSheet.Cells(sn, ReportBuilder.ColumnMap(21)).Value
+            totalDifference = SheetData.Workbook.ActiveSheet.Cells(sn - 1, ReportBuilder.ColumnMap(14)).Value - SheetData.Workbook.ActiveSheet.Cells(sn, ReportBuilder.ColumnMap(21)).Value
         End If
 
         ' Example: a difference of 3 is reported when Precision is -3, but not with any other
         ' precision, where the limit is 5.
         If ReportBuilder.Precision = -3 Then
-            vrt = 1.5!
+            allowedDifference = 1.5!
         Else
-            vrt = 5!
+            allowedDifference = 5!
         End If
 
         ' Differences of 15,000,000,000 or more get no message and take the same path as a match.
-        If Math.Abs(rp) > vrt And Math.Abs(rp) < 15000000000.0# Then
+        If Math.Abs(totalDifference) > allowedDifference And Math.Abs(totalDifference) < 15000000000.0# Then
             ' The sign only chooses the message text. The absolute value is always shown.
-            If rp > 0 Then
+            If totalDifference > 0 Then
                 ' Both branches write the same difference. Only this layout check decides whether
                 ' ReportBuilder.ActiveIndex is appended to the message.
                 If SheetData.Workbook.ActiveSheet.UsedRange.RowCount + 1 = SheetData.Workbook.ActiveSheet.Cells.SpecialCells(SpreadsheetGear.SpecialCellType.LastCell).RowIndex And SheetData.Workbook.ActiveSheet.UsedRange.RowCount > 1 Then
-                    SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Value = StringTable.GetString(1771290828) + FormHelpers.FormatValue(Math.Abs(rp), StringTable.GetString(1771290722))
+                    SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Value = StringTable.GetString(1771290828) + FormHelpers.FormatValue(Math.Abs(totalDifference), StringTable.GetString(1771290722))
                     MessageBox.Show(SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Text, "", MessageBoxButtons.OK)
                 Else
-                    SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Value = StringTable.GetString(1771290739) + FormHelpers.FormatValue(Math.Abs(rp), StringTable.GetString(1771290722)) & StringTable.GetString(1771291008) & ReportBuilder.ActiveIndex
+                    SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Value = StringTable.GetString(1771290739) + FormHelpers.FormatValue(Math.Abs(totalDifference), StringTable.GetString(1771290722)) & StringTable.GetString(1771291008) & ReportBuilder.ActiveIndex
                     MessageBox.Show(SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Text, "", MessageBoxButtons.OK)
                 End If
             Else
                 If SheetData.Workbook.ActiveSheet.UsedRange.RowCount + 1 = SheetData.Workbook.ActiveSheet.Cells.SpecialCells(SpreadsheetGear.SpecialCellType.LastCell).RowIndex And SheetData.Workbook.ActiveSheet.UsedRange.RowCount > 1 Then
-                    SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Value = StringTable.GetString(1771291112) + FormHelpers.FormatValue(Math.Abs(rp), StringTable.GetString(1771290722))
+                    SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Value = StringTable.GetString(1771291112) + FormHelpers.FormatValue(Math.Abs(totalDifference), StringTable.GetString(1771290722))
                     MessageBox.Show(SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Text, "", MessageBoxButtons.OK)
                 Else
-                    SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Value = StringTable.GetString(1771290892) + FormHelpers.FormatValue(Math.Abs(rp), StringTable.GetString(1771290722)) & StringTable.GetString(1771291008) & ReportBuilder.ActiveIndex
+                    SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Value = StringTable.GetString(1771290892) + FormHelpers.FormatValue(Math.Abs(totalDifference), StringTable.GetString(1771290722)) & StringTable.GetString(1771291008) & ReportBuilder.ActiveIndex
                     MessageBox.Show(SheetData.Workbook.ActiveSheet.Cells(sn + 1, 1).Text, "", MessageBoxButtons.OK)
                 End If
             End If

@@ -140,12 +140,12 @@ Public NotInheritable Class MainForm15
         Dim workbook1 As SpreadsheetGear.IWorksheets
         Dim windowInfo As IWorksheetWindowInfo
         Dim wbNAME As String
-        Dim dirnameT As String = String.Empty
+        Dim savedDirectory As String = String.Empty
         Dim lastSHEET As Integer = 0
 
         On Error GoTo ErrorHandler
 
-        dirnameT = CurDir()
+        savedDirectory = CurDir()
         workbook1 = Viewer.ActiveWorkbook.Worksheets
         windowInfo = Viewer.ActiveWorksheetWindowInfo
 
@@ -233,8 +233,8 @@ CloseForm:
         Me.Close()
         MainForm15.SetInstance(Nothing)
         ' The file dialog can change the current directory, so the drive and folder are put back.
-        ChDrive(dirnameT)
-        ChDir(dirnameT)
+        ChDrive(savedDirectory)
+        ChDir(savedDirectory)
         Exit Sub
 
 
@@ -255,36 +255,36 @@ ErrorHandler:
 
     End Sub
 
-    Public Sub PrintOrExport(ByVal vartPRINT As Boolean,
-                             ByVal vstrTITLE As String)
+    Public Sub PrintOrExport(ByVal printToFile As Boolean,
+                             ByVal targetFolder As String)
         Dim k As Integer
-        Dim s1 As Integer = 0
+        Dim maxRowCount As Integer = 0
 
         k = 0
 
         On Error GoTo PrintOrExportEnd
 
-        ' s1 ends as the largest row count among active sheets, or 0 if none are active.
+        ' maxRowCount ends as the largest row count among active sheets, or 0 if none are active.
         For k = 1 To Viewer.PageNumber
             If Viewer.IsSheetActive(k) Then
 
-                If ReportBuilder.SheetRowCounts(k) > s1 Then
-                    s1 = ReportBuilder.SheetRowCounts(k)
+                If ReportBuilder.SheetRowCounts(k) > maxRowCount Then
+                    maxRowCount = ReportBuilder.SheetRowCounts(k)
                 End If
 
             End If
         Next k
 
-        If s1 > 60 Then
-            Math.Round((s1 / 60) + 0.5)
+        If maxRowCount > 60 Then
+            Math.Round((maxRowCount / 60) + 0.5)
         End If
 
         MainForm15.GetInstance.Viewer.SheetTitle(ReportBuilder.FilePrefix & StringTable.GetString(1771273229))
-        ' True prints to a file in the folder vstrTITLE. False shows the print dialog.
-        If vartPRINT Then
-            Me.ParamQ(Viewer, vstrTITLE, StringTable.GetString(1771283662))
+        ' True prints to a file in the folder targetFolder. False shows the print dialog.
+        If printToFile Then
+            Me.PrintActiveSheet(Viewer, targetFolder, StringTable.GetString(1771283662))
         Else
-            Me.ParamQ(Viewer)
+            Me.PrintActiveSheet(Viewer)
         End If
         ' After printing, the selection returns to row 7, column 2.
         MainForm15.GetInstance.Viewer.SelectRange(7, 2, 7, 2)
@@ -300,26 +300,26 @@ PrintOrExportEnd:
     End Sub
 
 
-    Private Sub ParamQ(ByRef WSelement As SpreadsheetGear.Windows.Forms.WorkbookView,
-                       ByVal strTARGETDIR As String,
-                       ByVal vstrFILE As String)
+    Private Sub PrintActiveSheet(ByRef sheetView As SpreadsheetGear.Windows.Forms.WorkbookView,
+                       ByVal targetFolder As String,
+                       ByVal documentSuffix As String)
 
         Try
 
             ' The lock is released in Finally on every path, including a failed print.
-            WSelement.GetLock()
+            sheetView.GetLock()
 
-            Dim pd As WorkbookPrintDocument = CreateDocument(WSelement.ActiveWorkbook)
+            Dim pd As WorkbookPrintDocument = CreateDocument(sheetView.ActiveWorkbook)
 
             Using (pd)
-                pd.DocumentName = ReportBuilder.FilePrefix & vstrFILE
+                pd.DocumentName = ReportBuilder.FilePrefix & documentSuffix
                 pd.PrinterSettings.PrinterName = ReportBuilder.PrinterName
 
-                ' Output goes to a file at strTARGETDIR\DocumentName plus the extension, not to
+                ' Output goes to a file at targetFolder\DocumentName plus the extension, not to
                 ' paper.
                 pd.PrinterSettings.PrintToFile = True
 
-                pd.PrinterSettings.PrintFileName = Path.Combine(strTARGETDIR,
+                pd.PrinterSettings.PrintFileName = Path.Combine(targetFolder,
                                                                 pd.DocumentName & StringTable.GetString(1771095705))
 
                 pd.Print()
@@ -327,14 +327,14 @@ PrintOrExportEnd:
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, StringTable.GetString(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            WSelement.ReleaseLock()
+            sheetView.ReleaseLock()
         End Try
     End Sub
-    Private Sub ParamQ(ByRef WSelement As SpreadsheetGear.Windows.Forms.WorkbookView)
+    Private Sub PrintActiveSheet(ByRef sheetView As SpreadsheetGear.Windows.Forms.WorkbookView)
 
         Try
-            WSelement.GetLock()
-            Dim pd As WorkbookPrintDocument = CreateDocument(WSelement.ActiveWorkbook)
+            sheetView.GetLock()
+            Dim pd As WorkbookPrintDocument = CreateDocument(sheetView.ActiveWorkbook)
             Using (pd)
                 Dim d As New PrintDialog()
                 d.Document = CType(pd, PrintDocument)
@@ -352,16 +352,16 @@ PrintOrExportEnd:
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, StringTable.GetString(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            WSelement.ReleaseLock()
+            sheetView.ReleaseLock()
         End Try
     End Sub
 
-    Public Sub ShowPrintDialog(ByRef WSelement As SpreadsheetGear.Windows.Forms.WorkbookView)
+    Public Sub ShowPrintDialog(ByRef sheetView As SpreadsheetGear.Windows.Forms.WorkbookView)
 
         ' Taken before Try, so ReleaseLock runs only once the lock is held.
-        WSelement.GetLock()
+        sheetView.GetLock()
         Try
-            Dim pd As WorkbookPrintDocument = CreateWorkbookDocument(WSelement.ActiveWorkbook)
+            Dim pd As WorkbookPrintDocument = CreateWorkbookDocument(sheetView.ActiveWorkbook)
             Using (pd)
                 Dim d As New PrintDialog()
                 d.Document = CType(pd, PrintDocument)
@@ -378,7 +378,7 @@ PrintOrExportEnd:
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, StringTable.GetString(1771126042), MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            WSelement.ReleaseLock()
+            sheetView.ReleaseLock()
         End Try
     End Sub
 

@@ -4,8 +4,8 @@ Imports SpreadsheetGear.Drawing.Printing
 Public NotInheritable Class MainForm17
 
 #Region "STATIC_REFERENCES"
-    Private Shared uos1gCBINSTANCE As MainForm17
-    Private Shared uosgCBINSBOL As Boolean
+    Private Shared defaultInstance As MainForm17
+    Private Shared creatingDefaultInstance As Boolean
 #End Region
 
     Private LayoutRecorder As ControlLayoutRecorder = New ControlLayoutRecorder()
@@ -14,21 +14,21 @@ Public NotInheritable Class MainForm17
 #Region "STATIC_PROPERTIES"
     Public Shared Function GetInstance() As MainForm17
 
-        If uos1gCBINSTANCE Is Nothing OrElse uos1gCBINSTANCE.IsDisposed Then
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
 
             ' The flag is raised only around the constructor call, so New knows it came from here
             ' and registers itself as the default instance.
-            uosgCBINSBOL = True
-            uos1gCBINSTANCE = New MainForm17
-            uosgCBINSBOL = False
+            creatingDefaultInstance = True
+            defaultInstance = New MainForm17
+            creatingDefaultInstance = False
 
         End If
 
-        Return uos1gCBINSTANCE
+        Return defaultInstance
     End Function
 
     Public Shared Sub SetInstance(ByVal value As MainForm17)
-        uos1gCBINSTANCE = value
+        defaultInstance = value
     End Sub
 
 #End Region
@@ -45,13 +45,13 @@ Public NotInheritable Class MainForm17
         Me.MdiParent = CType(AppHost.GetInstance(), Form)
 
         ' Sets the default instance on the first construction if it hasn't been set already.
-        If uos1gCBINSTANCE Is Nothing Then
+        If defaultInstance Is Nothing Then
 
             ' An existing default instance is never replaced here; only GetInstance or SetInstance
             ' changes it.
-            If uosgCBINSBOL Then
+            If creatingDefaultInstance Then
                 ' The constructor was called via GetInstance(), so this form becomes the default instance.
-                uos1gCBINSTANCE = Me
+                defaultInstance = Me
             Else
                 ' The form is the entry point of the assembly.
                 Try
@@ -59,7 +59,7 @@ Public NotInheritable Class MainForm17
                     ' EntryPoint is Nothing for a library assembly. The resulting exception is
                     ' swallowed and no default instance is set.
                     If System.Reflection.Assembly.GetExecutingAssembly().EntryPoint.DeclaringType Is Me.GetType() Then
-                        uos1gCBINSTANCE = Me
+                        defaultInstance = Me
                     End If
 
                 Catch
@@ -441,8 +441,8 @@ ERRORWORKBOOK:
 
     ' SAVES THE WORKBOOK
     Private Sub SheetMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SheetMenu.Click
-        Dim brs1workbook As Object = Nothing
-        Dim XL_DEADLINE As Integer = 0
+        Dim SAVE_WORKBOOK As Object = Nothing
+        Dim LAST_USED_COLUMN As Integer = 0
         Dim CHKSAVEDIR As String = String.Empty
 
         On Error GoTo ERRWORKBOOK
@@ -450,23 +450,23 @@ ERRORWORKBOOK:
         ' The working drive and directory are saved here and put back at NRWORKBOOK.
         CHKSAVEDIR = CurDir()
 
-        XL_DEADLINE = SheetView.ColumnLimit
-        While XL_DEADLINE >= 3
-            If Len(SheetView.GetCellValueText(3, XL_DEADLINE)) <> 0 Then
+        LAST_USED_COLUMN = SheetView.ColumnLimit
+        While LAST_USED_COLUMN >= 3
+            If Len(SheetView.GetCellValueText(3, LAST_USED_COLUMN)) <> 0 Then
                 Exit While
             End If
-            XL_DEADLINE += -1
+            LAST_USED_COLUMN += -1
 
         End While
         ReportBuilder.SaveFileName = ReportBuilder.TitlePrefix & StringTable.GetString(1771125861)
 
-        CallByName(brs1workbook, StringTable.GetString(1771125836), CallType.Set, ReportBuilder.BasePath)
-        CallByName(brs1workbook, StringTable.GetString(1771125855), CallType.Set, StringTable.GetString(1771126188))
-        CallByName(brs1workbook, StringTable.GetString(1771126144), CallType.Set, StringTable.GetString(1771126175))
-        CallByName(brs1workbook, StringTable.GetString(1771126221), CallType.Set, ReportBuilder.SaveFileName)
-        CallByName(brs1workbook, StringTable.GetString(1771126234), CallType.Set, 2)
+        CallByName(SAVE_WORKBOOK, StringTable.GetString(1771125836), CallType.Set, ReportBuilder.BasePath)
+        CallByName(SAVE_WORKBOOK, StringTable.GetString(1771125855), CallType.Set, StringTable.GetString(1771126188))
+        CallByName(SAVE_WORKBOOK, StringTable.GetString(1771126144), CallType.Set, StringTable.GetString(1771126175))
+        CallByName(SAVE_WORKBOOK, StringTable.GetString(1771126221), CallType.Set, ReportBuilder.SaveFileName)
+        CallByName(SAVE_WORKBOOK, StringTable.GetString(1771126234), CallType.Set, 2)
 
-        SheetView.SaveWorkbookAs(Convert.ToString(CallByName(brs1workbook, StringTable.GetString(1771126221), CallType.Get)), ReportBuilder.SaveFormat)
+        SheetView.SaveWorkbookAs(Convert.ToString(CallByName(SAVE_WORKBOOK, StringTable.GetString(1771126221), CallType.Get)), ReportBuilder.SaveFormat)
 
 NRWORKBOOK:
         ChDrive(CHKSAVEDIR)
@@ -644,10 +644,10 @@ LAB1:
     End Sub
 
     ' PRINTS THE ACTIVE WORKSHEET
-    Private Sub PrintActiveSheet(ByRef mfvRows As SpreadsheetGear.Windows.Forms.WorkbookView)
-        mfvRows.GetLock() 'Gets a read lock to protect the workbook
+    Private Sub PrintActiveSheet(ByRef VIEW_TO_PRINT As SpreadsheetGear.Windows.Forms.WorkbookView)
+        VIEW_TO_PRINT.GetLock() 'Gets a read lock to protect the workbook
         Try
-            Using PRINTDOC As WorkbookPrintDocument = CreateSheetPrintDocument(mfvRows.ActiveWorkbook)
+            Using PRINTDOC As WorkbookPrintDocument = CreateSheetPrintDocument(VIEW_TO_PRINT.ActiveWorkbook)
                 Dim PRINTDLG As New PrintDialog()
                 PRINTDLG.Document = PRINTDOC
                 ' A 64-bit process has IntPtr.Size 8, and there the classic print dialog may not
@@ -663,15 +663,15 @@ LAB1:
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, "Print", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            mfvRows.ReleaseLock() 'Always release the lock
+            VIEW_TO_PRINT.ReleaseLock() 'Always release the lock
         End Try
     End Sub
 
     ' PRINTS THE WHOLE WORKBOOK
-    Public Sub PrintWorkbookView(ByRef mfvRows As SpreadsheetGear.Windows.Forms.WorkbookView)
-        mfvRows.GetLock() 'Gets a read lock to protect the workbook
+    Public Sub PrintWorkbookView(ByRef VIEW_TO_PRINT As SpreadsheetGear.Windows.Forms.WorkbookView)
+        VIEW_TO_PRINT.GetLock() 'Gets a read lock to protect the workbook
         Try
-            Using PRINTDOC As WorkbookPrintDocument = CreateWorkbookPrintDocument(mfvRows.ActiveWorkbook)
+            Using PRINTDOC As WorkbookPrintDocument = CreateWorkbookPrintDocument(VIEW_TO_PRINT.ActiveWorkbook)
                 Dim PRINTDLG As New PrintDialog()
                 PRINTDLG.Document = PRINTDOC
                 If IntPtr.Size > 4 Then
@@ -685,15 +685,15 @@ LAB1:
         Catch ex As Exception
             MessageBox.Show(Me, ex.Message, "Print", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            mfvRows.ReleaseLock() 'Always release the lock
+            VIEW_TO_PRINT.ReleaseLock() 'Always release the lock
         End Try
     End Sub
 
     ' CREATES A PRINT DOCUMENT FOR THE ACTIVE WORKSHEET
-    Private Function CreateSheetPrintDocument(ByVal IXLPARM As IWorkbook) As WorkbookPrintDocument
+    Private Function CreateSheetPrintDocument(ByVal SOURCE_BOOK As IWorkbook) As WorkbookPrintDocument
         ' Create a list of IPrintable.
         Dim iprintablePrinting As New List(Of IPrintable)
-        Dim XLSHEET As IWorksheet = CType(IXLPARM.ActiveSheet, IWorksheet)
+        Dim XLSHEET As IWorksheet = CType(SOURCE_BOOK.ActiveSheet, IWorksheet)
 
         ' Add the objects you want to print to the list.
         iprintablePrinting.Add(CType(XLSHEET, IPrintable))
@@ -703,10 +703,10 @@ LAB1:
     End Function
 
     ' CREATES A PRINT DOCUMENT FOR THE WHOLE WORKBOOK
-    Private Function CreateWorkbookPrintDocument(ByVal IXLPARM As IWorkbook) As WorkbookPrintDocument
+    Private Function CreateWorkbookPrintDocument(ByVal SOURCE_BOOK As IWorkbook) As WorkbookPrintDocument
         ' Create a list of IPrintable.
         Dim iprintablePrinting As New List(Of IPrintable)
-        Dim iXWORKBOOK As IWorkbook = IXLPARM
+        Dim iXWORKBOOK As IWorkbook = SOURCE_BOOK
 
         ' Add the objects you want to print to the list.
         iprintablePrinting.Add(CType(iXWORKBOOK, IPrintable))

@@ -8,7 +8,6 @@ Partial Public Class MainForm4
     Inherits System.Windows.Forms.Form
 
     Private Sub ConfirmAndStart(sender As Object, e As EventArgs) Handles PrintMenuItem.Click
-        Dim Ctr As Integer
         Dim TmpTitle As String
         Dim Message As String
 
@@ -29,14 +28,13 @@ Partial Public Class MainForm4
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174287)) = False AndAlso ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174335)) = False Then
             '*  *** Ruta invalida ***
             ConfigFileLoader.ErrorMessage = StringTable.GetText(1771306251)
-            If CDbl(CStr(MessageBox.Show(ConfigFileLoader.ErrorMessage, TmpTitle, MessageBoxButtons.YesNo,
-               MessageBoxIcon.None, MessageBoxDefaultButton.Button2))) = 7 Then
+            If MessageBox.Show(ConfigFileLoader.ErrorMessage, TmpTitle, MessageBoxButtons.YesNo,
+               MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = DialogResult.No Then
                 Exit Sub
             Else
                 ConfigFileLoader.PathWarning = 1
             End If
         End If
-        Ctr = ReportBuilder.SkipFlag
         If ReportBuilder.PendingAction <> 5 And ReportBuilder.FileOrDirectoryExists(ReportBuilder.CurrentFileName) Then
             ReportBuilder.PendingAction = 1
             If ReportBuilder.AllCompaniesFlag = 1 Then
@@ -44,7 +42,7 @@ Partial Public Class MainForm4
                 WriteDiagnostics()
             Else
                 '* Solo transfiere la empresa Activa
-                If Ctr = 0 Then
+                If ReportBuilder.SkipFlag = 0 Then
                     '* Realiza la Transferencia desde una empresa central
                     PageSelectionForm.GetInstance().Show()
                 Else
@@ -55,9 +53,9 @@ Partial Public Class MainForm4
         End If
     End Sub
     Private Sub PromptSaveFileName()
-        Dim TTr As String
-        TTr = StringTable.GetText(1771114547) & Trim(Str(ReportBuilder.Flags(10))) & Microsoft.VisualBasic.Right(ReportBuilder.InputLines(ReportBuilder.CurrentIndex), 4) & StringTable.GetText(1771114496)
-        OpenFileDialog.FileName = TTr
+        Dim suggestedFileName As String
+        suggestedFileName = StringTable.GetText(1771114547) & Trim(Str(ReportBuilder.Flags(10))) & Microsoft.VisualBasic.Right(ReportBuilder.InputLines(ReportBuilder.CurrentIndex), 4) & StringTable.GetText(1771114496)
+        OpenFileDialog.FileName = suggestedFileName
         OpenFileDialog.Title = StringTable.GetText(1771114525)
         OpenFileDialog.InitialDirectory = ReportBuilder.BasePath
         OpenFileDialog.Filter = StringTable.GetText(1771306352)
@@ -67,18 +65,18 @@ Partial Public Class MainForm4
         End If
     End Sub
     Private Function PickFileName() As String
-        Dim TTr As String
+        Dim pickedFileName As String
         OpenFileDialog.FileName = String.Empty
         OpenFileDialog.Title = StringTable.GetText(1771114525)
         OpenFileDialog.InitialDirectory = ReportBuilder.BasePath
         OpenFileDialog.Filter = StringTable.GetText(1771306352)
         If OpenFileDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            TTr = OpenFileDialog.FileName
+            pickedFileName = OpenFileDialog.FileName
         Else
-            TTr = String.Empty
+            pickedFileName = String.Empty
             '* El proceso es cancelado
         End If
-        PickFileName = TTr
+        PickFileName = pickedFileName
     End Function
 
     '* Opcion Cargar Automaticamente el archivo
@@ -204,8 +202,8 @@ Partial Public Class MainForm4
         ReportBuilder.CurrentFileName = ReportBuilder.BasePath & StringTable.GetText(1771174335)
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174287)) = False AndAlso ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.GetText(1771174335)) = False Then
             '*  *** Ruta invalida ***
-            If CDbl(CStr(MessageBox.Show(StringTable.GetText(1771306251), TmpTitle, MessageBoxButtons.YesNo,
-                MessageBoxIcon.None, MessageBoxDefaultButton.Button2))) = 7 Then
+            If MessageBox.Show(StringTable.GetText(1771306251), TmpTitle, MessageBoxButtons.YesNo,
+                MessageBoxIcon.None, MessageBoxDefaultButton.Button2) = DialogResult.No Then
                 Exit Sub
             Else
                 ConfigFileLoader.PathWarning = 1
@@ -466,7 +464,7 @@ Partial Public Class MainForm4
             '*****Permite obtener el numero del mes del periodo Default del Negocio
             For Ctr1 = 1 To 12
                 If InStr(1, UCase(ReportBuilder.ConfigValues(5)), UCase(MonthName(Ctr1))) > 0 Then
-                    ReportBuilder.Flags(10) = CInt(Ctr1)
+                    ReportBuilder.Flags(10) = Ctr1
                     Exit For
                 End If
             Next Ctr1

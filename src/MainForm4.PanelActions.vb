@@ -380,7 +380,7 @@ Partial Public NotInheritable Class MainForm4
     End Sub
 
     ' Runs from the constructor: the layout is recorded once, before any caption changes it.
-    Private Sub aqe(sender As Object, e As EventArgs)
+    Private Sub RecordLayout(sender As Object, e As EventArgs)
         _state.RecordControlLayout(Me)
     End Sub
 

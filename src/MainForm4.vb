@@ -123,7 +123,7 @@ Partial Public NotInheritable Class MainForm4
         ' event arguments.
         If Not Me.DesignMode Then
 
-            Me.aqe(Nothing, Nothing)
+            Me.RecordLayout(Nothing, Nothing)
 
         End If
 
