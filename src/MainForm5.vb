@@ -81,15 +81,15 @@ Public NotInheritable Class MainForm5
 
     Public Sub SaveWorkbook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
         Dim Currentdir As String
-        Dim czSelectSheet As IWorksheets
+        Dim bookSheets As IWorksheets
         Dim SheetNr As Integer
-        Dim czindexActiveSheet As Integer
+        Dim originalSheetIndex As Integer
         Dim ActiveWin As IWorksheetWindowInfo
         Dim LastRow As Integer
 
         Currentdir = String.Empty
         SheetNr = 0
-        czindexActiveSheet = 0
+        originalSheetIndex = 0
         ' Any error jumps to L1. The message is shown unless ErrorMode is SkipErrors, and cleanup
         ' at L0 then runs in both cases.
         On Error GoTo L1
@@ -98,48 +98,48 @@ Public NotInheritable Class MainForm5
         ' restored at L0.
         Currentdir = CurDir()
 
-        czSelectSheet = WorkbookHost.ActiveWorkbook.Worksheets
+        bookSheets = WorkbookHost.ActiveWorkbook.Worksheets
         ActiveWin = WorkbookHost.ActiveWorksheetWindowInfo
         ' PrintAllSheets later uses PageNumber as its loop bound, so it depends on this count.
-        WorkbookHost.PageNumber = czSelectSheet.Count
-        czindexActiveSheet = WorkbookHost.ActiveWorksheet.Index
+        WorkbookHost.PageNumber = bookSheets.Count
+        originalSheetIndex = WorkbookHost.ActiveWorksheet.Index
         LastRow = 0
-        Dim LastColumnsNr As Integer = 0
+        Dim lastTextRow As Integer = 0
         Dim SheetName As String = String.Empty
         For SheetNr = 1 To WorkbookHost.PageNumber
             ' The collection is zero-based while SheetNr runs from 1.
-            WorkbookHost.ActiveWorksheet = czSelectSheet(SheetNr - 1)
+            WorkbookHost.ActiveWorksheet = bookSheets(SheetNr - 1)
             WorkbookHost.HeadingsVisible = True
             WorkbookHost.ShowHeadings = True
             WorkbookHost.ActiveWorksheet.Cells("A:A").Columns.Hidden = False
             WorkbookHost.ActiveWorksheet.Cells("1:1").Rows.Hidden = False
             LastRow = WorkbookHost.ActiveWorksheet.UsedRange.RowCount
-            LastColumnsNr = 0
+            lastTextRow = 0
             ' This walks up to the last row with text in either of the first two columns. For
-            ' example, with RowCount 80 and text last in row 42, LastColumnsNr becomes 42 and the
+            ' example, with RowCount 80 and text last in row 42, lastTextRow becomes 42 and the
             ' sheet is set to landscape.
             While LastRow >= 1
                 If Len(WorkbookHost.GetCellValueText(LastRow, 1)) > 0 Or Len(WorkbookHost.GetCellValueText(LastRow, 2)) > 0 Then
-                    ' LastColumnsNr is reset per sheet. A sheet with no such text keeps 0.
-                    LastColumnsNr = LastRow
+                    ' lastTextRow is reset per sheet. A sheet with no such text keeps 0.
+                    lastTextRow = LastRow
                     Exit While
                 End If
                 LastRow -= 1
             End While
-            If LastColumnsNr < 50 Then
+            If lastTextRow < 50 Then
                 WorkbookHost.LandscapeOrientation = True
             End If
             WorkbookHost.SetFitToPages(400, True, 1, 1)
         Next
-        WorkbookHost.ActiveWorksheet = czSelectSheet(0)
+        WorkbookHost.ActiveWorksheet = bookSheets(0)
         ' Worksheet names cannot contain "/", so slashes are turned into dashes before comparing.
         SheetName = ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1).Replace("/"c, "-"c)
-        ' Only the first sheet is compared. czindexActiveSheet was captured before any deletion.
+        ' Only the first sheet is compared. originalSheetIndex was captured before any deletion.
         If WorkbookHost.ActiveWorksheet.Name = SheetName Then
             WorkbookHost.ActiveSheet.Delete()
-            WorkbookHost.ActiveWorksheet = czSelectSheet(0)
+            WorkbookHost.ActiveWorksheet = bookSheets(0)
         Else
-            WorkbookHost.ActiveWorksheet = czSelectSheet(czindexActiveSheet)
+            WorkbookHost.ActiveWorksheet = bookSheets(originalSheetIndex)
         End If
         ' Colons are stripped because Windows file names cannot contain them. For example, "123"
         ' and "Jaar:2" with suffix "B" give "123.Jaar2.(B).xlsx". The suffix is appended after

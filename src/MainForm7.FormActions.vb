@@ -83,21 +83,21 @@ er1:
 
     Private Sub BackupAndSaveAs(ByVal sender As Object, ByVal e As EventArgs)
 
-        Dim in1 As String = String.Empty
+        Dim fileExtension As String = String.Empty
         Dim i As Integer = 0
         Dim k As Integer = 0
-        Dim fnl1 As String = String.Empty
-        Dim fnl2 As String = String.Empty
-        Dim kk As String = String.Empty
+        Dim savedFolder As String = String.Empty
+        Dim backupPath As String = String.Empty
+        Dim enteredText As String = String.Empty
 
-        kk = InputBox(StringTable.GetString(1771067170), StringTable.GetString(1771067228))
-        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065529) + kk + StringTable.GetString(1771171357) + Now())
+        enteredText = InputBox(StringTable.GetString(1771067170), StringTable.GetString(1771067228))
+        PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065529) + enteredText + StringTable.GetString(1771171357) + Now())
         PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065573) + ReportBuilder.OperatorName + StringTable.GetString(1771172467) + ReportBuilder.MachineName2 + StringTable.GetString(1771171357) + Now())
         FileClose(ReportBuilder.LogFile)
         ' The log was closed just above so the copy holds every line written so far. Seconds and
         ' minutes are each padded to two digits, so at 10:12:05 the name part is "0512".
-        fnl2 = StringTable.GetString(1771065400) & ReportBuilder.OperatorName & StringTable.GetString(1771161778) & Format(Second(Now()), "00") & Format(Minute(Now()), "00") & StringTable.GetString(1771160734)
-        FileCopy(ConfigFileLoader.LogFilePath, fnl2)
+        backupPath = StringTable.GetString(1771065400) & ReportBuilder.OperatorName & StringTable.GetString(1771161778) & Format(Second(Now()), "00") & Format(Minute(Now()), "00") & StringTable.GetString(1771160734)
+        FileCopy(ConfigFileLoader.LogFilePath, backupPath)
         ' The log is reopened in Output mode, which starts a fresh file at the same path, and the
         ' sign-on line is written again at its top.
         ConfigFileLoader.RotateLog()
@@ -107,7 +107,7 @@ er1:
         ' Errors raised before this line are not caught by er1.
         On Error GoTo er1
         ' Keeps the working folder so it can be put back after the save dialog and file open.
-        fnl1 = CurDir()
+        savedFolder = CurDir()
         ' The scan is entered only when the path contains the separator, so it always stops.
         ' Otherwise k stays 0 and the initial folder is empty.
         If (Len(ReportBuilder.ConfigValues(9)) > 0) And InStr(1, ReportBuilder.ConfigValues(9), StringTable.GetString(1771165662)) Then
@@ -132,14 +132,14 @@ er1:
         End If
         ' Treats the last four characters as the extension, e.g. "stock.xls" gives "stock" and
         ' ".xls". A path shorter than four characters makes Left throw and jumps to er1.
-        Dim d1 As String = Strings.Left(ReportBuilder.ConfigValues(9), Len(ReportBuilder.ConfigValues(9)) - 4)
-        in1 = Strings.Right(ReportBuilder.ConfigValues(9), 4)
-        fnl2 = d1 + StringTable.GetString(1771062966) + in1
-        FileCopy(ReportBuilder.ConfigValues(9), fnl2)
+        Dim pathWithoutExtension As String = Strings.Left(ReportBuilder.ConfigValues(9), Len(ReportBuilder.ConfigValues(9)) - 4)
+        fileExtension = Strings.Right(ReportBuilder.ConfigValues(9), 4)
+        backupPath = pathWithoutExtension + StringTable.GetString(1771062966) + fileExtension
+        FileCopy(ReportBuilder.ConfigValues(9), backupPath)
         GetWorkbookView().OpenFile(ReportBuilder.ConfigValues(9), ReportBuilder.OpenOption)
         GetWorkbookView().SetCell(8, 2, 8, 2)
-        ChDrive(fnl1)
-        ChDir(fnl1)
+        ChDrive(savedFolder)
+        ChDir(savedFolder)
         GetWorkbookView().RefreshSheet(False)
         PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065344) + Now(), "")
         PrintLine(ReportBuilder.LogFile, StringTable.GetString(1771065344) + Now(), "")
@@ -386,20 +386,20 @@ er:
 
             Dim s As Long = GetWorkbookView().ActiveCell.Row + 1
             Dim c As Long = GetWorkbookView().ActiveCell.Column + 1
-            Dim i1 As Long = 0
-            ' The loop runs ive + 1 rows, because both bounds are included. Example: ItemCount 10
+            Dim copyRow As Long = 0
+            ' The loop runs extraRows + 1 rows, because both bounds are included. Example: ItemCount 10
             ' and SelectedCount 3 copy 8 rows.
-            Dim ive As Integer = ReportBuilder.ItemCount - ReportBuilder.SelectedCount
-            Dim ms As Integer = 6
+            Dim extraRows As Integer = ReportBuilder.ItemCount - ReportBuilder.SelectedCount
+            Dim targetRow As Integer = 6
             ReportBuilder.TransferMode = 1
             WorkbookForm3.GetInstance().Show()
             ' Source rows start below the active cell and read its right-hand neighbour and the
             ' column after that. Targets start at row 7, in columns 4 and 6.
-            For i1 = s To s + ive
-                ms = ms + 1
-                WorkbookForm3.GetInstance().GetGrid()(ms, 4) = GetWorkbookView()(i1, c)
-                WorkbookForm3.GetInstance().GetGrid()(ms, 6) = GetWorkbookView()(i1, c + 1)
-            Next i1
+            For copyRow = s To s + extraRows
+                targetRow = targetRow + 1
+                WorkbookForm3.GetInstance().GetGrid()(targetRow, 4) = GetWorkbookView()(copyRow, c)
+                WorkbookForm3.GetInstance().GetGrid()(targetRow, 6) = GetWorkbookView()(copyRow, c + 1)
+            Next copyRow
             ' This window closes and both shared instances are cleared, so later callers get new
             ' ones.
             Close()

@@ -32,9 +32,9 @@ Partial Public NotInheritable Class MainForm7
         Dim row_beg(2, max_workbook_index) As Integer
         Dim col_out(2, max_workbook_index) As Integer
         wb_row = 0
-        Dim Text As String = String.Empty
-        ' Both _lastRefreshTime and _lastSaveTime (480) are taken afresh on every call.
-        Dim _lastRefreshTime As DateTime = Now
+        Dim columnLetters As String = String.Empty
+        ' Both runStarted and runFinished are taken afresh on every call.
+        Dim runStarted As DateTime = Now
         Dim stxt As String = Trim(UCase(ThisApp.GetCellValueText(1, 1)))
         If (InStr(stxt, "TESTING") <> 0) Then
             Toolbar1.Visible = False
@@ -54,20 +54,20 @@ Partial Public NotInheritable Class MainForm7
                 ' zero-based, and then shifted up by 1. For example, "C" gives Column 2 and then
                 ' 3.
                 If Len(ThisApp.GetCellValueText(wb_row, 4)) > 0 And Val(ThisApp.GetCellValueText(wb_row, 4)) = 0 Then
-                    Text = ThisApp.GetCellValueText(wb_row, 4)
-                    If Len(Text) Then col_ndx(1, file_ct) = ThisApp.ActiveWorksheet.Range(Text & 1).Column + 1
+                    columnLetters = ThisApp.GetCellValueText(wb_row, 4)
+                    If Len(columnLetters) Then col_ndx(1, file_ct) = ThisApp.ActiveWorksheet.Range(columnLetters & 1).Column + 1
                 Else
                     col_ndx(1, file_ct) = ThisApp(wb_row, 4)
                 End If
                 If Len(ThisApp.GetCellValueText(wb_row, 5)) > 0 And Val(ThisApp.GetCellValueText(wb_row, 5)) = 0 Then
-                    Text = ThisApp.GetCellValueText(wb_row, 5)
-                    If Len(Text) Then col_lgr(1, file_ct) = ThisApp.ActiveWorksheet.Range(Text & 1).Column + 1
+                    columnLetters = ThisApp.GetCellValueText(wb_row, 5)
+                    If Len(columnLetters) Then col_lgr(1, file_ct) = ThisApp.ActiveWorksheet.Range(columnLetters & 1).Column + 1
                 Else
                     col_lgr(1, file_ct) = ThisApp(wb_row, 5)
                 End If
                 If Len(ThisApp.GetCellValueText(wb_row, 7)) > 0 And Val(ThisApp.GetCellValueText(wb_row, 7)) = 0 Then
-                    Text = ThisApp.GetCellValueText(wb_row, 7)
-                    If Len(Text) Then col_out(1, file_ct) = ThisApp.ActiveWorksheet.Range(Text & 1).Column + 1
+                    columnLetters = ThisApp.GetCellValueText(wb_row, 7)
+                    If Len(columnLetters) Then col_out(1, file_ct) = ThisApp.ActiveWorksheet.Range(columnLetters & 1).Column + 1
                 Else
                     col_out(1, file_ct) = ThisApp(wb_row, 7)
                 End If
@@ -76,12 +76,12 @@ Partial Public NotInheritable Class MainForm7
             wb_row += 1
         Loop While wb_row <= 50
         Dim lr As Integer = file_ct
-        Dim inst_beg As Integer = 0
-        Dim inst_end As Integer = 0
-        Dim sin_beg As Integer = 0
-        Dim sin_end As Integer = 0
-        Dim oi_d As Integer = 0
-        Dim oi_c As Integer = 0
+        Dim targetPathRow As Integer = 0
+        Dim targetSheetRow As Integer = 0
+        Dim targetKeyRow As Integer = 0
+        Dim targetSecondRow As Integer = 0
+        Dim targetFirstRow As Integer = 0
+        Dim targetOutputRow As Integer = 0
         Dim default_row As Integer = 0
         Dim last_col As Integer = 0
         Dim last_lgr As String = String.Empty
@@ -96,30 +96,30 @@ Partial Public NotInheritable Class MainForm7
         Do
             stx = ThisApp.GetCellValueText(wb_row, 1)
             If InStr(stx, "CENTER 1") <> 0 Then
-                inst_beg = wb_row
+                targetPathRow = wb_row
             End If
             If InStr(stx, "CENTER 2") <> 0 Then
-                inst_end = wb_row
+                targetSheetRow = wb_row
             End If
             If InStr(stx, "INSTRUMENT") <> 0 Then
-                sin_beg = wb_row
+                targetKeyRow = wb_row
             End If
             If InStr(stx, "SYNTHETIC") <> 0 Then
-                sin_end = wb_row
+                targetSecondRow = wb_row
             End If
             If InStr(stx, "SOURCE COLUMN") <> 0 Then
-                oi_d = wb_row
+                targetFirstRow = wb_row
             End If
             If InStr(stx, "OUTLIER") <> 0 Then
-                oi_c = wb_row
+                targetOutputRow = wb_row
             End If
             If InStr(stx, StringTable.GetString(1771065622)) <> 0 Then
                 default_row = wb_row
             End If
             If InStr(stx, "LAST COLUMN") <> 0 Then
                 If Len(ThisApp.GetCellValueText(wb_row, 2)) > 0 And Val(ThisApp.GetCellValueText(wb_row, 2)) = 0 Then
-                    Text = ThisApp.GetCellValueText(wb_row, 2)
-                    If Len(Text) Then lgr_col = ThisApp.ActiveWorksheet.Range(Text & 1).Column + 1
+                    columnLetters = ThisApp.GetCellValueText(wb_row, 2)
+                    If Len(columnLetters) Then lgr_col = ThisApp.ActiveWorksheet.Range(columnLetters & 1).Column + 1
                 Else
                     lgr_col = wb_row
                     last_col = ThisApp(wb_row, 2)
@@ -136,38 +136,38 @@ Partial Public NotInheritable Class MainForm7
             wb_row += 1
         Loop While wb_row <= 15
         ' The SYNTHETIC row is optional and falls back to the INSTRUMENT row.
-        If sin_end <= 0 Then
-            sin_end = sin_beg
+        If targetSecondRow <= 0 Then
+            targetSecondRow = targetKeyRow
         End If
         ' The CENTER 1 value is at once the target workbook path and ReportBuilder's data and
         ' output path.
-        waDir = ThisApp.GetCellValueText(inst_beg, 2)
+        waDir = ThisApp.GetCellValueText(targetPathRow, 2)
         ReportBuilder.DataPath = waDir
         ReportBuilder.OutputPath = waDir
-        wks(2, 1) = ThisApp.GetCellValueText(inst_end, 2)
-        If Len(ThisApp.GetCellValueText(sin_beg, 2)) > 0 And Val(ThisApp.GetCellValueText(sin_beg, 2)) = 0 Then
-            Text = ThisApp.GetCellValueText(sin_beg, 2)
-            If Len(Text) Then col_ndx(2, 1) = ThisApp.ActiveWorksheet.Range(Text & 1).Column + 1
+        wks(2, 1) = ThisApp.GetCellValueText(targetSheetRow, 2)
+        If Len(ThisApp.GetCellValueText(targetKeyRow, 2)) > 0 And Val(ThisApp.GetCellValueText(targetKeyRow, 2)) = 0 Then
+            columnLetters = ThisApp.GetCellValueText(targetKeyRow, 2)
+            If Len(columnLetters) Then col_ndx(2, 1) = ThisApp.ActiveWorksheet.Range(columnLetters & 1).Column + 1
         Else
-            col_ndx(2, 1) = ThisApp(sin_beg, 2)
+            col_ndx(2, 1) = ThisApp(targetKeyRow, 2)
         End If
-        If Len(ThisApp.GetCellValueText(sin_end, 2)) > 0 And Val(ThisApp.GetCellValueText(sin_end, 2)) = 0 Then
-            Text = ThisApp.GetCellValueText(sin_end, 2)
-            If Len(Text) Then col_lgr(2, 1) = ThisApp.ActiveWorksheet.Range(Text & 1).Column + 1
+        If Len(ThisApp.GetCellValueText(targetSecondRow, 2)) > 0 And Val(ThisApp.GetCellValueText(targetSecondRow, 2)) = 0 Then
+            columnLetters = ThisApp.GetCellValueText(targetSecondRow, 2)
+            If Len(columnLetters) Then col_lgr(2, 1) = ThisApp.ActiveWorksheet.Range(columnLetters & 1).Column + 1
         Else
-            col_lgr(2, 1) = ThisApp(sin_end, 2)
+            col_lgr(2, 1) = ThisApp(targetSecondRow, 2)
             ' A zero second column falls back to the key column.
             If col_lgr(2, 1) = 0 Then
                 col_lgr(2, 1) = col_ndx(2, 1)
             End If
         End If
-        If Len(ThisApp.GetCellValueText(oi_c, 2)) > 0 And Val(ThisApp.GetCellValueText(oi_c, 2)) = 0 Then
-            Text = ThisApp.GetCellValueText(oi_c, 2)
-            If Len(Text) Then col_out(2, 1) = ThisApp.ActiveWorksheet.Range(Text & 1).Column + 1
+        If Len(ThisApp.GetCellValueText(targetOutputRow, 2)) > 0 And Val(ThisApp.GetCellValueText(targetOutputRow, 2)) = 0 Then
+            columnLetters = ThisApp.GetCellValueText(targetOutputRow, 2)
+            If Len(columnLetters) Then col_out(2, 1) = ThisApp.ActiveWorksheet.Range(columnLetters & 1).Column + 1
         Else
-            col_out(2, 1) = ThisApp(oi_c, 2)
+            col_out(2, 1) = ThisApp(targetOutputRow, 2)
         End If
-        row_beg(2, 1) = ThisApp(oi_d, 2)
+        row_beg(2, 1) = ThisApp(targetFirstRow, 2)
         ' With no start row given, the target is read from row 2.
         If row_beg(2, 1) = 0 Then
             row_beg(2, 1) = 2
@@ -178,15 +178,15 @@ Partial Public NotInheritable Class MainForm7
         ThisApp(footer_beg + 1, 2) = 0.0
 
         Dim file_ndx As Integer = 0
-        Dim tw2_name As String = String.Empty
+        Dim sourceFileName As String = String.Empty
         Dim a1 As String
-        Dim a2 As String = String.Empty
+        Dim sourcePath As String = String.Empty
         Dim ndx_i As Single = 0
-        Dim wa_del As Short = 0
+        Dim lastWPosition As Short = 0
         lastrow = 0
         Dim a0_ct As Single = 0
         Dim alpha_or_numeric As Short = 0
-        Dim key_txt As String = String.Empty
+        Dim markText As String = String.Empty
         Dim last_v As String = String.Empty
         Dim ndx_j As Single = 0
         Dim blank_ct As Single = 0
@@ -200,7 +200,7 @@ Partial Public NotInheritable Class MainForm7
             If Len(wki(file_ndx)) > 0 Then
                 StatusLabel.Text = "Data File " & file_ndx & " of " & lr & " - " & Format(file_ndx / lr, "0%")
                 a1 = wki(file_ndx)
-                a2 = wki(file_ndx)
+                sourcePath = wki(file_ndx)
                 ' A workbook is reloaded only when its path differs from the previous entry.
                 ' Consecutive setup rows naming the same file therefore read different sheets of
                 ' one loaded workbook. If the path does not exist, tw keeps the previously loaded
@@ -223,25 +223,25 @@ Partial Public NotInheritable Class MainForm7
                     ws = tw.Worksheets
                     ThisApp.ActiveWorkbook = tw
                 End If
-                ' tw2_name is the text after the last "W" in the path. For "X\W12.xls", W is at
+                ' sourceFileName is the text after the last "W" in the path. For "X\W12.xls", W is at
                 ' position 3, which gives "12.xls".
-                wa_del = 0
-                For ndx_i = Len(a2) To 1 Step -1
-                    If Mid(a2, ndx_i, 1) = "W" Then
-                        wa_del = ndx_i
+                lastWPosition = 0
+                For ndx_i = Len(sourcePath) To 1 Step -1
+                    If Mid(sourcePath, ndx_i, 1) = "W" Then
+                        lastWPosition = ndx_i
                         Exit For
                     End If
                 Next
-                tw2_name = Strings.Right(a2, Len(a2) - wa_del)
+                sourceFileName = Strings.Right(sourcePath, Len(sourcePath) - lastWPosition)
                 If Len(wks(1, file_ndx)) AndAlso ws(wks(1, file_ndx)) IsNot Nothing Then
                     ThisApp.ActiveWorksheet = ws(wks(1, file_ndx))
                     lastrow = ThisApp.ActiveWorksheet.UsedRange.RowCount
                     alpha_or_numeric = 0
                     For wb_row = row_beg(1, file_ndx) To lastrow
                         Application.DoEvents()
-                        key_txt = Trim(ThisApp.GetCellValueText(wb_row, col_out(1, file_ndx)))
+                        markText = Trim(ThisApp.GetCellValueText(wb_row, col_out(1, file_ndx)))
                         ' A source row is collected only when its col_out cell is non-empty.
-                        If Len(key_txt) Then
+                        If Len(markText) Then
                             a0_ct += 1
                             a0(a0_ct) = Trim(ThisApp.GetCellValueText(wb_row, col_ndx(1, file_ndx)))
                             a0_c1(a0_ct) = Trim(ThisApp.GetCellValueText(wb_row, col_lgr(1, file_ndx)))
@@ -285,7 +285,7 @@ Partial Public NotInheritable Class MainForm7
                                 ' The source file name is stored in column 4 only when FILENAME
                                 ' reads "INITIAL DATA".
                                 If last_lgr = "INITIAL DATA" Then
-                                    a0_c3(a0_ct) = tw2_name
+                                    a0_c3(a0_ct) = sourceFileName
                                 End If
                             End If
                         End If
@@ -310,10 +310,10 @@ Partial Public NotInheritable Class MainForm7
         ThisApp.ActiveWorksheet = out_workbook.Worksheets(wks(2, 1))
 
         Dim a2_v_ck As String
-        Dim v_c_b(max_array_item) As String
-        Dim v_c_1(max_array_item) As String
-        Dim vd_ck As String = String.Empty
-        Dim g3_lo As String = String.Empty
+        Dim targetKeys(max_array_item) As String
+        Dim targetSeconds(max_array_item) As String
+        Dim keyText As String = String.Empty
+        Dim secondCellText As String = String.Empty
         Dim row_b_end As Integer = 0
         Dim col_c_v As Short = 0
         Dim use_this_lgr As Single = 0
@@ -340,11 +340,11 @@ Partial Public NotInheritable Class MainForm7
             ' row row_beg + n - 1. The write-back at 350 relies on this.
             For wb_row = row_beg(2, 1) To lastrow
                 lgr_col_2 += 1
-                vd_ck = Trim(ThisApp.GetCellValueText(wb_row, col_ndx(2, 1)))
-                g3_lo = Trim(ThisApp.GetCellValueText(wb_row, col_lgr(2, 1)))
-                If Len(vd_ck) Then
-                    v_c_b(lgr_col_2) = vd_ck
-                    v_c_1(lgr_col_2) = g3_lo
+                keyText = Trim(ThisApp.GetCellValueText(wb_row, col_ndx(2, 1)))
+                secondCellText = Trim(ThisApp.GetCellValueText(wb_row, col_lgr(2, 1)))
+                If Len(keyText) Then
+                    targetKeys(lgr_col_2) = keyText
+                    targetSeconds(lgr_col_2) = secondCellText
                 End If
             Next
 
@@ -392,8 +392,8 @@ Partial Public NotInheritable Class MainForm7
             ' Column 3 holds each key's original sheet row so results can be written back after
             ' the sort. With row_beg 5, slot 1 maps to row 5.
             For wb_row = 1 To lgr_col_2
-                ThisApp.SetFormattedCell(wb_row, 1, v_c_b(wb_row))
-                ThisApp.SetFormattedCell(wb_row, 2, v_c_1(wb_row))
+                ThisApp.SetFormattedCell(wb_row, 1, targetKeys(wb_row))
+                ThisApp.SetFormattedCell(wb_row, 2, targetSeconds(wb_row))
                 ThisApp(wb_row, 3) = wb_row + row_ofs
             Next
 
@@ -401,58 +401,58 @@ Partial Public NotInheritable Class MainForm7
             srms1.Sort(SpreadsheetGear.SortOrientation.Rows, False, sms)
 
             bk.LogStep("Add Synthetic List")
-            Dim g1(lgr_col_2) As String
-            Dim g2(lgr_col_2) As String
-            Dim w_y(lgr_col_2) As String
-            Dim ff_s(lgr_col_2) As String
-            Dim vg1(lgr_col_2) As Single
-            Dim syn_dt(lgr_col_2) As Short
-            Dim v_c_c(lgr_col_2) As Short
+            Dim sortedTargetKeys(lgr_col_2) As String
+            Dim sortedTargetSeconds(lgr_col_2) As String
+            Dim matchedMarks(lgr_col_2) As String
+            Dim matchedFileNames(lgr_col_2) As String
+            Dim targetRows(lgr_col_2) As Single
+            Dim secondKeyMatched(lgr_col_2) As Short
+            Dim isRepeat(lgr_col_2) As Short
             For wb_row = 1 To lgr_col_2
-                g1(wb_row) = ThisApp.GetCellValueText(wb_row, 1)
-                g2(wb_row) = ThisApp.GetCellValueText(wb_row, 2)
-                vg1(wb_row) = ThisApp(wb_row, 3)
+                sortedTargetKeys(wb_row) = ThisApp.GetCellValueText(wb_row, 1)
+                sortedTargetSeconds(wb_row) = ThisApp.GetCellValueText(wb_row, 2)
+                targetRows(wb_row) = ThisApp(wb_row, 3)
             Next
 
             ' The sorted values have been read back, so the active sheet is deleted and the target
             ' sheet reactivated.
             out_worksheets(ThisApp.ActiveWorksheet.Name).Delete()
             ThisApp.ActiveWorksheet = out_worksheets(wks(2, 1))
-            Dim f2_c As Single = 1
-            Dim rw_ini1 As Single = 0
-            Dim syn_dat_grp As Single = 0
-            Dim v_o_s As Single = 0
-            Dim db_dup As Single = 0
-            Dim skip_rest As Short
+            Dim searchStart As Single = 1
+            Dim matchedCount As Single = 0
+            Dim secondMatchCount As Single = 0
+            Dim repeatCount As Single = 0
+            Dim defaultedCount As Single = 0
+            Dim foundMatch As Short
             ' Both lists are sorted ascending by key, so each search starts at the last match
-            ' (f2_c) instead of row 1. f2_c keeps the matched index, not one past it, so a
+            ' (searchStart) instead of row 1. searchStart keeps the matched index, not one past it, so a
             ' repeated target key matches the same source row again.
             For wb_row = 1 To lgr_col_2
-                skip_rest = 0
-                For ndx_i = f2_c To a0_us_rw
+                foundMatch = 0
+                For ndx_i = searchStart To a0_us_rw
                     Application.DoEvents()
-                    If g1(wb_row) = a0_k1(ndx_i) Then
+                    If sortedTargetKeys(wb_row) = a0_k1(ndx_i) Then
                         StatusLabel.Text = "Match Summary Data " & Format(wb_row, "#,##0") & " of " & Format(lgr_col_2, "#,##0") & " - " & Format(wb_row / lgr_col_2, "0%")
-                        w_y(wb_row) = a0_k1_c1(ndx_i)
-                        ff_s(wb_row) = a0_k1_c2(ndx_i)
-                        skip_rest = 1
-                        f2_c = ndx_i
-                        rw_ini1 += 1
+                        matchedMarks(wb_row) = a0_k1_c1(ndx_i)
+                        matchedFileNames(wb_row) = a0_k1_c2(ndx_i)
+                        foundMatch = 1
+                        searchStart = ndx_i
+                        matchedCount += 1
                         Exit For
                     End If
                 Next
 
                 ' A row that fails the key match gets one full scan on the second column. A hit
-                ' there is counted in syn_dat_grp and marked "*" at 428.
-                If skip_rest = 0 Then
+                ' there is counted in secondMatchCount and marked "*" below.
+                If foundMatch = 0 Then
                     For ndx_j = 1 To a0_us_rw
-                        If g2(wb_row) = a0_k2(ndx_j) Then
-                            w_y(wb_row) = a0_k1_c1(ndx_j)
-                            ff_s(wb_row) = a0_k1_c2(ndx_j)
-                            syn_dt(wb_row) = 1
-                            skip_rest = 1
-                            rw_ini1 += 1
-                            syn_dat_grp += 1
+                        If sortedTargetSeconds(wb_row) = a0_k2(ndx_j) Then
+                            matchedMarks(wb_row) = a0_k1_c1(ndx_j)
+                            matchedFileNames(wb_row) = a0_k1_c2(ndx_j)
+                            secondKeyMatched(wb_row) = 1
+                            foundMatch = 1
+                            matchedCount += 1
+                            secondMatchCount += 1
                             Exit For
                         End If
                     Next
@@ -461,11 +461,11 @@ Partial Public NotInheritable Class MainForm7
 
                 ' After sorting, equal keys sit next to each other, so only the repeats are
                 ' flagged and the first occurrence is not. Keys A, A, A give flags 0, 1, 1 and
-                ' v_o_s = 2.
-                If Len(g1(wb_row)) And wb_row > 1 Then
-                    If g1(wb_row) = g1(wb_row - 1) Then
-                        v_c_c(wb_row) = 1
-                        v_o_s += 1
+                ' repeatCount = 2.
+                If Len(sortedTargetKeys(wb_row)) And wb_row > 1 Then
+                    If sortedTargetKeys(wb_row) = sortedTargetKeys(wb_row - 1) Then
+                        isRepeat(wb_row) = 1
+                        repeatCount += 1
                     End If
                 End If
 
@@ -475,30 +475,30 @@ Partial Public NotInheritable Class MainForm7
             For wb_row = 1 To lgr_col_2
                 Application.DoEvents()
                 ' Only matched rows get marks. Unmatched rows get default_val and are counted in
-                ' db_dup.
-                If Len(w_y(wb_row)) Then
+                ' defaultedCount.
+                If Len(matchedMarks(wb_row)) Then
                     StatusLabel.Text = "Output Summary Data " & Format(wb_row, "#,##0") & " of " & Format(lgr_col_2, "#,##0") & " - " & Format(wb_row / lgr_col_2, "0%")
-                    ThisApp.SetFormattedCell(vg1(wb_row), col_out(2, 1), w_y(wb_row))
+                    ThisApp.SetFormattedCell(targetRows(wb_row), col_out(2, 1), matchedMarks(wb_row))
                     If last_lgr = "INITIAL DATA" Then
-                        ThisApp.SetFormattedCell(vg1(wb_row), col_out(2, 1) + 2, ff_s(wb_row))
+                        ThisApp.SetFormattedCell(targetRows(wb_row), col_out(2, 1) + 2, matchedFileNames(wb_row))
                     End If
 
-                    If syn_dt(wb_row) = 1 Then
-                        ThisApp.SetFormattedCell(vg1(wb_row), col_out(2, 1) + 1, "*")
+                    If secondKeyMatched(wb_row) = 1 Then
+                        ThisApp.SetFormattedCell(targetRows(wb_row), col_out(2, 1) + 1, "*")
                     End If
 
                     ' The duplicate mark is appended when "*" is already present, giving "*,
                     ' Duplicates".
-                    If v_c_c(wb_row) = 1 Then
-                        If Len(ThisApp.GetCellValueText(vg1(wb_row), col_out(2, 1) + 1)) = 0 Then
-                            ThisApp.SetFormattedCell(vg1(wb_row), col_out(2, 1) + 1, "DUPLICATES")
+                    If isRepeat(wb_row) = 1 Then
+                        If Len(ThisApp.GetCellValueText(targetRows(wb_row), col_out(2, 1) + 1)) = 0 Then
+                            ThisApp.SetFormattedCell(targetRows(wb_row), col_out(2, 1) + 1, "DUPLICATES")
                         Else
-                            ThisApp.SetFormattedCell(vg1(wb_row), col_out(2, 1) + 1, ThisApp.GetCellValueText(vg1(wb_row), col_out(2, 1) + 1) & ", Duplicates")
+                            ThisApp.SetFormattedCell(targetRows(wb_row), col_out(2, 1) + 1, ThisApp.GetCellValueText(targetRows(wb_row), col_out(2, 1) + 1) & ", Duplicates")
                         End If
                     End If
                 Else
-                    ThisApp.SetFormattedCell(vg1(wb_row), col_out(2, 1), default_val)
-                    db_dup += 1
+                    ThisApp.SetFormattedCell(targetRows(wb_row), col_out(2, 1), default_val)
+                    defaultedCount += 1
                     ' Any unmatched row whose default is not "00100" sets ErrorFlag.
                     If default_val <> "00100" Then
                         ConfigFileLoader.ErrorFlag = 1
@@ -531,21 +531,21 @@ Partial Public NotInheritable Class MainForm7
             ThisApp.ApplyAlignment(SpreadsheetGear.HAlign.Right, False, SpreadsheetGear.VAlign.Center, 0)
             ' Row +1 holds the count of rows given the default, row +2 the count of target slots,
             ' and row +3 their ratio. For example, 25 of 500 gives 0.05.
-            ThisApp(wb_row + 1, col_out(2, 1)) = db_dup
+            ThisApp(wb_row + 1, col_out(2, 1)) = defaultedCount
             ThisApp(wb_row + 2, col_out(2, 1)) = lgr_col_2
             ' This guard avoids a division by zero when the target list is empty.
             If lgr_col_2 > 0 Then
-                ThisApp(wb_row + 3, col_out(2, 1)) = db_dup / lgr_col_2
+                ThisApp(wb_row + 3, col_out(2, 1)) = defaultedCount / lgr_col_2
             End If
-            If syn_dat_grp > 0 Then
-                ThisApp(wb_row + 4, col_out(2, 1)) = syn_dat_grp
+            If secondMatchCount > 0 Then
+                ThisApp(wb_row + 4, col_out(2, 1)) = secondMatchCount
             End If
             ThisApp.ActiveWorksheet.Range(wb_row + 1 - 1, col_out(2, 1) - 1, wb_row + 2 - 1, col_out(2, 1) - 1).NumberFormat = "#,##0"
             ThisApp.ActiveWorksheet.Range(wb_row + 3 - 1, col_out(2, 1) - 1, wb_row + 3 - 1, col_out(2, 1) - 1).NumberFormat = "#,##0.00%"
             ThisApp.ActiveWorksheet.Range(wb_row + 4 - 1, col_out(2, 1) - 1, wb_row + 4 - 1, col_out(2, 1) - 1).NumberFormat = "#,##0"
 
-            Dim _lastSaveTime As DateTime = Now
-            Dim elapsed As TimeSpan = _lastSaveTime.Subtract(_lastRefreshTime)
+            Dim runFinished As DateTime = Now
+            Dim elapsed As TimeSpan = runFinished.Subtract(runStarted)
             ' Hours and Minutes are components of the span, not totals. A span of 1:05:00 writes 1
             ' and 5.
             ThisApp.SetFormattedCell(wb_row + 5, col_out(2, 1), elapsed.Hours.ToString("#,##0"))
@@ -562,9 +562,9 @@ Partial Public NotInheritable Class MainForm7
             ' Extra footer rows are appended only for positive counts, so the blank_ct row moves
             ' up when there are no repeats.
             footer_d = wb_row + 6
-            If v_o_s > 0 Then
+            If repeatCount > 0 Then
                 footer_d += 1
-                ThisApp(footer_d, col_out(2, 1)) = v_o_s
+                ThisApp(footer_d, col_out(2, 1)) = repeatCount
                 ThisApp.ActiveWorksheet.Range(footer_d - 1, col_out(2, 1) - 1, footer_d - 1, col_out(2, 1) - 1).NumberFormat = "#,##0"
                 ThisApp.SetFormattedCell(footer_d, col_out(2, 1) - 1, "DUPLICATES BY COLUMN G:")
                 ThisApp.SelectRange(footer_d, col_out(2, 1), footer_d, col_out(2, 1))

@@ -14,12 +14,12 @@ Partial Public NotInheritable Class MainForm7
         Dim ISD As Short
         Dim f As Single
         Dim d, S1, G, ROW_CNO, MaxRC, fa, S2, WS3, G4 As Single
-        Dim x, Y1, Y2, LV, Y3, ColCount, CompanyCol, xcol, No, LSD, LSH, WT, xrow, Matches, Nombre As Integer
+        Dim x, targetPathRow, targetSheetRow, targetKeyRow, targetCodeRow, ColCount, targetFirstRow, targetValueRow, defaultRow, startSheetRow, LSH, WT, xrow, Matches, Nombre As Integer
         Dim Ways, RowBar, RowNumber, S3 As Short
         Dim Values As Double
         Dim b, String22, wsname, area1, wbName, CS3, CGroup, xName, value1, Ws, Ws2, wsMenu As String
-        Dim CSheetCol(), S(), W4Sheets(), RW(), W4Name(), ColumnsName(), ColumnsLetter() As String
-        Dim ARR(), ARR4(), ARR5(), Arr1(), ZDate(), Arr2() As String
+        Dim sourcePaths(), sourceNames(), sourceCodes(), sourceCellValues(), sourceFileParts(), targetNames(), targetCodes() As String
+        Dim ARR(), ARR4(), ARR5(), Arr1(), matchedValues(), matchedFileParts() As String
         Dim arr6() As Single
         Dim CSheetH(,) As String
         Dim col1(,), arrFCol(,), RFirst(,), CCol(,) As Integer
@@ -32,10 +32,10 @@ Partial Public NotInheritable Class MainForm7
         Dim ei As SpreadsheetGear.IWorksheetWindowInfo = SheetView().ActiveWorksheetWindowInfo
         Dim InitialSet As SpreadsheetGear.IWorkbookSet = SheetView().ActiveWorkbookSet
         MaxRC = 1500000
-        ReDim S(0 To MaxRC), W4Sheets(0 To MaxRC)
-        ReDim RW(0 To MaxRC), W4Name(0 To MaxRC)
+        ReDim sourceNames(0 To MaxRC), sourceCodes(0 To MaxRC)
+        ReDim sourceCellValues(0 To MaxRC), sourceFileParts(0 To MaxRC)
         ColCount = 30
-        ReDim CSheetCol(ColCount), CSheetH(2, ColCount), col1(2, ColCount)
+        ReDim sourcePaths(ColCount), CSheetH(2, ColCount), col1(2, ColCount)
         ReDim arrFCol(2, ColCount), RFirst(2, ColCount), CCol(2, ColCount)
         d = 0
         b = ""
@@ -44,7 +44,7 @@ Partial Public NotInheritable Class MainForm7
             ' Only rows with a path in column 2 are counted. ISD starts at 1, so index 0 is never
             ' used, and the 30 rows scanned fit ColCount = 30.
             If Len(SheetView().CellText(d, 2)) Then
-                ISD = ISD + 1 : CSheetCol(ISD) = SheetView().CellText(d, 2)
+                ISD = ISD + 1 : sourcePaths(ISD) = SheetView().CellText(d, 2)
                 CSheetH(1, ISD) = SheetView().CellText(d, 3)
                 ' A column may be given as a letter (Val is 0) or as a number. A letter goes
                 ' through SpreadsheetGear's zero-based Range.Column plus 1, so "C" gives
@@ -78,21 +78,21 @@ Partial Public NotInheritable Class MainForm7
             d = d + 1
         Loop Until d > 50
         LSH = ISD
-        Y1 = 0 : Y2 = 0 : LV = 0 : Y3 = 0 : CompanyCol = 0 : xcol = 0 : No = 0
-        WT = 0 : CGroup = "" : LSD = 0
+        targetPathRow = 0 : targetSheetRow = 0 : targetKeyRow = 0 : targetCodeRow = 0 : targetFirstRow = 0 : targetValueRow = 0 : defaultRow = 0
+        WT = 0 : CGroup = "" : startSheetRow = 0
         String22 = ""
         ' Labels in column 1 of rows 4-15 set which row holds each setting. If a label appears
         ' twice, the later row wins.
         d = 4
         Do
             String22 = SheetView().CellText(d, 1)
-            If InStr(String22, StringTable.GetString(1771065842)) <> 0 Then Y1 = d
-            If InStr(String22, StringTable.GetString(1771080946)) <> 0 Then Y2 = d
-            If InStr(String22, StringTable.GetString(1771065794)) <> 0 Then LV = d
-            If InStr(String22, StringTable.GetString(1771065814)) <> 0 Then Y3 = d
-            If InStr(String22, StringTable.GetString(1771065638)) <> 0 Then CompanyCol = d
-            If InStr(String22, StringTable.GetString(1771065600)) <> 0 Then xcol = d
-            If InStr(String22, StringTable.GetString(1771065622)) <> 0 Then No = d
+            If InStr(String22, StringTable.GetString(1771065842)) <> 0 Then targetPathRow = d
+            If InStr(String22, StringTable.GetString(1771080946)) <> 0 Then targetSheetRow = d
+            If InStr(String22, StringTable.GetString(1771065794)) <> 0 Then targetKeyRow = d
+            If InStr(String22, StringTable.GetString(1771065814)) <> 0 Then targetCodeRow = d
+            If InStr(String22, StringTable.GetString(1771065638)) <> 0 Then targetFirstRow = d
+            If InStr(String22, StringTable.GetString(1771065600)) <> 0 Then targetValueRow = d
+            If InStr(String22, StringTable.GetString(1771065622)) <> 0 Then defaultRow = d
             If InStr(String22, StringTable.GetString(1771175070)) <> 0 Then
                 If Len(SheetView().CellText(d, 2)) > 0 And Val(SheetView().CellText(d, 2)) = 0 Then
                     b = SheetView().CellText(d, 2)
@@ -105,45 +105,45 @@ Partial Public NotInheritable Class MainForm7
                 End If
             End If
             If InStr(String22, StringTable.GetString(1771065677)) <> 0 Then Nombre = d : CGroup = UCase(Trim(SheetView().CellText(d, 2)))
-            If InStr(String22, StringTable.GetString(1771065684)) <> 0 Then LSD = d : Values = SheetView()(d, 2)
+            If InStr(String22, StringTable.GetString(1771065684)) <> 0 Then startSheetRow = d : Values = SheetView()(d, 2)
             d = d + 1
         Loop Until d > 15
         ' Without its own label row, the code column falls back to the name column's row.
-        If Y3 <= 0 Then Y3 = LV
-        wbName = SheetView().CellText(Y1, 2)
-        CSheetH(2, 1) = SheetView().CellText(Y2, 2)
-        If Len(SheetView().CellText(LV, 2)) > 0 And Val(SheetView().CellText(LV, 2)) = 0 Then
-            b = SheetView().CellText(LV, 2)
+        If targetCodeRow <= 0 Then targetCodeRow = targetKeyRow
+        wbName = SheetView().CellText(targetPathRow, 2)
+        CSheetH(2, 1) = SheetView().CellText(targetSheetRow, 2)
+        If Len(SheetView().CellText(targetKeyRow, 2)) > 0 And Val(SheetView().CellText(targetKeyRow, 2)) = 0 Then
+            b = SheetView().CellText(targetKeyRow, 2)
             If Len(b) Then
                 col1(2, 1) = SheetView().ActiveWorksheet.Range(b & 1).Column + 1
             End If
         Else
-            col1(2, 1) = SheetView()(LV, 2)
+            col1(2, 1) = SheetView()(targetKeyRow, 2)
         End If
-        If Len(SheetView().CellText(Y3, 2)) > 0 And Val(SheetView().CellText(Y3, 2)) = 0 Then
-            b = SheetView().CellText(Y3, 2)
+        If Len(SheetView().CellText(targetCodeRow, 2)) > 0 And Val(SheetView().CellText(targetCodeRow, 2)) = 0 Then
+            b = SheetView().CellText(targetCodeRow, 2)
             If Len(b) Then
                 arrFCol(2, 1) = SheetView().ActiveWorksheet.Range(b & 1).Column + 1
             End If
         Else
-            arrFCol(2, 1) = SheetView()(Y3, 2)
+            arrFCol(2, 1) = SheetView()(targetCodeRow, 2)
             ' A numeric 0 also means the code column is the name column.
             If arrFCol(2, 1) = 0 Then arrFCol(2, 1) = col1(2, 1)
         End If
-        If Len(SheetView().CellText(xcol, 2)) > 0 And Val(SheetView().CellText(xcol, 2)) = 0 Then
-            b = SheetView().CellText(xcol, 2)
+        If Len(SheetView().CellText(targetValueRow, 2)) > 0 And Val(SheetView().CellText(targetValueRow, 2)) = 0 Then
+            b = SheetView().CellText(targetValueRow, 2)
             If Len(b) Then
                 CCol(2, 1) = SheetView().ActiveWorksheet.Range(b & 1).Column + 1
             End If
         Else
-            CCol(2, 1) = SheetView()(xcol, 2)
+            CCol(2, 1) = SheetView()(targetValueRow, 2)
         End If
-        RFirst(2, 1) = SheetView()(CompanyCol, 2)
+        RFirst(2, 1) = SheetView()(targetFirstRow, 2)
         ' The first data row of the target defaults to 2.
         If RFirst(2, 1) = 0 Then RFirst(2, 1) = 2
-        CS3 = SheetView().CellText(No, 2)
-        ' Resets the two result cells at the LSD row and the row below it before the merge.
-        SheetView()(LSD, 2) = 0 : SheetView()(LSD + 1, 2) = 0
+        CS3 = SheetView().CellText(defaultRow, 2)
+        ' Resets the two result cells at the startSheetRow row and the row below it before the merge.
+        SheetView()(startSheetRow, 2) = 0 : SheetView()(startSheetRow + 1, 2) = 0
         x = 0 : area1 = ""
         wsname = "" : S1 = 0 : Ways = 0 : S2 = 0 : fa = 0
         RowBar = 0 : value1 = "" : xName = "" : G = 0
@@ -156,17 +156,17 @@ Partial Public NotInheritable Class MainForm7
         ' consecutive rows for one file share it. A missing file leaves the previous workbook in
         ' use. A source whose sheet is not in its workbook is skipped.
         For x = 1 To LSH
-            If Len(CSheetCol(x)) > 0 Then
-                wsMenu = CSheetCol(x)
-                wsname = CSheetCol(x)
+            If Len(sourcePaths(x)) > 0 Then
+                wsMenu = sourcePaths(x)
+                wsname = sourcePaths(x)
                 If x >= 2 Then
-                    If CSheetCol(x) <> CSheetCol(x - 1) Then
-                        If ReportBuilder.FileOrDirectoryExists(CSheetCol(x)) Then wbMenu = SpreadsheetGear.Factory.GetWorkbook(CSheetCol(x))
+                    If sourcePaths(x) <> sourcePaths(x - 1) Then
+                        If ReportBuilder.FileOrDirectoryExists(sourcePaths(x)) Then wbMenu = SpreadsheetGear.Factory.GetWorkbook(sourcePaths(x))
                     End If
                 ElseIf x = 1 Then
-                    If ReportBuilder.FileOrDirectoryExists(CSheetCol(x)) Then wbMenu = SpreadsheetGear.Factory.GetWorkbook(CSheetCol(x))
+                    If ReportBuilder.FileOrDirectoryExists(sourcePaths(x)) Then wbMenu = SpreadsheetGear.Factory.GetWorkbook(sourcePaths(x))
                 End If
-                If ReportBuilder.FileOrDirectoryExists(CSheetCol(x)) Then
+                If ReportBuilder.FileOrDirectoryExists(sourcePaths(x)) Then
                     esets.Calculation = SpreadsheetGear.Calculation.Manual
                     esets.Calculation = SpreadsheetGear.Calculation.Automatic
                     sets = wbMenu.Worksheets
@@ -188,7 +188,7 @@ Partial Public NotInheritable Class MainForm7
                     SheetView().ActiveWorksheet = sets(CSheetH(1, x))
                     S2 = SheetView().ActiveWorksheet.UsedRange.RowCount
                     RowBar = 0
-                    ' fa runs across all sources, so S, W4Sheets, RW and W4Name hold every
+                    ' fa runs across all sources, so sourceNames, sourceCodes, sourceCellValues and sourceFileParts hold every
                     ' source's entries back to back from index 1.
                     For d = RFirst(1, x) To S2
                         Application.DoEvents()
@@ -197,8 +197,8 @@ Partial Public NotInheritable Class MainForm7
                         ' collected.
                         If Len(value1) Then
                             fa = fa + 1
-                            S(fa) = Trim(SheetView()(d, col1(1, x)))
-                            W4Sheets(fa) = Trim(SheetView().CellText(d, arrFCol(1, x)))
+                            sourceNames(fa) = Trim(SheetView()(d, col1(1, x)))
+                            sourceCodes(fa) = Trim(SheetView().CellText(d, arrFCol(1, x)))
                             If RowBar = 1 Then
                                 xName = "" : G = 0
                                 If Strings.Left(xName, 1) = StringTable.GetString(1771162482) Then
@@ -211,13 +211,13 @@ Partial Public NotInheritable Class MainForm7
                                         If G > 20 Then Exit Do
                                     Loop
                                 End If
-                                If Len(xName) Then S(fa) = xName
+                                If Len(xName) Then sourceNames(fa) = xName
                             End If
-                            If Len(RW(fa)) = 0 Then
-                                RW(fa) = Trim(SheetView().CellText(d, CCol(1, x)))
-                                ' W4Name gets the file part only when the group setting matches.
+                            If Len(sourceCellValues(fa)) = 0 Then
+                                sourceCellValues(fa) = Trim(SheetView().CellText(d, CCol(1, x)))
+                                ' sourceFileParts gets the file part only when the group setting matches.
                                 ' Otherwise it stays blank.
-                                If CGroup = StringTable.GetString(1771174005) Then W4Name(fa) = area1
+                                If CGroup = StringTable.GetString(1771174005) Then sourceFileParts(fa) = area1
                             End If
                         End If
                     Next d
@@ -233,7 +233,7 @@ Partial Public NotInheritable Class MainForm7
         BookSet.Calculation = SpreadsheetGear.Calculation.Manual
         BookSet.Calculation = SpreadsheetGear.Calculation.Automatic
         SheetView().ActiveWorksheet = book1.Worksheets(CSheetH(2, 1))
-        ReDim ColumnsName(0 To MaxRC), ColumnsLetter(0 To MaxRC)
+        ReDim targetNames(0 To MaxRC), targetCodes(0 To MaxRC)
         Ws = ""
         Ws2 = ""
         xrow = 0
@@ -256,18 +256,18 @@ Partial Public NotInheritable Class MainForm7
                 Ws = Trim(SheetView().CellText(d, col1(2, 1)))
                 Ws2 = Trim(SheetView().CellText(d, arrFCol(2, 1)))
                 If Len(Ws) Then
-                    ColumnsName(ROW_CNO) = Ws
-                    ColumnsLetter(ROW_CNO) = Ws2
+                    targetNames(ROW_CNO) = Ws
+                    targetCodes(ROW_CNO) = Ws2
                 End If
             Next
             S3 = SheetView().ActiveWorksheet.Index
             Sheets.AddBefore(Sheets(S3))
             SheetView().RenameSheet(S3, StringTable.GetString(1771066037))
             For d = 1 To fa
-                SheetView().SetCellValue(d, 1, S(d))
-                SheetView().SetCellValue(d, 2, W4Sheets(d))
-                SheetView().SetCellValue(d, 3, RW(d))
-                SheetView().SetCellValue(d, 4, W4Name(d))
+                SheetView().SetCellValue(d, 1, sourceNames(d))
+                SheetView().SetCellValue(d, 2, sourceCodes(d))
+                SheetView().SetCellValue(d, 3, sourceCellValues(d))
+                SheetView().SetCellValue(d, 4, sourceFileParts(d))
                 f = d
             Next
             ' All four columns are sorted together on the first key, so each name keeps its code,
@@ -287,15 +287,15 @@ Partial Public NotInheritable Class MainForm7
             SheetView().ActiveWorksheet.Cells(0, 0, d - 1, 3).EntireColumn.Delete()
             RowOffset = RFirst(2, 1) - 1
             For d = 1 To ROW_CNO
-                SheetView().SetCellValue(d, 1, ColumnsName(d))
-                SheetView().SetCellValue(d, 2, ColumnsLetter(d))
+                SheetView().SetCellValue(d, 1, targetNames(d))
+                SheetView().SetCellValue(d, 2, targetCodes(d))
                 ' Stores the target's real row number (RFirst 2 gives offset 1, so entry 1 is row
                 ' 2). After the sort, each name still knows which row to write back to.
                 SheetView()(d, 3) = d + RowOffset
             Next
             wr = SheetView().ActiveWorksheet.Cells(0, 0, ROW_CNO - 1, 2)
             wr.Sort(SpreadsheetGear.SortOrientation.Rows, False, Ato)
-            ReDim Arr1(0 To ROW_CNO), ZD2(0 To ROW_CNO), ZDate(0 To ROW_CNO), Arr2(0 To ROW_CNO)
+            ReDim Arr1(0 To ROW_CNO), ZD2(0 To ROW_CNO), matchedValues(0 To ROW_CNO), matchedFileParts(0 To ROW_CNO)
             ReDim arr6(0 To ROW_CNO)
             For d = 1 To ROW_CNO
                 Arr1(d) = SheetView().CellText(d, 1)
@@ -305,14 +305,14 @@ Partial Public NotInheritable Class MainForm7
             SheetView().ActiveWorksheet = Sheets(CSheetH(2, 1))
             ' Both lists are sorted with the same key, so each search starts at the previous match
             ' instead of at 1. G4 is not moved past a match, so repeated target names all take the
-            ' same source entry. Names with no match leave ZDate blank.
+            ' same source entry. Names with no match leave matchedValues blank.
             G4 = 1
             For d = 1 To ROW_CNO
                 For S1 = G4 To fa
                     Application.DoEvents()
                     If Arr1(d) = ARR(S1) Then
-                        ZDate(d) = ARR4(S1)
-                        Arr2(d) = ARR5(S1)
+                        matchedValues(d) = ARR4(S1)
+                        matchedFileParts(d) = ARR5(S1)
                         G4 = S1 : Exit For
                     End If
                 Next
@@ -321,9 +321,9 @@ Partial Public NotInheritable Class MainForm7
             ' CCol + 1 is left as it is.
             For d = 1 To ROW_CNO
                 Application.DoEvents()
-                If Len(ZDate(d)) Then
-                    SheetView().SetCellValue(CInt(arr6(d)), CCol(2, 1), ZDate(d))
-                    SheetView().SetCellValue(CInt(arr6(d)), CCol(2, 1) + 2, Arr2(d))
+                If Len(matchedValues(d)) Then
+                    SheetView().SetCellValue(CInt(arr6(d)), CCol(2, 1), matchedValues(d))
+                    SheetView().SetCellValue(CInt(arr6(d)), CCol(2, 1) + 2, matchedFileParts(d))
                 End If
             Next
             Exit Sub

@@ -52,41 +52,41 @@ Partial Public NotInheritable Class MainForm7
 #Region "Transfer Files"
     Private Sub ProcessFile(sender As Object, e As EventArgs) Handles ConvertButton.Click
 
-        Dim txt As String = String.Empty
-        Dim iFileNum As Integer = 0
-        Dim iFile2 As Integer = 0
+        Dim inputField As String = String.Empty
+        Dim sourceFileNum As Integer = 0
+        Dim tempFileNum As Integer = 0
 
         PrintLine(ReportBuilder.LogFileNumber, StringTable.GetString(1771064397))
 
-        iFileNum = FreeFile()
-        FileOpen(iFileNum, Application.StartupPath & StringTable.GetString(1771172896), OpenMode.Input)
+        sourceFileNum = FreeFile()
+        FileOpen(sourceFileNum, Application.StartupPath & StringTable.GetString(1771172896), OpenMode.Input)
 
-        iFile2 = FreeFile()
-        FileOpen(iFile2, Application.StartupPath & StringTable.GetString(1771172980), OpenMode.Output)
+        tempFileNum = FreeFile()
+        FileOpen(tempFileNum, Application.StartupPath & StringTable.GetString(1771172980), OpenMode.Output)
 
         ' Input reads one comma- or line-delimited field per call, and each field is written back
         ' as its own line. The entry is upper-cased before the search, so only an upper-case
         ' search text can match.
-        Do Until EOF(iFileNum)
-            Input(iFileNum, txt)
-            Dim Index As Integer = InStr(1, UCase(txt), StringTable.GetString(1771173256))
+        Do Until EOF(sourceFileNum)
+            Input(sourceFileNum, inputField)
+            Dim Index As Integer = InStr(1, UCase(inputField), StringTable.GetString(1771173256))
 
             If Index > 0 Then
                 ' An indeterminate check state takes the Else branch, the same as unchecked.
                 If GetInstance().GridLinesCheckBox.CheckState = CheckState.Checked Then
-                    PrintLine(iFile2, StringTable.GetString(1771153503))
+                    PrintLine(tempFileNum, StringTable.GetString(1771153503))
                 Else
-                    PrintLine(iFile2, StringTable.GetString(1771153849))
+                    PrintLine(tempFileNum, StringTable.GetString(1771153849))
                 End If
             Else
-                PrintLine(iFile2, txt)
+                PrintLine(tempFileNum, inputField)
             End If
         Loop
         ' store variable
         ReportBuilder.ExecCheckState = CInt(GetInstance().GridLinesCheckBox.CheckState)
         ' Both files must be closed before the original is deleted and the temporary file is
         ' renamed in its place.
-        FileClose(iFileNum, iFile2)
+        FileClose(sourceFileNum, tempFileNum)
 
         Kill(Application.StartupPath & StringTable.GetString(1771172896))
         Rename(Application.StartupPath & StringTable.GetString(1771172980), Application.StartupPath & StringTable.GetString(1771172896))

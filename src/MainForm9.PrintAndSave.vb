@@ -106,12 +106,12 @@ Partial Public NotInheritable Class MainForm9
     Public Sub PrintCurrentWorkbook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintButton.Click
         On Error GoTo 2
         Dim mi = GetInstance().MainView.ActiveSheetIndex
-        Dim ms As SpreadsheetGear.IWorksheet = GetInstance().MainView.ActiveWorksheet
-        Dim oPS As SpreadsheetGear.IPageSetup = ms.PageSetup
-        Dim endre As SpreadsheetGear.IRange
-        endre = Me.MainView.ActiveWorksheet.Cells(0, 0, ReportBuilder.bwl, 11)
-        Dim oRngAddr As String = endre.Address
-        oPS.PrintArea = oRngAddr
+        Dim sheetToPrint As SpreadsheetGear.IWorksheet = GetInstance().MainView.ActiveWorksheet
+        Dim sheetPageSetup As SpreadsheetGear.IPageSetup = sheetToPrint.PageSetup
+        Dim printRange As SpreadsheetGear.IRange
+        printRange = Me.MainView.ActiveWorksheet.Cells(0, 0, ReportBuilder.bwl, 11)
+        Dim printAddress As String = printRange.Address
+        sheetPageSetup.PrintArea = printAddress
         PrintWithDialog(GetInstance().MainView)
         Me.MainView.SelectRange(7, 2, 7, 2)
         Me.MainView.Focus()
@@ -177,14 +177,14 @@ Partial Public NotInheritable Class MainForm9
         cwb.WindowInfo.DisplayWorkbookTabs = True
         Me.SaveDialog.Title = StringTable.drh(1771281948)
         Me.SaveDialog.InitialDirectory = ReportBuilder.BasePath
-        Dim pp As String
+        Dim suggestedName As String
         If InStr(ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1), StringTable.drh(1771173437), CompareMethod.Binary) Then
-            pp = ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1).Replace("/"c, "-"c)
-            pp &= StringTable.drh(1771282032)
+            suggestedName = ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1).Replace("/"c, "-"c)
+            suggestedName &= StringTable.drh(1771282032)
         Else
-            pp = ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1) & StringTable.drh(1771282032)
+            suggestedName = ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1) & StringTable.drh(1771282032)
         End If
-        Me.SaveDialog.FileName = pp
+        Me.SaveDialog.FileName = suggestedName
         Me.SaveDialog.Filter = StringTable.drh(1771124008)
         If Me.SaveDialog.ShowDialog() = DialogResult.OK Then
             Me.PrimaryView.ActiveWorkbook.SaveAs(Me.SaveDialog.FileName, CType(2, SpreadsheetGear.FileFormat))
