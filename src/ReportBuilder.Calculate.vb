@@ -6,12 +6,12 @@ Partial Module ReportBuilder
 
     Public Sub Calculate()
         'DESCRIPTION:   Calculates dollar amounts for annual cash flow data.
-        Dim ic As Integer = 0
+        Dim callerIndex As Integer = 0
         Dim cash_flow_net As Double = 0
-        Dim h_idx As Integer = 0
-        Dim roy_new As Double = 0
-        Dim neworyi As Double = 0
-        Dim yi1 As Double = 0
+        Dim roundDigits As Integer = 0
+        Dim principalTotal As Double = 0
+        Dim amountTotal As Double = 0
+        Dim previousCarry As Double = 0
         Dim j As Integer = 0
         Dim new_rev() As Double
         Dim new_rev_net() As Double = Nothing
@@ -25,8 +25,8 @@ Partial Module ReportBuilder
 
         If ([Step] = 0) Then LoadRecords()
 
-        h_idx = 0
-        h_idx = ConvertMode
+        roundDigits = 0
+        roundDigits = ConvertMode
 
         If (Basis = 2) Then
             'WITHDRAWN
@@ -34,11 +34,11 @@ Partial Module ReportBuilder
             CurrentTotal = 1
         End If
 
-        ' With a nonzero Step the period is Step - 1 and the caller's CurrentIndex is saved in ic.
+        ' With a nonzero Step the period is Step - 1 and the caller's CurrentIndex is saved in callerIndex.
         ' Every exit reached with Step set must restore it, as the early return, the normal end
         ' and the error handler all do.
         If ([Step]) Then
-            ic = CurrentIndex
+            callerIndex = CurrentIndex
             CurrentIndex = [Step] - 1
         End If
 
@@ -71,14 +71,14 @@ Partial Module ReportBuilder
             ' Income and Proceeds become the negated totals of the group's periods up to the
             ' current one.
             For j = ItemGroups(ConfigFileLoader.Index) To CurrentIndex
-                roy_new = roy_new + PrincipalBalances(j)
-                neworyi = neworyi + Amounts(j)
+                principalTotal = principalTotal + PrincipalBalances(j)
+                amountTotal = amountTotal + Amounts(j)
             Next
-            Income = -roy_new
-            Proceeds = -neworyi
+            Income = -principalTotal
+            Proceeds = -amountTotal
 
             If ([Step] = 0) Then Exit Sub
-            CurrentIndex = ic
+            CurrentIndex = callerIndex
             Exit Sub
         End If
 
@@ -115,7 +115,7 @@ Partial Module ReportBuilder
         Else
             Price = CurrentRate * FallbackPrices(CurrentIndex)
         End If
-        If (h_idx > 0 And h_idx < 8) Then Price = Val(FormatNumber(Price, h_idx))
+        If (roundDigits > 0 And roundDigits < 8) Then Price = Val(FormatNumber(Price, roundDigits))
         If (Mode = 5 And FinalValue <= 0) Then
             FinalValue = 1
         End If
@@ -131,18 +131,18 @@ Partial Module ReportBuilder
                 Value = (Price + FallbackPrices(CurrentIndex)) / 2
             Case 5
                 Value = FinalValue * FallbackPrices(CurrentIndex)
-                If (h_idx > 0 And h_idx < 8) Then Value = Val(FormatNumber(Value, h_idx))
+                If (roundDigits > 0 And roundDigits < 8) Then Value = Val(FormatNumber(Value, roundDigits))
         End Select
 
-        If [Step] Then yi1 = CarryValue
+        If [Step] Then previousCarry = CarryValue
         If Price > 0 Then CarryValue = Amount / Price
 
-        If ([Step] And CarryValue <> 0 And yi1 <> 0) Then
+        If ([Step] And CarryValue <> 0 And previousCarry <> 0) Then
             ' When the two values differ the left side is 0, so this test passes and the previous
             ' CarryValue is kept; when they are equal, it passes only if CarryValue exceeds one
             ' million.
-            If ((IIf(CarryValue = yi1, 1, 0) / CarryValue) < 10 ^ -6) Then
-                CarryValue = yi1
+            If ((IIf(CarryValue = previousCarry, 1, 0) / CarryValue) < 10 ^ -6) Then
+                CarryValue = previousCarry
             End If
         End If
 
@@ -191,10 +191,10 @@ Partial Module ReportBuilder
                 End If
             End If
         ElseIf ((Excess) < 0) Then
-            Dim jj As Integer = 0
-            Dim ss As Double = 0
+            Dim layerFound As Integer = 0
+            Dim layerRatio As Double = 0
 
-            jj = 0
+            layerFound = 0
             ' These slots past the current period read as zero, so the walk below starts from an
             ' empty running total.
             AccruedTotals(CurrentIndex + 1) = 0
@@ -207,22 +207,22 @@ Partial Module ReportBuilder
             ' exceed the shortfall. With a zero Amount the walk also stops at the group's first
             ' period. If no period matches, Proceeds and Income keep their earlier values.
             For j = CurrentIndex To ItemGroups(ConfigFileLoader.Index) Step -1
-                If ((-Excess) < Accruals(j)) Then jj = 1
-                If ((Amount = 0) And (j = ItemGroups(ConfigFileLoader.Index))) Then jj = 1
-                If jj = 1 Then
+                If ((-Excess) < Accruals(j)) Then layerFound = 1
+                If ((Amount = 0) And (j = ItemGroups(ConfigFileLoader.Index))) Then layerFound = 1
+                If layerFound = 1 Then
                     If DeferredBalances(j) > 0 And Amounts(j) > 0 And PrincipalBalances(j) > 0 Then
                         ' Without positive balances and amounts for the period, its stored
                         ' multiplier is used as the ratio.
-                        ss = AccruedAmounts(j) / DeferredBalances(j) / (Amounts(j) / PrincipalBalances(j))
+                        layerRatio = AccruedAmounts(j) / DeferredBalances(j) / (Amounts(j) / PrincipalBalances(j))
                     Else
-                        ss = Multipliers2(j)
+                        layerRatio = Multipliers2(j)
                     End If
-                    If (PrincipalBalances(j)) Then Proceeds = (-AccruedTotals(j + 1)) + ((Accruals(j + 1) + Excess) * ss * (Amounts(j) / PrincipalBalances(j)))
+                    If (PrincipalBalances(j)) Then Proceeds = (-AccruedTotals(j + 1)) + ((Accruals(j + 1) + Excess) * layerRatio * (Amounts(j) / PrincipalBalances(j)))
                     ' new_rev_net exists only under this same condition, so this guard must match
                     ' the one on the loop that fills it.
-                    If IsProcessing = 1 Or [Step] Then Income = (-new_rev_net(j + 1)) + ((Accruals(j + 1) + Excess) * ss)
+                    If IsProcessing = 1 Or [Step] Then Income = (-new_rev_net(j + 1)) + ((Accruals(j + 1) + Excess) * layerRatio)
                     If ((Scheme = "B") And (Category > 0) And (PrincipalBalances(j) <> 0)) Then
-                        Adjustment2 = (-Credits(j + 1)) + ((Accruals(j + 1) + Excess) * ss * (Amounts(j) / PrincipalBalances(j)) * Reading10(j))
+                        Adjustment2 = (-Credits(j + 1)) + ((Accruals(j + 1) + Excess) * layerRatio * (Amounts(j) / PrincipalBalances(j)) * Reading10(j))
                     End If
                     Exit For
                 End If
@@ -249,37 +249,37 @@ Partial Module ReportBuilder
         cash_flow_net = Accrual - Total
         Surplus = cash_flow_net - Payments(CurrentIndex)
 
-        If ([Step]) Then CurrentIndex = ic
+        If ([Step]) Then CurrentIndex = callerIndex
         Exit Sub
 
 ' Figures already set before the failure are kept; only the period index is restored.
 handle_error:
-        If ([Step]) Then CurrentIndex = ic
+        If ([Step]) Then CurrentIndex = callerIndex
 
     End Sub
 
-    Public Sub ClassifyFields(ByVal lines As String(), lineIndex As Integer, ByRef fieldText As String, ByRef delimiter As String, fieldIndex As Integer, ByVal fieldNames As String(), ByVal fieldTypes As Integer(), number_options As Integer)
+    Public Sub ClassifyFields(ByVal lines As String(), lineIndex As Integer, ByRef fieldText As String, ByRef delimiter As String, fieldIndex As Integer, ByVal fieldNames As String(), ByVal fieldTypes As Integer(), noIndexColumn As Integer)
         'convert options array that has string to a integer option type.
 
-        Dim number_comma As Integer = 0
+        Dim nameCount As Integer = 0
 
         ' Keeps the text after the first separator. If there is no separator, InStr returns 0 and
         ' the whole line is kept.
         fieldText = Right(lines(lineIndex), Len(lines(lineIndex)) - InStr(1, lines(lineIndex), StringTable.GetString(1771160615), CompareMethod.Binary))
         delimiter = StringTable.GetString(1771163876)
         Tokens = Split(fieldText, delimiter, -1, CompareMethod.Binary)
-        number_comma = 0
+        nameCount = 0
         ' Names are stored by non-blank count from 1, so blank tokens are skipped.
         For fieldIndex = LBound(Tokens) To UBound(Tokens)
             If (Len(Trim(Tokens(fieldIndex)))) Then
-                number_comma = number_comma + 1
-                fieldNames(number_comma) = Tokens(fieldIndex)
+                nameCount = nameCount + 1
+                fieldNames(nameCount) = Tokens(fieldIndex)
             End If
         Next
 
         ' Rules are applied in order, and a later match overwrites an earlier type. Types 1 to 7
         ' correspond to the cases read in LoadFile; 8 and 9 are not read there.
-        For lineIndex = 1 To number_comma
+        For lineIndex = 1 To nameCount
             If (InStr(1, UCase(fieldNames(lineIndex)), StringTable.GetString(1771146803), CompareMethod.Binary)) > 0 Then fieldTypes(lineIndex) = 1
             If (InStr(1, UCase(fieldNames(lineIndex)), StringTable.GetString(1771146764), CompareMethod.Binary)) > 0 Then fieldTypes(lineIndex) = 2
             If ((InStr(1, UCase(fieldNames(lineIndex)), StringTable.GetString(1771175070), CompareMethod.Binary)) > 0 And (Basis = 2)) Then fieldTypes(lineIndex) = 2
@@ -303,15 +303,15 @@ handle_error:
         Next
         ' If any column is type 1, every type moves down one slot. temp_array has 16 slots, so
         ' fieldTypes must not go past index 15.
-        If (number_options) Then
+        If (noIndexColumn) Then
             Dim temp_array(15) As Integer
-            Dim i_lambert_flag As Integer
+            Dim indexColumnFound As Integer
 
             For lineIndex = LBound(fieldTypes) To UBound(fieldTypes)
-                If (fieldTypes(lineIndex) = 1) Then i_lambert_flag = 1
+                If (fieldTypes(lineIndex) = 1) Then indexColumnFound = 1
                 temp_array(lineIndex) = fieldTypes(lineIndex)
             Next
-            If (i_lambert_flag = 1) Then
+            If (indexColumnFound = 1) Then
                 For lineIndex = 1 To UBound(fieldTypes)
                     fieldTypes(lineIndex - 1) = temp_array(lineIndex)
                 Next
@@ -325,24 +325,24 @@ handle_error:
         'Read projects list file and open projects file
 
         Dim pos As Integer = 0
-        Dim i_last_free As Integer = 0
+        Dim lastFreeIndex As Integer = 0
         Dim i As Integer = 0
-        Dim i_empty_lambert_flag As Integer = 0
-        Dim i1 As Integer = 0
-        Dim i_lambert As Integer = 0
+        Dim isSelected As Integer = 0
+        Dim tokenIndex As Integer = 0
+        Dim fieldCount As Integer = 0
         Dim delim As String = String.Empty
-        Dim liq_line_var As String = String.Empty
-        Dim dbl_array() As Double = Nothing
-        Dim uec As Integer = 0
-        Dim ijk As Integer = 0
-        Dim lambert As Integer = 0
-        Dim string_ut() As String = Nothing
-        Dim integer_ut() As Integer = Nothing
-        Dim proj_checker As Integer = 0
-        Dim ijk20 As Integer = 0
-        Dim ijk_total As Integer = 0
-        Dim tmp_str As String = String.Empty
-        Dim proj_array() As String = Nothing
+        Dim rowText As String = String.Empty
+        Dim fieldValues() As Double = Nothing
+        Dim columnSlot As Integer = 0
+        Dim fileLineIndex As Integer = 0
+        Dim headerFound As Integer = 0
+        Dim columnNames() As String = Nothing
+        Dim columnTypes() As Integer = Nothing
+        Dim noIndexColumn As Integer = 0
+        Dim numberLineSeen As Integer = 0
+        Dim fileLineCount As Integer = 0
+        Dim fileLineText As String = String.Empty
+        Dim fileLines() As String = Nothing
 
         On Error GoTo handle_error
 
@@ -358,150 +358,150 @@ handle_error:
 
             ' Lines are stored from index 1. More than 150 non-blank lines raises an error and
             ' sets ErrorFlag.
-            ReDim proj_array(150)
+            ReDim fileLines(150)
             FileHandle = FreeFile()
             FileOpen(FileHandle, ConfigFileLoader.ReportPath, OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
             If (Basis = 1) Then ValidFlag = 1
             While Not EOF(FileHandle)
                 If (Not EOF(FileHandle)) Then
-                    tmp_str = LineInput(FileHandle)
+                    fileLineText = LineInput(FileHandle)
                 End If
-                tmp_str = Trim(UCase(tmp_str))
-                If (tmp_str <> String.Empty) Then
-                    ijk_total = ijk_total + 1
-                    proj_array(ijk_total) = tmp_str
-                    ' proj_checker is set once a second line starts with a number and has no
+                fileLineText = Trim(UCase(fileLineText))
+                If (fileLineText <> String.Empty) Then
+                    fileLineCount = fileLineCount + 1
+                    fileLines(fileLineCount) = fileLineText
+                    ' noIndexColumn is set once a second line starts with a number and has no
                     ' delimiter in its first four characters. Rows then get free slots instead of
                     ' an index column.
-                    If (ParseNumber(Left(tmp_str, 4))) > 0 Then
-                        If (InStr(1, Left(tmp_str, 4), StringTable.GetString(1771173413), CompareMethod.Binary)) = 0 Then
-                            If (ijk20 = 1) Then proj_checker = 1
-                            ijk20 = 1
+                    If (ParseNumber(Left(fileLineText, 4))) > 0 Then
+                        If (InStr(1, Left(fileLineText, 4), StringTable.GetString(1771173413), CompareMethod.Binary)) = 0 Then
+                            If (numberLineSeen = 1) Then noIndexColumn = 1
+                            numberLineSeen = 1
                         End If
                     End If
-                    If ((InStr(1, tmp_str, StringTable.GetString(1771147181), CompareMethod.Binary)) And (InStr(1, tmp_str, StringTable.GetString(1771175070), CompareMethod.Binary)) And (Basis = 1)) Then ValidFlag = 0
+                    If ((InStr(1, fileLineText, StringTable.GetString(1771147181), CompareMethod.Binary)) And (InStr(1, fileLineText, StringTable.GetString(1771175070), CompareMethod.Binary)) And (Basis = 1)) Then ValidFlag = 0
                 End If
             End While
 
             FileClose(FileHandle)
 
-            ReDim integer_ut(11)
-            ReDim string_ut(20)
-            lambert = 0
-            For ijk = 1 To ijk_total
-                If (InStr(1, proj_array(ijk), StringTable.GetString(1771147194), CompareMethod.Binary) > 0) Then
-                    lambert = 1
-                    Call ClassifyFields(proj_array, ijk, liq_line_var, delim, i1, string_ut, integer_ut, proj_checker)
+            ReDim columnTypes(11)
+            ReDim columnNames(20)
+            headerFound = 0
+            For fileLineIndex = 1 To fileLineCount
+                If (InStr(1, fileLines(fileLineIndex), StringTable.GetString(1771147194), CompareMethod.Binary) > 0) Then
+                    headerFound = 1
+                    Call ClassifyFields(fileLines, fileLineIndex, rowText, delim, tokenIndex, columnNames, columnTypes, noIndexColumn)
                     Exit For
                 End If
-            Next ijk
+            Next fileLineIndex
 
             ' With no header line a default column order is used. Basis 1, Mode 2, Category 3 and
-            ' no proj_checker give 1, 2, 3, 4, 5, 6, 9 at slots 1 to 7, where the read loop below
-            ' starts; with proj_checker the rows have no index column, so type 1 sits unread at
+            ' noIndexColumn = 0 give 1, 2, 3, 4, 5, 6, 9 at slots 1 to 7, where the read loop below
+            ' starts; with noIndexColumn the rows have no index column, so type 1 sits unread at
             ' slot 0.
-            If (lambert = 0) Then
-                uec = IIf(proj_checker, 0, 1)
-                integer_ut(uec) = 1
-                uec = uec + 1
-                integer_ut(uec) = 2
-                uec = uec + 1
-                integer_ut(uec) = 3
-                uec = uec + 1
+            If (headerFound = 0) Then
+                columnSlot = IIf(noIndexColumn, 0, 1)
+                columnTypes(columnSlot) = 1
+                columnSlot = columnSlot + 1
+                columnTypes(columnSlot) = 2
+                columnSlot = columnSlot + 1
+                columnTypes(columnSlot) = 3
+                columnSlot = columnSlot + 1
 
                 If Mode > 1 Then
-                    integer_ut(uec) = 4
-                    uec = uec + 1
+                    columnTypes(columnSlot) = 4
+                    columnSlot = columnSlot + 1
                 End If
 
                 If Basis = 1 Then
-                    integer_ut(uec) = 5
-                    uec = uec + 1
+                    columnTypes(columnSlot) = 5
+                    columnSlot = columnSlot + 1
 
-                    integer_ut(uec) = 6
-                    uec = uec + 1
+                    columnTypes(columnSlot) = 6
+                    columnSlot = columnSlot + 1
                 End If
                 If (Category >= 5) Then
-                    integer_ut(uec) = 8
-                    uec = uec + 1
+                    columnTypes(columnSlot) = 8
+                    columnSlot = columnSlot + 1
                 Else
-                    integer_ut(uec) = 9
-                    uec = uec + 1
+                    columnTypes(columnSlot) = 9
+                    columnSlot = columnSlot + 1
                 End If
             End If
 
-            For ijk = 1 To ijk_total
+            For fileLineIndex = 1 To fileLineCount
                 ' Only rows whose first ten characters parse to a nonzero number are loaded, so
                 ' header and text rows are skipped.
-                If ParseNumber(Left(proj_array(ijk), 10)) <> 0 Then
-                    ReDim dbl_array(20)
-                    liq_line_var = Convert.ToString(proj_array(ijk))
+                If ParseNumber(Left(fileLines(fileLineIndex), 10)) <> 0 Then
+                    ReDim fieldValues(20)
+                    rowText = fileLines(fileLineIndex)
                     delim = StringTable.GetString(1771173413)
-                    i_lambert = 0
-                    Tokens = Split(liq_line_var, delim, -1, CompareMethod.Binary)
+                    fieldCount = 0
+                    Tokens = Split(rowText, delim, -1, CompareMethod.Binary)
 
-                    For i1 = LBound(Tokens) To UBound(Tokens)
-                        If (Len(Trim(Tokens(i1)))) Then
-                            i_lambert = i_lambert + 1
-                            ' dbl_array has 21 slots, so more than 20 non-blank fields raises an
+                    For tokenIndex = LBound(Tokens) To UBound(Tokens)
+                        If (Len(Trim(Tokens(tokenIndex)))) Then
+                            fieldCount = fieldCount + 1
+                            ' fieldValues has 21 slots, so more than 20 non-blank fields raises an
                             ' error.
-                            dbl_array(i_lambert) = ParseNumber(Tokens(i1))
+                            fieldValues(fieldCount) = ParseNumber(Tokens(tokenIndex))
                         End If
                     Next
 
                     ' Each row takes the next index above the last one used that is not selected.
                     ' If none is left, the previous index is reused.
-                    If (proj_checker) Then
+                    If (noIndexColumn) Then
                         For ActiveIndex = 1 To ItemCount
-                            i_empty_lambert_flag = 0
+                            isSelected = 0
                             For i = 1 To SelectedCount
                                 If (ActiveIndex = SelectedIndexes(i)) Then
-                                    i_empty_lambert_flag = 1
+                                    isSelected = 1
                                     Exit For
                                 End If
                             Next
-                            If ((i_empty_lambert_flag <> 1) And (ActiveIndex > i_last_free)) Then
-                                i_last_free = ActiveIndex
+                            If ((isSelected <> 1) And (ActiveIndex > lastFreeIndex)) Then
+                                lastFreeIndex = ActiveIndex
                                 ConfigFileLoader.Index = ActiveIndex
                                 Exit For
                             End If
                         Next
                     End If
-                    For pos = 1 To i_lambert
-                        Select Case integer_ut(pos)
+                    For pos = 1 To fieldCount
+                        Select Case columnTypes(pos)
                             Case 1
-                                If (proj_checker) Then
+                                If (noIndexColumn) Then
                                 Else
                                     ' The value is converted to an integer index.
-                                    ConfigFileLoader.Index = dbl_array(pos)
+                                    ConfigFileLoader.Index = fieldValues(pos)
                                 End If
                             Case 2
-                                BaseAmounts(ConfigFileLoader.Index) = dbl_array(pos)
+                                BaseAmounts(ConfigFileLoader.Index) = fieldValues(pos)
                             Case 3
-                                Averages(ConfigFileLoader.Index) = dbl_array(pos)
+                                Averages(ConfigFileLoader.Index) = fieldValues(pos)
                                 ' A zero average or a zero base amount is stored as 1.
                                 If (Averages(ConfigFileLoader.Index) = 0 Or BaseAmounts(ConfigFileLoader.Index) = 0) Then Averages(ConfigFileLoader.Index) = 1
                             Case 4
-                                FinalAmounts(ConfigFileLoader.Index) = dbl_array(pos)
+                                FinalAmounts(ConfigFileLoader.Index) = fieldValues(pos)
                                 If (FinalAmounts(ConfigFileLoader.Index) = 0) Then FinalAmounts(ConfigFileLoader.Index) = 1
                             Case 5
-                                BaseFactors(ConfigFileLoader.Index) = dbl_array(pos)
+                                BaseFactors(ConfigFileLoader.Index) = fieldValues(pos)
                             Case 6
-                                BaseTotals(ConfigFileLoader.Index) = dbl_array(pos)
+                                BaseTotals(ConfigFileLoader.Index) = fieldValues(pos)
                                 ' A total above 1.5 with a positive base amount is turned into a
                                 ' ratio, so 300 over 200 gives 1.5. Column 2 must come before this
                                 ' column in the row, or the previous row's base amount is used.
                                 If (BaseAmounts(ConfigFileLoader.Index) > 0 And BaseTotals(ConfigFileLoader.Index) > 1.5) Then BaseTotals(ConfigFileLoader.Index) = BaseTotals(ConfigFileLoader.Index) / BaseAmounts(ConfigFileLoader.Index)
                             Case 7
-                                If (BaseAmounts(ConfigFileLoader.Index)) Then BaseTotals(ConfigFileLoader.Index) = dbl_array(pos) / BaseAmounts(ConfigFileLoader.Index)
+                                If (BaseAmounts(ConfigFileLoader.Index)) Then BaseTotals(ConfigFileLoader.Index) = fieldValues(pos) / BaseAmounts(ConfigFileLoader.Index)
                         End Select
                     Next pos
                 End If
-            Next ijk
-            Erase proj_array
-            Erase string_ut
-            Erase integer_ut
-            Erase dbl_array
+            Next fileLineIndex
+            Erase fileLines
+            Erase columnNames
+            Erase columnTypes
+            Erase fieldValues
             Exit Sub
         Else
             ' A missing file only beeps; ErrorFlag is not set.

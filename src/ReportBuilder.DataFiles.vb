@@ -384,15 +384,15 @@ ErrorHandler:
     End Sub
 
     Public Sub ReportMissingFile(ByVal sSource As String, ByRef response As MsgBoxResult)
-        Dim sJunk8 As String = String.Empty
+        Dim secondLine As String = String.Empty
         FileHandle = FreeFile()
         FileOpen(FileHandle, sSource, OpenMode.Input)
         ' Only the second line is tested; the first is discarded.
         If Not EOF(FileHandle) Then
-            sJunk8 = LineInput(FileHandle)
-            If Not EOF(FileHandle) Then sJunk8 = LineInput(FileHandle) Else sJunk8 = String.Empty
+            secondLine = LineInput(FileHandle)
+            If Not EOF(FileHandle) Then secondLine = LineInput(FileHandle) Else secondLine = String.Empty
         End If
-        If InStr(1, UCase(sJunk8), StringTable.GetString(1771155682), CompareMethod.Binary) > 0 Then
+        If InStr(1, UCase(secondLine), StringTable.GetString(1771155682), CompareMethod.Binary) > 0 Then
             ' LabelWidth is module state and stays set for later callers.
             LabelWidth = 12
         Else
@@ -411,10 +411,10 @@ ErrorHandler:
     End Sub
 
     Public Sub OpenDataFile(ByVal sSourceFileNames() As String, ByVal inpl As Integer, ByVal lsOutputDirectoryIndex As Integer, ByVal InputFileName As Integer, ByVal lnTempIndex As Integer)
-        Dim FO1 As MsgBoxResult, FO2 As String, fo3 As Integer
+        Dim messageAnswer As MsgBoxResult, trimmedInput As String, inspectFile As Integer
         Dim FV1 As String, FV2 As String, FV3 As String, FV5 As String, FV6 As String, sOutFile As String
-        FO2 = String.Empty
-        fo3 = 0
+        trimmedInput = String.Empty
+        inspectFile = 0
         FV2 = String.Empty
         FV3 = String.Empty
         FV1 = String.Empty
@@ -470,32 +470,32 @@ ErrorHandler:
             End If
         End If
 
-        fo3 = 0
+        inspectFile = 0
         ' The file check runs only when the trimmed input is longer than one character and its
         ' first character's Val is above 4. For example, "52" qualifies, while "7" and "4x" do
         ' not.
         If InputFileName <> 0 Then
-            FO2 = Trim(RawInput)
-            If Len(FO2) > 1 AndAlso Val(Left(FO2, 1)) > 4 Then fo3 = 1
+            trimmedInput = Trim(RawInput)
+            If Len(trimmedInput) > 1 AndAlso Val(Left(trimmedInput, 1)) > 4 Then inspectFile = 1
         End If
         ' Candidates are tried in this order, and the first that exists is opened and left open on
         ' FileHandle.
         If FileOrDirectoryExists(FV1) = True Then
-            If fo3 <> 0 Then ReportMissingFile(FV1, FO1)
+            If inspectFile <> 0 Then ReportMissingFile(FV1, messageAnswer)
             ' Only this branch takes a fresh file number; the others use FileHandle as it stands.
             FileHandle = FreeFile()
             FileOpen(FileHandle, FV1, OpenMode.Input)
         ElseIf FileOrDirectoryExists(sOutFile) = True Then
-            If fo3 <> 0 Then ReportMissingFile(sOutFile, FO1)
+            If inspectFile <> 0 Then ReportMissingFile(sOutFile, messageAnswer)
             FileOpen(FileHandle, sOutFile, OpenMode.Input)
         ElseIf FileOrDirectoryExists(FV6) Then
-            If fo3 <> 0 Then ReportMissingFile(FV6, FO1)
+            If inspectFile <> 0 Then ReportMissingFile(FV6, messageAnswer)
             FileOpen(FileHandle, FV6, OpenMode.Input)
         ElseIf FileOrDirectoryExists(FV3) Then
-            If fo3 <> 0 Then ReportMissingFile(FV3, FO1)
+            If inspectFile <> 0 Then ReportMissingFile(FV3, messageAnswer)
             FileOpen(FileHandle, FV3, OpenMode.Input)
         ElseIf FileOrDirectoryExists(FV2) Then
-            If fo3 <> 0 Then ReportMissingFile(FV2, FO1)
+            If inspectFile <> 0 Then ReportMissingFile(FV2, messageAnswer)
             FileOpen(FileHandle, FV2, OpenMode.Input)
         Else
             FileClose(FileHandle)
@@ -504,7 +504,7 @@ ErrorHandler:
             LineBreak = StringTable.GetString(1771173447)
             ConfigFileLoader.ErrorMessage = StringTable.GetString(1771156552) & FV5 & StringTable.GetString(1771156223) & LineBreak & LineBreak & StringTable.GetString(1771156186)
             ConfigFileLoader.ErrorMessage = ConfigFileLoader.ErrorMessage & LineBreak & LineBreak & StringTable.GetString(1771156030)
-            FO1 = CType(MessageBox.Show(ConfigFileLoader.ErrorMessage, StringTable.GetString(1771156045), MessageBoxButtons.OK, MessageBoxIcon.None), MsgBoxResult)
+            messageAnswer = CType(MessageBox.Show(ConfigFileLoader.ErrorMessage, StringTable.GetString(1771156045), MessageBoxButtons.OK, MessageBoxIcon.None), MsgBoxResult)
             ' ErrorCode is set only on this path.
             ErrorCode = -3
         End If

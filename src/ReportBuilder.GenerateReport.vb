@@ -17,39 +17,37 @@ Partial Module ReportBuilder
         Dim sWorkName As String = String.Empty
         Dim lInternal As Integer = 0
         Dim lIYear As Integer = 0
-        Dim lNoData As Integer = 0
+        Dim dataFileMissing As Integer = 0
         Dim lMillionYear As Integer = 0
         Dim sFoundDate As String = String.Empty
         Dim sTempAmount As String = String.Empty
-        Dim lYrAvg As Integer = 0
+        Dim millionFileMissing As Integer = 0
         Dim lUsed As Integer = 0
         Dim sTextFile As String = String.Empty
         Dim sLastYear As String = String.Empty
         Dim sTempYear2 As String = String.Empty
         Dim sTempYear As String = String.Empty
-        Dim dMonth As String = String.Empty
+        Dim dayText As String = String.Empty
         Dim sTempDate As String = String.Empty
-        Dim sMonthName As String = String.Empty
-        Dim lLit As Integer = 0
-        Dim sDescription As String = String.Empty
+        Dim rowYearText As String = String.Empty
+        Dim calendarMonth As Integer = 0
+        Dim monthPart As String = String.Empty
         Dim sTempTitleLiveShort As String = String.Empty
         Dim sTempTitleShort As String = String.Empty
         Dim lHit As Integer = 0
-        Dim sStuff2 As String = String.Empty
-        Dim sStuff3 As String = String.Empty
         Dim sTempTitleLong As String = String.Empty
         Dim sTempTitleLiveLong As String = String.Empty
-        Dim sEPALi As String = String.Empty
+        Dim secondLine As String = String.Empty
         Dim sMilLine As String = String.Empty
         Dim lMillion As Integer = 0
-        Dim lLen As Integer = 0
+        Dim linesRead As Integer = 0
         Dim sTempLine As String = String.Empty
         Dim lParagraph As Integer = 0
         Dim lDC As Integer = 0
         Dim sProperName As String = String.Empty
         Dim sNode As String = String.Empty
         Dim sField As String = String.Empty
-        Dim lPrepared As Integer = 0
+        Dim pathKind As Integer = 0
         Dim lFound As Integer = 0
         Dim lChk As Integer = 0
         Dim lNode As Integer = 0
@@ -188,9 +186,9 @@ Partial Module ReportBuilder
             ' Paths containing "PRIOR", in any case, take kind 1 and all others kind 2. The kind
             ' picks the PathTable row and which line supplies the period.
             If InStr(1, UCase(FileNames2(lChecked2)), "PRIOR") > 0 Then
-                lPrepared = 1
+                pathKind = 1
             Else
-                lPrepared = 2
+                pathKind = 2
             End If
             ProjectPath = FileNames2(lChecked2)
             PrintLine(LogFileNumber, "KEY " & ProjectPath)
@@ -240,11 +238,11 @@ Partial Module ReportBuilder
                     If Not EOF(FileHandle) Then
                         sTempLine = LineInput(FileHandle)
                     End If
-                    lLen = lLen + 1
+                    linesRead = linesRead + 1
                     ' The file is marked 1 when "IS MEASURED IN" appears within its first nine
                     ' lines read, and 2 when it appears later.
                     If InStr(1, UCase(sTempLine), "IS MEASURED IN") > 0 Then
-                        If lLen < 10 Then
+                        If linesRead < 10 Then
                             lMillion = 1
                             Exit Do
                         Else
@@ -264,10 +262,10 @@ Partial Module ReportBuilder
                     LineInput(FileHandle)
                 End If
                 If Not EOF(FileHandle) Then
-                    sEPALi = LineInput(FileHandle)
+                    secondLine = LineInput(FileHandle)
                 End If
                 FileClose(FileHandle)
-                If lPrepared = 1 Then
+                If pathKind = 1 Then
                     Call FindLastSeparator(lPos)
                     sField = Mid(ProjectPath, lPos + 1, Len(ProjectPath) - lPos)
                     If InStr(1, UCase(sField), "HOLLENBY") > 0 Or InStr(1, UCase(sField), "COMMENT") > 0 Or InStr(1, UCase(sField), "COMMENTF") > 0 Or InStr(1, UCase(sField), "COMMENT") > 0 Or InStr(1, UCase(sField), "COMMENT") > 0 Then
@@ -294,12 +292,10 @@ Partial Module ReportBuilder
                 FileClose(FileHandle)
                 sTempTitleLiveLong = ""
                 sTempTitleLong = ""
-                If lPrepared = 1 And Len(sMilLine) > 0 Then
-                    sStuff3 = sMilLine
-                    sStuff2 = " "
+                If pathKind = 1 And Len(sMilLine) > 0 Then
                     ' Long takes the first word and short takes the last word that ParseNumber
                     ' reads as nonzero.
-                    WordList = Split(sStuff3, sStuff2)
+                    WordList = Split(sMilLine, " ")
                     For lHit = LBound(WordList) To UBound(WordList)
                         If ParseNumber(WordList(lHit)) <> 0 Then
                             sTempTitleLong = WordList(lHit)
@@ -313,9 +309,7 @@ Partial Module ReportBuilder
                         End If
                     Next lHit
                 Else
-                    sStuff3 = sEPALi
-                    sStuff2 = " "
-                    WordList = Split(sStuff3, sStuff2)
+                    WordList = Split(secondLine, " ")
                     For lHit = LBound(WordList) To UBound(WordList)
                         If ParseNumber(WordList(lHit)) <> 0 Then
                             sTempTitleLiveLong = WordList(lHit)
@@ -348,14 +342,14 @@ Partial Module ReportBuilder
                 Call FindLastSeparator(lPos)
                 sField = Mid(ProjectPath, lPos + 1, Len(ProjectPath) - lPos)
                 If InStr(1, UCase(sField), "COMMENTF") > 0 Or InStr(1, UCase(sField), "COMMENT") > 0 Or InStr(1, UCase(sField), "COMMENT") > 0 Then
-                    If lPrepared = 1 And Len(sMilLine) > 0 Then
+                    If pathKind = 1 And Len(sMilLine) > 0 Then
                         Calculator.Instance().MasterSheet().SetCell(lDC, 2, sTempTitleLong)
                         Calculator.Instance().MasterSheet().SetCell(lDC, 3, sTempTitleShort)
                     Else
                         Calculator.Instance().MasterSheet().SetCell(lDC, 2, sTempTitleLiveLong)
                         Calculator.Instance().MasterSheet().SetCell(lDC, 3, sTempTitleLiveShort)
                     End If
-                    If lPrepared = 1 And Len(sMilLine) > 0 And InStr(1, UCase(sField), "COMMENT") = 0 Then
+                    If pathKind = 1 And Len(sMilLine) > 0 And InStr(1, UCase(sField), "COMMENT") = 0 Then
                         lDC = lDC + 1
                         Calculator.Instance().MasterSheet().SetCell(lDC, 1, Calculator.Instance().MasterSheet().GetCell(lDC - 1, 1))
                         Calculator.Instance().MasterSheet().SetCell(lDC, 2, sTempTitleLong)
@@ -364,7 +358,7 @@ Partial Module ReportBuilder
                 ElseIf InStr(1, UCase(ProjectPath), "HOLLENBY") > 0 Or InStr(1, UCase(ProjectPath), "COMMENT") > 0 Then
                     Calculator.Instance().MasterSheet().SetCell(lDC, 2, sTempTitleLiveLong)
                     Calculator.Instance().MasterSheet().SetCell(lDC, 3, sTempTitleLiveShort)
-                    If lPrepared = 1 Then
+                    If pathKind = 1 Then
                         Calculator.Instance().MasterSheet().SetCell(lDC, 2, sTempTitleLong)
                         Calculator.Instance().MasterSheet().SetCell(lDC, 3, sTempTitleShort)
                     End If
@@ -377,25 +371,25 @@ Partial Module ReportBuilder
                 ' month name matches, the three letters stay in sTempDate and Val stops at them,
                 ' so only the year counts.
                 If Len(Calculator.Instance().MasterSheet().GetCell(lDC, 3)) > 4 Then
-                    sDescription = UCase(Left(Calculator.Instance().MasterSheet().GetCell(lDC, 3), 3))
-                    For lLit = 1 To 12
-                        If InStr(1, UCase(MonthName(lLit)), sDescription) > 0 Then
-                            sDescription = Trim(Str(lLit))
-                            If lLit < 10 Then
-                                sDescription = StringTable.GetText(1771162482) & sDescription
+                    monthPart = UCase(Left(Calculator.Instance().MasterSheet().GetCell(lDC, 3), 3))
+                    For calendarMonth = 1 To 12
+                        If InStr(1, UCase(MonthName(calendarMonth)), monthPart) > 0 Then
+                            monthPart = Trim(Str(calendarMonth))
+                            If calendarMonth < 10 Then
+                                monthPart = StringTable.GetText(1771162482) & monthPart
                             End If
                             Exit For
                         End If
-                    Next lLit
-                    sMonthName = Trim(Str(ParseNumber(Right(Calculator.Instance().MasterSheet().GetCell(lDC, 3), 4))))
-                    If Val(sMonthName) < 100 Then
-                        sMonthName = StringTable.GetText(1771140658) & sMonthName
+                    Next calendarMonth
+                    rowYearText = Trim(Str(ParseNumber(Right(Calculator.Instance().MasterSheet().GetCell(lDC, 3), 4))))
+                    If Val(rowYearText) < 100 Then
+                        rowYearText = StringTable.GetText(1771140658) & rowYearText
                     End If
-                    sTempDate = sMonthName & sDescription
+                    sTempDate = rowYearText & monthPart
                     ' Keeps the latest period seen for each kind of path: row 1 for "PRIOR" paths,
                     ' row 2 for the rest.
-                    If Val(sTempDate) > Val(PathTable(lPrepared, 2)) Then
-                        PathTable(lPrepared, 2) = sTempDate
+                    If Val(sTempDate) > Val(PathTable(pathKind, 2)) Then
+                        PathTable(pathKind, 2) = sTempDate
                     End If
                 End If
                 If UCase(Calculator.Instance().MasterSheet().GetCell(lDC, 1)) = "NAME" Then
@@ -411,25 +405,23 @@ Partial Module ReportBuilder
             Calculator.Instance().MasterSheet().SelectRange(Calculator.Instance().MasterSheet().ActiveRow(), Calculator.Instance().MasterSheet().ActiveColumn(), Calculator.Instance().MasterSheet().ActiveRow(), Calculator.Instance().MasterSheet().ActiveColumn())
             Calculator.Instance().MasterSheet().FitColumns(150)
         End If
-        sStuff3 = Convert.ToString(Today)
-        sStuff2 = "/"
-        WordList = Split(sStuff3, sStuff2)
-        sDescription = CStr(DateTime.Now.Month)
-        If Len(sDescription) = 1 Then
-            sDescription = StringTable.GetText(1771162482) & sDescription
+        WordList = Split(Convert.ToString(Today), "/")
+        monthPart = CStr(DateTime.Now.Month)
+        If Len(monthPart) = 1 Then
+            monthPart = StringTable.GetText(1771162482) & monthPart
         End If
-        dMonth = CStr(DateTime.Now.Day)
-        If Len(dMonth) = 1 Then
-            dMonth = StringTable.GetText(1771162482) & dMonth
+        dayText = CStr(DateTime.Now.Day)
+        If Len(dayText) = 1 Then
+            dayText = StringTable.GetText(1771162482) & dayText
         End If
         sTempYear = CStr(DateTime.Now.Year)
         ' Today as year, month and day, with month and day padded by the StringTable text when
         ' they are a single digit. 7 March 2024 is "2024", padded "3", padded "7". Rows read from
         ' the .qxt file are compared against this value.
-        PathTable(0, 1) = sTempYear & sDescription & dMonth
+        PathTable(0, 1) = sTempYear & monthPart & dayText
         ' Before 21 January the work year is still last year. 15 January 2024 gives "2023" and 21
         ' January 2024 gives "2024".
-        If Val(sDescription) = 1 And Val(dMonth) < 21 Then
+        If Val(monthPart) = 1 And Val(dayText) < 21 Then
             sTempYear2 = Trim(Str(Val(sTempYear) - 1))
         Else
             sTempYear2 = Trim(sTempYear)
@@ -497,7 +489,7 @@ Partial Module ReportBuilder
             ' Checks whether last year's Million file is missing.
             sTextFile = PathTable(0, 0) & "LIFO " & sLastYear & " Million.txt"
             If FileOrDirectoryExists(sTextFile) = False Then
-                lYrAvg = 1
+                millionFileMissing = 1
             End If
             lUsed = 0
             sTextFile = PathTable(0, 0) & "LIFO .qxt"
@@ -511,46 +503,46 @@ Partial Module ReportBuilder
                     End If
                     If Val(Mid(sTempLine, 10, 4)) > 0 Then
                         lUsed = lUsed + 1
-                        sDescription = Trim(CStr(ParseNumber(Trim(Mid(sTempLine, 15, 3)))))
-                        If Len(sDescription) < 2 Then
-                            sDescription = StringTable.GetText(1771162482) & sDescription
+                        monthPart = Trim(CStr(ParseNumber(Trim(Mid(sTempLine, 15, 3)))))
+                        If Len(monthPart) < 2 Then
+                            monthPart = StringTable.GetText(1771162482) & monthPart
                         End If
                         ' CShort raises an error above 32767, which the error handler skips over.
                         ' Math.Abs turns a negative value into a positive one.
                         iNumber = CShort(ParseNumber(Trim(Mid(sTempLine, 18, 2))))
                         iNumber = Math.Abs(iNumber)
-                        dMonth = Trim(CStr(iNumber))
-                        If Len(dMonth) < 2 Then
-                            dMonth = StringTable.GetText(1771162482) & dMonth
+                        dayText = Trim(CStr(iNumber))
+                        If Len(dayText) < 2 Then
+                            dayText = StringTable.GetText(1771162482) & dayText
                         End If
                         sTempYear = Trim(Mid(sTempLine, 21, 4))
                         ' Built as year, then column text, then day. The first row dated after
-                        ' today ends the scan, so sFoundDate and sMonthName hold the last row on
+                        ' today ends the scan, so sFoundDate and rowYearText hold the last row on
                         ' or before today.
-                        sTempAmount = sTempYear & sDescription & dMonth
+                        sTempAmount = sTempYear & monthPart & dayText
                         If Val(sTempAmount) > Val(PathTable(0, 1)) Then
                             Exit Do
                         End If
-                        sDescription = UCase(Left(sTempLine, 3))
-                        sMonthName = Mid(sTempLine, 10, 4)
-                        For lLit = 1 To 12
-                            If InStr(1, UCase(MonthName(lLit)), sDescription) > 0 Then
-                                sDescription = Trim(Str(lLit))
-                                If lLit < 10 Then
-                                    sDescription = StringTable.GetText(1771162482) & sDescription
+                        monthPart = UCase(Left(sTempLine, 3))
+                        rowYearText = Mid(sTempLine, 10, 4)
+                        For calendarMonth = 1 To 12
+                            If InStr(1, UCase(MonthName(calendarMonth)), monthPart) > 0 Then
+                                monthPart = Trim(Str(calendarMonth))
+                                If calendarMonth < 10 Then
+                                    monthPart = StringTable.GetText(1771162482) & monthPart
                                 End If
                                 Exit For
                             End If
-                        Next lLit
-                        sFoundDate = sMonthName & sDescription
+                        Next calendarMonth
+                        sFoundDate = rowYearText & monthPart
                     End If
                 Loop Until EOF(FileHandle) = True
                 FileClose(FileHandle)
-                ' lYrAvg is nonzero when last year's Million file is missing, which forces a
+                ' millionFileMissing is nonzero when last year's Million file is missing, which forces a
                 ' million recalculation whatever the dates say.
-                If Val(sFoundDate) > Val(PathTable(2, 2)) Or lYrAvg Then
+                If Val(sFoundDate) > Val(PathTable(2, 2)) Or millionFileMissing Then
                     MillionPending = 1
-                    lMillionYear = CInt(Val(sMonthName))
+                    lMillionYear = CInt(Val(rowYearText))
                     VersionParts(1) = VersionParts(1) + 1
                 End If
                 ' VersionParts(1) counts how often a million recalculation has been flagged. From
@@ -567,7 +559,7 @@ Partial Module ReportBuilder
         If lCurrentYear <> 0 Then
             sTextFile = PathTable(0, 0) & "LIFO " & sLastYear & ".DAT"
             If FileOrDirectoryExists(sTextFile) = False Then
-                lNoData = 1
+                dataFileMissing = 1
             End If
             lUsed = 0
             sTextFile = PathTable(0, 0) & "LIFO .qxt"
@@ -581,41 +573,41 @@ Partial Module ReportBuilder
                     End If
                     If Val(Mid(sTempLine, 10, 4)) > 0 Then
                         lUsed = lUsed + 1
-                        sDescription = Trim(CStr(ParseNumber(Trim(Mid(sTempLine, 27, 3)))))
-                        If Len(sDescription) < 2 Then
-                            sDescription = StringTable.GetText(1771162482) & sDescription
+                        monthPart = Trim(CStr(ParseNumber(Trim(Mid(sTempLine, 27, 3)))))
+                        If Len(monthPart) < 2 Then
+                            monthPart = StringTable.GetText(1771162482) & monthPart
                         End If
                         iNumber = CShort(ParseNumber(Trim(Mid(sTempLine, 30, 2))))
                         iNumber = Math.Abs(iNumber)
-                        dMonth = Trim(CStr(iNumber))
-                        If Len(dMonth) < 2 Then
-                            dMonth = StringTable.GetText(1771162482) & dMonth
+                        dayText = Trim(CStr(iNumber))
+                        If Len(dayText) < 2 Then
+                            dayText = StringTable.GetText(1771162482) & dayText
                         End If
                         sTempYear = Trim(Mid(sTempLine, 33, 4))
-                        sTempAmount = sTempYear & sDescription & dMonth
+                        sTempAmount = sTempYear & monthPart & dayText
                         If Val(sTempAmount) > Val(PathTable(0, 1)) Then
                             Exit Do
                         End If
-                        sDescription = UCase(Left(sTempLine, 3))
-                        sMonthName = Mid(sTempLine, 10, 4)
-                        For lLit = 1 To 12
-                            If InStr(1, UCase(MonthName(lLit)), sDescription) > 0 Then
-                                sDescription = Trim(Str(lLit))
-                                If lLit < 10 Then
-                                    sDescription = StringTable.GetText(1771162482) & sDescription
+                        monthPart = UCase(Left(sTempLine, 3))
+                        rowYearText = Mid(sTempLine, 10, 4)
+                        For calendarMonth = 1 To 12
+                            If InStr(1, UCase(MonthName(calendarMonth)), monthPart) > 0 Then
+                                monthPart = Trim(Str(calendarMonth))
+                                If calendarMonth < 10 Then
+                                    monthPart = StringTable.GetText(1771162482) & monthPart
                                 End If
                                 Exit For
                             End If
-                        Next lLit
-                        sFoundDate = sMonthName & sDescription
+                        Next calendarMonth
+                        sFoundDate = rowYearText & monthPart
                     End If
                 Loop Until EOF(FileHandle) = True
                 FileClose(FileHandle)
-                ' lNoData is nonzero when last year's .DAT file is missing, which forces a data
+                ' dataFileMissing is nonzero when last year's .DAT file is missing, which forces a data
                 ' recalculation.
-                If Val(sFoundDate) > Val(PathTable(1, 2)) Or lNoData Then
+                If Val(sFoundDate) > Val(PathTable(1, 2)) Or dataFileMissing Then
                     DataPending = 1
-                    lIYear = CInt(Val(sMonthName))
+                    lIYear = CInt(Val(rowYearText))
                     VersionParts(0) = VersionParts(0) + 1
                 End If
                 ' If that message sets DialogShown to 1, the routine ends before any file names

@@ -61,33 +61,33 @@ Partial Public Module ReportBuilder
     End Sub
 
     Sub StripMarkerCharacters(ByRef ze As String)
-        Dim stu, s As Integer
-        stu = 1
+        Dim passCount, markerPosition As Integer
+        passCount = 1
         ' EACH PASS REPLACES AT MOST ONE MARKER, THE LAST ONE CHECKED THAT IS FOUND. TEN PASSES
         ' ALWAYS RUN, SO AT MOST TEN ARE REPLACED.
         Do
-            s = 0
+            markerPosition = 0
             If InStr(1, ze, StringTable.drh(1771146887), CompareMethod.Binary) > 0 Then
-                s = InStr(1, ze, StringTable.drh(1771146887), CompareMethod.Binary)
+                markerPosition = InStr(1, ze, StringTable.drh(1771146887), CompareMethod.Binary)
             End If
             If InStr(1, ze, StringTable.drh(1771174617), CompareMethod.Binary) > 0 Then
-                s = InStr(1, ze, StringTable.drh(1771174617), CompareMethod.Binary)
+                markerPosition = InStr(1, ze, StringTable.drh(1771174617), CompareMethod.Binary)
             End If
             If InStr(1, ze, StringTable.drh(1771146911), CompareMethod.Binary) > 0 Then
-                s = InStr(1, ze, StringTable.drh(1771146911), CompareMethod.Binary)
+                markerPosition = InStr(1, ze, StringTable.drh(1771146911), CompareMethod.Binary)
             End If
             If InStr(1, ze, StringTable.drh(1771146903), CompareMethod.Binary) > 0 Then
-                s = InStr(1, ze, StringTable.drh(1771146903), CompareMethod.Binary)
+                markerPosition = InStr(1, ze, StringTable.drh(1771146903), CompareMethod.Binary)
             End If
             If InStr(1, ze, StringTable.drh(1771146991), CompareMethod.Binary) > 0 Then
-                s = InStr(1, ze, StringTable.drh(1771146991), CompareMethod.Binary)
+                markerPosition = InStr(1, ze, StringTable.drh(1771146991), CompareMethod.Binary)
             End If
-            If s > 0 Then
-                Mid(ze, s, 1) = StringTable.drh(1771173413)
+            If markerPosition > 0 Then
+                Mid(ze, markerPosition, 1) = StringTable.drh(1771173413)
                 ze = Trim(ze)
             End If
-            stu = stu + 1
-        Loop Until stu > 10
+            passCount = passCount + 1
+        Loop Until passCount > 10
     End Sub
 
 End Module

@@ -948,27 +948,25 @@ L0:
                 Exit Sub
             End If
             ' Only files directly in BasePath are listed, not those in subfolders.
-            Dim difile As String() = Directory.GetFiles(BasePath, "*.*")
+            Dim folderFiles As String() = Directory.GetFiles(BasePath, "*.*")
             Dim i = 0
             ' For an empty folder UBound returns -1, so the loop body never runs.
-            Dim limit As Integer = UBound(difile)
+            Dim limit As Integer = UBound(folderFiles)
             Do While i <= limit
-                Dim bodate = Convert.ToDateTime(CStr(File.GetLastWriteTime(difile(i))))
-                Dim biyr As Integer = bodate.Year
-                Dim bomo As Integer = bodate.Month
-                Dim bofile As String = String.Concat(BasePath, "*.*")
+                Dim lastWriteTime = Convert.ToDateTime(CStr(File.GetLastWriteTime(folderFiles(i))))
+                Dim lastWriteYear As Integer = lastWriteTime.Year
                 ' Any file whose path contains the current FileName is kept, whatever its age.
-                If InStr(difile(i), FileName) > 0 Then
+                If InStr(folderFiles(i), FileName) > 0 Then
                     PurgeStatus = 1  'don't delete the file just opened.
                 Else
-                    If biyr < (Now.Year - 2) Then
+                    If lastWriteYear < (Now.Year - 2) Then
                         ' PurgeStatus is set to "1" for every old file found, including those too
                         ' long to delete.
                         PurgeStatus = 1
                         ' Only full paths shorter than 40 characters are deleted. Longer paths are
                         ' never removed by this routine.
-                        If Len(difile(i)) < 40 Then
-                            Kill(difile(i))
+                        If Len(folderFiles(i)) < 40 Then
+                            Kill(folderFiles(i))
                         End If
                     End If
                 End If
