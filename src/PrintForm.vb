@@ -55,14 +55,14 @@ Partial Public NotInheritable Class PrintForm
     Private Sub RunButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles RunButton.Click
 
         Dim s As String = String.Empty
-        Dim intSaveTransType As Integer
+        Dim savedReportKind As Integer
 
         On Error GoTo Err_Handler
 
         ReportBuilder.TaskNumber = 1
         ' The caller's ReportKind is kept here and put back near the end, so SecondaryToggle
         ' affects only this run.
-        intSaveTransType = ReportBuilder.ReportKind
+        savedReportKind = ReportBuilder.ReportKind
         If SecondaryToggle.CheckState = System.Windows.Forms.CheckState.Checked Then
             ReportBuilder.ReportKind = 1
         Else
@@ -373,7 +373,7 @@ Partial Public NotInheritable Class PrintForm
         ' Persist only after every choice field above has been set.
         ReportBuilder.WriteReport()
 
-        ReportBuilder.ReportKind = intSaveTransType
+        ReportBuilder.ReportKind = savedReportKind
         ReportBuilder.TaskNumber = 0
 
         ' Show the main form maximized again once the run has finished.

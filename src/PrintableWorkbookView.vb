@@ -130,8 +130,8 @@ Public NotInheritable Class PrintableWorkbookView
 	Public Function IsPrintReady() As Boolean
 		Return printReady
 	End Function
-	Public Sub SetPrintReady(ByVal Dis As Boolean)
-		printReady = Dis
+	Public Sub SetPrintReady(ByVal ready As Boolean)
+		printReady = ready
 	End Sub
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Property ShowHeadings() As Boolean
 		Get
@@ -548,11 +548,11 @@ Public NotInheritable Class PrintableWorkbookView
 		End If
 	End Sub
 	Public Function IsUnderlined() As Boolean
-		Dim uString As Boolean
+		Dim underlined As Boolean
 		If SelectedRange Is Nothing = False Then
-			uString = CType((SelectedRange.Font.Underline <> 0), Boolean)
+			underlined = (SelectedRange.Font.Underline <> 0)
 		End If
-		Return uString
+		Return underlined
 	End Function
 	Public Sub UnsupportedScale(ByVal val As Double)
 	End Sub
@@ -709,9 +709,9 @@ Public NotInheritable Class PrintableWorkbookView
 	''' Only the column matters, because the whole column is set.
 	''' </summary>
 	Public Sub SetColumnWidth(ByVal selCol As Integer, ByVal Cwidth As Integer)
-		Dim GMWidth As Integer
-		GMWidth = Cwidth / 221
-		CurrentSheet.Cells(1, selCol - 1).EntireColumn.ColumnWidth = GMWidth
+		Dim sheetColumnWidth As Integer
+		sheetColumnWidth = Cwidth / 221
+		CurrentSheet.Cells(1, selCol - 1).EntireColumn.ColumnWidth = sheetColumnWidth
 	End Sub
 	''' <summary>
 	''' This returns the sheet's own column width, not the scaled value SetColumnWidth takes. After
@@ -770,13 +770,13 @@ Public NotInheritable Class PrintableWorkbookView
 		CurrentSheet.Range(selRow, selCol, selRow, selCol).Activate()
 	End Sub
 	''' <summary>
-	''' Wrapping comes from verticalAlignment, and vertical alignment comes from hz. vt is not read.
+	''' Wrapping comes from wrap, and vertical alignment comes from vertical. indent is not read.
 	''' </summary>
-	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub ApplyAlignment(ByVal horizontalAlignment As SpreadsheetGear.HAlign, ByVal verticalAlignment As Boolean, ByVal hz As SpreadsheetGear.VAlign, ByVal vt As Integer)
+	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub ApplyAlignment(ByVal horizontalAlignment As SpreadsheetGear.HAlign, ByVal wrap As Boolean, ByVal vertical As SpreadsheetGear.VAlign, ByVal indent As Integer)
 
 		SelectedRange.HorizontalAlignment = horizontalAlignment
-		SelectedRange.VerticalAlignment = hz
-		SelectedRange.WrapText = verticalAlignment
+		SelectedRange.VerticalAlignment = vertical
+		SelectedRange.WrapText = wrap
 	End Sub
 	Public Sub ApplyBorders(ByVal cr As Integer, ByVal cc As Integer, ByVal er As Integer, ByVal ec As Integer, ByVal sm As Integer, ByVal lg As Integer, ByVal sm_c As System.Drawing.Color, ByVal lg_c As System.Drawing.Color, ByVal ln_c As System.Drawing.Color, ByVal sm_t As System.Drawing.Color, ByVal lg_t As System.Drawing.Color)
 		CurrentSheet.Cells(7, 0, 10, 8).Borders.LineStyle = SpreadsheetGear.LineStyle.Double
@@ -784,11 +784,11 @@ Public NotInheritable Class PrintableWorkbookView
 		CurrentSheet.Cells(7, 0, 10, 8).Borders.Color = SpreadsheetGear.Colors.DarkSlateGray
 	End Sub
 	''' <summary>
-	''' r1 and c1 are the first and last 1-based columns. c2 is the width, scaled as in
-	''' SetColumnWidth, so 3315 gives 15.
+	''' fromColumn and toColumn are the first and last 1-based columns. scaledWidth is the width,
+	''' scaled as in SetColumnWidth, so 3315 gives 15.
 	''' </summary>
-	Public Sub SetColumnWidthPixels(ByVal r1 As Integer, ByVal c1 As Integer, ByVal c2 As Integer, ByVal lock As Boolean)
-		CurrentSheet.Cells(1, r1 - 1, 1, c1 - 1).EntireColumn.ColumnWidth = CInt(c2 / 221)
+	Public Sub SetColumnWidthPixels(ByVal fromColumn As Integer, ByVal toColumn As Integer, ByVal scaledWidth As Integer, ByVal lock As Boolean)
+		CurrentSheet.Cells(1, fromColumn - 1, 1, toColumn - 1).EntireColumn.ColumnWidth = CInt(scaledWidth / 221)
 	End Sub
 	''' <summary>
 	''' This fits the widths of columns LeftCol to RightCol. CloseGap is not read.
@@ -805,17 +805,17 @@ Public NotInheritable Class PrintableWorkbookView
 		printables.Add(SelectedRange)
 	End Sub
 	''' <summary>
-	''' VFPC sets the page count tall and HFPC sets the count wide. Both are written whether or not
-	''' FitToPage is set. MarginPixels is not read.
+	''' pagesTall sets the page count tall and pagesWide sets the count wide. Both are written
+	''' whether or not FitToPage is set. MarginPixels is not read.
 	''' </summary>
-	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub SetFitToPages(ByVal MarginPixels As Integer, ByVal FitToPage As Boolean, ByVal VFPC As Integer, ByVal HFPC As Integer)
+	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub SetFitToPages(ByVal MarginPixels As Integer, ByVal FitToPage As Boolean, ByVal pagesTall As Integer, ByVal pagesWide As Integer)
 		If FitToPage Then
 			CurrentPageSetup.FitToPages = True
 		Else
 			CurrentPageSetup.FitToPages = False
 		End If
-		CurrentPageSetup.FitToPagesTall = VFPC
-		CurrentPageSetup.FitToPagesWide = HFPC
+		CurrentPageSetup.FitToPagesTall = pagesTall
+		CurrentPageSetup.FitToPagesWide = pagesWide
 	End Sub
 	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub ResetPrintSetup()
 	End Sub
@@ -836,8 +836,8 @@ Public NotInheritable Class PrintableWorkbookView
 	''' The arguments go to GetRange in its order: start row, start column, end row, end column. All
 	''' are 1-based, and -1 opens an end.
 	''' </summary>
-	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub SelectRange(ByVal ACCUMTOPROW As Integer, ByVal TopRow As Integer, ByVal Col1 As Integer, ByVal Col2 As Integer)
-		SelectedRange = GetRange(ACCUMTOPROW, TopRow, Col1, Col2)
+	<System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> Public Sub SelectRange(ByVal startRow As Integer, ByVal startColumn As Integer, ByVal endRow As Integer, ByVal endColumn As Integer)
+		SelectedRange = GetRange(startRow, startColumn, endRow, endColumn)
 	End Sub
 	Public Sub NoOpSelection()
 	End Sub
@@ -885,9 +885,7 @@ Public NotInheritable Class PrintableWorkbookView
 	''' The index is zero-based, so the first sheet gives 0.
 	''' </summary>
 	Public Function GetSheetIndex() As Integer
-		Dim ret As Integer
-		ret = CurrentSheet.Index
-		Return ret
+		Return CurrentSheet.Index
 	End Function
 	Public Sub NoOpLargeSetting(ByVal PIVOT_XF As Integer, ByVal PIVOT_FONT As Integer, ByVal PIVOTCELLCOUNT As Integer, ByVal PrVTr As Integer, ByVal PrVTc As Integer, ByVal PivotInfoC As Integer, ByVal PIVOTCACHE As Integer, ByVal DCONCOUNT As Integer, ByVal XctCache As Integer, ByVal XCT As Integer, ByVal CrErr As Integer)
 	End Sub

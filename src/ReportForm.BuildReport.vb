@@ -548,7 +548,7 @@ L1:
 				Next
 				' row and col hold their values after the loops: one past the last summary row,
 				' and 11.
-				WriteReportSheet(totalRowIndex, row, col, showCalc, resetFlagPlaceholder(0), 0)
+				WriteReportSheet(totalRowIndex, row, col, showCalc, returnedInputRows(0), 0)
 			End If
 		End If
 L10:

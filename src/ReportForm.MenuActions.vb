@@ -170,25 +170,25 @@ L0:
             End If
         End If
 
-        Dim iRowFirstPostColumnA As Integer
+        Dim markerRow As Integer
         ' Scans rows 8 through 25 of column 2 for the marker text. When no row matches, the loop
         ' leaves the counter at 26, which the Figure20 = 2 branch maps back to row 8.
-        For iRowFirstPostColumnA = 8 To 25
-            If InStr(1, WorkbookView.GetCellValueText(iRowFirstPostColumnA, 2), StringTable.drh(1771302380), CompareMethod.Binary) > 0 Then Exit For
-        Next iRowFirstPostColumnA
+        For markerRow = 8 To 25
+            If InStr(1, WorkbookView.GetCellValueText(markerRow, 2), StringTable.drh(1771302380), CompareMethod.Binary) > 0 Then Exit For
+        Next markerRow
 
         If ReportBuilder.Figure20 = 2 Then
-            If iRowFirstPostColumnA = 26 Then
-                iRowFirstPostColumnA = 8
+            If markerRow = 26 Then
+                markerRow = 8
             End If
 
-            ReportBuilder.Figure9 = WorkbookView(iRowFirstPostColumnA, 6)
+            ReportBuilder.Figure9 = WorkbookView(markerRow, 6)
             ' CDbl raises an error on text it cannot parse, and this sub has no error handler, so
             ' these cells must hold numeric text.
-            ReportBuilder.Figure7 = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 3))
-            ReportBuilder.Figure19 = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 7))
-            ReportBuilder.Figure10 = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 8))
-            ReportBuilder.Figure12 = CDbl(WorkbookView.GetCellValueText(iRowFirstPostColumnA, 9))
+            ReportBuilder.Figure7 = CDbl(WorkbookView.GetCellValueText(markerRow, 3))
+            ReportBuilder.Figure19 = CDbl(WorkbookView.GetCellValueText(markerRow, 7))
+            ReportBuilder.Figure10 = CDbl(WorkbookView.GetCellValueText(markerRow, 8))
+            ReportBuilder.Figure12 = CDbl(WorkbookView.GetCellValueText(markerRow, 9))
             ' A zero in column 8 sets btr to 1; otherwise btr keeps its earlier value.
             If ReportBuilder.Figure10 = 0 Then ReportBuilder.btr = 1
             ReportBuilder.Counter47 = 1
@@ -202,11 +202,11 @@ L0:
 
     Public Sub RefreshReport(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Dim uIzdName As String
-        uIzdName = String.Empty
+        Dim savedFileName As String
+        savedFileName = String.Empty
         ' FileName is kept before ProcessBlocks runs and is put back afterwards only when it was
         ' non-empty.
-        uIzdName = ReportBuilder.FileName
+        savedFileName = ReportBuilder.FileName
 
         PrintLine(ReportBuilder.LogFileNumber, StringTable.drh(1771302164) & ReportBuilder.ReportName & StringTable.drh(1771172467) &
                   ReportBuilder.MachineName & StringTable.drh(1771172768) & ReportBuilder.RawInput & StringTable.drh(1771166221) & Now, "")
@@ -254,14 +254,14 @@ L0:
         ' For month 12, when the period text holds the marker and does not start with the given
         ' prefix, the year is one less than the one at the end of the text.
         If ReportBuilder.Flags(10) = 12 AndAlso InStr(sCalcPeriod, StringTable.drh(1771173437), CompareMethod.Binary) <> 0 Then
-            Dim iPosMinusY As Short
-            iPosMinusY = InStr(sCalcPeriod, StringTable.drh(1771173437), CompareMethod.Binary)
+            Dim separatorPos As Short
+            separatorPos = InStr(sCalcPeriod, StringTable.drh(1771173437), CompareMethod.Binary)
             If Strings.Left(sCalcPeriod, 2) <> StringTable.drh(1771152618) Then iCurCalcYear = iCurCalcYear - 1
         End If
 
         Calculator.dxc().__nb5523ace4cd781bfc9ccb656.Text = StringTable.drh(1771060028) & ReportBuilder.Flags(10) & StringTable.drh(1771173437) & iCurCalcYear & StringTable.drh(1771059977)
-        If Len(uIzdName) Then
-            ReportBuilder.FileName = uIzdName
+        If Len(savedFileName) Then
+            ReportBuilder.FileName = savedFileName
         End If
 
     End Sub
@@ -517,16 +517,15 @@ L4:
         Dim printables As New List(Of IPrintable)()
         ' CType raises an error when the active sheet is not a worksheet, and PrintActiveSheet's
         ' Catch shows that message.
-        Dim ipbs As IWorksheet = CType(workbook.ActiveSheet, IWorksheet)
-        printables.Add(ipbs)
+        Dim sheet As IWorksheet = CType(workbook.ActiveSheet, IWorksheet)
+        printables.Add(sheet)
         Return New WorkbookPrintDocument(printables)
     End Function
 
     Private Function GetWorkbookDocumentAllSheets(ByVal workbook As IWorkbook) As WorkbookPrintDocument
         Dim printables As New List(Of IPrintable)()
         ' The whole workbook is one printable, so all sheets go out as one print job.
-        Dim ipbs As IPrintable = workbook
-        printables.Add(ipbs)
+        printables.Add(workbook)
         Return New WorkbookPrintDocument(printables)
     End Function
 

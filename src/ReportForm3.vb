@@ -164,10 +164,10 @@ ErrHand:
     ''' cell's own column: column 3 gives 4, and index 3 is deleted.
     ''' </summary>
     Private Sub btnТруБуфер_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-        Dim clickCount As Long
-        clickCount = WorkbookView1.ActiveCell.Column + 1
+        Dim columnNumber As Long
+        columnNumber = WorkbookView1.ActiveCell.Column + 1
 
-        WorkbookView1.ActiveWorksheet.Cells(0, clickCount - 1, 0, clickCount - 1).EntireColumn.Delete()
+        WorkbookView1.ActiveWorksheet.Cells(0, columnNumber - 1, 0, columnNumber - 1).EntireColumn.Delete()
 
     End Sub
 
@@ -175,10 +175,10 @@ ErrHand:
     ''' The same offset applies to rows, so the active cell's own row is deleted.
     ''' </summary>
     Private Sub btnСтрОГ1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-        Dim clickCount As Long
-        clickCount = WorkbookView1.ActiveCell.Row + 1
+        Dim rowNumber As Long
+        rowNumber = WorkbookView1.ActiveCell.Row + 1
 
-        WorkbookView1.ActiveWorksheet.Cells(clickCount - 1, 0, clickCount - 1, 0).EntireRow.Delete()
+        WorkbookView1.ActiveWorksheet.Cells(rowNumber - 1, 0, rowNumber - 1, 0).EntireRow.Delete()
 
     End Sub
 
@@ -308,7 +308,7 @@ ErrHand:
         saveDialog.Filter = StringTable.GetString(1771124008)
         If saveDialog.ShowDialog() = DialogResult.OK Then
             ' This saves the backupView workbook, not WorkbookView1.
-            backupView.ActiveWorkbook.SaveAs(saveDialog.FileName, CType(2, SpreadsheetGear.FileFormat))
+            backupView.ActiveWorkbook.SaveAs(saveDialog.FileName, SpreadsheetGear.FileFormat.OpenXMLWorkbook)
         End If
     End Sub
 

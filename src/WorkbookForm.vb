@@ -137,9 +137,9 @@ ErrorHandler:
 
     Public Sub SaveWorkbook(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click
         On Error GoTo ErrorHandler
-        Dim InternetFile As String
+        Dim startDirectory As String
 
-        InternetFile = CurDir()
+        startDirectory = CurDir()
         ' PrintFlag stays 1 until Finish resets it. DoEvents lets pending messages run before the
         ' sheet loop.
         ReportBuilder.PrintFlag = 1
@@ -367,8 +367,7 @@ ErrorHandler:
     ''' </summary>
     Private Function GetWorkbookPrintDocument(ByVal workbook As IWorkbook) As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument
         Dim printables As List(Of IPrintable) = New List(Of IPrintable)()
-        Dim activeSheet As IWorkbook = workbook
-        printables.Add(activeSheet)
+        printables.Add(workbook)
 
         Return New SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument(printables)
     End Function

@@ -79,8 +79,8 @@ Partial Public NotInheritable Class WorkbookForm2
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportButton.Click
 
-        Dim idx As Integer = 0
-        Dim LIFOOpenWorksheet As String = String.Empty
+        Dim priorFileExists As Integer = 0
+        Dim savedWorkbookPath As String = String.Empty
         Dim GrandTotal As Double = 0
         Dim idxC As Integer = 0
         Dim idxR As Integer = 0
@@ -106,12 +106,12 @@ Partial Public NotInheritable Class WorkbookForm2
             End If
         End If
 
-        LIFOOpenWorksheet = ReportBuilder.BasePath & StringTable.drh(1771174314)
+        savedWorkbookPath = ReportBuilder.BasePath & StringTable.drh(1771174314)
 
         ' The previous saved workbook is copied aside before it is overwritten, so the last save
         ' survives as a copy.
-        If ReportBuilder.FileOrDirectoryExists(LIFOOpenWorksheet) Then
-            FileCopy(LIFOOpenWorksheet, ReportBuilder.BasePath & StringTable.drh(1771100306))
+        If ReportBuilder.FileOrDirectoryExists(savedWorkbookPath) Then
+            FileCopy(savedWorkbookPath, ReportBuilder.BasePath & StringTable.drh(1771100306))
         End If
 
         Dim sheets As IWorksheets = SheetView.ActiveWorkbook.Worksheets
@@ -125,17 +125,17 @@ Partial Public NotInheritable Class WorkbookForm2
         SheetView.SelectRange(1, 1, sheets(0).UsedRange.RowCount(), sheets(0).UsedRange.ColumnCount())
         SheetView.SetFontName("Arial")
         SheetView.SetFontSize(12)
-        SheetView.SaveWorkbookAs(LIFOOpenWorksheet, ReportBuilder.ceg)
+        SheetView.SaveWorkbookAs(savedWorkbookPath, ReportBuilder.ceg)
 
         Dim oldstring As String = ReportBuilder.brf & StringTable.drh(1771100413)
 
         If ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.drh(1771174335)) Or ReportBuilder.FileOrDirectoryExists(ReportBuilder.BasePath & StringTable.drh(1771174287)) Then
-            idx = 1
+            priorFileExists = 1
         End If
 
         ' The six main-screen controls are shown only when the workbook was saved and at least one
         ' of the two files checked above exists.
-        If ReportBuilder.FileOrDirectoryExists(LIFOOpenWorksheet) And idx = 1 Then
+        If ReportBuilder.FileOrDirectoryExists(savedWorkbookPath) And priorFileExists = 1 Then
             MainForm4.GetInstance().ReportButton1.Visible = True
             MainForm4.GetInstance().ReportButton2.Visible = True
             MainForm4.GetInstance().ReportButton3.Visible = True
@@ -170,83 +170,82 @@ ErrorHandler:
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FormatButton.Click
-        Dim Row, Col, UsedRows As Integer
-        Dim LasRow As Integer = 0
-        Dim Idx As Integer
-        Dim UsedCols As Integer = 0
-        Dim UsedSheet As Integer
-        Dim LasTime As Integer = 0
-        Dim DateRow As Integer = 0
+        Dim Row, Col, printColumns As Integer
+        Dim lastDataRow As Integer = 0
+        Dim itemIndex As Integer
+        Dim printRows As Integer = 0
+        Dim nonBlankItems As Integer
+        Dim lastHeaderColumn As Integer = 0
+        Dim dateRowOffset As Integer = 0
         Dim ErrNum As Integer
         Dim ErrFlag As Boolean
         Dim ps As IPageSetup
 
         Row = 0
-        UsedRows = 0
+        printColumns = 0
         Col = 0
-        Idx = 0
-        UsedSheet = 0
+        itemIndex = 0
+        nonBlankItems = 0
 
         On Error GoTo ErrorHandler
-        UsedSheet = 0
-        For Idx = 1 To ReportBuilder.ItemCount
-            If Len(Trim(ReportBuilder.ItemTexts(Idx))) > 0 Then
-                UsedSheet = UsedSheet + 1
+        nonBlankItems = 0
+        For itemIndex = 1 To ReportBuilder.ItemCount
+            If Len(Trim(ReportBuilder.ItemTexts(itemIndex))) > 0 Then
+                nonBlankItems = nonBlankItems + 1
             End If
         Next
 
         ' A DATE caption in row 3, column 1 moves the header rows scanned below down by one.
         If InStr(1, UCase(SheetView.GetCellValueText(3, 1)), "DATE") > 0 Then
-            DateRow = 1
+            dateRowOffset = 1
         End If
 
-        ' Despite its name, UsedRows holds the number of columns to print and UsedCols the number
-        ' of rows.
+        ' printColumns holds the number of columns to print and printRows the number of rows.
         If ReportBuilder.Category = 2 Then
-            UsedRows = 1 + UsedSheet
+            printColumns = 1 + nonBlankItems
         Else
             If SheetView.ColumnLimit < 10 Then
-                UsedRows = SheetView.ColumnLimit
+                printColumns = SheetView.ColumnLimit
             Else
-                UsedRows = 6
+                printColumns = 6
             End If
 
-            ' The row of the last pass that found text sets LasTime, so row 4 overrides row 3.
-            ' LasTime is used only when it is past column 6.
-            If UsedRows = 6 Then
-                For Row = (3 + DateRow) To (4 + DateRow)
+            ' The row of the last pass that found text sets lastHeaderColumn, so row 4 overrides
+            ' row 3. lastHeaderColumn is used only when it is past column 6.
+            If printColumns = 6 Then
+                For Row = (3 + dateRowOffset) To (4 + dateRowOffset)
                     For Col = SheetView.ColumnLimit To 2 Step -1
 
                         If Len(Trim(SheetView.GetCellValueText(Row, Col))) <> 0 Then
-                            LasTime = Col
+                            lastHeaderColumn = Col
                             Exit For
                         End If
                     Next Col
                 Next Row
 
-                If LasTime > 6 Then
-                    UsedRows = LasTime
+                If lastHeaderColumn > 6 Then
+                    printColumns = lastHeaderColumn
                 End If
             End If
         End If
 
-        If UsedRows < 5 Then UsedRows = 5
+        If printColumns < 5 Then printColumns = 5
         ' The row limit is the input-line count plus four header rows, capped at the sheet's
         ' RowLimit.
-        UsedCols = UBound(ReportBuilder.InputLines) + 4
-        If UsedCols > SheetView.RowLimit Then
-            UsedCols = SheetView.RowLimit
+        printRows = UBound(ReportBuilder.InputLines) + 4
+        If printRows > SheetView.RowLimit Then
+            printRows = SheetView.RowLimit
         End If
 
-        ' Each column is scanned upward to row 5 for its lowest positive value. LasRow keeps the
-        ' greatest such row across columns, and zero or negative values are ignored.
-        For Col = 2 To UsedRows
-            For Row = UsedCols To 5 Step -1
+        ' Each column is scanned upward to row 5 for its lowest positive value. lastDataRow keeps
+        ' the greatest such row across columns, and zero or negative values are ignored.
+        For Col = 2 To printColumns
+            For Row = printRows To 5 Step -1
                 If SheetView(Row, Col) > 0 Then
-                    If Row <= LasRow Then
+                    If Row <= lastDataRow Then
                         Exit For
                     Else
-                        LasRow = Row
+                        lastDataRow = Row
                         Exit For
                     End If
                 End If
@@ -255,9 +254,9 @@ ErrorHandler:
 
         ' Two rows of margin are kept below the last data row. If no positive value was found (2
         ' is under 5), the whole RowLimit is printed.
-        LasRow = LasRow + 2
-        If LasRow < 5 Then
-            LasRow = SheetView.RowLimit
+        lastDataRow = lastDataRow + 2
+        If lastDataRow < 5 Then
+            lastDataRow = SheetView.RowLimit
         End If
 
         SheetView.FitToWidth(False)
@@ -277,13 +276,13 @@ ErrorHandler:
 
         ' The page turns landscape only when there are more than 15 columns and more columns than
         ' CurrentIndex.
-        If UsedRows > 15 And UsedRows > ReportBuilder.CurrentIndex Then
+        If printColumns > 15 And printColumns > ReportBuilder.CurrentIndex Then
             SheetView.LandscapeOrientation = True
         Else
             SheetView.LandscapeOrientation = False
         End If
 
-        SheetView.SelectRange(1, 1, LasRow, UsedRows)
+        SheetView.SelectRange(1, 1, lastDataRow, printColumns)
         SheetView.AddPrintable()
         SheetView.SetFitToPages(400, True, 1, 1)
         ' Returns the cursor to the current item's row, in column 2.
@@ -320,18 +319,18 @@ ErrorHandler:
     End Sub
 
     Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteColumnMenuItem.Click
-        Dim iAns As Long
+        Dim columnNumber As Long
         ' Adding 1 and then subtracting 1 leaves the active cell's own zero-based column, so the
         ' whole column under the cursor is deleted.
-        iAns = SheetView.ActiveCell.Column + 1
-        SheetView.ActiveWorksheet.Cells(0, CInt(iAns - 1), 0, CInt(iAns - 1)).EntireColumn.Delete()
+        columnNumber = SheetView.ActiveCell.Column + 1
+        SheetView.ActiveWorksheet.Cells(0, CInt(columnNumber - 1), 0, CInt(columnNumber - 1)).EntireColumn.Delete()
     End Sub
 
     Private Sub DeleteRowToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteRowMenuItem.Click
-        Dim iAns As Long
+        Dim rowNumber As Long
         ' Likewise, the whole row under the cursor is deleted.
-        iAns = SheetView.ActiveCell.Row + 1
-        SheetView.ActiveWorksheet.Cells(CInt(iAns - 1), 0, CInt(iAns - 1), 0).EntireRow.Delete()
+        rowNumber = SheetView.ActiveCell.Row + 1
+        SheetView.ActiveWorksheet.Cells(CInt(rowNumber - 1), 0, CInt(rowNumber - 1), 0).EntireRow.Delete()
     End Sub
 
     Private Sub RunToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RunMenuItem.Click
@@ -342,19 +341,19 @@ ErrorHandler:
     Private Sub WorkbookForm2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim Row, Col As Integer
-        ' This is never changed after this point, so every "+ NoPickTimes" offset below is zero.
-        Dim NoPickTimes As Integer = 0
-        Dim LasResult As Integer = 0
-        Dim idx As Integer
-        Dim PartRow As Integer = 0
-        Dim UsedCols As Integer = 0
-        Dim UsedSheet As Integer = 0
+        ' This is never changed after this point, so every "+ rowOffset" offset below is zero.
+        Dim rowOffset As Integer = 0
+        Dim itemColumn As Integer = 0
+        Dim lineIndex As Integer
+        Dim worksheetNumber As Integer = 0
+        Dim lastHeaderColumn As Integer = 0
+        Dim nonBlankItems As Integer = 0
         Dim sheets As IWorksheets
-        Dim LasAddresses As String
-        Dim LIFOOpenWorksheet As String = String.Empty
-        Dim A1 As Long
+        Dim hiddenColumns As String
+        Dim savedWorkbookPath As String = String.Empty
+        Dim usedColumnCount As Long
 
-        idx = 0
+        lineIndex = 0
         Col = 0
         Row = 0
 
@@ -368,16 +367,16 @@ ErrorHandler:
         sizer.RecordControlLayout(Me)
         MdiParent.Text = StringTable.drh(1771100381)
         GetInstance().Text = ""
-        LIFOOpenWorksheet = ReportBuilder.BasePath & StringTable.drh(1771174314)
+        savedWorkbookPath = ReportBuilder.BasePath & StringTable.drh(1771174314)
 
-        If ReportBuilder.FileOrDirectoryExists(LIFOOpenWorksheet) Then
-            SheetView.OpenWorkbook(LIFOOpenWorksheet, ReportBuilder.Counter109)
+        If ReportBuilder.FileOrDirectoryExists(savedWorkbookPath) Then
+            SheetView.OpenWorkbook(savedWorkbookPath, ReportBuilder.Counter109)
         Else
             ' Used only when no saved workbook exists. Column 2 is seeded with each positive
             ' multiplier, four rows below its index, so Multipliers(1) lands in row 5.
             For Row = LBound(ReportBuilder.Multipliers) To UBound(ReportBuilder.Multipliers)
                 If ReportBuilder.Multipliers(Row) > 0 Then
-                    SheetView(Row + 4 + NoPickTimes, 2) = CDbl(ReportBuilder.Multipliers(Row))
+                    SheetView(Row + 4 + rowOffset, 2) = CDbl(ReportBuilder.Multipliers(Row))
                 End If
             Next Row
         End If
@@ -394,13 +393,13 @@ ErrorHandler:
 
         For ConfigFileLoader.Index = 1 To ReportBuilder.ItemCount
             If Len(Trim(ReportBuilder.ItemTexts(ConfigFileLoader.Index))) <> 0 Then
-                UsedSheet = UsedSheet + 1
+                nonBlankItems = nonBlankItems + 1
             End If
         Next
 
         ' Four header rows plus one row per input line. For example, an upper bound of 30 gives
         ' 34.
-        SheetView.RowLimit(UBound(ReportBuilder.InputLines) + 4 + NoPickTimes)
+        SheetView.RowLimit(UBound(ReportBuilder.InputLines) + 4 + rowOffset)
 
         ' Category 2 is widened to 101 columns so the header scan below can reach every saved
         ' worksheet column. It is narrowed again further down.
@@ -410,7 +409,7 @@ ErrorHandler:
             SheetView.ColumnLimit = 5
         End If
 
-        SheetView.FrozenRows = 4 + NoPickTimes
+        SheetView.FrozenRows = 4 + rowOffset
         SheetView.ShowWorkbookTabs(0)
         SheetView.HeadingsVisible = True
         SheetView.ShowHeadings = True
@@ -423,9 +422,9 @@ ErrorHandler:
         Next
         SheetView.GetCellText(1, 2800)
 
-        For idx = 1 To UBound(ReportBuilder.InputLines)
-            Row = idx + 4 + NoPickTimes
-            SheetView.SetCellText(Row, 1, ReportBuilder.InputLines(idx))
+        For lineIndex = 1 To UBound(ReportBuilder.InputLines)
+            Row = lineIndex + 4 + rowOffset
+            SheetView.SetCellText(Row, 1, ReportBuilder.InputLines(lineIndex))
         Next
 
         ' Category 1 clears everything from column 3 rightward and keeps only column 2, captioned
@@ -433,7 +432,7 @@ ErrorHandler:
         If ReportBuilder.Category = 1 Then
 
             For Col = 3 To SheetView.ColumnLimit
-                For Row = 3 + NoPickTimes To SheetView.RowLimit
+                For Row = 3 + rowOffset To SheetView.RowLimit
 
                     If Len(Trim(SheetView.GetCellValueText(Row, Col))) <> 0 Then
                         SheetView.SetCellText(Row, Col, "")
@@ -460,8 +459,8 @@ ErrorHandler:
 
         If ReportBuilder.Category = 2 Then
             For Col = SheetView.ColumnLimit To 2 Step -1
-                If Len(Trim(SheetView.GetCellValueText(4 + NoPickTimes, Col))) <> 0 Then
-                    UsedCols = Col
+                If Len(Trim(SheetView.GetCellValueText(4 + rowOffset, Col))) <> 0 Then
+                    lastHeaderColumn = Col
                     Exit For
                 End If
             Next Col
@@ -469,36 +468,36 @@ ErrorHandler:
             ' an error, which ends the load through the handler below.
             ReDim ReportBuilder.RateMatrix(150, 100)
 
-            If UsedCols > 0 Then
-                For Col = 2 To UsedCols
+            If lastHeaderColumn > 0 Then
+                For Col = 2 To lastHeaderColumn
                     ' Saved worksheet columns are matched back to items by the number in their
                     ' "WORKSHEET NO. n" header, not by position. Values therefore follow their
                     ' worksheet when items are added or removed between sessions.
-                    PartRow = CInt(ReportBuilder.ParseNumber(SheetView.GetCellValueText(4 + NoPickTimes, Col)))
-                    If PartRow > 0 And PartRow <= ReportBuilder.ItemCount Then
-                        For Row = 5 + NoPickTimes To SheetView.RowLimit
+                    worksheetNumber = CInt(ReportBuilder.ParseNumber(SheetView.GetCellValueText(4 + rowOffset, Col)))
+                    If worksheetNumber > 0 And worksheetNumber <= ReportBuilder.ItemCount Then
+                        For Row = 5 + rowOffset To SheetView.RowLimit
                             ' Only the first nonzero value per part and row is kept, so if two
                             ' columns carry the same worksheet number, the leftmost wins.
-                            If ReportBuilder.RateMatrix(PartRow, Row - (4 + NoPickTimes)) = 0 Then
-                                ReportBuilder.RateMatrix(PartRow, Row - (4 + NoPickTimes)) = SheetView(Row, Col)
+                            If ReportBuilder.RateMatrix(worksheetNumber, Row - (4 + rowOffset)) = 0 Then
+                                ReportBuilder.RateMatrix(worksheetNumber, Row - (4 + rowOffset)) = SheetView(Row, Col)
                             End If
                         Next
                     End If
                 Next
             End If
-            LasResult = 1
+            itemColumn = 1
             For ConfigFileLoader.Index = 1 To ReportBuilder.ItemCount
                 If Len(Trim(ReportBuilder.ItemTexts(ConfigFileLoader.Index))) <> 0 Then
-                    LasResult = LasResult + 1
-                    SheetView.SetFormattedCell((4 + NoPickTimes), LasResult, "WORKSHEET NO. " & Trim(Str(ConfigFileLoader.Index)))
-                    SheetView.SetFormattedCell((3 + NoPickTimes), LasResult, Trim(ReportBuilder.ItemTexts(ConfigFileLoader.Index)))
-                    If UsedCols > 0 Then
-                        For Row = 5 + NoPickTimes To SheetView.RowLimit
+                    itemColumn = itemColumn + 1
+                    SheetView.SetFormattedCell((4 + rowOffset), itemColumn, "WORKSHEET NO. " & Trim(Str(ConfigFileLoader.Index)))
+                    SheetView.SetFormattedCell((3 + rowOffset), itemColumn, Trim(ReportBuilder.ItemTexts(ConfigFileLoader.Index)))
+                    If lastHeaderColumn > 0 Then
+                        For Row = 5 + rowOffset To SheetView.RowLimit
                             ' Zero or missing rates are written as blank cells rather than 0.
-                            If ReportBuilder.RateMatrix(ConfigFileLoader.Index, Row - (4 + NoPickTimes)) <> 0 Then
-                                SheetView(Row, LasResult) = ReportBuilder.RateMatrix(ConfigFileLoader.Index, Row - (4 + NoPickTimes))
+                            If ReportBuilder.RateMatrix(ConfigFileLoader.Index, Row - (4 + rowOffset)) <> 0 Then
+                                SheetView(Row, itemColumn) = ReportBuilder.RateMatrix(ConfigFileLoader.Index, Row - (4 + rowOffset))
                             Else
-                                SheetView.SetCellText(Row, LasResult, "")
+                                SheetView.SetCellText(Row, itemColumn, "")
                             End If
                         Next
                     End If
@@ -509,8 +508,8 @@ ErrorHandler:
         If ReportBuilder.Category = 2 Then
             ' One column per nonblank item plus the part-name column, never fewer than 5. For
             ' example, 3 items gives 4, which is raised to 5.
-            SheetView.ColumnLimit = UsedSheet + 1
-            If UsedSheet < 5 Then
+            SheetView.ColumnLimit = nonBlankItems + 1
+            If nonBlankItems < 5 Then
                 SheetView.ColumnLimit = 5
             End If
         End If
@@ -525,14 +524,14 @@ ErrorHandler:
         SheetView.SetFontName("Arial")
         SheetView.SetFontSize(12)
 
-        A1 = SheetView.ActiveWorksheet.UsedRange.ColumnCount
-        LasAddresses = SheetView.ActiveWorksheet.Cells(1, CInt(A1)).Address
+        usedColumnCount = SheetView.ActiveWorksheet.UsedRange.ColumnCount
+        hiddenColumns = SheetView.ActiveWorksheet.Cells(1, CInt(usedColumnCount)).Address
         ' Takes the column letter from the cell just past the used range. For example, a used
         ' width of 6 gives Cells(1, 6), whose address is "$G$2", and element 1 of the split on "$"
         ' is "G".
-        LasAddresses = Split(SheetView.ActiveWorksheet.Cells(1, CInt(A1)).Address, "$")(1)
-        LasAddresses = LasAddresses & "1:65536"
-        SheetView.ActiveWorksheet.Cells(LasAddresses).Columns.Hidden = True
+        hiddenColumns = Split(SheetView.ActiveWorksheet.Cells(1, CInt(usedColumnCount)).Address, "$")(1)
+        hiddenColumns = hiddenColumns & "1:65536"
+        SheetView.ActiveWorksheet.Cells(hiddenColumns).Columns.Hidden = True
 
         For Row = 1 To 4
 
@@ -542,8 +541,8 @@ ErrorHandler:
 
         SheetView.SetPrintReady(False)
         ' Puts the cursor on the current item's row, in column 2.
-        SheetView.SelectRange(5 + NoPickTimes + ReportBuilder.CurrentIndex, 2, 5 + NoPickTimes + ReportBuilder.CurrentIndex, 2)
-        SheetView.ActivateCell(5 + NoPickTimes + ReportBuilder.CurrentIndex, 2)
+        SheetView.SelectRange(5 + rowOffset + ReportBuilder.CurrentIndex, 2, 5 + rowOffset + ReportBuilder.CurrentIndex, 2)
+        SheetView.ActivateCell(5 + rowOffset + ReportBuilder.CurrentIndex, 2)
         SheetView.NoOpSelection()
 
         Exit Sub
@@ -578,34 +577,34 @@ ErrorHandler:
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click
 
-        Dim LIFOMaster As String = String.Empty
+        Dim savedWorkbookPath As String = String.Empty
 
-        LIFOMaster = ReportBuilder.BasePath & StringTable.drh(1771174314)
+        savedWorkbookPath = ReportBuilder.BasePath & StringTable.drh(1771174314)
 
-        SheetView.SaveWorkbookAs(LIFOMaster, ReportBuilder.ceg)
+        SheetView.SaveWorkbookAs(savedWorkbookPath, ReportBuilder.ceg)
         GetInstance().Visible = False
 
     End Sub
 
     Private Sub RestoreCurrentDirectory()
 
-        Dim LasTime As Integer = 0
-        Dim idxS As String = String.Empty
+        Dim lastColumn As Integer = 0
+        Dim startDirectory As String = String.Empty
 
         'Error trapping
         On Error GoTo ChdirError
 
         ' The working directory is captured here so the change below returns to it.
-        idxS = CurDir()
+        startDirectory = CurDir()
 
-        For LasTime = SheetView.ColumnLimit To 3 Step -1
-            If Len(SheetView.GetCellValueText(3, LasTime)) <> 0 Then
+        For lastColumn = SheetView.ColumnLimit To 3 Step -1
+            If Len(SheetView.GetCellValueText(3, lastColumn)) <> 0 Then
                 Exit For
             End If
         Next
 
         ReportBuilder.chc = ReportBuilder.Entry87 & StringTable.drh(1771124103)
-ChangeDir: ChDrive(idxS) : ChDir(idxS)
+ChangeDir: ChDrive(startDirectory) : ChDir(startDirectory)
 
         Exit Sub
 ChdirError:
@@ -711,9 +710,8 @@ ChdirError:
         ' one page.  IPrintable may also be an entire worksheet with automatic                     
         ' page breaks.                                                                             
         Dim printables As New List(Of SpreadsheetGear.IPrintable)
-        Dim sheet As IWorkbook = Book
 
-        printables.Add(CType(sheet, SpreadsheetGear.IPrintable))
+        printables.Add(CType(Book, SpreadsheetGear.IPrintable))
         ' Create the new WorkbookPrintDocument object from the list of Printables.
         Return New SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument(printables)
 

@@ -2,8 +2,8 @@ Partial Public NotInheritable Class WorkbookForm3
     ''' <summary>
     ''' Default instance handed out by GetInstance and replaced through SetInstance.
     ''' </summary>
-    Private Shared ViewChild As WorkbookForm3
-    Private Shared reuseViewChild As Boolean
+    Private Shared defaultInstance As WorkbookForm3
+    Private Shared initializingDefault As Boolean
     Private layoutRecorder As ControlLayoutRecorder = New ControlLayoutRecorder()
 
     <DebuggerNonUserCode()>
@@ -11,17 +11,17 @@ Partial Public NotInheritable Class WorkbookForm3
         MyBase.New()
         InitializeComponent()
         MdiParent = AppHost.GetInstance()
-        ' ViewChild is set here, before LoadReport runs. GetInstance calls made during loading
+        ' defaultInstance is set here, before LoadReport runs. GetInstance calls made during loading
         ' therefore return this form and do not construct another one.
-        If ViewChild Is Nothing OrElse ViewChild.IsDisposed Then
-            If reuseViewChild Then
-                ViewChild = Me
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
+            If initializingDefault Then
+                defaultInstance = Me
             Else
                 Try
                     ' EntryPoint is Nothing when no executable entry assembly exists. The
-                    ' resulting exception is swallowed and ViewChild stays unset.
+                    ' resulting exception is swallowed and defaultInstance stays unset.
                     If System.Reflection.Assembly.GetExecutingAssembly().EntryPoint.DeclaringType Is Me.GetType() Then
-                        ViewChild = Me
+                        defaultInstance = Me
                     End If
                 Catch
                 End Try
@@ -37,24 +37,24 @@ Partial Public NotInheritable Class WorkbookForm3
 
     ''' <summary>
     ''' Builds a new default instance when none exists, or when the current one was disposed or
-    ''' cleared by SetInstance(Nothing). reuseViewChild is true only around the New call, so the
+    ''' cleared by SetInstance(Nothing). initializingDefault is true only around the New call, so the
     ''' constructor takes the branch that registers itself.
     ''' </summary>
     Public Shared Function GetInstance() As WorkbookForm3
-        If ViewChild Is Nothing OrElse ViewChild.IsDisposed Then
+        If defaultInstance Is Nothing OrElse defaultInstance.IsDisposed Then
             'this is the first time the default instance has been accessed so set it
-            reuseViewChild = True
-            ViewChild = New WorkbookForm3
-            reuseViewChild = False
+            initializingDefault = True
+            defaultInstance = New WorkbookForm3
+            initializingDefault = False
         End If
-        Return ViewChild
+        Return defaultInstance
     End Function
 
     ''' <summary>
     ''' Passing Nothing makes the next GetInstance construct and load a fresh form.
     ''' </summary>
     Public Shared Sub SetInstance(ByVal instance As WorkbookForm3)
-        ViewChild = instance
+        defaultInstance = instance
     End Sub
 
     Public Sub BuildReport()
@@ -1949,7 +1949,7 @@ L0:
         SaveDialog.Filter = StringTable.drh(1771124008)
         If SaveDialog.ShowDialog() = DialogResult.OK Then
             Dim exportBook As SpreadsheetGear.IWorkbook = WorkbookView.ActiveWorkbook
-            exportBook.SaveAs(SaveDialog.FileName, CType(2, SpreadsheetGear.FileFormat))
+            exportBook.SaveAs(SaveDialog.FileName, SpreadsheetGear.FileFormat.OpenXMLWorkbook)
         End If
         workbook.WindowInfo.DisplayWorkbookTabs = False
         bw.cgj = 1

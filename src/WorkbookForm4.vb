@@ -30,7 +30,7 @@ Partial Public NotInheritable Class WorkbookForm4
 
 #Region "Initialization of Form"
 
-    Dim LFP_Resize As ControlLayoutRecorder = New ControlLayoutRecorder
+    Dim layoutRecorder As ControlLayoutRecorder = New ControlLayoutRecorder
     Dim disposedValue As Boolean = False
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -72,7 +72,7 @@ Partial Public NotInheritable Class WorkbookForm4
     End Sub
 
     Private Sub Form_Resize(sender As Object, e As EventArgs) Handles Me.Resize
-        LFP_Resize.ReportFormName(Me)
+        layoutRecorder.ReportFormName(Me)
     End Sub
 
     Private Sub Form_ResizeFocus(sender As Object, e As EventArgs) Handles Me.Resize
@@ -200,7 +200,7 @@ LoadWorkbook_err:
         SaveDialog.FileName = ReportBuilder.TypedTitle + StringTable.GetText(1771173413) + ReportBuilder.ReportName
         SaveDialog.FileName = SaveDialog.FileName.Replace(StringTable.GetText(1771302899), String.Empty)
 
-        SaveDialog.FileName = LTrim(CStr(SaveDialog.FileName) + StringTable.GetText(1771296474))
+        SaveDialog.FileName = LTrim(SaveDialog.FileName + StringTable.GetText(1771296474))
 
         ' The warehouse name is used only when SelectedIndex is in the range 1 to CurrentIndex.
         ' Slashes and hyphens become underscores so the name fits in a file name.
@@ -215,15 +215,15 @@ LoadWorkbook_err:
         End If
 
         If Len(ReportBuilder.WarehouseName) <> 0 Then
-            SaveDialog.FileName = CStr(SaveDialog.FileName) + CStr(" ") + ReportBuilder.WarehouseName + CStr(".")
+            SaveDialog.FileName = SaveDialog.FileName + " " + ReportBuilder.WarehouseName + "."
         End If
 
-        SaveDialog.FileName = CStr(SaveDialog.FileName) + StringTable.GetText(1771094246)
+        SaveDialog.FileName = SaveDialog.FileName + StringTable.GetText(1771094246)
 
         SaveDialog.Filter = StringTable.GetText(1771124008)
 
         If (SaveDialog.ShowDialog() = DialogResult.OK) Then
-            WorkbookPanel.ActiveWorkbook.SaveAs(SaveDialog.FileName, CType(2, SpreadsheetGear.FileFormat))
+            WorkbookPanel.ActiveWorkbook.SaveAs(SaveDialog.FileName, SpreadsheetGear.FileFormat.OpenXMLWorkbook)
             ' Keeps the path up to and including the last backslash, for example C:\Out\ from
             ' C:\Out\a.xlsx. It is cleared when that folder does not exist.
             ReportBuilder.LastSelectedBrowseDir = Microsoft.VisualBasic.Left(SaveDialog.FileName, InStrRev(SaveDialog.FileName, "\", -1, CompareMethod.Binary))
@@ -245,7 +245,7 @@ exportSPG2_err:
         errorNum = Err.Number
         ' Every error shows this message. The handled one then closes the form and restores the
         ' directory at exportExit; the others restore the directory and skip the close.
-        MessageBox.Show(StringTable.GetText(1771061197) + ErrorToString(CInt(errorNum)) + StringTable.GetText(1771296295) + CStr(errorNum), CStr(""), MessageBoxButtons.OK)
+        MessageBox.Show(StringTable.GetText(1771061197) + ErrorToString(CInt(errorNum)) + StringTable.GetText(1771296295) + CStr(errorNum), "", MessageBoxButtons.OK)
         If ConfigFileLoader.ErrorNumber = ConfigFileLoader.ErrorHandled Then
             GoTo exportExit
         End If
@@ -391,8 +391,7 @@ exportSPG2_err:
     ''' <returns>SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument.</returns>
     Private Function GetPrintDocumentsForWorkbook(ByVal workbook As SpreadsheetGear.IWorkbook) As SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument
         Dim printables As New List(Of SpreadsheetGear.IPrintable)()
-        Dim wbs As SpreadsheetGear.IWorkbook = workbook
-        printables.Add(wbs)
+        printables.Add(workbook)
         Return New SpreadsheetGear.Drawing.Printing.WorkbookPrintDocument(printables)
     End Function
 #End Region
@@ -423,20 +422,20 @@ exportSPG2_err:
         If CStr(MessageBox.Show(ConfigFileLoader.ErrorMessage, StringTable.GetText(1771296649), MessageBoxButtons.YesNo, MessageBoxIcon.None, MessageBoxDefaultButton.Button2)) <> MsgBoxResult.No Then
             ' The counters are Int16, so ItemCount and CurrentIndex must stay at or below 32767.
             Dim i As Int16
-            Dim intFile As Int16
+            Dim itemIndex As Int16
             Dim dScale As Double
             ' dScale is reset to 1 for each item, so an item whose last denominator is zero keeps
             ' its values unscaled.
             dScale = 0
-            For intFile = 1 To ReportBuilder.ItemCount
-                ReportBuilder.ActiveIndex = intFile
+            For itemIndex = 1 To ReportBuilder.ItemCount
+                ReportBuilder.ActiveIndex = itemIndex
                 ' Items with empty text are skipped and are neither loaded nor saved.
-                If Len(ReportBuilder.ItemTexts(intFile)) Then
+                If Len(ReportBuilder.ItemTexts(itemIndex)) Then
                     ReportBuilder.LoadRecords()
                     dScale = 1
-                    ' Rows ItemGroups(intFile) to CurrentIndex form one item's layers.
+                    ' Rows ItemGroups(itemIndex) to CurrentIndex form one item's layers.
                     ' Denominators holds running totals and the last row carries the book total.
-                    For i = ReportBuilder.ItemGroups(intFile) To ReportBuilder.CurrentIndex
+                    For i = ReportBuilder.ItemGroups(itemIndex) To ReportBuilder.CurrentIndex
 
                         ' The factor is book balance over stored total. Balances 500 and a last
                         ' denominator of 250 give dScale 2. Denominators(CurrentIndex) changes
@@ -449,7 +448,7 @@ exportSPG2_err:
                         ' Activity is the change in the running total. The first row takes its own
                         ' value, and the others subtract the row before. Scaled totals 200 and 500
                         ' give activities 200 and 300.
-                        If i = ReportBuilder.ItemGroups(intFile) Then
+                        If i = ReportBuilder.ItemGroups(itemIndex) Then
                             ReportBuilder.Activities(i) = ReportBuilder.Denominators(i)
                         Else
                             ReportBuilder.Activities(i) = ReportBuilder.Denominators(i) - ReportBuilder.Denominators(i - 1)
@@ -469,7 +468,7 @@ exportSPG2_err:
                     ' Each item is written back once, after all of its rows are rescaled.
                     ReportBuilder.SaveRecords()
                 End If
-            Next intFile
+            Next itemIndex
         End If
     End Sub
 #End Region
