@@ -19,7 +19,7 @@ Public NotInheritable Class AppHost
         _defaultInstance = value
     End Sub
 
-    ''' <summary>The host under the name the folder picker and the licence dialog use.</summary>
+    ''' <summary>The host under the name the licence dialog uses.</summary>
     Public Shared Function aje() As AppHost
         Return GetInstance()
     End Function

@@ -167,7 +167,7 @@ Partial Public Module ConfigFileLoader
                     End If
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165299)) > 0 And InStr(1, UCase(lineText), StringTable.GetText(1771165272)) > 0 Then
                     valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
-                    ReportBuilder.ConvertMode = Val(valueText)
+                    ReportBuilder.RoundingDecimals = Val(valueText)
                 ElseIf InStr(1, UCase(lineText), StringTable.GetText(1771165269)) > 0 And InStr(1, UCase(lineText), StringTable.GetText(1771165602)) > 0 Then
                     valueText = Mid(lineText, InStr(1, lineText, StringTable.GetText(1771160615)) + Len(StringTable.GetText(1771160615)), Len(lineText) - InStr(1, lineText, StringTable.GetText(1771160615)))
                     If InStr(1, valueText, StringTable.GetText(1771174005)) > 0 Then

@@ -29,7 +29,7 @@ Public NotInheritable Class DirectoryPickerForm
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        Me.MdiParent = AppHost.aje()
+        Me.MdiParent = AppHost.GetInstance()
 
         ' When no default exists, the form also becomes the default if it is the entry point's
         ' declaring type.
@@ -120,7 +120,7 @@ Public NotInheritable Class DirectoryPickerForm
             Next i
 
             ConfigFileLoader.ScanFolder(ConfigFileLoader.ReferenceFile)
-            Call AppHost.aje().ajg()
+            Call AppHost.GetInstance().ajg()
         Catch ex As Exception
             PrintLine(ReportBuilder.LogFileNumber, StringTable.drh(1771274636) & ex.Message)
             MessageBox.Show(ex.Message)
@@ -253,7 +253,7 @@ ErrHandler:
 
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
-        Me.MdiParent = AppHost.aje()
+        Me.MdiParent = AppHost.GetInstance()
 
         layoutRecorder.RecordControlLayout(Me)
 

@@ -26,7 +26,7 @@ Partial Module ReportBuilder
         If ([Step] = 0) Then LoadRecords()
 
         roundDigits = 0
-        roundDigits = ConvertMode
+        roundDigits = RoundingDecimals
 
         If (Basis = 2) Then
             'WITHDRAWN

@@ -156,10 +156,10 @@ Partial Module ReportBuilder
         PrintLine(FileHandle, StringTable.GetString(1771152686), basisText)
         If Precision = -3 Then precisionText = StringTable.GetString(1771174005) Else precisionText = StringTable.GetString(1771152692)
         PrintLine(FileHandle, StringTable.GetString(1771152652), precisionText)
-        ' Print leaves the line open, and the next statement ends it with ConvertMode, or with
+        ' Print leaves the line open, and the next statement ends it with RoundingDecimals, or with
         ' nothing when it is 0 or less.
         Print(FileHandle, StringTable.GetString(1771152745))
-        If ConvertMode > 0 Then PrintLine(FileHandle, LTrim(Str(ConvertMode))) Else PrintLine(FileHandle)
+        If RoundingDecimals > 0 Then PrintLine(FileHandle, LTrim(Str(RoundingDecimals))) Else PrintLine(FileHandle)
         If AlternateFlag = 1 Then alternateText = StringTable.GetString(1771174005) Else alternateText = StringTable.GetString(1771152692)
         PrintLine(FileHandle, StringTable.GetString(1771152728), alternateText)
         If CompactFlag = 1 Then PrintLine(FileHandle, StringTable.GetString(1771153072))

@@ -16,7 +16,7 @@ Partial Public Module ReportBuilder
     Public Entry2 As String = String.Empty
     Public TextList1() As String = Nothing
     Public Counter1 As Integer = 0
-    Public ConvertMode As Integer = 0
+    Public RoundingDecimals As Integer = 0
     Public Counter2 As Integer = 0
     Public RawInput As String = String.Empty
     Public Entry3 As String = String.Empty

@@ -402,9 +402,9 @@ L1:
 							WorkbookView(row, 6) = WorkbookView(row, 4) * WorkbookView(row, 8)
 							WorkbookView(row, 6) = CDbl(FormHelpers.FormatValue(WorkbookView(row, 6), formatText))
 							WorkbookView(row, 7) = CDbl(FormHelpers.FormatValue(((WorkbookView(row, 6) - 1) * ReportBuilder.Scale) + 1, formatText))
-							If ReportBuilder.ConvertMode > 0 Then
+							If ReportBuilder.RoundingDecimals > 0 Then
 								tmpValue = WorkbookView(row, 7)
-								WorkbookView(row, 7) = Val(ReportBuilder.FormatNumber(tmpValue, ReportBuilder.ConvertMode))
+								WorkbookView(row, 7) = Val(ReportBuilder.FormatNumber(tmpValue, ReportBuilder.RoundingDecimals))
 							End If
 
 							' Column 10 is derived only when column 5 is positive, so no division
