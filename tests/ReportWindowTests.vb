@@ -91,6 +91,26 @@ Public Class ReportWindowTests
         End Using
     End Sub
 
+    ''' <summary>Stores pool 1's layer totals as half its balance in periods 1 to 3 and currentTotal in period 4, under
+    ''' ItemGroups 0 as on the running program (the period section is not read), then opens the trial balance for the
+    ''' current period through the panel and the chooser.</summary>
+    Private Shared Sub OpenTrialBalance(ByVal data As DataFolder, ByVal currentTotal As Double)
+        OpenCompany(data)
+        ReportBuilder.ActiveIndex = 1
+        ReportBuilder.LoadRecords()
+        For p As Integer = 1 To 3
+            ReportBuilder.Denominators(p) = CompanyData.Balance(1, p) / 2
+        Next
+        ReportBuilder.Denominators(4) = currentTotal
+        ReportBuilder.ItemGroups(1) = 0
+        ReportBuilder.SaveRecords()
+        ReportBuilder.ItemGroups(1) = 0
+        MainForm4.GetInstance().ReportButton4.PerformClick()
+        Application.DoEvents()
+        ChoiceForm.GetInstance().ConfirmButton.PerformClick()
+        Application.DoEvents()
+    End Sub
+
     ' The trial-balance window, opened for a period through the chooser, shows each pool's book balance and
     ' stored layer total (a start period of 0 is taken as 1), and its print covers the sheet; its RunButton rescales every pool's stored layers (running totals) to the book balance
     ' (totals 550..700 against a balance of 1400 are doubled). Its Save menu stops at the dialog's filter, a hidden string.
@@ -98,19 +118,7 @@ Public Class ReportWindowTests
     Public Sub TrialBalanceShowsAndRescalesTheLayers()
         Using data As New DataFolder(), closer As New DialogCloser()
             Try
-                OpenCompany(data)
-                ReportBuilder.ActiveIndex = 1
-                ReportBuilder.LoadRecords()
-                For p As Integer = 1 To 4
-                    ReportBuilder.Denominators(p) = CompanyData.Balance(1, p) / 2
-                Next
-                ReportBuilder.ItemGroups(1) = 0     ' as on the running program (the period section is not read)
-                ReportBuilder.SaveRecords()
-                ReportBuilder.ItemGroups(1) = 0
-                MainForm4.GetInstance().ReportButton4.PerformClick()
-                Application.DoEvents()
-                ChoiceForm.GetInstance().ConfirmButton.PerformClick()
-                Application.DoEvents()
+                OpenTrialBalance(data, CompanyData.Balance(1, 4) / 2)
                 Dim report As WorkbookForm4 = WorkbookForm4.GetInstance()
                 Assert.True(report.Visible)
                 Assert.Equal("POOL 1", report.WorkbookPanel.GetCellValueText(5, 2))
@@ -145,20 +153,7 @@ Public Class ReportWindowTests
     Public Sub TrialBalanceRunKeepsThePoolWithoutACurrentTotal()
         Using data As New DataFolder(), closer As New DialogCloser()
             Try
-                OpenCompany(data)
-                ReportBuilder.ActiveIndex = 1
-                ReportBuilder.LoadRecords()
-                For p As Integer = 1 To 3
-                    ReportBuilder.Denominators(p) = CompanyData.Balance(1, p) / 2
-                Next
-                ReportBuilder.Denominators(4) = 0
-                ReportBuilder.ItemGroups(1) = 0
-                ReportBuilder.SaveRecords()
-                ReportBuilder.ItemGroups(1) = 0
-                MainForm4.GetInstance().ReportButton4.PerformClick()
-                Application.DoEvents()
-                ChoiceForm.GetInstance().ConfirmButton.PerformClick()
-                Application.DoEvents()
+                OpenTrialBalance(data, 0)
                 WorkbookForm4.GetInstance().RunButton.PerformClick()
                 Application.DoEvents()
                 ReportBuilder.ActiveIndex = 1
