@@ -129,7 +129,6 @@ Partial Public NotInheritable Class ExportForm2
             ' written; only the message appears.
             If IsValidOutputPath(SaveFileDialog1.FileName) = True AndAlso TrySaveWorkbook(CurrentWorkbook2, SaveFileDialog1.FileName) Then
 
-
                 ' Strings.Right takes the characters after the first "!". For "ab!cd" the "!" is at 3,
                 ' giving "cd".
                 If InStr(ReportBuilder.FullPath, "!") <> 0 Then
