@@ -299,6 +299,7 @@ ErrHandler:
             ChDrive(ConfigFileLoader.DefaultFolder)
             ChDir(ConfigFileLoader.DefaultFolder)
 
+            temp_path_name = PathComboBox.Text
             For i = Len(temp_path_name) To 1 Step -1 ' loop from end of var.
                 If Mid(temp_path_name, i, 1) = StringTable.drh(1771165662) Then ' find first char from right
                     ReportBuilder.brf = Strings.Left(temp_path_name, i) ' derive substring of var

@@ -293,7 +293,8 @@ Partial Public NotInheritable Class ExportForm3
 
     Public Sub ExportWorkbook()
         ' Any runtime error, including CInt on a non-numeric GetPort text, jumps to L1. L1 only
-        ' sets ErrorFlag, so every step after the failing one is skipped.
+        ' sets ErrorFlag, so every step after the failing one is skipped. While the primary sheet
+        ' is locked, an error goes through L2, which releases the lock first.
         On Error GoTo L1
         ReportBuilder.Busy = 1
         Dim i As Integer
@@ -350,13 +351,10 @@ Partial Public NotInheritable Class ExportForm3
                         OpenDialog.Filter = StringTable.GetString(1771114567)
                         If OpenDialog.ShowDialog() = DialogResult.OK Then
                             GetSecondaryRule.OpenWorkbook(OpenDialog.FileName, ReportBuilder.OpenResult)
+                            ReportBuilder.PeriodFile = OpenDialog.FileName : rel_File = OpenDialog.FileName
                         Else
                             ReportBuilder.PeriodFile = Nothing : rel_File = Nothing
                         End If
-                        ' This runs after both branches of the dialog test. After a cancel,
-                        ' PeriodFile and rel_File therefore hold whatever FileName the dialog
-                        ' still reports.
-                        ReportBuilder.PeriodFile = OpenDialog.FileName : rel_File = OpenDialog.FileName
                     End If
                     GetSecondaryRule.ActiveSheetIndex = 1
                     ' The period is read only when the file exists and cell (2,1) holds the
@@ -419,6 +417,7 @@ Partial Public NotInheritable Class ExportForm3
         End If
 
         GetInstance().GetPrimaryRule.GetLock()
+        On Error GoTo L2
         Me.GetPrimaryRule.ActiveSheetIndex = 1
         ' SpreadsheetGear Cells uses zero-based indexes, so this covers rows 2 to 35 of column A.
         GetInstance().GetPrimaryRule.ActiveWorksheet.Cells(1, 0, 34, 0).HorizontalAlignment = HAlign.Left
@@ -492,8 +491,10 @@ Partial Public NotInheritable Class ExportForm3
         GetPrimaryRule.SetFormattedCell(35, 1, ReportBuilder.StartTime.ToString(StringTable.GetString(1771115239)))
         GetPrimaryRule.ActivateCell(1, 1)
         GetPrimaryRule.ReleaseLock()
+        On Error GoTo L1
         OptionChanged01(Nothing, New EventArgs)
         Exit Sub
+L2:     GetPrimaryRule.ReleaseLock()
 L1:     ConfigFileLoader.ErrorFlag = 1
     End Sub
 

@@ -211,8 +211,8 @@ L2:
 
     Public Sub SaveWorkbookAs(sender As Object, e As EventArgs)
         Dim curDrive As String = String.Empty
-        ' Any error, including an out-of-range InputLines index or a failed save, jumps to L0 and
-        ' ends the routine without a message.
+        ' Any error, including an out-of-range InputLines index or a failed save, jumps to L0,
+        ' which shows it and ends the routine.
         On Error GoTo L0
         Dim book As IWorkbook = GetPrimaryRule.ActiveWorkbook
         Dim sheets As IWorksheets = book.Worksheets
@@ -240,7 +240,9 @@ L2:
         ReportBuilder.SaveFlag = 1
         ReportBuilder.SaveFlag = 0
         ChDrive(curDrive)
+        Exit Sub
 L0:
+        MessageBox.Show(Me, Err.Description, "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
     End Sub
 
     Private Sub SaveAsClicked(sender As Object, e As EventArgs)

@@ -228,6 +228,12 @@ LAT02:
                                 ReportTree.AddNode(Mid(H, A1, C - A1), 0)
                                 ReportTree.SetNodeOrder(ReportTree.GetNodeCount2() - 1, B)
                                 F(0) = Mid(H, A1, C - A1)
+                                F(1) = StringTable.GetString(1771173413)
+                                F(2) = StringTable.GetString(1771173413)
+                                F(3) = StringTable.GetString(1771173413)
+                                F(4) = StringTable.GetString(1771173413)
+                                F(5) = StringTable.GetString(1771173413)
+                                F(6) = StringTable.GetString(1771173413)
                             End If
 
                         Case 1

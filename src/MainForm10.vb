@@ -714,8 +714,8 @@ ErrorHandler:
             Next
 
             For col = 1 To MainForm5.GetInstance().WorkbookHost.ActiveWorksheet.UsedRange.ColumnCount
-                If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
-                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) Then
+                If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) > 0 And
+                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) > 0 Then
                     ' Reads from row as the search loop above left it.
                     ReportBuilder.Figure11 = MainForm5.GetInstance().WorkbookHost(row, col)
                 End If
@@ -735,14 +735,14 @@ ErrorHandler:
 
             For col = 1 To MainForm5.GetInstance().WorkbookHost.ActiveWorksheet.UsedRange.ColumnCount
                 ReportBuilder.Figure7 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, 3)
-                If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303422)) And
-                        Not InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(5, col), StringTable.drh(1771303375)) Then
+                If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303422)) > 0 And
+                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(5, col), StringTable.drh(1771303375)) = 0 Then
 
                     ReportBuilder.Figure9 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
 
-                If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
-                       InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) Then
+                If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) > 0 And
+                       InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) > 0 Then
                     ReportBuilder.Figure10 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
 
@@ -756,8 +756,8 @@ ErrorHandler:
                 If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771302137)) Then
                     ReportBuilder.Figure18 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
-                If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
-                    InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771046178)) Then
+                If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) > 0 And
+                    InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771046178)) > 0 Then
                     ReportBuilder.Figure19 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(row, col)
                 End If
 
@@ -888,8 +888,8 @@ ErrorHandler:
             For dataRow = 8 To ReportBuilder.ItemCount + 8
                 MainForm5.GetInstance().WorkbookHost.ActiveSheetIndex = 3
                 For col = 1 To MainForm5.GetInstance().WorkbookHost.ActiveWorksheet.UsedRange.ColumnCount
-                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
-                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) Then
+                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) > 0 And
+                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) > 0 Then
                         ReportBuilder.Figure11 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                         ReportBuilder.Figure8 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, 3)
                         ' CInt throws on blank or non-numeric text. The handler then resumes at
@@ -906,21 +906,21 @@ ErrorHandler:
 
                     rowPeriod = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, 2)
 
-                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771293704)) And
-                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771144067)) Then
+                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771293704)) > 0 And
+                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771144067)) > 0 Then
 
                         ReportBuilder.Figure7 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, 3)
 
                     End If
 
-                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303422)) And
-                            Not InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(5, col), StringTable.drh(1771303375)) Then
+                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771303422)) > 0 And
+                            InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(5, col), StringTable.drh(1771303375)) = 0 Then
 
                         ReportBuilder.Figure9 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
 
-                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
-                           InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) Then
+                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) > 0 And
+                           InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771068296)) > 0 Then
                         ReportBuilder.Figure10 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
 
@@ -934,8 +934,8 @@ ErrorHandler:
                     If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771302137)) Then
                         ReportBuilder.Figure18 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
-                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) And
-                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771046178)) Then
+                    If InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(6, col), StringTable.drh(1771146851)) > 0 And
+                        InStr(MainForm5.GetInstance().WorkbookHost.GetCellValueText(7, col), StringTable.drh(1771046178)) > 0 Then
                         ReportBuilder.Figure19 = MainForm5.GetInstance().WorkbookHost.GetCellValueText(dataRow, col)
                     End If
 

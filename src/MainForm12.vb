@@ -200,6 +200,8 @@ Public NotInheritable Class MainForm12
         ChDrive(ConfigFileLoader.DefaultFolder)
         ChDir(ConfigFileLoader.DefaultFolder)
 
+        AV_CODE = Me.PageTree.GetNodeFullPath(Me.PageTree.GetSelectedIndex())
+
         For LoopIndex = Len(AV_CODE) To 1 Step -1
             If Mid(AV_CODE, LoopIndex, 1) = StringTable.GetString(1771165662) Then
                 ReportBuilder.CurrentFolder = Strings.Left(AV_CODE, LoopIndex)
@@ -401,6 +403,12 @@ ClearSelection:
                                 Me.PageTree.SetNodeOrder(Me.PageTree.GetNodeCount2() - 1, RowIndex)
 
                                 node(0) = Mid(AV_LOTPRF_TOKEN, StartIndex, ItemIndex - StartIndex)
+                                node(1) = StringTable.GetString(1771173413)
+                                node(2) = StringTable.GetString(1771173413)
+                                node(3) = StringTable.GetString(1771173413)
+                                node(4) = StringTable.GetString(1771173413)
+                                node(5) = StringTable.GetString(1771173413)
+                                node(6) = StringTable.GetString(1771173413)
                             End If
                         Case 1
                             If Not Mid(AV_LOTPRF_TOKEN, StartIndex, ItemIndex - StartIndex) = node(1) Then
@@ -409,8 +417,8 @@ ClearSelection:
 
                                 node(1) = Mid(AV_LOTPRF_TOKEN, StartIndex, ItemIndex - StartIndex)
                                 ' A new level-1 text resets levels 2 to 6, so their next segments
-                                ' are added even if equal to the old ones. A new level-0 text
-                                ' resets no deeper level, and levels 7 to 11 are never reset.
+                                ' are added even if equal to the old ones. Levels 7 to 11 are
+                                ' never reset.
                                 node(2) = StringTable.GetString(1771173413)
                                 node(3) = StringTable.GetString(1771173413)
                                 node(4) = StringTable.GetString(1771173413)
@@ -731,7 +739,7 @@ ClearSelection:
             End If
 
             If ReportBuilder.ProfileSetting <> String.Empty Then
-                PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771173276) & ReportBuilder.ProfileSetting)
+                PrintLine(OpenFile2, StringTable.GetString(1771173276) & ReportBuilder.ProfileSetting)
             End If
 
         Loop Until EOF(OpenFile1)
@@ -865,7 +873,7 @@ ErrorHandler:
             End If
 
             If ReportBuilder.ProfileSetting <> String.Empty Then
-                PrintLine(ReportBuilder.FileHandle, StringTable.GetString(1771173276) & ReportBuilder.ProfileSetting)
+                PrintLine(OpenFile2, StringTable.GetString(1771173276) & ReportBuilder.ProfileSetting)
             End If
         Loop Until EOF(OpenFile1)
 

@@ -190,7 +190,7 @@ ErrorCatch:
         ' Choosing a different company clears the four input boxes and flags 1 to 4, while flag 0
         ' is kept.
         If ActiveIndex > 0 AndAlso ActiveIndex <> ParseNumber(companyNumberText) Then
-            ColumnEndBox.Text = String.Empty : ColumnStartBox.Text = String.Empty : EndRowBox.Text = String.Empty : SheetList.Text = String.Empty
+            ColumnEndBox.Text = String.Empty : ColumnStartBox.Text = String.Empty : EndRowBox.Text = String.Empty : StartRowBox.Text = String.Empty
 
             For I = 1 To 4 : rebuildFlags(I) = 0 : Next I
         End If
@@ -351,6 +351,10 @@ ErrOut:
 ECZ:
         Dim Err2 As Integer = ErrorNumber
         Dim Err3 = ErrorText
+        UseWaitCursor = False
+        Cursor = Cursors.Default
+        exportingSheets = 0
+        MessageBox.Show(Me, Err3, "Error Printing", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
 
     End Sub

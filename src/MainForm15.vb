@@ -427,9 +427,10 @@ PrintOrExportEnd:
     End Sub
 
     ''' <summary>
-    ''' Clicking the Edit menu header prints. Its Ctrl+P is the same shortcut as PrintMenuItem.
+    ''' Not wired to the Edit menu header, whose click only opens the menu. Its Ctrl+P is the same
+    ''' shortcut as PrintMenuItem, which prints.
     ''' </summary>
-    Private Sub EditMenu_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EditMenu.Click
+    Private Sub EditMenu_Click(ByVal sender As Object, ByVal e As EventArgs)
 
         MainForm15.GetInstance.PrintClick(Nothing, New EventArgs)
 

@@ -233,8 +233,8 @@ Partial Public NotInheritable Class MainForm7
 
             Dim measurement As Double = 0
             For row = 8 To measurementRow
-                If Strings.Left(SheetView.GetCellText(row, 1), 12) = "EPC WORKSHEET" Then
-                    worksheetNumber = Val(Trim(Mid(SheetView.GetCellText(row, 1), 13, 2)))
+                If Strings.Left(SheetView.GetCellText(row, 1), 13) = "EPC WORKSHEET" Then
+                    worksheetNumber = Val(Trim(Mid(SheetView.GetCellText(row, 1), 14, 3)))
                 End If
                 ' The worksheet number carries forward to every following row until the next
                 ' header row changes it.
@@ -282,7 +282,7 @@ NEXTLINETOTEST2:
                     End If
                 End If
                 If Len(SheetView.GetCellText(row, 1)) >= 18 Then
-                    If Strings.Right(SheetView.GetCellText(row, 1), 18) = "AMOUNT OF EACH UNIT" Then
+                    If Strings.Right(SheetView.GetCellText(row, 1), 19) = "AMOUNT OF EACH UNIT" Then
                         unitAmounts(row) = SheetView.GetCellValue(row, valueColumn)
                     End If
                     If Strings.Left(SheetView.GetCellText(row, 1), 15) = "EPC MEASUREMENT" Then

@@ -1727,12 +1727,10 @@ Partial Public NotInheritable Class MainForm9
         End If
 
         Exit Sub
-' Every runtime error raised after the On Error statement lands here, and the first Resume Next
-' sends execution to the statement after the one that failed. A failed CDbl, CLng or cell read
-' therefore leaves its target at its earlier value (0 for the numeric arrays), and the run
-' continues without any message.
+' Every runtime error raised after the On Error statement lands here. The error is shown, and
+' Resume Next sends execution to the statement after the one that failed, so a failed CDbl, CLng
+' or cell read leaves its target at its earlier value (0 for the numeric arrays).
 ErrorHandler:
-        Resume Next
         If ConfigFileLoader.ErrorMode = ConfigFileLoader.ShowErrors Then
             ReportBuilder.ErrorState = 1
             If abortFlag = 1 Then

@@ -52,7 +52,6 @@ Public NotInheritable Class PageSelectionForm
     Private Sub BackButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BackButton.Click
         ' AQUI LA IMPRESION DE PANTALLAS AL TXT'
 
-        Dim autoLoader As Object = Nothing
         Dim stiValue As Object = Nothing
 
         Dim itemLength As Integer = 0
@@ -115,7 +114,7 @@ Public NotInheritable Class PageSelectionForm
             Case 3
                 WorkbookForm.GetInstance().Show()
             Case 4
-                CallByName(autoLoader, "CargaAuto", CallType.Method, Nothing)
+                MainForm4.GetInstance().CheckFileAndShowStatus(Nothing, New EventArgs())
         End Select
 
         ' This reset keeps a later opening of the dialog from repeating the same action.

@@ -709,7 +709,8 @@ Partial Module ReportBuilder
             If hasExclusions <> 0 Then
                 rowIndex = rowIndex + 1
                 HeaderCells(rowIndex, 1) = noteLine1
-                HeaderCells(rowIndex + 1, 1) = noteLine2
+                rowIndex = rowIndex + 1
+                HeaderCells(rowIndex, 1) = noteLine2
             End If
         End If
 

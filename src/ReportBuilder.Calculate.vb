@@ -379,7 +379,7 @@ handle_error:
                             numberLineSeen = 1
                         End If
                     End If
-                    If ((InStr(1, fileLineText, StringTable.GetString(1771147181), CompareMethod.Binary)) And (InStr(1, fileLineText, StringTable.GetString(1771175070), CompareMethod.Binary)) And (Basis = 1)) Then ValidFlag = 0
+                    If ((InStr(1, fileLineText, StringTable.GetString(1771147181), CompareMethod.Binary)) > 0 And (InStr(1, fileLineText, StringTable.GetString(1771175070), CompareMethod.Binary)) > 0 And (Basis = 1)) Then ValidFlag = 0
                 End If
             End While
 

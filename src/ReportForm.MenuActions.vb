@@ -636,9 +636,13 @@ L4:
 
         Exit Sub
 
-' Any runtime error in this sub sets ErrorFlag to 1 and leaves.
+' Any runtime error in this sub sets ErrorFlag to 1, is shown, and puts back the directory read
+' at entry.
 L0:
         ConfigFileLoader.ErrorFlag = 1
+        MessageBox.Show(Me, Err.Description, "", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+        ChDrive(sCurDir)
+        ChDir(sCurDir)
 
     End Sub
 
