@@ -127,6 +127,24 @@ Public Class MainForm9Tests
             Assert.Equal({102.0, 101.0}, {form.MainView(8, 9), form.MainView(8, 8)})
         End Using
     End Sub
+
+    <Fact>
+    Public Sub RunShowsAGrossAmountThatIsNotANumber()
+        Using t As New ToolScreensHost()
+            t.Closer.AcceptDialogs = True
+            ReportBuilder.ConfigValues(5) = "MARCH"
+            ReportBuilder.CurrentIndex = 2
+            ReportBuilder.InputLines(2) = "03/2023"
+            ReportBuilder.InputLines(1) = "02/2022"
+            For Each year As String In {"2023", "2022"}
+                ToolScreensHost.WriteBook(t.Folder & "1771114547" & "3" & year & "1771114496", FileFormat.Excel8, 2, {New Object() {1, 1, "DAYBOOK"}, New Object() {7, 3, "Purchase"}, New Object() {7, 5, "Gross Paid"}, New Object() {8, 1, "Account No :7 ACME"}, New Object() {9, 1, "INV"}, New Object() {9, 2, "80120"}, New Object() {9, 5, "n/a"}, New Object() {10, 1, "Delivery Address : "}})
+            Next
+            t.Host.MainForm9MenuItem.PerformClick()
+            MainForm9.GetInstance().RunButton.PerformClick()
+            ' The run goes on, but the failed conversion is shown (its message is hidden string 1771278593).
+            Assert.Contains(t.Closer.Texts, Function(text) text.Contains("1771278593"))
+        End Using
+    End Sub
 End Class
 
 Public Class WorkbookViewerFormTests
@@ -187,6 +205,21 @@ Public Class MainForm7Tests
             Assert.EndsWith("W100", view.GetCellText(8, 1))
             Assert.EndsWith("Widgets", view.GetCellText(8, 4))
             Assert.Equal(12.5, CDbl(view.ActiveWorksheet.Cells(7, 2).Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpeningCarriesTheWorksheetNumberAndTheUnitAmountIntoTheReport()
+        Using t As New ToolScreensHost()
+            ToolScreensHost.WriteBook(t.Folder & "purchases.xls", FileFormat.Excel8, 2, {New Object() {1, 1, "PURCHASES"}, New Object() {8, 1, "EPC WORKSHEET 3"}, New Object() {9, 1, "Widgets"}, New Object() {9, 2, "W100"}, New Object() {9, 3, 12.5}, New Object() {10, 1, "EPC AMOUNT OF EACH UNIT"}, New Object() {10, 3, 4.0}, New Object() {11, 1, "MEASUREMENTS"}})
+            ReportBuilder.ResponseCode = 4
+            ReportBuilder.PendingFileName = t.Folder & "purchases.xls"
+            ReportBuilder.ReportName = "ACME"
+            t.Host.MainForm7MenuItem.PerformClick()
+            Dim view = MainForm7.GetInstance().SheetView
+            ' The item row carries the number of the worksheet header above it; the unit row follows it.
+            Assert.Equal(3.0, CDbl(view.ActiveWorksheet.Cells(7, 1).Value))
+            Assert.EndsWith("EPC FOR ITM#3", view.GetCellText(9, 4))
         End Using
     End Sub
 End Class
