@@ -175,6 +175,24 @@ Public Class CompanyTests
         Assert.Equal(SpreadsheetGear.PageOrientation.Portrait, sheet.SheetView.ActiveWorksheet.PageSetup.Orientation)
     End Sub
 
+    ' The index choice confirmed while the auto-load is pending (4, as the panel's trial-balance button leaves it)
+    ' runs the auto-load, which opens the status report (its record file exists), and clears the pending action.
+    <Fact>
+    Public Sub IndexChoiceWithTheAutoLoadPendingOpensTheStatusReport()
+        Dim panel As MainForm4 = OpenCompany()
+        ReportBuilder.SkipFlag = 0
+        ReportBuilder.AllCompaniesFlag = 0
+        ReportBuilder.PendingAction = 0
+        File.WriteAllText(ReportBuilder.BasePath & StringTable.GetText(1771059286), String.Empty)
+        panel.PrintMenuItem.PerformClick()
+        Dim chooser As PageSelectionForm = PageSelectionForm.GetInstance()
+        Assert.True(chooser.Visible)
+        panel.ReportButton4.PerformClick()
+        chooser.BackButton.PerformClick()
+        Assert.Equal(0, ReportBuilder.PendingAction)
+        Assert.True(ReportForm.GetInstance().Visible)
+    End Sub
+
     ' The period chooser lists the periods newest first, the current one marked, and confirms the chosen one.
     <Fact>
     Public Sub PeriodChooserSetsTheChosenPeriod()

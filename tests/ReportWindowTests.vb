@@ -45,6 +45,35 @@ Public Class ReportWindowTests
         End Using
     End Sub
 
+    ' Build finds the layer-total column by its two headings wherever they sit in the heading texts (here the
+    ' unit heading is bracketed) and reads the total row of the current period's sheet (2) and the one before (3).
+    <Fact>
+    Public Sub ReportModeBuildReadsTheLayerTotalsUnderABracketedUnitHeading()
+        Using data As New DataFolder(), closer As New DialogCloser() With {.AcceptDialogs = True}
+            Try
+                OpenCompany(data)
+                MainForm4.GetInstance().StartButton.PerformClick()
+                Application.DoEvents()
+                Dim report As MainForm5 = MainForm5.GetInstance()
+                ' The user brackets the unit heading of the layer-total column (5) and types each sheet's total.
+                For sheet As Integer = 2 To 3
+                    report.WorkbookHost.ActiveSheetIndex = sheet
+                    report.WorkbookHost.SetFormattedCell(7, 5, "(" & StringTable.drh(1771068296) & ")")
+                    report.WorkbookHost(ReportBuilder.ItemCount + 8, 5) = 500 * sheet
+                Next
+                report.PrintPreviewPDFToolStripMenuItem.PerformClick()
+                Application.DoEvents()
+                MainForm10.GetInstance().BuildButton.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(1000.0, ReportBuilder.Figure10)
+                Assert.Equal(1500.0, ReportBuilder.Figure11)
+            Finally
+                ReportBuilder.ReportMode = 0
+                AppHost.GetInstance().Close()
+            End Try
+        End Using
+    End Sub
+
     ' The new-run report window opens from the panel; closing it restores the panel and writes the settings (INI).
     <Fact>
     Public Sub NewRunReportWindowWritesTheSettingsOnClose()
@@ -60,6 +89,24 @@ Public Class ReportWindowTests
                 Assert.True(report.IsDisposed)
                 Assert.True(File.Exists(ReportBuilder.BasePath & "applist.INI"))
                 Assert.Equal(FormWindowState.Maximized, MainForm4.GetInstance().WindowState)
+            Finally
+                AppHost.GetInstance().Close()
+            End Try
+        End Using
+    End Sub
+
+    ' The Edit menu header of the new-run report window only opens its menu: no print dialog or message comes up
+    ' (a print dialog would be accepted and recorded).
+    <Fact>
+    Public Sub NewRunReportWindowsEditMenuHeaderDoesNotPrint()
+        Using data As New DataFolder(), closer As New DialogCloser() With {.AcceptDialogs = True}
+            Try
+                OpenCompany(data)
+                MainForm4.GetInstance().ReportButton3.PerformClick()
+                Application.DoEvents()
+                MainForm15.GetInstance().EditMenu.PerformClick()
+                Application.DoEvents()
+                Assert.Empty(closer.Texts)
             Finally
                 AppHost.GetInstance().Close()
             End Try
