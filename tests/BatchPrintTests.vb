@@ -15,6 +15,10 @@ Public Class BatchPrintTests
         Return CType(form.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), CheckBox)
     End Function
 
+    Private Shared Function Field(Of T)(ByVal form As Form, ByVal name As String) As T
+        Return CType(form.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), T)
+    End Function
+
     ' ReportForm2: one row per item with its number, name and the balance of the current period.
     <Fact>
     Public Sub ReportForm2_ListsEachItemWithItsCurrentBalance()
@@ -75,5 +79,34 @@ Public Class BatchPrintTests
         batch.RunButton.PerformClick()
         Assert.True(batch.IsDisposed)
         Assert.Empty(closer.Texts)
+    End Sub
+
+    ' ExportForm3: Next with a font size that is not a number fails, but leaves the sheet unlocked.
+    <Fact>
+    Public Sub ExportForm3_NextWithANonNumericFontSizeLeavesTheSheetUnlocked()
+        MainForm4.GetInstance().StartMenuItem.PerformClick()
+        Dim batch As ExportForm3 = ExportForm3.GetInstance()
+        batch.BoldHeadersCheck.Checked = False
+        Field(Of TextBox)(batch, "GetPort").Text = "large"
+        batch.ApplyButton.PerformClick()
+        ' The lock is re-entrant on this thread, so another thread tries to take it.
+        Dim sheets As SpreadsheetGear.IWorkbookSet = Field(Of PrintableWorkbookView)(batch, "GetPrimaryRule").ActiveWorkbookSet
+        Dim other As Task = Task.Run(Sub()
+                                         sheets.GetLock()
+                                         sheets.ReleaseLock()
+                                     End Sub)
+        Assert.True(other.Wait(3000), "the sheet is still locked")
+    End Sub
+
+    ' ExportForm3: Save As onto a name a folder already holds shows the failure.
+    <Fact>
+    Public Sub ExportForm3_SaveAsOntoAFolderShowsTheFailure()
+        ' The company lists a label past the current period; the save proposes it as the file name.
+        Dim name As String = CompanyData.PeriodLabel(ReportBuilder.CurrentIndex + 1)
+        ReportBuilder.InputLines(ReportBuilder.CurrentIndex + 1) = name
+        Directory.CreateDirectory(Path.Combine(root, name))
+        MainForm4.GetInstance().StartMenuItem.PerformClick()
+        ExportForm3.GetInstance().GetSave.PerformClick()
+        Assert.Contains(closer.Texts, Function(t) t.Contains(Path.Combine(root, name)))
     End Sub
 End Class
