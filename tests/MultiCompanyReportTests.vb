@@ -35,6 +35,37 @@ Public Class MultiCompanyReportTests
         Assert.Equal(CompanyData.Balance(1, 1), CDbl(sheet.Cells(6, 1).Value))
     End Sub
 
+    ' Choosing another company in the list empties the start-row box, as the other range boxes, and keeps the
+    ' chosen company's text in the list.
+    <Fact>
+    Public Sub ChoosingAnotherCompanyClearsTheRangeBoxesAndKeepsTheListText()
+        MainForm4.GetInstance().OpenReports(Nothing, EventArgs.Empty)
+        Dim report As MainForm13 = MainForm13.GetInstance()
+        report.StartRowBox.Text = "8"
+        report.SheetList.SelectedIndex = 1
+        Assert.Equal("", report.StartRowBox.Text)
+        Assert.Equal("Company: 2 - POOL 2", report.SheetList.Text)
+    End Sub
+
+    ' A pool with no name (a freed slot) is not listed, so the batch print of every company's balance sheet
+    ' (panel menu Start) stops at the missing list entry: the error is shown, not dropped.
+    <Fact>
+    Public Sub PrintingEveryBalanceSheetPastAnUnlistedPoolShowsTheError()
+        closer.AcceptDialogs = True
+        Dim definition As String = basePath & StringTable.GetString(1771166345)
+        File.WriteAllLines(definition, File.ReadAllLines(definition).Select(Function(l) If(l = "3   POOL 3", "3   ", l)))
+        CompanyData.Load(basePath)
+        MainForm4.GetInstance().StartMenuItem.PerformClick()
+        Dim batch As ExportForm3 = ExportForm3.GetInstance()
+        For Each option1 As CheckBox In batch.OptionsGroup.Controls.OfType(Of CheckBox)()
+            option1.Checked = False
+        Next
+        batch.FreezePanesCheck.Checked = True
+        batch.RunButton.PerformClick()
+        ' Each print meets no printer (its own message); then the missing third entry stops the run, with a message.
+        Assert.Contains("OK Error Printing " & New ArgumentOutOfRangeException().Message, closer.Texts.Last())
+    End Sub
+
     ' With no cell changed, the pool grid's Backup and its exit item work; the exit opens the final report with
     ' its chart, whose multi-pass run goes through every pass (calculation, MainForm7, ReportForm) and logs its end.
     <Fact>
