@@ -11,10 +11,6 @@ Public Class BatchPrintTests
         closer.SaveFolder = root
     End Sub
 
-    Private Shared Function Box(ByVal form As Form, ByVal name As String) As CheckBox
-        Return CType(form.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), CheckBox)
-    End Function
-
     Private Shared Function Field(Of T)(ByVal form As Form, ByVal name As String) As T
         Return CType(form.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form), T)
     End Function
@@ -57,7 +53,7 @@ Public Class BatchPrintTests
             option1.Checked = False
         Next
         batch.UnderlineCheck.Checked = True
-        Box(batch, "GetVerbose").Checked = True
+        Field(Of CheckBox)(batch, "GetVerbose").Checked = True
         batch.RunButton.PerformClick()
         Assert.True(File.Exists(Path.Combine(root, CompanyData.CompanyName)), String.Join("|", closer.Texts))
         Assert.True(batch.IsDisposed)
@@ -74,8 +70,8 @@ Public Class BatchPrintTests
         For Each option1 As CheckBox In batch.OptionsGroup.Controls.OfType(Of CheckBox)()
             option1.Checked = False
         Next
-        Box(batch, "GetCheckTwo").Checked = True
-        Box(batch, "GetVerbose").Checked = True
+        Field(Of CheckBox)(batch, "GetCheckTwo").Checked = True
+        Field(Of CheckBox)(batch, "GetVerbose").Checked = True
         batch.RunButton.PerformClick()
         Assert.True(batch.IsDisposed)
         Assert.Empty(closer.Texts)

@@ -98,15 +98,20 @@ Public Class MainForm18Tests
 End Class
 
 Public Class MainForm9Tests
+    ' The dialogs are accepted and offer the period's file names (month from ConfigValues(5), year from the period
+    ' lines): the daybook of March 2023 and the breach order of March 2022.
+    Private Shared Sub ChooseMarch2023(ByVal t As ToolScreensHost)
+        t.Closer.AcceptDialogs = True
+        ReportBuilder.ConfigValues(5) = "MARCH"
+        ReportBuilder.CurrentIndex = 2
+        ReportBuilder.InputLines(2) = "03/2023"
+        ReportBuilder.InputLines(1) = "02/2022"
+    End Sub
+
     <Fact>
     Public Sub RunMergesDaybookAndBreachOrderIntoTheExceptionsReport()
         Using t As New ToolScreensHost()
-            t.Closer.AcceptDialogs = True
-            ' The dialogs offer the period's file names (month from ConfigValues(5), year from the period lines).
-            ReportBuilder.ConfigValues(5) = "MARCH"
-            ReportBuilder.CurrentIndex = 2
-            ReportBuilder.InputLines(2) = "03/2023"
-            ReportBuilder.InputLines(1) = "02/2022"
+            ChooseMarch2023(t)
             Dim daybook As New List(Of Object()) From {New Object() {1, 1, "DAYBOOK"}, New Object() {7, 3, "Purchase"}, New Object() {7, 5, "Gross Paid"}, New Object() {8, 1, "Account No :7 ACME"}}
             Dim breach As New List(Of Object()) From {New Object() {1, 1, "BREACH"}, New Object() {7, 3, "Purchase"}, New Object() {7, 5, "Gross Paid"}, New Object() {8, 1, "Account No :7 ACME"}}
             For i As Integer = 0 To 3
@@ -131,11 +136,7 @@ Public Class MainForm9Tests
     <Fact>
     Public Sub RunShowsAGrossAmountThatIsNotANumber()
         Using t As New ToolScreensHost()
-            t.Closer.AcceptDialogs = True
-            ReportBuilder.ConfigValues(5) = "MARCH"
-            ReportBuilder.CurrentIndex = 2
-            ReportBuilder.InputLines(2) = "03/2023"
-            ReportBuilder.InputLines(1) = "02/2022"
+            ChooseMarch2023(t)
             For Each year As String In {"2023", "2022"}
                 ToolScreensHost.WriteBook(t.Folder & "1771114547" & "3" & year & "1771114496", FileFormat.Excel8, 2, {New Object() {1, 1, "DAYBOOK"}, New Object() {7, 3, "Purchase"}, New Object() {7, 5, "Gross Paid"}, New Object() {8, 1, "Account No :7 ACME"}, New Object() {9, 1, "INV"}, New Object() {9, 2, "80120"}, New Object() {9, 5, "n/a"}, New Object() {10, 1, "Delivery Address : "}})
             Next
