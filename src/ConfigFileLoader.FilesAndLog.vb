@@ -469,7 +469,8 @@ BuildWorkbook_Exit:
             End If
         Next row
         ' A row with a number in column 1 stores its column 2 text under that number, so rows may
-        ' appear in any order. A non-numeric entry makes CInt raise, and there is no handler here.
+        ' appear in any order. A number with no item slot raises to the caller, whose handler
+        ' shows it.
         For row = 2 To MainForm16.GetInstance().ReportView.RowLimit
             If Len(Trim(MainForm16.GetInstance().ReportView.GetCellValueText(row, 1))) = 0 Then
                 ' SelectedCount ends as the count of blank rows from row 2 on.

@@ -696,7 +696,8 @@ ClearSelection:
         OpenFile1 = FreeFile()
 
         ' When the settings file is absent, this open raises and control goes to ErrorHandler.
-        ' That handler only sets ConfigFileLoader.ErrorFlag, and the file is not created.
+        ' That handler sets ConfigFileLoader.ErrorFlag and closes the files, and the file is not
+        ' created.
         FileOpen(OpenFile1, Application.StartupPath & StringTable.GetString(1771172896),
         OpenMode.Input, OpenAccess.Default, OpenShare.Default, -1)
 
@@ -756,6 +757,9 @@ ClearSelection:
 
 ErrorHandler:
         ConfigFileLoader.ErrorFlag = 1
+        ' A number is nonzero only once FreeFile gave it; closing file 0 would close every file.
+        If OpenFile1 <> 0 Then FileClose(OpenFile1)
+        If OpenFile2 <> 0 Then FileClose(OpenFile2)
 
     End Sub
 
@@ -886,6 +890,9 @@ ErrorHandler:
 
 ErrorHandler:
         ConfigFileLoader.ErrorFlag = 1
+        ' A number is nonzero only once FreeFile gave it; closing file 0 would close every file.
+        If OpenFile1 <> 0 Then FileClose(OpenFile1)
+        If OpenFile2 <> 0 Then FileClose(OpenFile2)
 
     End Sub
 

@@ -315,7 +315,7 @@ ErrOut:
         ' Setting SelectedIndex below raises SelectedIndexChanged; this flag keeps that UpdateZoom
         ' call from running Bal.
         exportingSheets = 1
-        For listIndex = 0 To ItemCount - 1 'Companies
+        For listIndex = 0 To SheetList.Items.Count - 1 'Companies
             Me.Cursor = Cursors.WaitCursor
             UseWaitCursor = True
             GetInstance.ViewHost.NoOpHiddenSetting(listIndex, True)
@@ -325,8 +325,9 @@ ErrOut:
                 PurgeStatus = CStr(1)
             End If
 
-            ' The list index is zero-based, while company numbers start at 1.
-            ActiveIndex = listIndex + 1
+            ' A company filtered out in setup has no list entry, so the number is read from the
+            ' chosen entry's text ("Company: N - name"), not from the list index.
+            ActiveIndex = CInt(Val(Mid(SheetList.Text, Len("Company: ") + 1)))
             UpdateZoom()
             Bal()
 
@@ -408,7 +409,8 @@ ECZ:
                 Document.PrinterSettings.PrinterName = pdfPrinterName
 
                 Document.PrinterSettings.PrintToFile = True
-                Document.PrinterSettings.PrintFileName = Path.Combine(targetFolder, Document.DocumentName & ".pdf")
+                ' A colon is not allowed in a Windows file name, so the file name has "_" for it.
+                Document.PrinterSettings.PrintFileName = Path.Combine(targetFolder, Document.DocumentName.Replace(":"c, "_"c) & ".pdf")
                 Document.Print()
             End Using
 

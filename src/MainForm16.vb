@@ -84,8 +84,10 @@ Partial Public NotInheritable Class MainForm16
 
     ''' <summary>
     ''' Reads the items back from sheet 1, writes the company file, and returns to the work panel.
+    ''' An item number with no item slot is shown, and nothing is written.
     ''' </summary>
     Private Sub SaveDetails(ByVal sender As Object, ByVal e As EventArgs) Handles txteradd.Click
+        On Error GoTo BadNumber
         WorkbookView1.RowLimit(UBound(ReportBuilder.ItemTexts) - 1)
         ConfigFileLoader.ReadWorkbook()
         ReportBuilder.WriteReport()
@@ -93,6 +95,9 @@ Partial Public NotInheritable Class MainForm16
         SetInstance(Nothing)
         MainForm4.GetInstance().Show()
         MainForm4.GetInstance().WindowState = FormWindowState.Maximized
+        Exit Sub
+BadNumber:
+        MessageBox.Show(Me, Err.Description, "", MessageBoxButtons.OK)
     End Sub
 
     Private Sub CutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CutToolStripMenuItem.Click

@@ -165,11 +165,13 @@ er1:
         On Error GoTo er
 
         GetInstance().SaveWorkbookAs(sender, e)
+        Exit Sub
 
 er:
 
         Dim mn As Integer = ConfigFileLoader.RestoreMode
         Dim mo As Boolean = Not ConfigFileLoader.RestoreEnabled
+        MessageBox.Show(Err.Description)
 
     End Sub
 

@@ -134,12 +134,13 @@ Partial Public NotInheritable Class MainForm7
                 End If
                 yearPart = Strings.Right(ReportBuilder.PeriodText, yearLength)
                 If Len(ReportBuilder.PeriodText) > thruPos Then
-                    remainder = Mid(ReportBuilder.PeriodText, thruPos + 1, Len(ReportBuilder.PeriodText) - thruPos)
+                    ' The remainder starts after the first " thru ", at the next part's month.
+                    remainder = Mid(ReportBuilder.PeriodText, thruPos + 6)
                     If InStr(1, remainder, " thru ") > 0 Then
                         nextMonth = ReportBuilder.ParseNumber(Strings.Left(remainder, 2))
-                        ' A second " thru " whose part starts with month 1 to 4 moves the start
-                        ' back one month. Month 9 instead becomes 12 of the previous year; for
-                        ' example, 9 with 2021 gives 12 with 2020.
+                        ' With a second " thru ", a second part that starts with month 1 to 4
+                        ' moves the start back one month. Month 9 instead becomes 12 of the
+                        ' previous year; for example, 9 with 2021 gives 12 with 2020.
                         If nextMonth >= 1 And nextMonth <= 4 Then
                             If startMonth = "09" Then
                                 startMonth = "12"
@@ -310,8 +311,9 @@ NEXTLINETOTEST2:
             For row = SheetView.ActiveWorksheet.UsedRange.RowCount To measurementRow Step -1
                 If Strings.Left(SheetView.GetCellText(row, 1), 19) = "Material written up" Then
                     chargePos = InStr(SheetView.GetCellText(row, 1), "Charge to job : ", vbBinaryCompare)
-                    ' Keeps the text after the first chargePos characters. When the marker is
-                    ' absent, chargePos is 0 and the whole cell text is kept.
+                    ' Keeps the text after the marker. When the marker is absent, chargePos is 0
+                    ' and the whole cell text is kept.
+                    If chargePos > 0 Then chargePos = chargePos + Len("Charge to job : ") - 1
                     chargeText = Strings.Right(SheetView.GetCellText(row, 1), Len(SheetView.GetCellText(row, 1)) - chargePos)
                     consPos = InStr(chargeText, "cons :", vbBinaryCompare)
                     closePos = 0

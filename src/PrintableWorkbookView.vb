@@ -779,9 +779,9 @@ Public NotInheritable Class PrintableWorkbookView
 		SelectedRange.WrapText = wrap
 	End Sub
 	Public Sub ApplyBorders(ByVal cr As Integer, ByVal cc As Integer, ByVal er As Integer, ByVal ec As Integer, ByVal sm As Integer, ByVal lg As Integer, ByVal sm_c As System.Drawing.Color, ByVal lg_c As System.Drawing.Color, ByVal ln_c As System.Drawing.Color, ByVal sm_t As System.Drawing.Color, ByVal lg_t As System.Drawing.Color)
-		CurrentSheet.Cells(7, 0, 10, 8).Borders.LineStyle = SpreadsheetGear.LineStyle.Double
-		CurrentSheet.Cells(7, 0, 10, 8).Borders.Weight = BorderWeight.Thin
-		CurrentSheet.Cells(7, 0, 10, 8).Borders.Color = SpreadsheetGear.Colors.DarkSlateGray
+		CurrentSheet.Cells(cr - 1, cc - 1, er - 1, ec - 1).Borders.LineStyle = SpreadsheetGear.LineStyle.Double
+		CurrentSheet.Cells(cr - 1, cc - 1, er - 1, ec - 1).Borders.Weight = BorderWeight.Thin
+		CurrentSheet.Cells(cr - 1, cc - 1, er - 1, ec - 1).Borders.Color = SpreadsheetGear.Colors.DarkSlateGray
 	End Sub
 	''' <summary>
 	''' fromColumn and toColumn are the first and last 1-based columns. scaledWidth is the width,

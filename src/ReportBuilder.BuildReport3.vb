@@ -389,7 +389,7 @@ Partial Module ReportBuilder
                                     Options(15) = 1
                                     HeaderCells(rowIndex - 1, 2) = HeaderCells(rowIndex - 1, 2) & StringTable.drh(1771150226)
                                 End If
-                                ratioValue = CSng(FormatNumber(CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))), 6))
+                                If RatioMatrix(CurrentColumn - 1, col) > 0 Then ratioValue = CSng(FormatNumber(CDbl(Convert.ToString(RatioMatrix(CurrentColumn, col))) / CDbl(Convert.ToString(RatioMatrix(CurrentColumn - 1, col))), 6)) Else ratioValue = 0
                                 HeaderCells(rowIndex, 4) = Convert.ToString(ratioValue)
                                 HeaderCells(rowIndex, 10) = Convert.ToString(ratioValue)
                                 HeaderCells(rowIndex, 5) = Convert.ToString(NumberGrid1(ConfigFileLoader.Index, col))

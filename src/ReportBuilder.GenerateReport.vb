@@ -59,9 +59,9 @@ Partial Module ReportBuilder
         Dim iNumber As Short
         MillionPending = 0
         DataPending = 0
-        ' Any runtime error below sets ConfigFileLoader.ErrorFlag to 1 and carries on with the
-        ' next statement. Later steps can therefore run on values a failed step left half set, for
-        ' example a file that was never opened or a cell that was never written.
+        ' Any runtime error below sets ConfigFileLoader.ErrorFlag to 1, is shown, and carries on
+        ' with the next statement. Later steps can therefore run on values a failed step left half
+        ' set, for example a file that was never opened or a cell that was never written.
         On Error GoTo errorhandler
         Dim lChecked As Integer = 0
         Dim apath(7) As String
@@ -726,6 +726,7 @@ Partial Module ReportBuilder
         Exit Sub
 errorhandler:
         ConfigFileLoader.ErrorFlag = 1
+        MessageBox.Show(Err.Description, "LIFO CALC", MessageBoxButtons.OK)
         Resume Next
     End Sub
 

@@ -799,6 +799,7 @@ Partial Module ReportBuilder
                         scaledUnitSum += ItemWeights(ConfigFileLoader.Index) * UnitData(ConfigFileLoader.Index, 1) * unitRate
                     End If
                     firstSum += UnitData(ConfigFileLoader.Index, 1) * ItemWeights(ConfigFileLoader.Index)
+                    averageRate += rateValue * ItemWeights(ConfigFileLoader.Index)
                     secondSum += UnitData(ConfigFileLoader.Index, 2) * ItemWeights(ConfigFileLoader.Index)
                     If UnitData(ConfigFileLoader.Index, 2) > 0 Then
                         ratioSum += UnitData(ConfigFileLoader.Index, 1) / UnitData(ConfigFileLoader.Index, 2) * ItemWeights(ConfigFileLoader.Index)
@@ -952,7 +953,7 @@ Partial Module ReportBuilder
             End If
             If totalWeight <> 0 Then
                 SummaryCells(row, 5 + shift) = Convert.ToString(TotalAmount / totalWeight)
-                SummaryCells(row, 6 + shift) = Convert.ToString(averageRate)
+                SummaryCells(row, 6 + shift) = Convert.ToString(averageRate / totalWeight)
             End If
             If totalWeight <> 0 Then
                 SummaryCells(row, 7 + shift) = Trim(Str(firstSum / totalWeight))

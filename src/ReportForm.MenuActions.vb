@@ -183,12 +183,11 @@ L0:
             End If
 
             ReportBuilder.Figure9 = WorkbookView(markerRow, 6)
-            ' CDbl raises an error on text it cannot parse, and this sub has no error handler, so
-            ' these cells must hold numeric text.
-            ReportBuilder.Figure7 = CDbl(WorkbookView.GetCellValueText(markerRow, 3))
-            ReportBuilder.Figure19 = CDbl(WorkbookView.GetCellValueText(markerRow, 7))
-            ReportBuilder.Figure10 = CDbl(WorkbookView.GetCellValueText(markerRow, 8))
-            ReportBuilder.Figure12 = CDbl(WorkbookView.GetCellValueText(markerRow, 9))
+            ' Val reads an empty or non-numeric cell as 0, as this sub has no error handler.
+            ReportBuilder.Figure7 = Val(WorkbookView.GetCellValueText(markerRow, 3))
+            ReportBuilder.Figure19 = Val(WorkbookView.GetCellValueText(markerRow, 7))
+            ReportBuilder.Figure10 = Val(WorkbookView.GetCellValueText(markerRow, 8))
+            ReportBuilder.Figure12 = Val(WorkbookView.GetCellValueText(markerRow, 9))
             ' A zero in column 8 sets btr to 1; otherwise btr keeps its earlier value.
             If ReportBuilder.Figure10 = 0 Then ReportBuilder.btr = 1
             ReportBuilder.Counter47 = 1
