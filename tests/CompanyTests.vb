@@ -138,6 +138,23 @@ Public Class CompanyTests
         Assert.Contains("7   POOL 7", File.ReadAllText(ReportBuilder.BasePath & StringTable.GetString(1771166345)))
     End Sub
 
+    ' An item number past the item slots is shown on Save; nothing is written and the sheet stays open.
+    <Fact>
+    Public Sub UserDetailsShowsAnItemNumberPastTheSlotsAndWritesNothing()
+        Dim panel As MainForm4 = OpenCompany()
+        panel.FourthButton.PerformClick()
+        Dim details As MainForm16 = MainForm16.GetInstance()
+        Dim definition As String = ReportBuilder.BasePath & StringTable.GetString(1771166345)
+        Dim before As String = File.ReadAllText(definition)
+        details.ReportView.ActiveSheetIndex = 1
+        details.ReportView(5, 1) = 200
+        details.ReportView.SetFormattedCell(5, 2, "POOL 200")
+        details.txteradd.PerformClick()
+        Assert.Contains(closer.Texts, Function(t) t.Contains(New IndexOutOfRangeException().Message))
+        Assert.True(details.Visible)
+        Assert.Equal(before, File.ReadAllText(definition))
+    End Sub
+
     ' The data-entry worksheet lists the company's items for the current period.
     <Fact>
     Public Sub DataEntryWorksheetListsTheItems()

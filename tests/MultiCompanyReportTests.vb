@@ -48,12 +48,12 @@ Public Class MultiCompanyReportTests
     End Sub
 
     ' A pool with no name (a freed slot) is not listed, so the batch print of every company's balance sheet
-    ' (panel menu Start) stops at the missing list entry: the error is shown, not dropped.
+    ' (panel menu Start) prints the listed companies by their own numbers: the third entry is not looked for.
     <Fact>
-    Public Sub PrintingEveryBalanceSheetPastAnUnlistedPoolShowsTheError()
+    Public Sub PrintingEveryBalanceSheetSkipsAnUnlistedPool()
         closer.AcceptDialogs = True
         Dim definition As String = basePath & StringTable.GetString(1771166345)
-        File.WriteAllLines(definition, File.ReadAllLines(definition).Select(Function(l) If(l = "3   POOL 3", "3   ", l)))
+        File.WriteAllLines(definition, File.ReadAllLines(definition).Select(Function(l) If(l = "2   POOL 2", "2   ", l)))
         CompanyData.Load(basePath)
         MainForm4.GetInstance().StartMenuItem.PerformClick()
         Dim batch As ExportForm3 = ExportForm3.GetInstance()
@@ -62,8 +62,8 @@ Public Class MultiCompanyReportTests
         Next
         batch.FreezePanesCheck.Checked = True
         batch.RunButton.PerformClick()
-        ' Each print meets no printer (its own message); then the missing third entry stops the run, with a message.
-        Assert.Contains("OK Error Printing " & New ArgumentOutOfRangeException().Message, closer.Texts.Last())
+        Assert.DoesNotContain(closer.Texts, Function(t) t.Contains(New ArgumentOutOfRangeException().Message))
+        Assert.Equal(3, ReportBuilder.ActiveIndex)   ' the last sheet printed was company 3's
     End Sub
 
     ' With no cell changed, the pool grid's Backup and its exit item work; the exit opens the final report with

@@ -155,6 +155,13 @@ Public Class StartTests
                     Assert.Equal(0, ReportBuilder.DisableUpdates)
                     Assert.True(home.ModeOffMenuItem.Checked)
                     Assert.Equal({fetchLine, StringTable.GetString(1771155342), proxyLine}, File.ReadAllLines(modeFile))
+
+                    ' An empty mode file fails the rewrite; its files are closed, so the next choice rewrites.
+                    File.WriteAllText(modeFile, "")
+                    home.ModeOffMenuItem.PerformClick()
+                    File.WriteAllLines(modeFile, fifoFile)
+                    home.ModeOffMenuItem.PerformClick()
+                    Assert.Equal({fetchLine, StringTable.GetString(1771155342), proxyLine}, File.ReadAllLines(modeFile))
                 Finally
                     host.Close()
                 End Try

@@ -195,7 +195,7 @@ Public Class MainForm7Tests
     <Fact>
     Public Sub OpeningBuildsThePurchasesReportFromThePendingFile()
         Using t As New ToolScreensHost()
-            ToolScreensHost.WriteBook(t.Folder & "purchases.xls", FileFormat.Excel8, 2, {New Object() {1, 1, "PURCHASES"}, New Object() {8, 1, "EPC WORKSHEET 3"}, New Object() {9, 1, "Widgets"}, New Object() {9, 2, "W100"}, New Object() {9, 3, 12.5}, New Object() {10, 1, "MEASUREMENTS"}})
+            ToolScreensHost.WriteBook(t.Folder & "purchases.xls", FileFormat.Excel8, 2, {New Object() {1, 1, "PURCHASES"}, New Object() {8, 1, "EPC WORKSHEET 3"}, New Object() {9, 1, "Widgets"}, New Object() {9, 2, "W100"}, New Object() {9, 3, 12.5}, New Object() {10, 1, "MEASUREMENTS"}, New Object() {11, 1, "Material written up - Charge to job : J100"}})
             ReportBuilder.ResponseCode = 4
             ReportBuilder.PendingFileName = t.Folder & "purchases.xls"
             ReportBuilder.ReportName = "ACME"
@@ -206,6 +206,7 @@ Public Class MainForm7Tests
             Assert.EndsWith("W100", view.GetCellText(8, 1))
             Assert.EndsWith("Widgets", view.GetCellText(8, 4))
             Assert.Equal(12.5, CDbl(view.ActiveWorksheet.Cells(7, 2).Value))
+            Assert.Equal("J100", ReportBuilder.ConfigValues(9))   ' the charge: the text after its marker
         End Using
     End Sub
 
